@@ -1,0 +1,104 @@
+namespace ZalvoLia
+{
+    public class DatiNotificaPec
+    {
+        public enum TipoAvviso
+        {
+            ACCETTAZIONE = 1
+            , NON_ACCETTAZIONE = 2
+            , CONSEGNA = 3
+            , NON_CONSEGNA = 4
+
+        }
+
+        public TipoAvviso tipo;
+
+        public string mittente;
+        public string destinatario;
+        public string oggetto;
+
+        public string uniqueMessageId_EmailFattura;
+        public string uniqueMessageId_EmailNotifica;
+        public string pathFileEml;
+        public string pathFileXml;
+        public System.DateTime dataArrivoMail;
+    }
+
+    public class FatturePassive
+    {
+        public string nomeFileNoExt;
+        public string pathFile;
+        public string formato;
+        public string note;
+    }
+
+    public class DatiNotificheSdi
+    {
+        public enum TipoNotifica
+        {
+            SCARTO_SDI = 1
+            , CONSEGNA_PA = 2
+            , MANCATA_CONSEGNA_PA = 3
+            , IMPOSSIBILITA_RECAPITO_PA = 4
+            , ACCETTAZIONE_PA = 5
+            , RIFIUTO_PA = 6
+            , DECORRENZA_TERMINI = 7
+            , METADATI_FATTURA = 8
+            , SCARTO_ESITO_COMMITTENTE = 9
+            , NOTIFICA_ESITO_COMMITTENTE = 10
+        }
+
+        public TipoNotifica tipo;
+
+        public string idSdi;
+        public string nomeFileFattura;
+        public bool bRiferimentiFattura;
+        public string numeroRiferimFattura;
+        public string annoRiferimFattura;
+        public string posizRiferimFattura;
+        public System.Collections.Generic.List<string> errori;
+        public string descrizione;
+        public System.DateTime dataConsegna;
+
+        public string uniqueMessageId_EmailNotifica;
+        public string pathFileEml;
+        public string pathFileXml;
+        public System.DateTime dataArrivoMail;
+
+        public string messageIdCommittente;
+        public Notifiche.Scarto_Type tipoScartoEsitoCommittente;
+
+        public FatturePassive fatturaPassiva;
+        public string hash;
+
+        public void AddFatturaPassiva(string pathFile, string formato, string note, string cartellaLavoro)
+        {
+            FatturePassive ff = new FatturePassive();
+            ff.pathFile = pathFile;
+            ff.nomeFileNoExt = System.IO.Path.GetFileNameWithoutExtension(pathFile);
+
+            if (System.IO.Path.GetExtension(ff.nomeFileNoExt).ToLower() == ".xml")
+            {
+                ff.nomeFileNoExt = System.IO.Path.GetFileNameWithoutExtension(ff.nomeFileNoExt);
+            }
+
+            ff.formato = formato;
+            ff.note = note;
+
+            this.fatturaPassiva = ff;
+        }
+    }
+
+    public class DatiNotifiche
+    {
+        public System.Collections.Generic.List<DatiNotificaPec> notifichePec;
+        public System.Collections.Generic.List<DatiNotificheSdi> notificheSdi;
+
+        //notifiche
+        public DatiNotifiche()
+        {
+            notifichePec = new System.Collections.Generic.List<DatiNotificaPec>();
+            notificheSdi = new System.Collections.Generic.List<DatiNotificheSdi>();
+        }
+    }
+}

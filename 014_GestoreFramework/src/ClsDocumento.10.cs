@@ -1,0 +1,8 @@
+using System;
+
+namespace GestoreFramework
+{
+    public partial class ClsDocumento : Cls_Base, IDisposable, ICloneable
+    {
+    }
+}

@@ -1,0 +1,13 @@
+namespace GestoreFramework
+{
+    public class ClsVariabiliComuni
+    {
+        #region ..:: Costruttori ::..
+
+        public ClsVariabiliComuni()
+        {
+        }
+
+        #endregion
+    }
+}

@@ -1,0 +1,21 @@
+using System;
+using System.Data.SqlClient;
+using System.Collections.Generic;
+
+namespace DB
+{
+    [Serializable]
+    public class AS_TipiDocumento_Corpo_Collection : List<AS_TipiDocumento_Corpo>
+    {
+        private int _totaleRighePerPaginazione;
+
+        public AS_TipiDocumento_Corpo_Collection()
+        { }
+
+        public int TotaleRighePerPaginazione
+        {
+            get { return _totaleRighePerPaginazione; }
+            set { _totaleRighePerPaginazione = value; }
+        }
+    }
+}

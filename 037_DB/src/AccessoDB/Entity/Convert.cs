@@ -1,0 +1,8 @@
+using System;
+
+namespace AccessoDB.Entity
+{
+    class Convert<T1, T2>
+    {
+    }
+}

@@ -1,0 +1,11 @@
+using System.Data.SqlClient;
+
+namespace DB
+{
+  public class Barcode_CodificaOggetti_Validation
+  {
+    public Barcode_CodificaOggetti_Validation()
+    {
+    }
+  }
+}

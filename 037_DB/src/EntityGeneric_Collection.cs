@@ -1,0 +1,8 @@
+using System.Collections.Generic;
+
+public class EntityGeneric_Collection : List<EntityGeneric>
+{
+    public EntityGeneric_Collection()
+    {
+    }
+}

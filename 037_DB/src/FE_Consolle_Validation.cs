@@ -1,0 +1,7 @@
+namespace DB
+{
+
+    public class FE_Consolle_Validation
+    {
+    }
+}

@@ -1,0 +1,22 @@
+using System;
+using System.Data.SqlClient;
+using System.Collections.Generic;
+using BNHHNTSP;
+
+
+namespace DB
+{
+	[Serializable()]
+    public class FormatiFogli_Collection : List<FormatiFogli>
+    {
+        
+		private int _totaleRighePerPaginazione;
+		public FormatiFogli_Collection():base() { }
+
+		public int TotaleRighePerPaginazione
+        {
+            get { return _totaleRighePerPaginazione;  }
+            set { _totaleRighePerPaginazione = value; }
+        }
+    }
+}

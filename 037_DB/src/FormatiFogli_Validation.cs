@@ -1,0 +1,9 @@
+using System.Data.SqlClient;
+
+namespace DB
+{
+    public class FormatiFogli_Validation
+    {
+    }
+
+}

@@ -1,0 +1,12 @@
+using System.Data.SqlClient;
+
+
+namespace DB
+{
+	public class Gruppi_AssociazioneUtenti_Validation
+	{
+		public Gruppi_AssociazioneUtenti_Validation()
+		{
+		}
+	}
+}

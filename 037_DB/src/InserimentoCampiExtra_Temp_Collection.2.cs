@@ -1,0 +1,23 @@
+using System;
+using System.Data.SqlClient;
+using System.Data.Common;
+using System.Collections.Generic;
+
+namespace DB 
+{ 
+	[Serializable()]
+	public class InserimentoCampiExtra_Temp_Collection : List<InserimentoCampiExtra_Temp>
+	{
+		private int _totaleRighePerPaginazione;
+		public InserimentoCampiExtra_Temp_Collection()
+		{
+		}
+		
+		public int TotaleRighePerPaginazione
+        {
+            get { return _totaleRighePerPaginazione; }
+            set { _totaleRighePerPaginazione = value; }
+        }
+
+	}
+}

@@ -1,0 +1,7 @@
+namespace DB
+{
+    public class LogExport_Validation
+    {
+        public LogExport_Validation() { }
+    }
+}

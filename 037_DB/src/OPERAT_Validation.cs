@@ -1,0 +1,14 @@
+using System.Data.SqlClient;
+using Business;
+using DB;
+
+namespace DB
+{
+    public class OPERAT_Validation
+    {
+        // costruttore
+        public OPERAT_Validation() 
+        {       
+        }
+    }
+}

@@ -1,0 +1,16 @@
+using System.Data.SqlClient;
+using TConfigSql;
+
+namespace DB
+{
+	#region Validazione
+
+	public class Outlook_Business_Default_Validation
+	{
+		public Outlook_Business_Default_Validation()
+		{
+		}
+	}
+
+	#endregion
+}

@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+using System.Data.SqlClient;
+using System.Xml.Serialization;
+
+
+namespace DB
+{
+    [System.Serializable()]
+    public class RicercaDettaglio_Collection: List<RicercaDettaglio>
+    {
+
+        #region attributi
+
+        private int _totaleRighePerPaginazione;
+
+        #endregion
+
+        #region pubblici
+        public RicercaDettaglio_Collection()
+        {
+
+        }
+        
+        public int TotaleRighePerPaginazione
+        {
+            get { return this._totaleRighePerPaginazione; }
+            set { this._totaleRighePerPaginazione = (Int32)value; }
+        }
+
+
+        #endregion
+    }
+}

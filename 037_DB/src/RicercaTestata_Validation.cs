@@ -1,0 +1,8 @@
+namespace DB{
+    
+    
+    public class RicercaTestata_Validation
+    {
+
+    }
+}

@@ -1,0 +1,12 @@
+using System.Data.SqlClient;
+using TsUtility;
+
+namespace DB
+{
+	public class XMLGest_TipiDocumento_Validation
+	{
+		public XMLGest_TipiDocumento_Validation()
+		{
+		}	
+	} // END class XMLGest_TipiDocumento_Validation
+} //END namespace DB

@@ -1,0 +1,34 @@
+using System;
+using System.Collections.Generic;
+
+namespace DB
+{
+    [Serializable()]
+    public class filtro_Collection : List<filtro>
+    {
+        #region Variabili
+
+        private int _totaleRighePerPaginazione = 0;
+
+        #endregion
+
+        #region Costruttori
+
+        public filtro_Collection()
+        {
+        }
+
+        #endregion
+
+        #region Proprietà
+
+        /// <summary> totale righe senza paginazione </summary>
+        public int TotaleRighePerPaginazione
+        {
+            get { return _totaleRighePerPaginazione; }
+            set { _totaleRighePerPaginazione = value; }
+        }
+
+        #endregion
+    }
+}

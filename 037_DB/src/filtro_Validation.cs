@@ -1,0 +1,16 @@
+using System;
+using System.Data.SqlTypes;
+using System.Data.SqlClient;
+using System.Dynamic;
+using Converter = Utility.Converter;
+using System.Data.Common;
+
+namespace DB
+{
+		public class filtro_Validation
+		{
+			public filtro_Validation()
+			{
+			}
+		}
+	}

@@ -1,0 +1,19 @@
+using System;
+using DB;
+using BaseFP;
+using Business;
+
+namespace DB
+{
+    /// <summary>
+    /// Classe (Business Object) Validator per l'entità leads
+    /// Creato il 03/03/2016
+    /// </summary>
+    public class leads_Validation
+    {
+        public leads_Validation()
+        { 
+
+        }
+    }
+}

@@ -1,0 +1,10 @@
+namespace DB
+{
+	public class movoff_Validation
+	{
+		public movoff_Validation()
+		{
+		}
+
+	}
+}

@@ -1,0 +1,12 @@
+using System.Data.SqlClient;
+
+namespace DB
+{
+	#region tabanaz_Validation Class
+
+	public class tabanaz_Validation
+	{
+
+	}
+	#endregion
+}

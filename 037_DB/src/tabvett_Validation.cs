@@ -1,0 +1,9 @@
+namespace DB
+{
+    public class tabvett_Validation
+    {
+        public tabvett_Validation()
+        {
+        }
+    }
+}

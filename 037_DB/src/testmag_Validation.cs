@@ -1,0 +1,8 @@
+using Utility;
+
+namespace DB
+{
+    public class testmag_Validation
+    {
+    }
+}

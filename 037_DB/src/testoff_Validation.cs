@@ -1,0 +1,9 @@
+namespace DB
+{
+    public class testoff_Validation
+    {
+        public testoff_Validation()
+        {
+        }
+    }
+}

@@ -1,0 +1,52 @@
+Partial Class FRMQQFAEP
+    Inherits FRM__CHIL
+
+    Public WithEvents tlbGuida As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbEsci As SytaVan.NTSBarButtonItem
+    Public WithEvents lblStato As SytaVan.NTSLabel
+    Public WithEvents tlbImporta As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbImportaDocEasy As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbImportaProvider As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbZoom As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbSalvaRiga As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbRipristinaRiga As SytaVan.NTSBarButtonItem
+    Public WithEvents pnGriglia As SytaVan.NTSPanel
+    Public WithEvents pnFiltri As SytaVan.NTSPanel
+    Public WithEvents cmbStato As SytaVan.NTSComboBox
+    Public WithEvents lbStato As SytaVan.NTSLabel
+    Public WithEvents edAConto As SytaVan.NTSTextBoxNum
+    Public WithEvents edDaConto As SytaVan.NTSTextBoxNum
+    Public WithEvents lbConto As SytaVan.NTSLabel
+    Public WithEvents cmdRicerca As SytaVan.NTSButton
+    Public WithEvents cmbRegPN As SytaVan.NTSComboBox
+    Public WithEvents lbRegPn As SytaVan.NTSLabel
+    Public WithEvents cmdConferma As SytaVan.NTSButton
+    Public WithEvents ckEscludiLegateAMano As SytaVan.NTSCheckBox
+    Public WithEvents tlbArchivia As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbVisualizza As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbViewVeloce As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbViewVeloce2 As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbViewXML As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbViewPec As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbViewAllegati As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbViewNotifiche As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbStrumenti As SytaVan.NTSBarSubItem
+    Public WithEvents tlbAnnullaFiltri As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbImportaFatturePassiveFs As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbImportaFatturePassiveFsPath As SytaVan.NTSBarMenuItem
+    Public WithEvents gbFiltro As SytaVan.NTSGroupBox
+    Public WithEvents fsOpenFile As SytaVan.NTSOpenFileDialog
+    Public WithEvents tlbElimina As SytaVan.NTSBarButtonItem
+    Public WithEvents tlbEliminaFatturePassiveFs As SytaVan.NTSBarMenuItem
+    Public WithEvents tlbDocumento As SytaVan.NTSBarSubItem
+    Public WithEvents tlbDownloadAllegati As SytaVan.NTSBarMenuItem
+    Public WithEvents pnNumRecord As SytaVan.NTSPanel
+    Public WithEvents xx_sel As SytaVan.NTSGridColumn
+    Public WithEvents ie_statocontabile As SytaVan.NTSGridColumn
+    Public WithEvents ie_operatoreassegnato As SytaVan.NTSGridColumn
+    Public WithEvents ie_codmodellocontabile As SytaVan.NTSGridColumn
+    Public WithEvents ie_modelloautomatico As SytaVan.NTSGridColumn
+    Public WithEvents ie_docstampato As SytaVan.NTSGridColumn
+    Public WithEvents xx_natura As SytaVan.NTSGridColumn
+    Public WithEvents xx_registrata As SytaVan.NTSGridColumn
+End Class

@@ -1,0 +1,42 @@
+using System.Security.Cryptography;
+
+using GestoreUtility;
+using GestoreCostantiLogin;
+using ZoomMetadatiDiInput;
+using DocsPaWR.fileServices;
+
+
+namespace GestoreFramework
+{
+    public class ClsParametroZoomGenerico
+    {
+        private string codParametro;
+
+        public string CodParametro
+        {
+            get
+            {               
+                return codParametro;
+            }
+            set
+            {
+                codParametro = value;
+            }
+        }
+
+        private string valoreParametro;
+
+        public string ValoreParametro
+        {
+            get
+            {                
+                return valoreParametro;
+            }
+            set
+            {
+                valoreParametro = value;
+            }
+        }  
+    }
+
+}

@@ -1,0 +1,11 @@
+using System;
+
+namespace NineRays.Decompiler
+{
+    internal class NotDecompile : Attribute
+    {
+        public NotDecompile()
+        {
+        }
+    }
+}

@@ -1,0 +1,7 @@
+using System;
+
+namespace TelerikWinFormGriglie {
+   internal interface IucVisualizzatoreMultifile {
+      event EventHandler<EventArgs> ControlClosing;
+   }
+}

@@ -1,0 +1,11 @@
+using System;
+
+namespace TelerikWinFormGriglie
+{
+public class  Predefiniti
+ {
+    public int idBus { get; set; }
+    
+    public String Valore { get; set; }
+ }
+}

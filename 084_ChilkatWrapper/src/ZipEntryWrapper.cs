@@ -1,0 +1,10 @@
+namespace ChilkatWrapper
+{
+	public class ZipEntryWrapper : ChilkatBaseWrapper
+	{
+		public ZipEntryWrapper ()
+		{
+			_classDinamicInvoc = DynaInvoke.GetClassReference (_pathAssemblyChilkat, "ZipEntry");
+		}
+	}
+}
