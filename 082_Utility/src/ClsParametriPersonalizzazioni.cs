@@ -56,6 +56,24 @@ namespace Utility
             FE_RITARDO_SECONDI_INVIO_FE_EMESSE = 56, //attende n secondi prima di inserire in çbxstatofatture lo stato 7=pronto per invio
             DISABILITA_ACCESSO_DOCEASY_APIKEY = 57, // richiamando il webapi_documenti_easydoc in uno dei metodi che gestiscono questo parametro la chiamata verra rifiutata se c'è il parametro e il pulsante usa prametro
             FE_RINOMINA_NOMEFILE_XML_IMPORT = 58, // rinomina il file fattura elettronica mettendo il numero della fattura e la data
+            _58 = FE_RINOMINA_NOMEFILE_XML_IMPORT,
+            PATH_BARCODE_CARTELLA_INPUT_SPEZZAMENTO_BF = PATH_BARCODE_SPEZZAFILE, BarcodeCartellaInputSpezzamento = PATH_BARCODE_SPEZZAFILE,
+            PATH_BARCODE_CARTELLA_INPUT_BF = PATH_BARCODE_LAVORO, BarcodeCartellaBase = PATH_BARCODE_LAVORO,
+            CategoriaOrdiniOutlook = CATEGORIA_DEFAULT_IMPEGNI_CLIENTI_OUTLOOK, CategoriaOfferteOutlook = CATEGORIA_DEFAULT_CRM_OFFERTE_OUTLOOK,
+            DATA_APERTURA_FASCICOLO_INIZIALE_UGUALE_GIORNOLAVOROSUPC = DATA_DEFAULT_FASCICOLI_NOW, FILTRACATEGORIAAPRIMAVOLTA = DOCUMENTI_VIEW_FILTRO_AUTOMATICO,
+            SalvataggioAutomaticoScansione = SALVATAGGIO_AUTOMATICO_DOPO_SCANNERIZZAZIONE, MessaggioSalvataggioDocumenti = SCANNER_MESSAGGIO_CONFERMA_ARCHIVIAZIONE,
+            MostraDuplicatiAssEvidenzaTabellaMultifile = MULTIFILE_VISUALIZZAZIONE_TABELLE_BASE_ALLINEATE, LOGS_EXPORT_CATEGORIE = LOG_EXPORT_MASSIVO,
+            FiltriDocumenti_larghezzatext = FILTRO_DOCUMENTI_LARGHEZZA_TEXT, TIPO_PRESENTAZIONE_MULTIPLA = ASSOCIAZIONE_MULTIFILE_VISUALIZZAZIONE_DEFAULT,
+            PersVisualizzaRicercheSenzaRisultati = RICERCA_ESTESA_VIS_RIGHE_ZERO, TipiDocPerFattElettrSemplificata = TIPIDOC_CONSOLE_FATT_ELETTR_SEMPL,
+            OUTLOOK_REGISTRA_LOG = LOG_OUTLOOK_ADDIN, WriteSystemOutlookLog = LOG_OUTLOOK_ADDIN, MantieniFile = MANTIENIFILE_ATTIVO,
+            TimeoutStatoFenberia = LOTTO_TIME_OUT_RICHIESTA_RDV, PARAMETRO_BARCODE_DESTINATARI_EMAIL_PROBLEMI = DESTINATARI_EMAIL_PROB_ARCH_BARCODE,
+            FatturaFirmataAbilitaModifica = FE_ABILITA_MODIFICA_DOCUMENTO, FE_VisualizzaMenuConsolle = FE_VISUALIZZA_CONSOLE_IN_BUSINESS_FILE,
+            AbilitaRipetitivitaImportFattureFE = FE_ABILITA_REINSERIMENTO_FATTURE_MANUALE, IsAbilitataCancellazioneDocEasyRiRifiutata = FE_ABILITA_CANCELLAZIONE_FE_RIFIUTATE_DOCEASY,
+            AssegnaNumeroProtocolloIn_Inserimento = PROTOCOLLO_ABILITA_PREASSEGNAZIONE, MATRICOLARIO = PERSONALIZZAZIONI_GARDENIA, UsaBycappo = PERSONALIZZAZIONI_FENBERIA,
+            WaitTimeInvioSdi = FE_RITARDO_SECONDI_INVIO_FE_EMESSE,
+            CARICAPRIMODOCUMENTO = 59, CONSERVASCHEDALAVORAZIONEINDUPLICA, CONSERVA_FILE_NON_FIRMATO_SE_INVIATO, ComportamentoMaschera, ESPANSO_AUTOMATICO,
+            FILTROTABELLEBASEDASSOCIARE, Gestione_smistamento_email_RicercaIndirizzoEmailNelleAnagrafiche, NumeroAnniPrecedentiConservabiliPerAnnoImposta,
+            PAR_ABILITA_ASSCOCIAZIONI_MULTIPLE_AGGIUNTIVE, RiportaErroriLotti_XML, SUDDIVIDI_QUERY_PER_BARCODE_BF, SalvaInteraCartellaAbilitata, VisualizzaDocModificaDopoEstratto
         }
     }
 }

@@ -204,7 +204,9 @@ namespace Utility
             TipoData = 1,
             TipoIntero = 2,
             TipoVirgolaMobile = 3,
-            TipoBooleano = 4
+            TipoBooleano = 4,
+            A = TipoStringa, Stringa = TipoStringa, D = TipoData, Data = TipoData, N = TipoIntero, Intero = TipoIntero, Decimal = TipoVirgolaMobile, B = TipoBooleano,
+            I
         }
         #region validazioni
 

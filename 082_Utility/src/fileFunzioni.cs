@@ -30,7 +30,7 @@ namespace Utility {
         public static string GetPathApplicazione()
         {
             string pathFile = Assembly.GetExecutingAssembly().Location;
-            string[] stringsArray = pathFile.Split('\\');
+            string[] stringsArray = pathFile.Split('\\', '/');
             string nomeFile = stringsArray[stringsArray.Count() - 1];
             pathFile = pathFile.Substring(0, pathFile.Length - nomeFile.Length);
             return pathFile;

@@ -1,4 +1,4 @@
-namespace Notifiche {
+namespace ZalvoLia.Notifiche {
     using System.Xml.Serialization;
     
 

@@ -203,10 +203,10 @@ namespace ZalvoLia
         /// <param name="cartellaCopiaFileNotifiche">Percorso massimo della cartella su cui verrà effettuata la copia dei file di notifica</param>  
         /// <param name="notifiche">Notifiche di sistema trovate lato mail PEC mittente</param>
         /// <param name="mailNonCorrettamenteTrattate">Elenco stringhe relative a mail non correttamente trattate</param>
-        public bool LetturaNotifiche(bool bAttive, string imapAddress, int imapPort, string userNamePec, string passwordPec, string mailbox, DateTime daData, DateTime aData, string filtroRicercaNotificheSdi_AttachmentName, string nomeXMLAllegatoCertificazione, string indirizzoPecDestinatario, string cartellaLavoro, string cartellaCopiaFileNotifiche, string ownCodDestinatario, string testoPreavvisoIsNonConsegna, bool bLoggaNotificaSdiNonCorretta, out DatiNotifiche notifiche, ref string mailNonCorrettamenteTrattate, ref string msgErrore)
+        public bool LetturaNotifiche(bool bAttive, string imapAddress, int imapPort, string userNamePec, string passwordPec, string mailbox, DateTime daData, DateTime aData, string filtroRicercaNotificheSdi_AttachmentName, string nomeXMLAllegatoCertificazione, string indirizzoPecDestinatario, string cartellaLavoro, string cartellaCopiaFileNotifiche, string ownCodDestinatario, string testoPreavvisoIsNonConsegna, bool bLoggaNotificaSdiNonCorretta, ref DatiNotifiche notifiche, ref string mailNonCorrettamenteTrattate, ref string msgErrore)
         {
             List<string> mittenti = null;
-            return LetturaNotifiche(bAttive, imapAddress, imapPort, userNamePec, passwordPec, mailbox, daData, aData, filtroRicercaNotificheSdi_AttachmentName, nomeXMLAllegatoCertificazione, indirizzoPecDestinatario, cartellaLavoro, cartellaCopiaFileNotifiche, ownCodDestinatario, testoPreavvisoIsNonConsegna, bLoggaNotificaSdiNonCorretta, out notifiche, ref mailNonCorrettamenteTrattate, ref msgErrore, ref mittenti);
+            return LetturaNotifiche(bAttive, imapAddress, imapPort, userNamePec, passwordPec, mailbox, daData, aData, filtroRicercaNotificheSdi_AttachmentName, nomeXMLAllegatoCertificazione, indirizzoPecDestinatario, cartellaLavoro, cartellaCopiaFileNotifiche, ownCodDestinatario, testoPreavvisoIsNonConsegna, bLoggaNotificaSdiNonCorretta, ref notifiche, ref mailNonCorrettamenteTrattate, ref msgErrore, ref mittenti);
         }
 
         /// <summary>
@@ -228,7 +228,7 @@ namespace ZalvoLia
         /// <param name="cartellaCopiaFileNotifiche">Percorso massimo della cartella su cui verrà effettuata la copia dei file di notifica</param>  
         /// <param name="notifiche">Notifiche di sistema trovate lato mail PEC mittente</param>
         /// <param name="mailNonCorrettamenteTrattate">Elenco stringhe relative a mail non correttamente trattate</param>
-        public bool LetturaNotifiche(bool bAttive, string imapAddress, int imapPort, string userNamePec, string passwordPec, string mailbox, DateTime daData, DateTime aData, string filtroRicercaNotificheSdi_AttachmentName, string nomeXMLAllegatoCertificazione, string indirizzoPecDestinatario, string cartellaLavoro, string cartellaCopiaFileNotifiche, string ownCodDestinatario, string testoPreavvisoIsNonConsegna, bool bLoggaNotificaSdiNonCorretta, out DatiNotifiche notifiche, ref string mailNonCorrettamenteTrattate, ref string msgErrore, ref List<string> mittenti)
+        public bool LetturaNotifiche(bool bAttive, string imapAddress, int imapPort, string userNamePec, string passwordPec, string mailbox, DateTime daData, DateTime aData, string filtroRicercaNotificheSdi_AttachmentName, string nomeXMLAllegatoCertificazione, string indirizzoPecDestinatario, string cartellaLavoro, string cartellaCopiaFileNotifiche, string ownCodDestinatario, string testoPreavvisoIsNonConsegna, bool bLoggaNotificaSdiNonCorretta, ref DatiNotifiche notifiche, ref string mailNonCorrettamenteTrattate, ref string msgErrore, ref List<string> mittenti)
         {
             notifiche = new DatiNotifiche();
             mailNonCorrettamenteTrattate = "";
@@ -294,11 +294,11 @@ namespace ZalvoLia
                             {
                                 em.SaveAttachedFile(a, cartellaLavoro);
                                 TipoNotifica tipoNotifica = TipoNotifica.NESSUNO;
-                                object datiNotifica;
+                                object datiNotifica = null;
                                 string strErrori = "";
                                 fileXML = Path.Combine(cartellaLavoro, nomeXMLAllegatoCertificazione);
 
-                                if (!AnalizzaMail(bAttive, fileXML, dominioMittenteNotificheSdi, filtroRicercaNotificheSdi_AttachmentName, ownCodDestinatario, em, objZip, cartellaLavoro, cartellaCopiaFileNotifiche, testoPreavvisoIsNonConsegna, bLoggaNotificaSdiNonCorretta, ref tipoNotifica, out datiNotifica, ref strErrori))
+                                if (!AnalizzaMail(bAttive, fileXML, dominioMittenteNotificheSdi, filtroRicercaNotificheSdi_AttachmentName, ownCodDestinatario, em, objZip, cartellaLavoro, cartellaCopiaFileNotifiche, testoPreavvisoIsNonConsegna, bLoggaNotificaSdiNonCorretta, ref tipoNotifica, ref datiNotifica, ref strErrori))
                                 {
                                     mailNonCorrettamenteTrattate += "\n--- Mail con oggetto: " + subject + " e data: " + d.ToString("dd/MM/yyyy") + "\n\t" + strErrori;
                                 }
@@ -471,7 +471,7 @@ namespace ZalvoLia
         /// <param name="tipoNotifica">Notifica individuata, se mail PEC o mail di SDI</param>
         /// <param name="datiNotifica">Oggetto che rappresenta la notifica individuata, se mail PEC o mail di SDI</param>        
         /// <param name="strErrori">Stringa con eventuali errori riscontrati</param>
-        public bool AnalizzaMail(bool bAttive, string fileXml, string dominioMittenteNotificheSdi, string filtroRicercaNotificheSdi_AttachmentName_Attive, string ownCodDestinatario, EmailWrapper em, ZipWrapper objZip, string cartellaLavoro, string cartellaCopiaFileNotifiche, string testoPreavvisoIsNonConsegna, bool bLoggaNotificaSdiNonCorretta, ref TipoNotifica tipoNotifica, out object datiNotifica, ref string strErrori)
+        public bool AnalizzaMail(bool bAttive, string fileXml, string dominioMittenteNotificheSdi, string filtroRicercaNotificheSdi_AttachmentName_Attive, string ownCodDestinatario, EmailWrapper em, ZipWrapper objZip, string cartellaLavoro, string cartellaCopiaFileNotifiche, string testoPreavvisoIsNonConsegna, bool bLoggaNotificaSdiNonCorretta, ref TipoNotifica tipoNotifica, ref object datiNotifica, ref string strErrori)
         {
             datiNotifica = null;
             tipoNotifica = TipoNotifica.NESSUNO;
@@ -682,7 +682,7 @@ namespace ZalvoLia
         /// <param name="cartellaLavoro">Cartella di lavoro per estrarre la notifica manuale</param>
         /// <param name="dati">Dati della notifica SDI manuale caricata</param>
         /// <param name="strErrori">Stringa contenente eventuali errori riscontrati</param>
-        public bool EstraiDatiDaNotificaSdiManuale(string pathFileNotifica, string cartellaLavoro, out DatiNotificheSdi dati, ref string strErrori)
+        public bool EstraiDatiDaNotificaSdiManuale(string pathFileNotifica, string cartellaLavoro, ref DatiNotificheSdi dati, ref string strErrori)
         {
             dati = new DatiNotificheSdi();
             string pathExtractZip = string.Empty;

@@ -12,7 +12,10 @@ namespace Utility
             SDI11,
             SDI12,
             FPR12,
-            SDI99 = 99//Versione non riconosciuta
+            SDI99 = 99,//Versione non riconosciuta
+            v1_0 = SDI10,
+            V11 = SDI11, V1_1 = SDI11, v1_1 = SDI11, FattureElettroniche_v1_1 = SDI11,
+            V12 = SDI12, V1_2 = SDI12, v1_2 = SDI12, FattureElettroniche_v1_2 = SDI12, FattElettr_1_2 = SDI12, VERSIONE_1_2 = SDI12, VER_1_2 = SDI12, VER_1_2_1 = SDI12
         }
 
         public static bool GetVersioneXmlFatturaElettr(string pathXml, out VersioneFatturaElettronica versione)

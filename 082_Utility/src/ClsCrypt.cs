@@ -1,0 +1,89 @@
+using System;
+using System.Linq;
+using System.Security.Cryptography;
+using System.Text;
+
+namespace Utility
+{
+    // Testi cifrati: Base64(IV + AES-256-CBC), IV preso dal testo stesso (la stessa password da' lo stesso testo).
+    // Chiave e formato sono quelli di GestoreFramework.ClsEncryptionSecurity: le password salvate qui sono quelle che il login confronta.
+    public static class ClsCrypt
+    {
+        private const string ChiaveApplicazione = "GestoreFramework.ClsEncryptionSecurity";
+        private static readonly byte[] SaleChiave = Encoding.UTF8.GetBytes("BusinessFile-GDPR");
+        private const int LunghezzaIV = 16;
+        private static byte[] _Chiave;
+
+        public static string GetPasswordEncrypt(string login, string password)
+        {
+            string cifrata = string.Empty;
+            Crypta(password, ref cifrata, false);
+            return cifrata;
+        }
+
+        public static string GetPasswordDecrypt(string login, string passwordCifrata)
+        {
+            return GetPasswordDecrypt(passwordCifrata);
+        }
+
+        public static string GetPasswordDecrypt(string passwordCifrata)
+        {
+            string password = string.Empty;
+            Decrypt(passwordCifrata, ref password, false);
+            return password;
+        }
+
+        // Il terzo parametro dei chiamanti non cambia la cifratura.
+        public static bool Crypta(string testo, ref string testoCifrato, bool bParametro)
+        {
+            if (testo == null) return false;
+            byte[] dati = Encoding.UTF8.GetBytes(testo);
+            byte[] iv;
+            using (HMACSHA256 hmac = new HMACSHA256(GetChiave()))
+            {
+                iv = hmac.ComputeHash(dati).Take(LunghezzaIV).ToArray();
+            }
+            using (Aes aes = Aes.Create())
+            using (ICryptoTransform enc = aes.CreateEncryptor(GetChiave(), iv))
+            {
+                testoCifrato = Convert.ToBase64String(iv.Concat(enc.TransformFinalBlock(dati, 0, dati.Length)).ToArray());
+            }
+            return true;
+        }
+
+        public static bool Decrypt(string testoCifrato, ref string testo, bool bParametro)
+        {
+            try
+            {
+                byte[] dati = Convert.FromBase64String(testoCifrato ?? "");
+                if (dati.Length <= LunghezzaIV || (dati.Length - LunghezzaIV) % 16 != 0) return false;
+                using (Aes aes = Aes.Create())
+                using (ICryptoTransform dec = aes.CreateDecryptor(GetChiave(), dati.Take(LunghezzaIV).ToArray()))
+                {
+                    testo = Encoding.UTF8.GetString(dec.TransformFinalBlock(dati, LunghezzaIV, dati.Length - LunghezzaIV));
+                }
+                return true;
+            }
+            catch (FormatException)
+            {
+                return false;
+            }
+            catch (CryptographicException)
+            {
+                return false;
+            }
+        }
+
+        private static byte[] GetChiave()
+        {
+            if (_Chiave == null)
+            {
+                using (Rfc2898DeriveBytes kdf = new Rfc2898DeriveBytes(ChiaveApplicazione, SaleChiave, 10000))
+                {
+                    _Chiave = kdf.GetBytes(32);
+                }
+            }
+            return _Chiave;
+        }
+    }
+}

@@ -1,0 +1,392 @@
+// Stand-in for Telerik UI for WinForms: forms, editors and containers, each on the WinForms control that does the same work.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls;
+using Telerik.WinControls.Enumerations;
+using Telerik.WinControls.Primitives;
+using Telerik.WinControls.UI.Docking;
+
+namespace Telerik.WinControls.UI
+{
+    /// <summary>Telerik's base control; the stand-ins derive from the WinForms control of their kind instead.</summary>
+    public class RadControl : Control
+    {
+        public string ThemeName { get; set; }
+    }
+
+    public class RadForm : Form, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+    }
+
+    public class RadRibbonForm : RadForm { }
+
+    public class RadButton : Button, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public RadButtonElement ButtonElement { get; } = new RadButtonElement();
+        public ContentAlignment ImageAlignment { get => ImageAlign; set => ImageAlign = value; }
+        public ContentAlignment TextAlignment { get => TextAlign; set => TextAlign = value; }
+        public DisplayStyle DisplayStyle { get; set; } = DisplayStyle.ImageAndText;
+    }
+
+    public class RadLabel : Label, ISupportInitialize
+    {
+        public RadLabel() { AutoSize = true; }
+        public string ThemeName { get; set; }
+        public string ThemeClassName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public ContentAlignment TextAlignment { get => TextAlign; set => TextAlign = value; }
+        public bool BorderVisible { get => BorderStyle != BorderStyle.None; set => BorderStyle = value ? BorderStyle.FixedSingle : BorderStyle.None; }
+        public bool AutoScroll { get; set; }
+    }
+
+    /// <summary>A hosted WinForms control as an element (the text box inside a RadTextBox).</summary>
+    public class RadHostItem : RadItem
+    {
+        public RadHostItem(Control c) { HostedControl = c; }
+        public Control HostedControl { get; }
+        public bool Focus() => HostedControl.Focus();
+    }
+    public class RadTextBoxItem : RadHostItem { public RadTextBoxItem(TextBox t) : base(t) { } }
+    public class RadTextBoxElement : RadElement
+    {
+        internal RadTextBoxElement(TextBox t) { TextBoxItem = new RadTextBoxItem(t); }
+        public RadTextBoxItem TextBoxItem { get; }
+    }
+
+    public class RadTextBoxBase : TextBox, ISupportInitialize
+    {
+        string last = "";
+        public RadTextBoxBase() { TextBoxElement = new RadTextBoxElement(this); }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public RadTextBoxElement TextBoxElement { get; }
+        public string NullText { get; set; }
+        public bool AutoScroll { get; set; }
+        public event ScrollEventHandler Scroll;
+        /// <summary>Raised before a new text is kept; a cancel puts the old text back.</summary>
+        public event TextChangingEventHandler TextChanging;
+        protected override void OnTextChanged(EventArgs e)
+        {
+            if (TextChanging != null && Text != last)
+            {
+                var a = new TextChangingEventArgs(last, Text);
+                TextChanging(this, a);
+                if (a.Cancel) { Text = last; return; }
+            }
+            last = Text;
+            base.OnTextChanged(e);
+        }
+    }
+    public class RadTextBox : RadTextBoxBase { }
+
+    public class RadMaskedEditBox : MaskedTextBox, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+    }
+
+    public delegate void StateChangedEventHandler(object sender, StateChangedEventArgs args);
+    public class StateChangedEventArgs : EventArgs
+    {
+        public StateChangedEventArgs(ToggleState state) { ToggleState = state; }
+        public ToggleState ToggleState { get; }
+    }
+    public delegate void StateChangingEventHandler(object sender, StateChangingEventArgs args);
+    public class StateChangingEventArgs : CancelEventArgs
+    {
+        public StateChangingEventArgs(ToggleState oldValue, ToggleState newValue, bool cancel) : base(cancel) { OldValue = oldValue; NewValue = newValue; }
+        public ToggleState OldValue { get; }
+        public ToggleState NewValue { get; }
+    }
+
+    public class RadCheckBox : CheckBox, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public ToggleState ToggleState { get => (ToggleState)(int)CheckState; set => CheckState = (CheckState)(int)value; }
+        public bool IsChecked { get => Checked; set => Checked = value; }
+        public ContentAlignment TextAlignment { get => TextAlign; set => TextAlign = value; }
+        public event StateChangedEventHandler ToggleStateChanged;
+        public event StateChangingEventHandler ToggleStateChanging;
+        protected override void OnCheckStateChanged(EventArgs e)
+        {
+            base.OnCheckStateChanged(e);
+            ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState));
+        }
+        protected override void OnClick(EventArgs e)
+        {
+            if (ToggleStateChanging != null)
+            {
+                var a = new StateChangingEventArgs(ToggleState, ToggleState == ToggleState.On ? ToggleState.Off : ToggleState.On, false);
+                ToggleStateChanging(this, a);
+                if (a.Cancel) return;
+            }
+            base.OnClick(e);
+        }
+    }
+
+    public class RadRadioButton : RadioButton, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public ToggleState ToggleState { get => Checked ? ToggleState.On : ToggleState.Off; set => Checked = value == ToggleState.On; }
+        public bool IsChecked { get => Checked; set => Checked = value; }
+        public event StateChangedEventHandler ToggleStateChanged;
+        protected override void OnCheckedChanged(EventArgs e)
+        {
+            base.OnCheckedChanged(e);
+            ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState));
+        }
+    }
+
+    public class RadDateTimePicker : DateTimePicker, ISupportInitialize
+    {
+        bool isNull;
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public DateTime NullDate { get; set; } = new DateTime(1980, 1, 1);
+        public string NullText { get; set; }
+        /// <summary>The value, or null once it was cleared and not chosen again.</summary>
+        public DateTime? NullableValue
+        {
+            get => isNull ? (DateTime?)null : Value;
+            set { isNull = value == null; if (value != null) Value = value.Value; }
+        }
+        protected override void OnValueChanged(EventArgs eventargs) { isNull = false; base.OnValueChanged(eventargs); }
+    }
+
+    public class RadSpinEditor : NumericUpDown, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public bool ShowBorder { get; set; }
+        public HorizontalAlignment TextAlignment { get => TextAlign; set => TextAlign = value; }
+    }
+
+    public enum BrowseEditorDialogType { OpenFileDialog, FolderBrowserDialog, SaveFileDialog }
+    /// <summary>A path box with its browse button.</summary>
+    public class RadBrowseEditor : UserControl, ISupportInitialize
+    {
+        readonly TextBox box = new TextBox { Dock = DockStyle.Fill };
+        public RadBrowseEditor()
+        {
+            var b = new Button { Text = "...", Dock = DockStyle.Right, Width = 28 };
+            b.Click += (s, e) => Browse();
+            Controls.Add(box); Controls.Add(b);
+            Height = box.PreferredHeight;
+        }
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public BrowseEditorDialogType DialogType { get; set; }
+        public string Value { get => box.Text; set => box.Text = value; }
+        public override string Text { get => Value; set => Value = value; }
+        void Browse()
+        {
+            if (DialogType == BrowseEditorDialogType.FolderBrowserDialog)
+                using (var d = new FolderBrowserDialog { SelectedPath = Value }) { if (d.ShowDialog(this) == DialogResult.OK) Value = d.SelectedPath; }
+            else
+                using (FileDialog d = DialogType == BrowseEditorDialogType.SaveFileDialog ? (FileDialog)new SaveFileDialog() : new OpenFileDialog()) { if (d.ShowDialog(this) == DialogResult.OK) Value = d.FileName; }
+        }
+    }
+
+    public class RadProgressBar : ProgressBar, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public int Value1 { get => Value; set => Value = Math.Max(Minimum, Math.Min(Maximum, value)); }
+        public int Value2 { get; set; }
+        // Look of Telerik's bar: kept, not drawn.
+        public Color SeparatorColor1 { get; set; }
+        public Color SeparatorColor2 { get; set; }
+        public Color SeparatorColor3 { get; set; }
+        public Color SeparatorColor4 { get; set; }
+        public int SeparatorWidth { get; set; }
+        public int StepWidth { get; set; }
+        public int SweepAngle { get; set; }
+        public bool Dash { get; set; }
+        public bool ShowProgressIndicators { get; set; }
+        public int ImageIndex { get; set; }
+        public string ImageKey { get; set; }
+        public ImageLayout ImageLayout { get; set; }
+        public Size ImageScalingSize { get; set; }
+    }
+
+    public class RadWaitingBar : ProgressBar, ISupportInitialize
+    {
+        public RadWaitingBar() { Style = ProgressBarStyle.Marquee; }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public Size WaitingIndicatorSize { get; set; }
+    }
+
+    public class RadPanel : Panel, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+    }
+
+    public enum RadGroupBoxStyle { Standard, Office }
+    public enum HeaderAlignment { Near, Center, Far }
+    public class RadGroupBox : GroupBox, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public string HeaderText { get => Text; set => Text = value; }
+        public bool AutoScroll { get; set; }
+        public event ScrollEventHandler Scroll;
+        // Header look: kept, not drawn.
+        public RadGroupBoxStyle GroupBoxStyle { get; set; }
+        public HeaderAlignment HeaderAlignment { get; set; }
+        public Padding HeaderMargin { get; set; }
+        public int HeaderImageIndex { get; set; }
+        public string HeaderImageKey { get; set; }
+        public int FooterImageIndex { get; set; }
+        public string FooterImageKey { get; set; }
+    }
+
+    /// <summary>Size settings of a split panel: an absolute size or a share of the space.</summary>
+    public class SplitPanelSizeInfo
+    {
+        internal int Weight;
+        public SplitPanelSizeMode SizeMode { get; set; } = SplitPanelSizeMode.Auto;
+        public Size AbsoluteSize { get; set; }
+        public SizeF AutoSizeScale { get; set; }
+        public Size MaximumSize { get; set; }
+        public Size MinimumSize { get; set; }
+        public Size SplitterCorrection { get; set; }
+    }
+
+    public class SplitPanel : Panel, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public SplitPanelSizeInfo SizeInfo { get; } = new SplitPanelSizeInfo();
+        public bool Collapsed { get => !Visible; set => Visible = !value; }
+    }
+
+    /// <summary>Lays its split panels side by side (Vertical) or one above the other (Horizontal),
+    /// absolute or capped panels at their size, the others sharing the rest as they were drawn.</summary>
+    public class RadSplitContainer : Panel, ISupportInitialize
+    {
+        Orientation orientation = Orientation.Vertical;
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public SplitPanelSizeInfo SizeInfo { get; } = new SplitPanelSizeInfo();
+        public int SplitterWidth { get; set; } = 4;
+        public Orientation Orientation { get => orientation; set { orientation = value; PerformLayout(); } }
+
+        static SplitPanelSizeInfo Info(Control c) => (c as SplitPanel)?.SizeInfo ?? (c as RadSplitContainer)?.SizeInfo;
+        protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); PerformLayout(); }
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            if (!IsHandleCreated) return;
+            var parts = Controls.Cast<Control>().Where(c => c.Visible && Info(c) != null).ToList();
+            if (parts.Count == 0) return;
+            bool across = orientation == Orientation.Vertical;
+            int Along(Size s) => across ? s.Width : s.Height;
+            int total = Along(ClientSize) - SplitterWidth * (parts.Count - 1);
+            var size = new int[parts.Count];
+            int rest = total, weights = 0;
+            for (int i = 0; i < parts.Count; i++)
+            {
+                var si = Info(parts[i]);
+                if (si.Weight == 0) si.Weight = Math.Max(1, Along(parts[i].Size));
+                if (si.SizeMode == SplitPanelSizeMode.Absolute) size[i] = Along(si.AbsoluteSize);
+                else if (Along(si.MaximumSize) > 0) size[i] = Math.Min(si.Weight, Along(si.MaximumSize));
+                else { size[i] = -1; weights += si.Weight; continue; }
+                rest -= size[i];
+            }
+            int pos = 0;
+            for (int i = 0; i < parts.Count; i++)
+            {
+                int s = size[i] >= 0 ? size[i] : Math.Max(0, rest * Info(parts[i]).Weight / Math.Max(1, weights));
+                parts[i].Bounds = across ? new Rectangle(pos, 0, s, ClientSize.Height) : new Rectangle(0, pos, ClientSize.Width, s);
+                pos += s + SplitterWidth;
+            }
+        }
+    }
+
+    public enum PageViewMode { Strip, Stack, Outlook, ExplorerBar, Backstage }
+    [Flags] public enum StripViewButtons { None = 0, Scroll = 1, Close = 2, ItemList = 4, Auto = 8, All = Scroll | Close | ItemList }
+    public class RadPageViewStripElement : RadElement { public StripViewButtons StripButtons { get; set; } }
+
+    public class RadPageViewPage : TabPage { }
+    public class RadPageViewIndexChangedEventArgs : EventArgs
+    {
+        public RadPageViewIndexChangedEventArgs(RadPageViewPage page, int oldIndex, int newIndex) { Page = page; OldIndex = oldIndex; NewIndex = newIndex; }
+        public RadPageViewPage Page { get; }
+        public int OldIndex { get; }
+        public int NewIndex { get; }
+    }
+
+    /// <summary>Pages as tabs.</summary>
+    public class RadPageView : TabControl, ISupportInitialize
+    {
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public PageViewMode ViewMode { get; set; }
+        public RadPageViewStripElement ViewElement { get; } = new RadPageViewStripElement();
+        public RadElement GetChildAt(int index) => ViewElement;
+        public IEnumerable<RadPageViewPage> Pages => TabPages.OfType<RadPageViewPage>();
+        public RadPageViewPage SelectedPage { get => SelectedTab as RadPageViewPage; set => SelectedTab = value; }
+        public event EventHandler SelectedPageChanged;
+        protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); SelectedPageChanged?.Invoke(this, e); }
+    }
+}
+
+namespace Telerik.WinControls.UI.Docking
+{
+    public enum SplitPanelSizeMode { Auto, Absolute, Relative, Fill, FitToSpace }
+    public class DocumentContainer : RadSplitContainer { }
+}
+
+namespace Telerik.WinControls.UI.Design
+{
+    public class DesignTimeTreeView : System.Windows.Forms.TreeView, System.ComponentModel.ISupportInitialize
+    {
+        void System.ComponentModel.ISupportInitialize.BeginInit() { }
+        void System.ComponentModel.ISupportInitialize.EndInit() { }
+        public int SpacingBetweenNodes { get; set; }
+    }
+}

@@ -1,0 +1,239 @@
+// Stand-in for Telerik UI for WinForms: drop-down and list controls (RadDropDownList on ComboBox, RadListControl/RadListView on ListBox) and their items.
+using System;
+using System.Collections;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls;
+using Telerik.WinControls.Enumerations;
+using Telerik.WinControls.UI.Data;
+
+namespace Telerik.WinControls.UI.Data
+{
+    public delegate void PositionChangedEventHandler(object sender, PositionChangedEventArgs e);
+    public class PositionChangedEventArgs : EventArgs
+    {
+        public PositionChangedEventArgs(int position) { Position = position; }
+        public int Position { get; }
+    }
+    public class ValueChangedEventArgs : EventArgs
+    {
+        public ValueChangedEventArgs(object oldValue, object newValue) { OldValue = oldValue; NewValue = newValue; }
+        public object OldValue { get; }
+        public object NewValue { get; }
+    }
+    public delegate void PositionChangingEventHandler(object sender, PositionChangingCancelEventArgs e);
+    public class PositionChangingCancelEventArgs : CancelEventArgs
+    {
+        public PositionChangingCancelEventArgs(int position) { Position = position; }
+        public int Position { get; }
+    }
+}
+
+namespace Telerik.WinControls.UI
+{
+    interface IRadListOwner
+    {
+        int IndexOf(RadListDataItem item);
+        bool IsSelected(int index);
+        void Select(int index, bool selected);
+    }
+
+    /// <summary>An entry of a list: its own Text/Value, or a view of a bound object.</summary>
+    public class RadListDataItem
+    {
+        bool selected;
+        internal IRadListOwner owner;
+        internal int boundIndex = -1;
+        public RadListDataItem() { }
+        public RadListDataItem(string text) { Text = text; }
+        public RadListDataItem(string text, object value) { Text = text; Value = value; }
+        public string Text { get; set; }
+        public object Value { get; set; }
+        public object DataBoundItem { get; internal set; }
+        public object Tag { get; set; }
+        public Image Image { get; set; }
+        public bool Enabled { get; set; } = true;
+        public bool TextWrap { get; set; }
+        public int RowIndex => owner?.IndexOf(this) ?? -1;
+        public bool Selected
+        {
+            get { int i = RowIndex; return i >= 0 ? owner.IsSelected(i) : selected; }
+            set { selected = value; int i = RowIndex; if (i >= 0) owner.Select(i, value); }
+        }
+        internal bool SelectedFlag => selected;
+        public override string ToString() => Text;
+    }
+
+    public class ListViewDataItem : RadListDataItem { }
+
+    /// <summary>The items of a ComboBox/ListBox: added items are kept as they are; with a DataSource, views of the bound rows.</summary>
+    public class RadListItems<T> : IRadListOwner, IEnumerable<T> where T : RadListDataItem, new()
+    {
+        readonly ListControl ctl;
+        readonly IList list;
+        readonly Func<int, bool> isSel;
+        readonly Action<int, bool> sel;
+        internal RadListItems(ListControl ctl, IList list, Func<int, bool> isSel, Action<int, bool> sel) { this.ctl = ctl; this.list = list; this.isSel = isSel; this.sel = sel; }
+
+        public int Count => list.Count;
+        public T this[int index] => Wrap(list[index], index);
+        T Wrap(object o, int i)
+        {
+            if (o is T t) { t.owner = this; return t; }
+            var vm = ctl.ValueMember;
+            object v = string.IsNullOrEmpty(vm) ? o : TypeDescriptor.GetProperties(o).Find(vm, true)?.GetValue(o);
+            return new T { Text = ctl.GetItemText(o), Value = v, DataBoundItem = o, owner = this, boundIndex = i };
+        }
+        public int IndexOf(RadListDataItem item) => item.boundIndex >= 0 ? item.boundIndex : list.IndexOf(item);
+        bool IRadListOwner.IsSelected(int index) => isSel(index);
+        void IRadListOwner.Select(int index, bool selected) => sel(index, selected);
+
+        public void Add(T item) { list.Add(item); item.owner = this; if (item.SelectedFlag) sel(list.IndexOf(item), true); }
+        public void Add(string text) => Add(new T { Text = text });
+        public void AddRange(IEnumerable<T> items) { foreach (var i in items) Add(i); }
+        public void Insert(int index, T item) { list.Insert(index, item); item.owner = this; }
+        public void Remove(T item) { list.Remove(item); item.owner = null; }
+        public void RemoveAt(int index) => list.RemoveAt(index);
+        public void Clear() => list.Clear();
+        public bool Contains(T item) => IndexOf(item) >= 0;
+        public IEnumerator<T> GetEnumerator() { for (int i = 0; i < list.Count; i++) yield return this[i]; }
+        IEnumerator IEnumerable.GetEnumerator() => GetEnumerator();
+    }
+    public class RadListDataItemCollection : RadListItems<RadListDataItem>
+    {
+        internal RadListDataItemCollection(ListControl c, IList l, Func<int, bool> isSel, Action<int, bool> sel) : base(c, l, isSel, sel) { }
+    }
+
+    public class RadDropDownListElement : RadElement
+    {
+        readonly Control owner;
+        internal RadDropDownListElement(Control owner) { this.owner = owner; }
+        public bool Focus() => owner.Focus();
+    }
+
+    /// <summary>A ComboBox with Telerik's item list, SelectedValue for bound and unbound items, and the changing/changed position events.</summary>
+    public class RadDropDownList : ComboBox, ISupportInitialize
+    {
+        int last = -1;
+        object lastValue;
+        bool busy;
+        public RadDropDownList()
+        {
+            Items = new RadListDataItemCollection(this, base.Items, i => SelectedIndex == i, (i, b) => { if (b) SelectedIndex = i; else if (SelectedIndex == i) SelectedIndex = -1; });
+            DropDownListElement = new RadDropDownListElement(this);
+        }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public new RadListDataItemCollection Items { get; }
+        public RadDropDownListElement DropDownListElement { get; }
+        public new RadDropDownStyle DropDownStyle
+        {
+            get => base.DropDownStyle == ComboBoxStyle.DropDownList ? RadDropDownStyle.DropDownList : RadDropDownStyle.DropDown;
+            set => base.DropDownStyle = value == RadDropDownStyle.DropDownList ? ComboBoxStyle.DropDownList : ComboBoxStyle.DropDown;
+        }
+        public new RadListDataItem SelectedItem
+        {
+            get => SelectedIndex >= 0 ? Items[SelectedIndex] : null;
+            set => SelectedIndex = value == null ? -1 : Items.IndexOf(value);
+        }
+        public new object SelectedValue
+        {
+            get => DataSource != null ? base.SelectedValue : SelectedItem?.Value;
+            set
+            {
+                if (DataSource != null) { base.SelectedValue = value; return; }
+                SelectedIndex = Items.ToList().FindIndex(i => Equals(i.Value, value));
+            }
+        }
+        public IEnumerable<RadListDataItem> SelectedItems => SelectedIndex >= 0 ? new[] { SelectedItem } : new RadListDataItem[0];
+        public RadListDataItem FindItemExact(string text, bool caseSensitive) =>
+            Items.FirstOrDefault(i => string.Equals(i.Text, text, caseSensitive ? StringComparison.Ordinal : StringComparison.OrdinalIgnoreCase));
+        // Telerik's look and helpers: kept, not applied.
+        public new AutoCompleteMode AutoCompleteMode { get; set; }
+        public string AutoCompleteDisplayMember { get; set; }
+        public string AutoCompleteValueMember { get; set; }
+        public bool DropDownAnimationEnabled { get; set; }
+        public bool ShowImageInEditorArea { get; set; }
+        public SortStyle SortStyle { get; set; }
+
+        public new event PositionChangedEventHandler SelectedIndexChanged;
+        /// <summary>Raised with the old and new value (a ValueChangedEventArgs), once per change.</summary>
+        public new event EventHandler SelectedValueChanged;
+        protected override void OnSelectedValueChanged(EventArgs e)
+        {
+            base.OnSelectedValueChanged(e);
+            if (busy) return;
+            var v = SelectedValue;
+            if (Equals(v, lastValue)) return;
+            var a = new ValueChangedEventArgs(lastValue, v);
+            lastValue = v;
+            SelectedValueChanged?.Invoke(this, a);
+        }
+        public event PositionChangingEventHandler SelectedIndexChanging;
+        protected override void OnSelectedIndexChanged(EventArgs e)
+        {
+            if (busy) return;
+            int now = base.SelectedIndex;
+            if (now != last && SelectedIndexChanging != null)
+            {
+                // The handler sees the old selection, as before a change, and may keep it.
+                var a = new PositionChangingCancelEventArgs(now);
+                busy = true;
+                try { base.SelectedIndex = last < Items.Count ? last : -1; SelectedIndexChanging(this, a); if (!a.Cancel) base.SelectedIndex = now; }
+                finally { busy = false; }
+                if (a.Cancel) return;
+            }
+            last = now;
+            base.OnSelectedIndexChanged(e);
+            if (SelectedValueChanged != null && !Equals(lastValue, SelectedValue)) OnSelectedValueChanged(e);
+            SelectedIndexChanged?.Invoke(this, new PositionChangedEventArgs(now));
+        }
+    }
+
+    /// <summary>A ListBox with Telerik's item list.</summary>
+    public class RadListControl : ListBox, ISupportInitialize
+    {
+        public RadListControl()
+        {
+            Items = new RadListDataItemCollection(this, base.Items, i => GetSelected(i), (i, b) => SetSelected(i, b));
+        }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public new RadListDataItemCollection Items { get; }
+        public new IEnumerable<RadListDataItem> SelectedItems => SelectedIndices.Cast<int>().Select(i => Items[i]).ToList();
+    }
+
+    public enum ScrollState { AutoHide, AlwaysShow, AlwaysHide }
+    public class ListViewDataItemCollection : RadListItems<ListViewDataItem>
+    {
+        internal ListViewDataItemCollection(ListControl c, IList l, Func<int, bool> isSel, Action<int, bool> sel) : base(c, l, isSel, sel) { }
+    }
+
+    /// <summary>A ListBox listing bound rows as ListViewDataItems.</summary>
+    public class RadListView : ListBox, ISupportInitialize
+    {
+        public RadListView()
+        {
+            Items = new ListViewDataItemCollection(this, base.Items, i => GetSelected(i), (i, b) => SetSelected(i, b));
+        }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public new ListViewDataItemCollection Items { get; }
+        public new IEnumerable<ListViewDataItem> SelectedItems => SelectedIndices.Cast<int>().Select(i => Items[i]).ToList();
+        // Look of Telerik's list view: kept, not applied.
+        public ScrollState HorizontalScrollState { get; set; }
+        public Size GroupItemSize { get; set; }
+        public Size ItemSize { get; set; }
+        public bool AllowColumnResize { get; set; }
+        public bool AllowEdit { get; set; }
+    }
+}

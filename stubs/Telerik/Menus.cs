@@ -1,0 +1,446 @@
+// Stand-in for Telerik UI for WinForms: menus, command bars, ribbon bar, status strip and wizard, shown through MenuStrip/ToolStrip/TabControl items.
+using System;
+using System.Collections.Generic;
+using System.ComponentModel;
+using System.Drawing;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls;
+using Telerik.WinControls.Enumerations;
+using Telerik.WinControls.Primitives;
+using Telerik.WinControls.UI.Data;
+
+namespace Telerik.WinControls.UI
+{
+    public enum RadDirection { Left, Right, Up, Down }
+    public enum FadeAnimationType { None, FadeIn, FadeOut }
+    public enum RadStatusBarLayoutStyle { Stack, Overflow }
+
+    public class RadButtonItem : RadItem
+    {
+        protected override ToolStripItem CreateHost() => new ToolStripButton();
+    }
+
+    public class RadMenuItemBase : RadButtonItem { }
+
+    public class RadMenuItem : RadMenuItemBase
+    {
+        public RadMenuItem() { Items = new RadItemOwnerCollection(() => MenuHost.DropDownItems); }
+        public RadMenuItem(string text) : this() { Text = text; }
+        ToolStripMenuItem MenuHost => (ToolStripMenuItem)Host;
+        protected override ToolStripItem CreateHost() => new ToolStripMenuItem();
+        public RadItemOwnerCollection Items { get; }
+        public bool IsChecked { get => MenuHost.Checked; set => MenuHost.Checked = value; }
+        public bool CheckOnClick { get => MenuHost.CheckOnClick; set => MenuHost.CheckOnClick = value; }
+        public Image DropDownHeaderImage { get; set; }
+        public RadDirection PopupDirection { get; set; }
+    }
+
+    public class RadMenuSeparatorItem : RadMenuItemBase
+    {
+        protected override ToolStripItem CreateHost() => new ToolStripSeparator();
+    }
+
+    public class RadMenuButtonItem : RadMenuItemBase
+    {
+        public RadButtonElement ButtonElement { get; } = new RadButtonElement();
+    }
+
+    public class RadMenu : MenuStrip, ISupportInitialize
+    {
+        public RadMenu() { Items = new RadItemOwnerCollection(() => base.Items); }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public new RadItemOwnerCollection Items { get; }
+    }
+
+    public class RadDropDownMenu : ContextMenuStrip
+    {
+        public RadDropDownMenu() { Items = new RadItemOwnerCollection(() => base.Items); }
+        public new RadItemOwnerCollection Items { get; }
+    }
+
+    public class RadContextMenu : Component
+    {
+        public RadContextMenu() { }
+        public RadContextMenu(IContainer container) { container.Add(this); }
+        public RadDropDownMenu DropDown { get; } = new RadDropDownMenu();
+        public RadItemOwnerCollection Items => DropDown.Items;
+        public string ThemeName { get; set; }
+        public void Show(Control control, Point location) => DropDown.Show(control, location);
+        public void Show(Point screenLocation) => DropDown.Show(screenLocation);
+    }
+
+    public class RadButtonElement : RadButtonItem
+    {
+        public FillPrimitive ButtonFillElement { get; } = new FillPrimitive();
+        public bool ShowBorder { get; set; }
+    }
+
+    public class RadToggleButtonElement : RadButtonElement
+    {
+        ToolStripButton Button => (ToolStripButton)Host;
+        protected override ToolStripItem CreateHost() => new ToolStripButton { CheckOnClick = true };
+        public ToggleState ToggleState { get => Button.Checked ? ToggleState.On : ToggleState.Off; set => Button.Checked = value == ToggleState.On; }
+        public bool IsChecked { get => Button.Checked; set => Button.Checked = value; }
+    }
+
+    public class RadLabelElement : RadItem { }
+
+    public class RadCheckBoxElement : RadItem
+    {
+        CheckBox Box => (CheckBox)((ToolStripControlHost)Host).Control;
+        protected override ToolStripItem CreateHost()
+        {
+            var box = new CheckBox { AutoSize = true, BackColor = Color.Transparent };
+            box.CheckStateChanged += (s, e) => ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState));
+            return new ToolStripControlHost(box);
+        }
+        public bool Checked { get => Box.Checked; set => Box.Checked = value; }
+        public bool IsChecked { get => Checked; set => Checked = value; }
+        public ToggleState ToggleState { get => (ToggleState)(int)Box.CheckState; set => Box.CheckState = (CheckState)(int)value; }
+        public event StateChangedEventHandler ToggleStateChanged;
+    }
+
+    public class RadGalleryItem : RadButtonItem
+    {
+        protected override ToolStripItem CreateHost() => new ToolStripMenuItem();
+        public string DescriptionText { get; set; }
+    }
+
+    public class RadGalleryElement : RadItem
+    {
+        public RadGalleryElement() { Items = new RadItemOwnerCollection(() => ((ToolStripDropDownButton)Host).DropDownItems); }
+        protected override ToolStripItem CreateHost() => new ToolStripDropDownButton();
+        public RadItemOwnerCollection Items { get; }
+        public int MaxColumns { get; set; }
+        public int MaxRows { get; set; }
+    }
+
+    // ---- Command bar: rows of strips, each strip a ToolStrip in a flow panel. ----
+
+    public class RadCommandBar : FlowLayoutPanel, ISupportInitialize
+    {
+        public RadCommandBar()
+        {
+            AutoSizeMode = AutoSizeMode.GrowAndShrink;
+            Rows = new RadElementCollection<CommandBarRowElement>
+            {
+                Added = r => { r.Bar = this; foreach (var s in r.Strips) r.Place(s); },
+                Removed = r => { foreach (var s in r.Strips) Controls.Remove(s.Strip); r.Bar = null; }
+            };
+        }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public RadElementCollection<CommandBarRowElement> Rows { get; }
+    }
+
+    public class CommandBarRowElement : RadElement
+    {
+        internal RadCommandBar Bar;
+        public CommandBarRowElement()
+        {
+            Strips = new RadElementCollection<CommandBarStripElement> { Added = Place, Removed = s => Bar?.Controls.Remove(s.Strip) };
+        }
+        internal void Place(CommandBarStripElement s)
+        {
+            if (Bar == null) return;
+            Bar.Controls.Add(s.Strip);
+            foreach (var o in Strips) Bar.SetFlowBreak(o.Strip, o == Strips.Last());
+        }
+        public RadElementCollection<CommandBarStripElement> Strips { get; }
+    }
+
+    public class CommandBarStripElement : RadElement
+    {
+        internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.None, AutoSize = true };
+        public CommandBarStripElement() { Items = new RadItemOwnerCollection(() => Strip.Items); }
+        public RadItemOwnerCollection Items { get; }
+        public override string Text { get => Strip.Text; set => Strip.Text = value; }
+        public override bool Enabled { get => Strip.Enabled; set => Strip.Enabled = value; }
+        public override ElementVisibility Visibility
+        {
+            get => Strip.Visible ? ElementVisibility.Visible : ElementVisibility.Collapsed;
+            set => Strip.Visible = value == ElementVisibility.Visible;
+        }
+        public RadElement OverflowButton { get; } = new RadElement();
+        public bool EnableDragging { get; set; }
+        public bool EnableFloating { get; set; }
+        public object FloatingForm { get; set; }
+    }
+
+    public class RadCommandBarBaseItem : RadItem
+    {
+        public bool VisibleInOverflowMenu { get; set; }
+        public bool VisibleInStrip { get => Visibility == ElementVisibility.Visible; set => Visibility = value ? ElementVisibility.Visible : ElementVisibility.Collapsed; }
+    }
+
+    public class CommandBarButton : RadCommandBarBaseItem
+    {
+        protected override ToolStripItem CreateHost() => new ToolStripButton();
+    }
+
+    public class CommandBarLabel : RadCommandBarBaseItem { }
+
+    public class CommandBarSeparator : RadCommandBarBaseItem
+    {
+        protected override ToolStripItem CreateHost() => new ToolStripSeparator();
+    }
+
+    public class CommandBarTextBox : RadCommandBarBaseItem
+    {
+        protected override ToolStripItem CreateHost()
+        {
+            var t = new ToolStripTextBox();
+            t.KeyPress += (s, e) => KeyPress?.Invoke(this, e);
+            t.TextChanged += (s, e) => TextChanged?.Invoke(this, e);
+            return t;
+        }
+        public event KeyPressEventHandler KeyPress;
+        public event EventHandler TextChanged;
+        public Size DefaultSize { get; set; }
+    }
+
+    public class CommandBarDropDownList : RadCommandBarBaseItem
+    {
+        public CommandBarDropDownList()
+        {
+            Items = new RadListDataItemCollection(Box, Box.Items, i => Box.SelectedIndex == i, (i, b) => { if (b) Box.SelectedIndex = i; });
+        }
+        ComboBox Box => ((ToolStripComboBox)Host).ComboBox;
+        protected override ToolStripItem CreateHost()
+        {
+            var c = new ToolStripComboBox();
+            c.SelectedIndexChanged += (s, e) => SelectedIndexChanged?.Invoke(this, new PositionChangedEventArgs(c.SelectedIndex));
+            return c;
+        }
+        public RadListDataItemCollection Items { get; }
+        public int SelectedIndex { get => Box.SelectedIndex; set => Box.SelectedIndex = value; }
+        public RadListDataItem SelectedItem => SelectedIndex >= 0 ? Items[SelectedIndex] : null;
+        public int MaxDropDownItems { get => Box.MaxDropDownItems; set => Box.MaxDropDownItems = value; }
+        public bool DropDownAnimationEnabled { get; set; }
+        public event PositionChangedEventHandler SelectedIndexChanged;
+    }
+
+    /// <summary>Shows another element (a check box element) in the strip.</summary>
+    public class CommandBarHostItem : RadCommandBarBaseItem
+    {
+        RadElement hosted;
+        internal override IEnumerable<ToolStripItem> Hosts => hosted == null ? base.Hosts : base.Hosts.Concat(hosted.Hosts);
+        public RadElement HostedItem
+        {
+            get => hosted;
+            set
+            {
+                hosted = value;
+                var owner = Host.Owner;
+                if (owner != null && value != null) owner.Items.Insert(owner.Items.IndexOf(Host) + 1, value.Host);
+                Host.Available = value == null;
+            }
+        }
+    }
+
+    // ---- Ribbon bar: one tab page per RibbonTab, its groups laid out in the page's ToolStrip. ----
+
+    public class RadRibbonBarElement : RadElement
+    {
+        readonly RadToggleButtonElement expand = new RadToggleButtonElement();
+        public override RadElement GetChildAt(int index) => expand;
+        public RadElement ApplicationButtonElement { get; } = new RadElement();
+    }
+
+    public class RadRibbonBar : TabControl, ISupportInitialize
+    {
+        public RadRibbonBar()
+        {
+            Dock = DockStyle.Top;
+            CommandTabs = new RadElementCollection<RadItem>
+            {
+                Added = i => { if (i is RibbonTab t) { t.Bar = this; if (t.Visibility == ElementVisibility.Visible) TabPages.Add(t.Page); } },
+                Removed = i => { if (i is RibbonTab t) TabPages.Remove(t.Page); }
+            };
+        }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public RadElementCollection<RadItem> CommandTabs { get; }
+        public RadRibbonBarElement RibbonBarElement { get; } = new RadRibbonBarElement();
+        public RadElement GetChildAt(int index) => RibbonBarElement;
+        public RadMenuButtonItem ExitButton { get; } = new RadMenuButtonItem();
+        public RadMenuButtonItem OptionsButton { get; } = new RadMenuButtonItem();
+        // Application menu and look: kept, not shown.
+        public RadRibbonBarBackstageView BackstageControl { get; set; }
+        public Image StartButtonImage { get; set; }
+        public int StartMenuWidth { get; set; }
+        public bool ShowExpandButton { get; set; }
+        public FadeAnimationType ApplicationMenuAnimantionType { get; set; }
+        public bool UseCompatibleTextRendering { get; set; }
+        protected override void SetBoundsCore(int x, int y, int width, int height, BoundsSpecified specified) =>
+            base.SetBoundsCore(x, y, width, AutoSize ? Math.Max(height, 110) : height, specified);
+    }
+
+    public class RibbonTab : RadItem
+    {
+        internal RadRibbonBar Bar;
+        internal readonly TabPage Page = new TabPage();
+        readonly ToolStrip strip = new ToolStrip { Dock = DockStyle.Fill, GripStyle = ToolStripGripStyle.Hidden };
+        bool visible = true;
+        public RibbonTab() { Page.Controls.Add(strip); Items = new RadItemOwnerCollection(() => strip.Items); }
+        public RadItemOwnerCollection Items { get; }
+        public override string Text { get => Page.Text; set { Page.Text = value; base.Text = value; } }
+        public override ElementVisibility Visibility
+        {
+            get => visible ? ElementVisibility.Visible : ElementVisibility.Collapsed;
+            set
+            {
+                visible = value == ElementVisibility.Visible;
+                if (Bar == null) return;
+                if (!visible) Bar.TabPages.Remove(Page);
+                else if (!Bar.TabPages.Contains(Page)) Bar.TabPages.Insert(Math.Min(Bar.CommandTabs.OfType<RibbonTab>().TakeWhile(t => t != this).Count(t => t.visible), Bar.TabPages.Count), Page);
+            }
+        }
+        public bool IsSelected { get => Bar != null && Bar.SelectedTab == Page; set { if (value && Bar != null && visible) Bar.SelectedTab = Page; } }
+        // Look of Telerik's tab: kept, not drawn.
+        public Image BackgroundImage { get; set; }
+        public ImageLayout BackgroundImageLayout { get; set; }
+        public ImageLayout ImageLayout { get; set; }
+        public bool AutoEllipsis { get; set; }
+        public bool AutoFlipMargin { get; set; }
+        public bool CanFocus { get; set; }
+        public string Title { get; set; }
+        public string Description { get; set; }
+        public Color ImageTransparentColor { get; set; }
+        public Color HorizontalLineColor { get; set; }
+        public Color LeftShadowInnerColor1 { get; set; }
+        public Color LeftShadowInnerColor2 { get; set; }
+        public Color LeftShadowOuterColor1 { get; set; }
+        public Color LeftShadowOuterColor2 { get; set; }
+        public Color RightShadowInnerColor1 { get; set; }
+        public Color RightShadowInnerColor2 { get; set; }
+        public Color RightShadowOuterColor1 { get; set; }
+        public Color RightShadowOuterColor2 { get; set; }
+    }
+
+    /// <summary>A group of a ribbon tab: its items followed by a separator (its host) in the tab's strip.</summary>
+    public class RadRibbonBarGroup : RadItem
+    {
+        public RadRibbonBarGroup() { Items = new RadItemOwnerCollection(() => Host.Owner?.Items, () => Host); }
+        protected override ToolStripItem CreateHost() => new ToolStripSeparator();
+        internal override IEnumerable<ToolStripItem> Hosts => Items.SelectMany(i => i.Hosts).Concat(new[] { Host });
+        public RadItemOwnerCollection Items { get; }
+        public FillPrimitive GroupFill { get; } = new FillPrimitive();
+    }
+
+    public class RadRibbonBarBackstageView : Panel, ISupportInitialize
+    {
+        public RadRibbonBarBackstageView() { Visible = false; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public bool EnableKeyMap { get; set; }
+        public RadItem SelectedItem { get; set; }
+    }
+
+    public class RadStatusStrip : StatusStrip, ISupportInitialize
+    {
+        public RadStatusStrip() { Items = new RadItemOwnerCollection(() => base.Items); }
+        public string ThemeName { get; set; }
+        public RootRadElement RootElement { get; } = new RootRadElement();
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public new RadItemOwnerCollection Items { get; }
+        public new RadStatusBarLayoutStyle LayoutStyle { get; set; }
+        public void SetSpring(RadElement item, bool spring) { if (item.Host is ToolStripStatusLabel l) l.Spring = spring; }
+    }
+
+    // ---- Wizard: pages shown one at a time over a strip of command buttons. ----
+
+    public class WizardPage : RadElement
+    {
+        public Panel ContentArea { get; set; }
+    }
+
+    public class WizardCommandArea : RadElement
+    {
+        internal readonly ToolStrip Strip = new ToolStrip { Dock = DockStyle.Bottom, GripStyle = ToolStripGripStyle.Hidden, RightToLeft = RightToLeft.Yes };
+        public WizardCommandArea()
+        {
+            foreach (var b in new[] { CancelButton, FinishButton, NextButton, BackButton }) Strip.Items.Add(b.Host);
+            Strip.Items.Add(HelpButton.Host);
+            HelpButton.Host.Alignment = ToolStripItemAlignment.Right;
+            BackButton.Text = "< Back"; NextButton.Text = "Next >"; FinishButton.Text = "Finish"; CancelButton.Text = "Cancel"; HelpButton.Text = "Help";
+        }
+        public RadButtonElement BackButton { get; } = new RadButtonElement();
+        public RadButtonElement NextButton { get; } = new RadButtonElement();
+        public RadButtonElement FinishButton { get; } = new RadButtonElement();
+        public RadButtonElement CancelButton { get; } = new RadButtonElement();
+        public RadButtonElement HelpButton { get; } = new RadButtonElement();
+    }
+
+    public class WizardCancelEventArgs : CancelEventArgs
+    {
+        public WizardCancelEventArgs(WizardPage selectedPage, WizardPage nextPage) { SelectedPage = selectedPage; NextPage = nextPage; }
+        public WizardPage SelectedPage { get; }
+        public WizardPage NextPage { get; set; }
+    }
+    public class SelectedPageChangedEventArgs : EventArgs
+    {
+        public SelectedPageChangedEventArgs(WizardPage previousPage, WizardPage selectedPage) { PreviousPage = previousPage; SelectedPage = selectedPage; }
+        public WizardPage PreviousPage { get; }
+        public WizardPage SelectedPage { get; }
+    }
+    public delegate void WizardCancelEventHandler(object sender, WizardCancelEventArgs e);
+    public delegate void SelectedPageChangedEventHandler(object sender, SelectedPageChangedEventArgs e);
+
+    public class RadWizard : Panel, ISupportInitialize
+    {
+        WizardPage selected;
+        public RadWizard()
+        {
+            Controls.Add(CommandArea.Strip);
+            Pages = new RadElementCollection<WizardPage> { Added = p => { if (selected == null) SelectedPage = p; } };
+            BackButton.Click += (s, e) => Move(-1, Previous);
+            NextButton.Click += (s, e) => Move(1, Next);
+            FinishButton.Click += (s, e) => Finish?.Invoke(this, EventArgs.Empty);
+            CancelButton.Click += (s, e) => Cancel?.Invoke(this, EventArgs.Empty);
+        }
+        void ISupportInitialize.BeginInit() { }
+        void ISupportInitialize.EndInit() { }
+        public string ThemeName { get; set; }
+        public RadElementCollection<WizardPage> Pages { get; }
+        public WizardCommandArea CommandArea { get; } = new WizardCommandArea();
+        public RadButtonElement BackButton => CommandArea.BackButton;
+        public RadButtonElement NextButton => CommandArea.NextButton;
+        public RadButtonElement FinishButton => CommandArea.FinishButton;
+        public RadButtonElement CancelButton => CommandArea.CancelButton;
+        public RadButtonElement HelpButton => CommandArea.HelpButton;
+        public event WizardCancelEventHandler Next, Previous;
+        public event EventHandler Finish, Cancel;
+        public event SelectedPageChangedEventHandler SelectedPageChanged;
+        public WizardPage SelectedPage
+        {
+            get => selected;
+            set
+            {
+                var old = selected;
+                if (old?.ContentArea != null) Controls.Remove(old.ContentArea);
+                selected = value;
+                if (value?.ContentArea != null) { value.ContentArea.Dock = DockStyle.Fill; Controls.Add(value.ContentArea); value.ContentArea.BringToFront(); }
+                SelectedPageChanged?.Invoke(this, new SelectedPageChangedEventArgs(old, value));
+            }
+        }
+        void Move(int step, WizardCancelEventHandler handler)
+        {
+            int i = Pages.IndexOf(selected) + step;
+            if (i < 0 || i >= Pages.Count) return;
+            var a = new WizardCancelEventArgs(selected, Pages[i]);
+            handler?.Invoke(this, a);
+            if (!a.Cancel) SelectedPage = a.NextPage;
+        }
+    }
+}
