@@ -70,7 +70,7 @@ namespace Telerik.WinControls.UI
     public class RadTextBoxBase : TextBox, ISupportInitialize
     {
         string last = "";
-        public RadTextBoxBase() { TextBoxElement = new RadTextBoxElement(this); }
+        public RadTextBoxBase() { TextBoxElement = new RadTextBoxElement(this); SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
@@ -97,6 +97,7 @@ namespace Telerik.WinControls.UI
 
     public class RadMaskedEditBox : MaskedTextBox, ISupportInitialize
     {
+        public RadMaskedEditBox() { SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
@@ -164,6 +165,11 @@ namespace Telerik.WinControls.UI
     public class RadDateTimePicker : DateTimePicker, ISupportInitialize
     {
         bool isNull;
+        public RadDateTimePicker() { SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
+        /// <summary>A text that is no date here (the designer's, in another language) is left aside; Value follows it anyway.</summary>
+        public override string Text { get => base.Text; set { try { base.Text = value; } catch (FormatException) { } } }
+        public new DateTime MinDate { get => base.MinDate; set => base.MinDate = value < MinimumDateTime ? MinimumDateTime : value; }
+        public new DateTime MaxDate { get => base.MaxDate; set => base.MaxDate = value > MaximumDateTime ? MaximumDateTime : value; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
@@ -174,13 +180,25 @@ namespace Telerik.WinControls.UI
         public DateTime? NullableValue
         {
             get => isNull ? (DateTime?)null : Value;
-            set { isNull = value == null; if (value != null) Value = value.Value; }
+            set { if (value == null) isNull = true; else Value = value.Value; }
+        }
+        /// <summary>NullDate (or a date before any the picker can show) means no date.</summary>
+        public new DateTime Value
+        {
+            get => base.Value;
+            set
+            {
+                if (value == NullDate || value < MinimumDateTime) { isNull = true; return; }
+                base.Value = value < MinDate ? MinDate : value > MaxDate ? MaxDate : value;
+                isNull = false;
+            }
         }
         protected override void OnValueChanged(EventArgs eventargs) { isNull = false; base.OnValueChanged(eventargs); }
     }
 
     public class RadSpinEditor : NumericUpDown, ISupportInitialize
     {
+        public RadSpinEditor() { SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }

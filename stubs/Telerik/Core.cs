@@ -39,7 +39,7 @@ namespace Telerik.WinControls
         public virtual string Text { get => Host.Text; set => Host.Text = value; }
         public string Name { get => Host.Name; set => Host.Name = value; }
         public object Tag { get => Host.Tag; set => Host.Tag = value; }
-        public Image Image { get => Host.Image; set => Host.Image = value; }
+        public Image Image { get => Host.Image; set { Host.Image = value; ApplyDisplay(); } }
         public virtual bool Enabled { get => Host.Enabled; set => Host.Enabled = value; }
         public string ToolTipText { get => Host.ToolTipText; set => Host.ToolTipText = value; }
         public string AccessibleName { get => Host.AccessibleName; set => Host.AccessibleName = value; }
@@ -60,10 +60,17 @@ namespace Telerik.WinControls
             get => Host.Available ? ElementVisibility.Visible : ElementVisibility.Collapsed;
             set { foreach (var h in Hosts) h.Available = value == ElementVisibility.Visible; }
         }
+        DisplayStyle? displayStyle;
+        /// <summary>How the item shows; an image-only item whose image is missing shows its text instead.</summary>
         public DisplayStyle DisplayStyle
         {
-            get => (DisplayStyle)(int)Host.DisplayStyle;
-            set => Host.DisplayStyle = (ToolStripItemDisplayStyle)(int)value;
+            get => displayStyle ?? (DisplayStyle)(int)Host.DisplayStyle;
+            set { displayStyle = value; ApplyDisplay(); }
+        }
+        void ApplyDisplay()
+        {
+            if (displayStyle != null)
+                Host.DisplayStyle = displayStyle == DisplayStyle.Image && Host.Image == null ? ToolStripItemDisplayStyle.Text : (ToolStripItemDisplayStyle)(int)displayStyle.Value;
         }
         public event EventHandler Click;
         public event MouseEventHandler MouseDown;
@@ -120,7 +127,6 @@ namespace Telerik.WinControls
     {
         readonly Func<ToolStripItemCollection> target;
         readonly Func<ToolStripItem> before;
-        public RadItemOwnerCollection() { }
         public RadItem this[string name] => this.FirstOrDefault(i => i.Name == name);
         internal RadItemOwnerCollection(Func<ToolStripItemCollection> target, Func<ToolStripItem> before = null)
         {
@@ -140,8 +146,8 @@ namespace Telerik.WinControls
         }
     }
 
-    public class ElementShape { }
-    public class RoundRectShape : ElementShape { public RoundRectShape() { } public RoundRectShape(int radius) { } }
+    public class ElementShape : Component { }
+    public class RoundRectShape : ElementShape { public RoundRectShape(IContainer container) { container.Add(this); } }
     public class EllipseShape : ElementShape { }
 
     public delegate void TextChangingEventHandler(object sender, TextChangingEventArgs e);

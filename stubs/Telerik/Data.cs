@@ -1,4 +1,4 @@
-// Stand-in for Telerik UI for WinForms: sort and filter descriptors of a grid (Telerik.WinControls.Data).
+// Stand-in for Telerik UI for WinForms: filter operators and the sort and filter descriptors of a grid (Telerik.WinControls.Data).
 using System;
 using System.Collections.ObjectModel;
 using System.ComponentModel;
@@ -6,6 +6,12 @@ using System.Linq;
 
 namespace Telerik.WinControls.Data
 {
+    public enum FilterOperator
+    {
+        None, IsLike, IsNotLike, IsLessThan, IsLessThanOrEqualTo, IsEqualTo, IsNotEqualTo, IsGreaterThanOrEqualTo, IsGreaterThan,
+        StartsWith, EndsWith, Contains, NotContains, IsNull, IsNotNull, IsContainedIn, IsNotContainedIn
+    }
+
     public class SortDescriptor
     {
         public SortDescriptor() { }
@@ -21,7 +27,6 @@ namespace Telerik.WinControls.Data
         public string PropertyName { get; set; }
         public FilterOperator Operator { get; set; }
         public object Value { get; set; }
-        public bool IsFilterEditor { get; set; }
         public string Expression => PropertyName + " " + Operator + " " + Value;
 
         /// <summary>Whether a cell value passes this filter.</summary>

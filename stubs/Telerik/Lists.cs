@@ -118,13 +118,14 @@ namespace Telerik.WinControls.UI
     public class RadDropDownList : ComboBox, ISupportInitialize
     {
         int last = -1;
-        object lastValue;
         bool busy;
         public RadDropDownList()
         {
             Items = new RadListDataItemCollection(this, base.Items, i => SelectedIndex == i, (i, b) => { if (b) SelectedIndex = i; else if (SelectedIndex == i) SelectedIndex = -1; });
             DropDownListElement = new RadDropDownListElement(this);
         }
+        /// <summary>A see-through colour (Telerik's designer sets Transparent) keeps the default; the box inside cannot show it.</summary>
+        public override Color BackColor { get => base.BackColor; set => base.BackColor = value.A < 255 ? Color.Empty : value; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
@@ -162,23 +163,16 @@ namespace Telerik.WinControls.UI
         public SortStyle SortStyle { get; set; }
 
         public new event PositionChangedEventHandler SelectedIndexChanged;
-        /// <summary>Raised with the old and new value (a ValueChangedEventArgs), once per change.</summary>
+        /// <summary>Raised after a change of selection with the old and new value (a ValueChangedEventArgs).</summary>
         public new event EventHandler SelectedValueChanged;
-        protected override void OnSelectedValueChanged(EventArgs e)
-        {
-            base.OnSelectedValueChanged(e);
-            if (busy) return;
-            var v = SelectedValue;
-            if (Equals(v, lastValue)) return;
-            var a = new ValueChangedEventArgs(lastValue, v);
-            lastValue = v;
-            SelectedValueChanged?.Invoke(this, a);
-        }
         public event PositionChangingEventHandler SelectedIndexChanging;
+        object ValueAt(int i) => i >= 0 && i < Items.Count ? Items[i].Value : null;
+        protected override void OnSelectedValueChanged(EventArgs e) { if (!busy) base.OnSelectedValueChanged(e); }
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             if (busy) return;
             int now = base.SelectedIndex;
+            object old = ValueAt(last);
             if (now != last && SelectedIndexChanging != null)
             {
                 // The handler sees the old selection, as before a change, and may keep it.
@@ -190,8 +184,9 @@ namespace Telerik.WinControls.UI
             }
             last = now;
             base.OnSelectedIndexChanged(e);
-            if (SelectedValueChanged != null && !Equals(lastValue, SelectedValue)) OnSelectedValueChanged(e);
             SelectedIndexChanged?.Invoke(this, new PositionChangedEventArgs(now));
+            var v = SelectedValue;
+            if (!Equals(old, v)) SelectedValueChanged?.Invoke(this, new ValueChangedEventArgs(old, v));
         }
     }
 

@@ -31,7 +31,6 @@ namespace Telerik.WinControls.UI
         protected override ToolStripItem CreateHost() => new ToolStripMenuItem();
         public RadItemOwnerCollection Items { get; }
         public bool IsChecked { get => MenuHost.Checked; set => MenuHost.Checked = value; }
-        public bool CheckOnClick { get => MenuHost.CheckOnClick; set => MenuHost.CheckOnClick = value; }
         public Image DropDownHeaderImage { get; set; }
         public RadDirection PopupDirection { get; set; }
     }
@@ -280,6 +279,7 @@ namespace Telerik.WinControls.UI
         public bool ShowExpandButton { get; set; }
         public FadeAnimationType ApplicationMenuAnimantionType { get; set; }
         public bool UseCompatibleTextRendering { get; set; }
+        protected override void OnFontChanged(EventArgs e) { base.OnFontChanged(e); ItemSize = new Size(ItemSize.Width, Font.Height + 6); }
         protected override void SetBoundsCore(int x, int y, int width, int height, BoundsSpecified specified) =>
             base.SetBoundsCore(x, y, width, AutoSize ? Math.Max(height, 110) : height, specified);
     }
