@@ -71,8 +71,8 @@ namespace DB
 
         public string DataAllert_Str
         {
-            get { return BranotorConvert.ToDataString(_DataAllert); }
-            set { _DataAllert = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataAllert); }
+            set { _DataAllert = TnetConvert.ToDatetimeOrNull(value); }
         }
 
 
@@ -194,7 +194,7 @@ namespace DB
         public static DataTable GetAllDatatable()
         {
             string SQLAll = "SELECT * FROM AS_Allert";
-            return BranotorSql.ExecuteReader(SQLAll);
+            return TnetSql.ExecuteReader(SQLAll);
         }
 
         /// <summary>
@@ -204,7 +204,7 @@ namespace DB
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
             string SQLAll = "SELECT * FROM AS_Allert ORDER BY " + GetOrderBy(ColsOrder) + " ";
-            return BranotorSql.ExecuteReader(SQLAll);
+            return TnetSql.ExecuteReader(SQLAll);
         }
         /// <summary>
         /// Costruisce la clausola order by a partire da nome_campo asc|desc,nome_campo1 asc|desc
@@ -234,7 +234,7 @@ namespace DB
         {
             AS_Allert_Collection collection = new AS_Allert_Collection();
 
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
 
@@ -395,7 +395,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         /// <summary>
@@ -418,7 +418,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -451,7 +451,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save()
@@ -536,7 +536,7 @@ namespace DB
         /// </summary>
         public static int GetMaxCodice()
         {
-            DataTable dt = BranotorSql.ExecuteReader("SELECT isnull (max(AS_AllertID),0) AS massimo FROM  [AS_Allert] ");
+            DataTable dt = TnetSql.ExecuteReader("SELECT isnull (max(AS_AllertID),0) AS massimo FROM  [AS_Allert] ");
 
             int max = 0;
 
@@ -576,7 +576,7 @@ namespace DB
         public static bool BchekLottiConVerificaIntegritaScaduti(string CodiceDitta, ref List<string> ElencoLottiScaduti)
         {
 
-            DataTable dt = BranotorSql.ExecuteReader("" +
+            DataTable dt = TnetSql.ExecuteReader("" +
 " Declare @numAnni as integer" +
 "  select  @numAnni=  isnull(NumMinAnniVerif,5) from RALVENIA_Parametri" +
 "   Declare @numgg as integer" +
@@ -599,7 +599,7 @@ namespace DB
         /// </summary>
         public static bool BchekCertificatiScaduti(string CodiceDitta, ref List<string> CategorieScadenza)
         {
-            DataTable dt = BranotorSql.ExecuteReader("" +
+            DataTable dt = TnetSql.ExecuteReader("" +
 "Declare @numgg as integer " +
 "  select  @numgg= isnull( NumGGAvviso,90) from RALVENIA_Parametri " +
 "  " +

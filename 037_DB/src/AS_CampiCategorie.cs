@@ -146,12 +146,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_CampiCategorie");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_CampiCategorie");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_CampiCategorie ORDER BY " + CheckOrderColumns(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_CampiCategorie ORDER BY " + CheckOrderColumns(ColsOrder) + " ");
         }
 
         private static string CheckOrderColumns(string ColsOrder)
@@ -170,7 +170,7 @@ namespace DB
         public static AS_CampiCategorie_Collection GetByDataReader(SqlCommand cmd)
         {
             AS_CampiCategorie_Collection coll = new AS_CampiCategorie_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
             cn.Open();
@@ -293,7 +293,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -308,7 +308,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -356,7 +356,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save()
@@ -454,7 +454,7 @@ namespace DB
             parCodCategoria.SqlDbType = SqlDbType.Int;
             cmd1.Parameters.Add(parCodCategoria);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd1);
+            DataTable dt = TnetSql.ExecuteReader(cmd1);
             if (dt != null && dt.Rows.Count > 0)
             {
                 codCampoCategoriaDataInizioValidita = Convert.ToInt32(dt.Rows[0][0]);
@@ -473,7 +473,7 @@ namespace DB
             parCodCategoria2.SqlDbType = SqlDbType.Int;
             cmd2.Parameters.Add(parCodCategoria2);
 
-            DataTable dt2 = BranotorSql.ExecuteReader(cmd2);
+            DataTable dt2 = TnetSql.ExecuteReader(cmd2);
             if (dt2 != null && dt2.Rows.Count > 0)
             {
                 codCampoCategoriaDataFineValidita = Convert.ToInt32(dt2.Rows[0][0]);

@@ -6,7 +6,6 @@ namespace DB
     using System.Collections.Generic;
     using System.Data.OleDb;
     using System.Text.RegularExpressions;
-    using Accesso.DAL;
     
     public class AS_CampiCategorie_Temp : EntityGeneric
     {

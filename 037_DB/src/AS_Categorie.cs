@@ -3,8 +3,6 @@ using System.Data;
 using System;
 using System.Collections.Generic;
 using System.Linq;
-using BNHHNTSP;
-using VELTADEX_Crypt;
 using Utility;
 using System.IO.Compression;
 using System.Text.RegularExpressions;

@@ -1,8 +1,6 @@
 using System.Data.SqlClient;
 using System;
 using System.Collections.Generic;
-using BNHHNTSP;
-using VELTADEX_Crypt;
 using Utility;
 using System.IO.Compression;
 

@@ -135,12 +135,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_ClassiRaggruppamento");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_ClassiRaggruppamento");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_ClassiRaggruppamento " + "ORDER BY " + OrdineColonne(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_ClassiRaggruppamento " + "ORDER BY " + OrdineColonne(ColsOrder) + " ");
         }
 
 
@@ -148,7 +148,7 @@ namespace DB
         {
             AS_ClassiRaggruppamento_Collection _out = new AS_ClassiRaggruppamento_Collection();
 
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             cmd.Connection = cn;
             cn.Open();
             SqlDataReader rd = null;
@@ -242,7 +242,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -256,7 +256,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -279,7 +279,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         public void Save()

@@ -129,11 +129,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_TitContab_DataNascita);
+				return TnetConvert.ToDataString(_TitContab_DataNascita);
 			}
 			set
 			{
-				_TitContab_DataNascita = BranotorConvert.ToDatetimeOrNull(value);
+				_TitContab_DataNascita = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -231,11 +231,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_RespConserv_DataNascita);
+				return TnetConvert.ToDataString(_RespConserv_DataNascita);
 			}
 			set
 			{
-				_RespConserv_DataNascita = BranotorConvert.ToDatetimeOrNull(value);
+				_RespConserv_DataNascita = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -315,11 +315,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_IntermediarioTrasm_DataImpegno);
+				return TnetConvert.ToDataString(_IntermediarioTrasm_DataImpegno);
 			}
 			set
 			{
-				_IntermediarioTrasm_DataImpegno = BranotorConvert.ToDatetimeOrNull(value);
+				_IntermediarioTrasm_DataImpegno = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -567,18 +567,18 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM " + AS_ImprontaInf_AnagrafiDitte_Query.Table );
+			return TnetSql.ExecuteReader("SELECT * FROM " + AS_ImprontaInf_AnagrafiDitte_Query.Table );
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM " + AS_ImprontaInf_AnagrafiDitte_Query.Table + " ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM " + AS_ImprontaInf_AnagrafiDitte_Query.Table + " ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		public static AS_ImprontaInf_AnagrafiDitte_Collection GetByDataReader(SqlCommand cmd)
 		{
 			AS_ImprontaInf_AnagrafiDitte_Collection result = new AS_ImprontaInf_AnagrafiDitte_Collection();
 
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader dataReader = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -1086,7 +1086,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		public SqlCommand GetUpdateCommand()
@@ -1147,7 +1147,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		
@@ -1170,7 +1170,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>
@@ -1369,10 +1369,10 @@ namespace DB
             inner join " + AS_ImprontaInf_AnagrafiDitte_Query.Table + @" 
             on " + AS_ImprontaInf_AnagrafiDitte_Query.Table + @"." + Columns.Codice +
             @"=" + AS_ImprontaInf_DitteBFDitteImpronta_Query.Table + "." +
-            AS_ImprontaInf_DitteBFDitteImpronta_Query.Columns.CodiceAnagrafeDittaImprInf + @" Where " +
+            AS_ImprontaInf_DitteBFDitteImpronta.Columns.CodiceAnagrafeDittaImprInf + @" Where " +
             AS_ImprontaInf_DitteBFDitteImpronta_Query.Table + "." +
-            AS_ImprontaInf_DitteBFDitteImpronta_Query.Columns.CodiceDittaBF + "=@CodiceDittaBF"+
-            " and "+AS_ImprontaInf_DitteBFDitteImpronta_Query.Columns.Predefinito+"='S' ";
+            AS_ImprontaInf_DitteBFDitteImpronta.Columns.CodiceDittaBF + "=@CodiceDittaBF"+
+            " and "+AS_ImprontaInf_DitteBFDitteImpronta.Columns.Predefinito+"='S' ";
 
             SqlCommand cmd = new SqlCommand(sel);
             SqlParameter param;
@@ -1395,9 +1395,9 @@ namespace DB
             inner join " + AS_ImprontaInf_AnagrafiDitte_Query.Table + @" 
             on " + AS_ImprontaInf_AnagrafiDitte_Query.Table + @"." + Columns.Codice +
             @"=" + AS_ImprontaInf_DitteBFDitteImpronta_Query.Table + "." +
-            AS_ImprontaInf_DitteBFDitteImpronta_Query.Columns.CodiceAnagrafeDittaImprInf + @" Where " +
+            AS_ImprontaInf_DitteBFDitteImpronta.Columns.CodiceAnagrafeDittaImprInf + @" Where " +
             AS_ImprontaInf_DitteBFDitteImpronta_Query.Table + "." +
-            AS_ImprontaInf_DitteBFDitteImpronta_Query.Columns.CodiceDittaBF + "=@CodiceDittaBF ";
+            AS_ImprontaInf_DitteBFDitteImpronta.Columns.CodiceDittaBF + "=@CodiceDittaBF ";
 
             SqlCommand cmd = new SqlCommand(sel);
             SqlParameter param;

@@ -9,6 +9,7 @@ namespace DB
 	/// </summary>
 	public class AS_ImprontaInf_AnagrafiDitte_Query : EntityQuery
 	{
+		public const string Table = "AS_ImprontaInf_AnagrafiDitte";
 		/// <summary>
         /// Costruttore
         /// </summary>		

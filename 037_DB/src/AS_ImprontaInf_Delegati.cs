@@ -135,8 +135,8 @@ namespace DB
 
 		public string DataNascita_Str
 		{
-			get {	return BranotorConvert.ToDataString(_DataNascita); }
-			set {_DataNascita = BranotorConvert.ToDatetimeOrNull(value);} 
+			get {	return TnetConvert.ToDataString(_DataNascita); }
+			set {_DataNascita = TnetConvert.ToDatetimeOrNull(value);} 
 		}
 
 		public string Denominazione
@@ -394,7 +394,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM " + "AS_ImprontaInf_Delegati");
+			return TnetSql.ExecuteReader("SELECT * FROM " + "AS_ImprontaInf_Delegati");
 		}
 		/// <summary>
 		/// Restituisce datatable di tutti gli elementi ordinati per campi specificati
@@ -402,7 +402,7 @@ namespace DB
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
 			VerificaOrdinamento(ColsOrder);
-			return BranotorSql.ExecuteReader("SELECT * FROM " + "AS_ImprontaInf_Delegati" + " " + "ORDER BY " + ColsOrder + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM " + "AS_ImprontaInf_Delegati" + " " + "ORDER BY " + ColsOrder + " ");
 		}
 		/// <summary>
 		/// Verifica che l'ordinamento contenga solo colonne della tabella, seguite eventualmente da ASC o DESC
@@ -435,7 +435,7 @@ namespace DB
 		public static AS_ImprontaInf_Delegati_Collection GetByDataReader(SqlCommand cmd)
 		{
 			AS_ImprontaInf_Delegati_Collection _coll = new AS_ImprontaInf_Delegati_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -778,7 +778,7 @@ namespace DB
         /// </summary>
 		public int Insert()
 		{
-			return Convert.ToInt32(BranotorSql.ExecuteScalar(this.GetInsertCommand()).ToString());
+			return Convert.ToInt32(TnetSql.ExecuteScalar(this.GetInsertCommand()).ToString());
 		}
 
 		/// <summary>
@@ -798,7 +798,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 		/// <summary>
@@ -828,7 +828,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 		/// <summary>
 		/// Se IsNew == true allora effettua l'Insert dell'oggetto nel database, altrimenti l'Update
@@ -1119,7 +1119,7 @@ namespace DB
 		/// </summary>
         public static int GetMax()
         {
-           return Convert.ToInt32(BranotorSql.ExecuteReader(" SELECT  isnull(max(id),0) AS massimo FROM  AS_ImprontaInf_Delegati ").Rows[0].Field<int>(0).ToString());
+           return Convert.ToInt32(TnetSql.ExecuteReader(" SELECT  isnull(max(id),0) AS massimo FROM  AS_ImprontaInf_Delegati ").Rows[0].Field<int>(0).ToString());
         }
 
 		//***********************************

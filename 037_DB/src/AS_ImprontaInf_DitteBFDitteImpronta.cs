@@ -92,7 +92,7 @@ namespace DB {
         public static AS_ImprontaInf_DitteBFDitteImpronta_Collection GetByDataReader_Descr(SqlCommand cmd)
         {
             AS_ImprontaInf_DitteBFDitteImpronta_Collection collPrincipale = new AS_ImprontaInf_DitteBFDitteImpronta_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
 
@@ -243,7 +243,7 @@ namespace DB {
         {
             string cmdText = @"SELECT * FROM AS_ImprontaInf_DitteBFDitteImpronta";
 
-            return BranotorSql.ExecuteReader(cmdText);
+            return TnetSql.ExecuteReader(cmdText);
 
         }
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
@@ -251,12 +251,12 @@ namespace DB {
             ControllaOrdinamento(ColsOrder);
             string cmdText = "SELECT * FROM AS_ImprontaInf_DitteBFDitteImpronta ORDER BY " + ColsOrder + " ";
 
-            return BranotorSql.ExecuteReader(cmdText);
+            return TnetSql.ExecuteReader(cmdText);
         }
         public static AS_ImprontaInf_DitteBFDitteImpronta_Collection GetByDataReader(SqlCommand cmd)
         {
             AS_ImprontaInf_DitteBFDitteImpronta_Collection collPrincipale = new AS_ImprontaInf_DitteBFDitteImpronta_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
 
@@ -379,7 +379,7 @@ namespace DB {
         public int Insert()
         {
             SqlCommand cmd = GetInsertCommand();
-            int cnt = BranotorSql.ExecuteNonQuery(cmd);
+            int cnt = TnetSql.ExecuteNonQuery(cmd);
             return cnt;
         }
 
@@ -399,7 +399,7 @@ namespace DB {
         public int Update()
         {
             SqlCommand cmd = GetUpdateCommand();
-            int cnt = BranotorSql.ExecuteNonQuery(cmd);
+            int cnt = TnetSql.ExecuteNonQuery(cmd);
             return cnt;
         }
 
@@ -441,7 +441,7 @@ namespace DB {
         public int Delete()
         {
             SqlCommand cmd = GetDeleteCommand();
-            int cnt = BranotorSql.ExecuteNonQuery(cmd);
+            int cnt = TnetSql.ExecuteNonQuery(cmd);
             return cnt;
         }
 

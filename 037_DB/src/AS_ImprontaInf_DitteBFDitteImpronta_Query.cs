@@ -12,6 +12,7 @@ namespace DB
 
 	public class AS_ImprontaInf_DitteBFDitteImpronta_Query : EntityQuery
 	{
+		public const string Table = "AS_ImprontaInf_DitteBFDitteImpronta";
 		public AS_ImprontaInf_DitteBFDitteImpronta_Query() : base()
 		{
 			select = "SELECT * FROM (SELECT * FROM AS_ImprontaInf_DitteBFDitteImpronta) AS AS_ImprontaInf_DitteBFDitteImpronta";

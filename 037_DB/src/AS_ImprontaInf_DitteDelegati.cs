@@ -141,11 +141,11 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_DitteDelegati");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_DitteDelegati");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_DitteDelegati ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_DitteDelegati ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		/// <summary>
 		/// Retrieves all records from AS_ImprontaInf_DitteDelegati table based on the passed-in where clause and places them in a GenericCollection.
@@ -156,7 +156,7 @@ namespace DB
 		{
 			AS_ImprontaInf_DitteDelegati_Collection coll = new AS_ImprontaInf_DitteDelegati_Collection();
 
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -240,7 +240,7 @@ namespace DB
 		}
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -252,7 +252,7 @@ namespace DB
 		}	
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -276,7 +276,7 @@ namespace DB
 		}
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		public void Save()
 		{

@@ -161,11 +161,11 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_TipiDocumento");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_TipiDocumento");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_TipiDocumento ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_ImprontaInf_TipiDocumento ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		/// <summary>
 		/// Retrieves all records from AS_ImprontaInf_TipiDocumento table based on the passed-in where clause and places them in a GenericCollection.
@@ -176,7 +176,7 @@ namespace DB
 		{
 			AS_ImprontaInf_TipiDocumento_Collection coll = new AS_ImprontaInf_TipiDocumento_Collection();
 
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -266,7 +266,7 @@ namespace DB
 		}
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -278,7 +278,7 @@ namespace DB
 		}	
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -296,7 +296,7 @@ namespace DB
 		}
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		public void Save()
 		{

@@ -27,7 +27,7 @@ namespace DB
 		
 		private Boolean _IsNew;
 
-		private static BranotorSqlCommandCollection collInsertIndiciRicerca;
+		private static TnetSqlCommandCollection collInsertIndiciRicerca;
 		
 		#region Definizione dei campi
 
@@ -81,8 +81,8 @@ namespace DB
 
 		public String DataNotifica_Str
 		{
-			get { return BranotorConvert.ToDataString(_DataNotifica); }
-			set { _DataNotifica = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_DataNotifica); }
+			set { _DataNotifica = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public String Tipo
@@ -218,13 +218,13 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_IndiciConser");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_IndiciConser");
 		}
 
 		public static DataTable GetAllDatatable_Ord(String ColsOrder)
 		{
 			VerificaColsOrder(ColsOrder);
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_IndiciConser ORDER BY " + ColsOrder + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_IndiciConser ORDER BY " + ColsOrder + " ");
 		}
 
 		/// <summary>
@@ -245,7 +245,7 @@ namespace DB
         public static AS_IndiciConser_Collection GetByDataReader(SqlCommand cmd)
 		{
 			AS_IndiciConser_Collection PrgAllCls = new AS_IndiciConser_Collection();
-			SqlConnection PrgAllCon = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection PrgAllCon = new SqlConnection(TnetSql.ConnectionString);
 
 			SqlDataReader PrgAllrd = null;
 			cmd.Connection = PrgAllCon;
@@ -410,7 +410,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		public SqlCommand GetUpdateCommand()
@@ -426,7 +426,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -449,7 +449,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		public void Save()
@@ -523,7 +523,7 @@ namespace DB
         {
             StringBuilder strQuery = new StringBuilder();
             strQuery.Append("SELECT isnull (max(Id),0) AS massimo FROM  [AS_IndiciConser] ");
-            DataTable Dt = BranotorSql.ExecuteReader(strQuery.ToString());
+            DataTable Dt = TnetSql.ExecuteReader(strQuery.ToString());
             int massimo = 0;
             if (Dt != null && Dt.Rows.Count > 0)
                 int.TryParse(Dt.Rows[0]["massimo"].ToString(), out massimo);
@@ -534,7 +534,7 @@ namespace DB
         /// </summary>
         public static void ResetInsert(Int32? codlotto)
         {
-            collInsertIndiciRicerca = new BranotorSqlCommandCollection();
+            collInsertIndiciRicerca = new TnetSqlCommandCollection();
             if (codlotto.HasValue)
             {
                 String strDelete = "Delete from AS_IndiciConser where CodiceLotto=@CodiceLotto ";

@@ -1,6 +1,5 @@
 using System;
 using System.Data.SqlClient;
-using TNetConvert = TnT.Net.Utility.TnetConvert;
 namespace DB
 {
     /// <summary>

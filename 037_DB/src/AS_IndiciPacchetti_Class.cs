@@ -4,8 +4,7 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Data.Common;
 using System.Data.OleDb;
-using TnT.Net.Utility;
-using TNetConvert = TnT.Net.Utility.TnetConvert;
+using TNetConvert = TnetConvert;
 
 namespace DB
 {

@@ -1,9 +1,7 @@
 using System.Data.Common;
 
-using TnT.Net.Utility;
 using System.Data.SqlClient;
 using System.Data.OleDb;
-using TNetConvert = TnT.Net.Utility.TnetConvert;
 
 namespace DB
 {

@@ -287,20 +287,20 @@ namespace DB
         //*** GetAllDatatable
         public static DataTable GetAllDatatable()
 		{
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_Solrilin_Metadati");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_Solrilin_Metadati");
         }
 
         //*** GetAllDatatable_Ord
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_Solrilin_Metadati ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_Solrilin_Metadati ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         #region GetByDataReader
         public static AS_Solrilin_Metadati_Collection GetByDataReader(SqlCommand cmd)
         {
             AS_Solrilin_Metadati_Collection objColl = new AS_Solrilin_Metadati_Collection();
-            SqlConnection cnn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cnn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
 
             cmd.Connection = cnn;
@@ -434,7 +434,7 @@ namespace DB
         public int Insert()
         {
 			SqlCommand cmd = GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
         }
         
 		
@@ -460,7 +460,7 @@ namespace DB
 		public int Update()
 		{
 			SqlCommand cmd = GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		
 		//*** GetDeleteCommand
@@ -482,7 +482,7 @@ namespace DB
 		public int Delete()
 		{
 			SqlCommand cmd = GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 	
 		//*** Save
@@ -701,20 +701,20 @@ namespace DB
         //*** GetAllDatatable
         public static DataTable GetAllDatatable()
 		{
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_Solrilin_NomiProcedure");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_Solrilin_NomiProcedure");
         }
 
         //*** GetAllDatatable_Ord
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_Solrilin_NomiProcedure ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_Solrilin_NomiProcedure ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         #region GetByDataReader
         public static AS_Solrilin_NomiProcedure_Collection GetByDataReader(SqlCommand cmd)
         {
             AS_Solrilin_NomiProcedure_Collection objColl = new AS_Solrilin_NomiProcedure_Collection();
-            SqlConnection cnn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cnn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
 
             cmd.Connection = cnn;
@@ -827,7 +827,7 @@ namespace DB
         public int Insert()
         {
 			SqlCommand cmd = GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
         }
         
 		
@@ -850,7 +850,7 @@ namespace DB
 		public int Update()
 		{
 			SqlCommand cmd = GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		
 		//*** GetDeleteCommand
@@ -872,7 +872,7 @@ namespace DB
 		public int Delete()
 		{
 			SqlCommand cmd = GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 	
 		//*** Save

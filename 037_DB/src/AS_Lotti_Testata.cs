@@ -4,7 +4,6 @@ using System.Data.SqlClient;
 using System.Globalization;
 using System.Reflection;
 using System.Linq;
-using VELTADEX_Crypt;
 using System.Collections.Generic;
 using Utility;
 namespace DB
@@ -458,8 +457,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  DataCreazione_Str 
 	{
-		get { return BranotorConvert.ToDataString(_DataCreazione); }
-		set { _DataCreazione =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_DataCreazione); }
+		set { _DataCreazione =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -479,8 +478,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  DataChiusura_Str 
 	{
-		get { return BranotorConvert.ToDataString(_DataChiusura); }
-		set { _DataChiusura =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_DataChiusura); }
+		set { _DataChiusura =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -500,8 +499,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  DataFirma_Str 
 	{
-		get { return BranotorConvert.ToDataString(_DataFirma); }
-		set { _DataFirma =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_DataFirma); }
+		set { _DataFirma =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -543,8 +542,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  InizioProgressivoData_Str 
 	{
-		get { return BranotorConvert.ToDataString(_InizioProgressivoData); }
-		set { _InizioProgressivoData =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_InizioProgressivoData); }
+		set { _InizioProgressivoData =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -564,8 +563,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  FineProgressivoData_Str 
 	{
-		get { return BranotorConvert.ToDataString(_FineProgressivoData); }
-		set { _FineProgressivoData =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_FineProgressivoData); }
+		set { _FineProgressivoData =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -772,8 +771,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  PDV_DataCreazione_Str 
 	{
-		get { return BranotorConvert.ToDataString(_PDV_DataCreazione); }
-		set { _PDV_DataCreazione =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_PDV_DataCreazione); }
+		set { _PDV_DataCreazione =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -892,8 +891,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  PDA_DataCreazione_Str 
 	{
-		get { return BranotorConvert.ToDataString(_PDA_DataCreazione); }
-		set { _PDA_DataCreazione =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_PDA_DataCreazione); }
+		set { _PDA_DataCreazione =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -968,8 +967,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  DataUltimaVerificaIntegrita_Str 
 	{
-		get { return BranotorConvert.ToDataString(_DataUltimaVerificaIntegrita); }
-		set { _DataUltimaVerificaIntegrita =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_DataUltimaVerificaIntegrita); }
+		set { _DataUltimaVerificaIntegrita =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -989,8 +988,8 @@ public   class  AS_Lotti_Testata : EntityGeneric
     /// </summary>
     public  string  DataUltimaModifica_Str 
 	{
-		get { return BranotorConvert.ToDataString(_DataUltimaModifica); }
-		set { _DataUltimaModifica =  BranotorConvert.ToDatetimeOrNull(value); }
+		get { return TnetConvert.ToDataString(_DataUltimaModifica); }
+		set { _DataUltimaModifica =  TnetConvert.ToDatetimeOrNull(value); }
     }
 
 	/// <summary>
@@ -1664,7 +1663,7 @@ public   class  AS_Lotti_Testata : EntityGeneric
     public static DataTable GetAllDatatable()
     {
          const string strSql = "SELECT * FROM AS_Lotti_Testata";
-        return BranotorSql.ExecuteReader(strSql);
+        return TnetSql.ExecuteReader(strSql);
     }
 
     /// <summary>
@@ -1674,13 +1673,13 @@ public   class  AS_Lotti_Testata : EntityGeneric
     public static DataTable GetAllDatatable_Ord(string ColsOrder)
     {
         string strSql = "SELECT * FROM AS_Lotti_Testata " + "ORDER BY " + GetOrderByColonne(ColsOrder) + " ";
-        return BranotorSql.ExecuteReader(strSql);
+        return TnetSql.ExecuteReader(strSql);
     }
 
     public static AS_Lotti_Testata_Collection GetByDataReader(SqlCommand cmd)
     {
         AS_Lotti_Testata_Collection c = new AS_Lotti_Testata_Collection();
-        SqlConnection cnNew = new SqlConnection(BranotorSql.ConnectionString);
+        SqlConnection cnNew = new SqlConnection(TnetSql.ConnectionString);
         SqlDataReader rd = null;
         cmd.Connection = cnNew;
         cnNew.Open();
@@ -2383,7 +2382,7 @@ public   class  AS_Lotti_Testata : EntityGeneric
 
     public  Int32 Insert()
     {
-        return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+        return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
     }
 
     public SqlCommand GetUpdateCommand()
@@ -2399,7 +2398,7 @@ public   class  AS_Lotti_Testata : EntityGeneric
 
     public  Int32 Update()
     {
-        return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+        return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
     }
 
     public SqlCommand GetDeleteCommand()
@@ -2424,7 +2423,7 @@ public   class  AS_Lotti_Testata : EntityGeneric
 
     public  Int32 Delete()
     {
-        return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+        return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
     }
 
     public  void Save()
@@ -2792,7 +2791,7 @@ public   class  AS_Lotti_Testata : EntityGeneric
         par_CodLotto.Value = codLotto;
         cmd.Parameters.Add(par_CodLotto);
 
-        DataTable dt = BranotorSql.ExecuteReader(cmd);
+        DataTable dt = TnetSql.ExecuteReader(cmd);
         if (dt != null && dt.Rows.Count > 0)
         {
             CodLottoAntecedente = Convert.ToInt32(dt.Rows[0][0]);
@@ -2808,7 +2807,7 @@ public   class  AS_Lotti_Testata : EntityGeneric
   ORDER BY AS_Lotti_Testata_1.ValoreCampoRottura DESC, AS_Lotti_Testata_1.ValoreCampoRottura2 DESC,
        AS_Lotti_Testata_1.InizioProgressivoData DESC, AS_Lotti_Testata_1.InizioProgressivo DESC";
         cmd.CommandText = strSql;
-        dt = BranotorSql.ExecuteReader(cmd);
+        dt = TnetSql.ExecuteReader(cmd);
         if (dt != null && dt.Rows.Count > 0)
         {
             CodLottoAntecedente = Convert.ToInt32(dt.Rows[0][0]);
@@ -2827,7 +2826,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
         SqlParameter par_CodLotto = new SqlParameter("@CodLotto", SqlDbType.Int);
         par_CodLotto.Value = codLotto;
         cmd.Parameters.Add(par_CodLotto);
-        DataTable dt = BranotorSql.ExecuteReader(cmd);
+        DataTable dt = TnetSql.ExecuteReader(cmd);
         if (dt != null && dt.Rows.Count > 0)
         {
            
@@ -2846,7 +2845,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
         SqlParameter par_CodLotto = new SqlParameter("@CodLotto", SqlDbType.Int);
         par_CodLotto.Value = codLotto;
         cmd.Parameters.Add(par_CodLotto);
-        return BranotorSql.ExecuteReader(cmd);
+        return TnetSql.ExecuteReader(cmd);
     }
     public static AS_Lotti_Testata_Collection GetAllCollectionByFiltri(object par_CodiceDitta, object tipoFiltroCodice, object codice, object tipoFiltroStato, object Stato, object tipoFiltroStatoConservazione, object StatoConservazione, object tipoFiltroStatoWS, object StatoWS, object tipoFiltroTipoDocumento, object TipoDocumento, object tipoFiltroDataCreazione, object DataCreazione, object DataCreazioneA, object tipoFiltroDataFirma, object DataFirma, object DataFirmaA, object tipoFiltroDataChiusura, object DataChiusura, object ChiusuraA, object tipoFiltroDittaImpronta, object DittaImpronta, object tipoFiltroAnno, object Anno, object AnnoA, object tipoFiltroClasse, object Classe)
     {
@@ -2922,7 +2921,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
     }
     public static List<string> GetTipiWS()
     {
-        DataTable dt = BranotorSql.ExecuteReader(new SqlCommand("SELECT distinct     StatoDocEasy     FROM [AS_Lotti_Testata]   where StatoDocEasy is not null "));
+        DataTable dt = TnetSql.ExecuteReader(new SqlCommand("SELECT distinct     StatoDocEasy     FROM [AS_Lotti_Testata]   where StatoDocEasy is not null "));
         List<string> lTipi = new List<string>();
         if (dt != null && dt.Rows.Count > 0)
         {
@@ -2933,7 +2932,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
 
     public static void UpdateStatoFenberiaIniziale(object par_ID_LavorazioneFenberia, object par_StatoFenberia, object par_codiceLotto)
     {
-        DataTable dt = BranotorSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'StatoFenberia'");
+        DataTable dt = TnetSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'StatoFenberia'");
 
         if (dt == null || dt.Rows.Count == 0)
             return;
@@ -2941,24 +2940,24 @@ FROM            FE_Consolle_Notifiche INNER JOIN
         cmd.Parameters.Add(new SqlParameter("@ID_LavorazioneFenberia", par_ID_LavorazioneFenberia ?? System.DBNull.Value));
         cmd.Parameters.Add(new SqlParameter("@StatoFenberia", Convert.ToString(par_StatoFenberia)));
         cmd.Parameters.Add(new SqlParameter("@Codice", par_codiceLotto ?? System.DBNull.Value));
-        BranotorSql.ExecuteNonQuery(cmd);
+        TnetSql.ExecuteNonQuery(cmd);
 
     }
     public static void UpdateStatoFenberia(object par_StatoFenberia, object par_codiceLotto)
     {
-        DataTable dt = BranotorSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'StatoFenberia'");
+        DataTable dt = TnetSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'StatoFenberia'");
 
         if (dt == null || dt.Rows.Count == 0)
             return;
         SqlCommand cmd = new SqlCommand("Update AS_Lotti_Testata set  StatoFenberia= @StatoFenberia  where codice = @Codice");
         cmd.Parameters.Add(new SqlParameter("@StatoFenberia", Convert.ToString(par_StatoFenberia)));
         cmd.Parameters.Add(new SqlParameter("@Codice", par_codiceLotto ?? System.DBNull.Value));
-        BranotorSql.ExecuteNonQuery(cmd);
+        TnetSql.ExecuteNonQuery(cmd);
 
     }
     public static void UpdateRdVFenberia(object par_RdVFenberia, object par_codiceLotto)
     {
-        DataTable dt = BranotorSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'RdVFenberia'");
+        DataTable dt = TnetSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'RdVFenberia'");
 
         if (dt == null || dt.Rows.Count == 0)
             return;
@@ -2967,18 +2966,18 @@ FROM            FE_Consolle_Notifiche INNER JOIN
         parRdVFenberia.SqlDbType = SqlDbType.Text;
         cmd.Parameters.Add(parRdVFenberia);
         cmd.Parameters.Add(new SqlParameter("@Codice", par_codiceLotto ?? System.DBNull.Value));
-        BranotorSql.ExecuteNonQuery(cmd);
+        TnetSql.ExecuteNonQuery(cmd);
 
     }
     public static string GetRdVFenberia(object par_Codice)
     {
-        DataTable dt = BranotorSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'RdVFenberia'");
+        DataTable dt = TnetSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'RdVFenberia'");
 
         if (dt == null || dt.Rows.Count == 0)
             return "";
         SqlCommand cmd = new SqlCommand("select RdVFenberia from AS_Lotti_Testata   where codice = @Codice");
         cmd.Parameters.Add(new SqlParameter("@Codice", par_Codice.ToString()));
-        dt = BranotorSql.ExecuteReader(cmd);
+        dt = TnetSql.ExecuteReader(cmd);
 
         if (dt == null || dt.Rows.Count == 0)
             return "";
@@ -2987,13 +2986,13 @@ FROM            FE_Consolle_Notifiche INNER JOIN
     }
     public static string GetID_LavorazioneFenberia(object par_Codice)
     {
-        DataTable dt = BranotorSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'ID_LavorazioneFenberia'");
+        DataTable dt = TnetSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'ID_LavorazioneFenberia'");
 
         if (dt == null || dt.Rows.Count == 0)
             return "";
         SqlCommand cmd = new SqlCommand("select ID_LavorazioneFenberia from AS_Lotti_Testata   where codice = @Codice");
         cmd.Parameters.Add(new SqlParameter("@Codice", par_Codice.ToString()));
-        dt = BranotorSql.ExecuteReader(cmd);
+        dt = TnetSql.ExecuteReader(cmd);
 
         if (dt == null || dt.Rows.Count == 0)
             return "";
@@ -3002,13 +3001,13 @@ FROM            FE_Consolle_Notifiche INNER JOIN
     }
     public static string GetStatoFenberia(object par_Codice)
     {
-        DataTable dt = BranotorSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'StatoFenberia'");
+        DataTable dt = TnetSql.ExecuteReader(@" SELECT column_name        FROM INFORMATION_SCHEMA.columns        WHERE table_name = 'AS_Lotti_Testata'            AND column_name = 'StatoFenberia'");
 
         if (dt == null || dt.Rows.Count == 0)
             return "";
         SqlCommand cmd = new SqlCommand("select StatoFenberia from AS_Lotti_Testata   where codice = @Codice");
         cmd.Parameters.Add(new SqlParameter("@Codice", par_Codice.ToString()));
-        dt = BranotorSql.ExecuteReader(cmd);
+        dt = TnetSql.ExecuteReader(cmd);
 
         if (dt == null || dt.Rows.Count == 0)
             return "";
@@ -3017,7 +3016,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
     }
     public static List<string> GetAnniLotti()
     {
-        DataTable dt = BranotorSql.ExecuteReader(new SqlCommand("SELECT distinct     AnnoImpostaImprontaInf     FROM [AS_Lotti_Testata]   where AnnoImpostaImprontaInf is not null order by  AnnoImpostaImprontaInf Desc"));
+        DataTable dt = TnetSql.ExecuteReader(new SqlCommand("SELECT distinct     AnnoImpostaImprontaInf     FROM [AS_Lotti_Testata]   where AnnoImpostaImprontaInf is not null order by  AnnoImpostaImprontaInf Desc"));
         List<string> lTipi = new List<string>();
         if (dt != null && dt.Rows.Count > 0)
         {
@@ -3036,7 +3035,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
             sdesc = sDesc + "_" + idPartenza.ToString("D3");
         SqlCommand cmd = new SqlCommand("select * from  AS_Lotti_Testata where CodDescrittivo=@CodDescrittivo");
         cmd.Parameters.Add(new SqlParameter("@CodDescrittivo", sdesc));
-        DataTable dt = BranotorSql.ExecuteReader(cmd);
+        DataTable dt = TnetSql.ExecuteReader(cmd);
         if (dt == null || dt.Rows.Count == 0)
         {
             return sdesc;
@@ -3049,7 +3048,7 @@ FROM            FE_Consolle_Notifiche INNER JOIN
         List<int> lLottiDaEliminare = new List<int>();
         try
         {
-            DataTable dt = BranotorSql.ExecuteReader(@"SELECT DISTINCT   
+            DataTable dt = TnetSql.ExecuteReader(@"SELECT DISTINCT   
                   AS_TipiDocumento_Corpo.CodCampo, 
                   AS_TipiDocumento_Corpo.ProgressivoNumerico, 
                   AS_TipiDocumento_Testata.Codice, 
@@ -3099,7 +3098,7 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
             }
             query = "select * from (" + query + ") as A order by progressivo";
 
-            DataTable dt1 = BranotorSql.ExecuteReader(query);
+            DataTable dt1 = TnetSql.ExecuteReader(query);
             int Contatore = 0;
             int lottoIniziale = 0;
 
@@ -3140,18 +3139,18 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
   FROM [dbo].[AS_Lotti_Testata]
   where [Codice]=" + codLottoOriginale.ToString());
                     cmdInsert.Parameters.Add(new SqlParameter("@CodDescrittivo", desc));
-                    BranotorSql.ExecuteNonQuery(cmdInsert);
+                    TnetSql.ExecuteNonQuery(cmdInsert);
                     lLottiDaEliminare.Add(newLotto);
                     if (isProgressivoNumerico)
                     {
-                        BranotorSql.ExecuteNonQuery("update AS_Lotti_Testata set  InizioProgressivo=" + dr2["progressivo"] + ",FineProgressivo=0  where [Codice]=" + newLotto.ToString());
+                        TnetSql.ExecuteNonQuery("update AS_Lotti_Testata set  InizioProgressivo=" + dr2["progressivo"] + ",FineProgressivo=0  where [Codice]=" + newLotto.ToString());
                     }
                     else
                     {
-                        BranotorSql.ExecuteNonQuery("update AS_Lotti_Testata set  InizioProgressivoData='" + dr2["progressivo"] + "',FineProgressivoData='01/01/1900' where [Codice]=" + newLotto.ToString());
+                        TnetSql.ExecuteNonQuery("update AS_Lotti_Testata set  InizioProgressivoData='" + dr2["progressivo"] + "',FineProgressivoData='01/01/1900' where [Codice]=" + newLotto.ToString());
                     }
                 }
-                BranotorSql.ExecuteNonQuery(@"INSERT INTO [AS_Lotti_Corpo] ([CodLotto]
+                TnetSql.ExecuteNonQuery(@"INSERT INTO [AS_Lotti_Corpo] ([CodLotto]
        ,  [CodCategoria]
         ,     [CodCampo]
          ,[RespintoDaSolrilin])
@@ -3162,11 +3161,11 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
         ,'" + dr2["RespintoDaSolrilin"] + @"')");
                 if (isProgressivoNumerico)
                 {
-                    BranotorSql.ExecuteNonQuery("update AS_Lotti_Testata set  FineProgressivo=" + dr2["progressivo"] + " where [Codice]=" + newLotto.ToString());
+                    TnetSql.ExecuteNonQuery("update AS_Lotti_Testata set  FineProgressivo=" + dr2["progressivo"] + " where [Codice]=" + newLotto.ToString());
                 }
                 else
                 {
-                    BranotorSql.ExecuteNonQuery("update AS_Lotti_Testata set FineProgressivoData='" + dr2["progressivo"] + "' where [Codice]=" + newLotto.ToString());
+                    TnetSql.ExecuteNonQuery("update AS_Lotti_Testata set FineProgressivoData='" + dr2["progressivo"] + "' where [Codice]=" + newLotto.ToString());
                 }
                 Contatore++;
                 if (Contatore == NumeroDocInLotto)
@@ -3174,7 +3173,7 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
                     Contatore = 0;
                 }
             }
-            BranotorSql.ExecuteNonQuery(@"Delete AS_Lotti_Corpo where CodLotto=" + codLottoOriginale.ToString());
+            TnetSql.ExecuteNonQuery(@"Delete AS_Lotti_Corpo where CodLotto=" + codLottoOriginale.ToString());
            
         }
         catch (Exception ex)
@@ -3186,7 +3185,7 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
         }
         try
         {
-            BranotorSql.ExecuteNonQuery(@"Delete AS_Lotti_Testata where Codice=" + codLottoOriginale.ToString());
+            TnetSql.ExecuteNonQuery(@"Delete AS_Lotti_Testata where Codice=" + codLottoOriginale.ToString());
             return true;
         }
         catch (Exception ex)
@@ -3202,14 +3201,14 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
     {
         foreach (int lotto in lLottiDaEliminare)
         {
-            BranotorSql.ExecuteNonQuery(@"Delete AS_Lotti_Corpo where CodLotto=" + lotto);
-            BranotorSql.ExecuteNonQuery(@"Delete AS_Lotti_Testata where Codice=" + lotto);
+            TnetSql.ExecuteNonQuery(@"Delete AS_Lotti_Corpo where CodLotto=" + lotto);
+            TnetSql.ExecuteNonQuery(@"Delete AS_Lotti_Testata where Codice=" + lotto);
         }
     }
 
     public static List<int> GetAnnoImposta()
     {
-        DataTable dt = BranotorSql.ExecuteReader(@"  SELECT distinct AnnoImpostaImprontaInf 
+        DataTable dt = TnetSql.ExecuteReader(@"  SELECT distinct AnnoImpostaImprontaInf 
 FROM  AS_Lotti_Testata
 where AnnoImpostaImprontaInf>= year(GETDATE())-1 ");
         if (dt != null && dt.Rows.Count > 0)
@@ -3246,12 +3245,12 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
                       AS_ClassiRaggruppamento.Codice, AS_TipiDocumento_Testata.TipoDocImprontaInf,
  AS_TipiDocumento_Testata.TipoDocImprontaInf ");
         cmd.Parameters.Add(new SqlParameter("@CodDitta", CodDitta ?? ""));
-        return BranotorSql.ExecuteReader(cmd);
+        return TnetSql.ExecuteReader(cmd);
     }
         
     public static int GetMax()
     {
-        return Convert.ToInt32(BranotorSql.ExecuteReader(@" SELECT  isnull(max(codice),0) AS massimo FROM  AS_Lotti_Testata ").Rows[0].Field<int>(0).ToString());
+        return Convert.ToInt32(TnetSql.ExecuteReader(@" SELECT  isnull(max(codice),0) AS massimo FROM  AS_Lotti_Testata ").Rows[0].Field<int>(0).ToString());
     }
  
     public static bool ChekcodDescrittivoUnivoco(object par_CodDescrittivo, object par_Codice)
@@ -3514,7 +3513,7 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
     {
         try
         {
-            BranotorSqlCommandCollection LCmd = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection LCmd = new TnetSqlCommandCollection();
             SqlCommand cmd = new SqlCommand();
             SqlParameter Codice;
             if(this._Codice == null)
@@ -3548,7 +3547,7 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
             SqlCommand cmd2 = this.GetDeleteCommand();
             LCmd.AddCommand(cmd2);
 
-            BranotorSql.ExecuteTransaction(LCmd);
+            TnetSql.ExecuteTransaction(LCmd);
 
             return 1;
         }
@@ -3656,7 +3655,7 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
         parTipoDocImprontaInf.SqlDbType = SqlDbType.Int;
         cmd.Parameters.Add(parTipoDocImprontaInf);
 
-        DataTable dt = BranotorSql.ExecuteReader(cmd);
+        DataTable dt = TnetSql.ExecuteReader(cmd);
         if (dt != null)
         {
             List<int> categorie = new List<int>();
@@ -3681,7 +3680,7 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
         SqlParameter parCodLotto = new SqlParameter("@CodLotto", codLotto);
         parCodLotto.SqlDbType = SqlDbType.Int;
         cmd.Parameters.Add(parCodLotto);
-        DataTable dtCategorie = BranotorSql.ExecuteReader(cmd);
+        DataTable dtCategorie = TnetSql.ExecuteReader(cmd);
         if (dtCategorie == null || dtCategorie.Rows.Count == 0)
         {
             Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.LottoErrato, new string[] { codLotto.ToString() });
@@ -3710,7 +3709,7 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
             SqlParameter par1_CodCategoria = new SqlParameter("@codiceCategoria", codCategoria);
             par1_CodCategoria.SqlDbType = SqlDbType.Int;
             cmd1.Parameters.Add(par1_CodCategoria);
-            DataTable dt = BranotorSql.ExecuteReader(cmd1);
+            DataTable dt = TnetSql.ExecuteReader(cmd1);
             if (dt != null && dt.Rows.Count > 0)
             {
                 Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.FileNonFirmatinelLotto, new string[] { codLotto.ToString() });

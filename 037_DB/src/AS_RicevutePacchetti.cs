@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Text.RegularExpressions;
 using System.Data;
 using System.Data.SqlClient;
-using MelneLio;
 
 namespace DB
 {
@@ -85,8 +84,8 @@ namespace DB
 		}
 		public string DataCreazione_Str
 		{
-			get { return BranotorConvert.ToDataString(_DataCreazione); }
-			set { _DataCreazione = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_DataCreazione); }
+			set { _DataCreazione = TnetConvert.ToDatetimeOrNull(value); }
 		}
 		public string CodiceAnagraficaDittaImprontaInf
 		{
@@ -277,17 +276,17 @@ namespace DB
 		}
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_RicevutePacchetti");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_RicevutePacchetti");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_RicevutePacchetti " +
+			return TnetSql.ExecuteReader("SELECT * FROM AS_RicevutePacchetti " +
 							"ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		public static AS_RicevutePacchetti_Collection GetByDataReader(SqlCommand cmd)
 		{
 			 AS_RicevutePacchetti_Collection c = new  AS_RicevutePacchetti_Collection();
-			SqlConnection con = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection con = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = con;
 			con.Open();
@@ -475,7 +474,7 @@ namespace DB
 		}
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -487,7 +486,7 @@ namespace DB
 		}
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		public SqlCommand GetDeleteCommand()
 		{
@@ -508,7 +507,7 @@ namespace DB
 		}
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		public void Save()
 		{
@@ -563,7 +562,7 @@ namespace DB
 		}
 		public static int GetMaxCodice()
 		{
-			DataTable dt = BranotorSql.ExecuteReader("SELECT isnull (max(Id_Ricevuta),0) AS massimo FROM  [AS_RicevutePacchetti] ");
+			DataTable dt = TnetSql.ExecuteReader("SELECT isnull (max(Id_Ricevuta),0) AS massimo FROM  [AS_RicevutePacchetti] ");
 			int tmpMax = 0;
 			if ( dt != null && dt.Rows.Count > 0 )
 			{

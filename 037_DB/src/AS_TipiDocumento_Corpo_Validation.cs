@@ -1,4 +1,3 @@
-using MelneLio;
 
 namespace DB
 {

@@ -226,12 +226,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Testata");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Testata");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Testata ORDER BY " + GetOrderBy(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Testata ORDER BY " + GetOrderBy(ColsOrder) + " ");
         }
 
         #endregion
@@ -240,7 +240,7 @@ namespace DB
         public static AS_TipiDocumento_Testata_Collection GetByDataReader(SqlCommand cmd)
         {
             AS_TipiDocumento_Testata_Collection Collection = new AS_TipiDocumento_Testata_Collection();
-            SqlConnection dbConn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection dbConn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = dbConn;
             dbConn.Open();
@@ -429,7 +429,7 @@ namespace DB
         /// <returns>Number of Rows affected</returns>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
         #endregion 
 
@@ -466,7 +466,7 @@ namespace DB
         /// <returns>Number of Rows affected</returns>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
         #endregion 
 
@@ -497,7 +497,7 @@ namespace DB
         /// <returns>Number of Rows affected</returns>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
         #endregion 
 
@@ -570,7 +570,7 @@ namespace DB
         }
         public static bool GetflgFenberia(object par_Codice)
         {
-            DataTable dt1 = BranotorSql.ExecuteReader(" SELECT column_name "
+            DataTable dt1 = TnetSql.ExecuteReader(" SELECT column_name "
               + " FROM INFORMATION_SCHEMA.columns "
               + " WHERE table_name = 'AS_TipiDocumento_Testata' "
               + "   AND column_name = 'flgFenberia'");
@@ -584,7 +584,7 @@ namespace DB
              + " where codice = @Codice");
             cmdFlg.Parameters.AddWithValue("@Codice", par_Codice.ToString());
             dt1 = new DataTable();
-            using (SqlConnection dbConn = new SqlConnection(BranotorSql.ConnectionString))
+            using (SqlConnection dbConn = new SqlConnection(TnetSql.ConnectionString))
             {
                 cmdFlg.Connection = dbConn;
                 using (SqlDataAdapter da = new SqlDataAdapter(cmdFlg))
@@ -615,14 +615,14 @@ namespace DB
         }
         public static int GetProgressivo()
         {
-            return Convert.ToInt32(BranotorSql.ExecuteReader(
+            return Convert.ToInt32(TnetSql.ExecuteReader(
             "SELECT MAX(Codice) AS massimo FROM  [AS_TipiDocumento_Testata]").Rows[0].Field<int>(0).ToString()) + 1;
         }
         public int DeleteCascate()
         {
             try
             {
-                BranotorSqlCommandCollection collCmd = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection collCmd = new TnetSqlCommandCollection();
 
                 SqlCommand cmd_Elimina = new SqlCommand();
 
@@ -642,7 +642,7 @@ namespace DB
                 SqlCommand cmd_elimina2 = this.GetDeleteCommand();
                 collCmd.AddCommand(cmd_elimina2);
 
-                BranotorSql.ExecuteTransaction(collCmd);
+                TnetSql.ExecuteTransaction(collCmd);
                 return 1;
             }
             catch (Exception)

@@ -140,19 +140,19 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_VisibilitaVerificatore");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_VisibilitaVerificatore");
 		}
 		
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{			
-			return BranotorSql.ExecuteReader("SELECT * FROM AS_VisibilitaVerificatore ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM AS_VisibilitaVerificatore ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
 		}
 
 		public static AS_VisibilitaVerificatore_Collection GetByDataReader(SqlCommand cmd)
 		{
 			AS_VisibilitaVerificatore_Collection c = new AS_VisibilitaVerificatore_Collection();
 
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -252,7 +252,7 @@ return null;
 		public int Insert()
 		{
 			SqlCommand cmd = GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		// Metodi per la Update
@@ -269,7 +269,7 @@ return null;
 		public int Update()
 		{
 			SqlCommand cmd = GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		// Metodi per la Delete
 
@@ -307,7 +307,7 @@ return null;
 		public int Delete()
 		{
 			SqlCommand cmd = GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		// Metodi per il Salvataggio intelligente (Insert o Update a seconda di IsNew)
@@ -376,7 +376,7 @@ INNER JOIN
  ON AS_VisibilitaVerificatore.CodiceTipoDocumento = AS_TipiDocumento_Testata.Codice");
 			AS_VisibilitaVerificatore_Collection c = new AS_VisibilitaVerificatore_Collection();
 
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();

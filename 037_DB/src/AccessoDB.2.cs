@@ -543,7 +543,7 @@ namespace DB
                 /// </summary>
                 public static System.Data.DataTable GetAllDatatable()
                 {
-                        return BranotorSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Corpo");
+                        return TnetSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Corpo");
                 }
                 
 
@@ -552,7 +552,7 @@ namespace DB
                 /// </summary>
                 public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
                 {
-                        return BranotorSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Corpo ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+                        return TnetSql.ExecuteReader("SELECT * FROM AS_TipiDocumento_Corpo ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
                 }
 
 
@@ -575,7 +575,7 @@ namespace DB
                 public static AS_TipiDocumento_Corpo_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
                 {
                         AS_TipiDocumento_Corpo_Collection coll = new AS_TipiDocumento_Corpo_Collection();
-					System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+					System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
                         System.Data.SqlClient.SqlDataReader rd = null;
                         cmd.Connection = conn;
                         conn.Open();
@@ -944,7 +944,7 @@ namespace DB
                 /// </summary>
                 public int Insert()
                 {
-                        return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+                        return TnetSql.ExecuteNonQuery(GetInsertCommand());
                 }
                 
 
@@ -966,7 +966,7 @@ namespace DB
                 /// </summary>
                 public int Update()
                 {
-                        return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+                        return TnetSql.ExecuteNonQuery(GetUpdateCommand());
                 }
                 
         /// <summary>
@@ -1017,7 +1017,7 @@ namespace DB
                 /// </summary>
                 public int Delete()
                 {
-                        return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+                        return TnetSql.ExecuteNonQuery(GetDeleteCommand());
                 }
                 
         /// <summary>
@@ -1258,7 +1258,7 @@ namespace DB
             cmd.Parameters.Add(tmpPar_codTipoDocumento);
 
 
-            var dizionarioRitorno = BranotorSql.ExecuteReader(cmd).AsEnumerable().Select(dr =>
+            var dizionarioRitorno = TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr =>
                  new {
                      codice_campo = dr["CodCampoCategoria"],
                      descrizione = dr["Descrizione"]
@@ -1291,7 +1291,7 @@ namespace DB
             cmd.Parameters.Add(tmpPar_codTipoDocumento);
 
 
-            var dizionarioRitorno = BranotorSql.ExecuteReader(cmd).AsEnumerable().Select(dr =>
+            var dizionarioRitorno = TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr =>
                  new {
                      codice_campo = dr["CodCampoCategoria"],
                      descrizione = dr["Descrizione"]
@@ -1323,7 +1323,7 @@ namespace DB
             cmd.Parameters.Add(tmpPar_codTipoDocumento);
 
 
-            var dizionarioRitorno = BranotorSql.ExecuteReader(cmd).AsEnumerable().Select(dr =>
+            var dizionarioRitorno = TnetSql.ExecuteReader(cmd).AsEnumerable().Select(dr =>
                  new
                  {
                      codice_campo = dr["CodCampoCategoria"],

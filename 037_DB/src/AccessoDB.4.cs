@@ -6,8 +6,6 @@ using System.Data.SqlClient;
 using Microsoft.VisualBasic;
 using System.Collections.Generic;
 using Utility;
-using Utility.Cst;
-using MIDENIA.BusinessLogic.Utility.ConfigurationZoom;
 
 //Oggetto Letto dalla tabella: BUS_FascicoliAutomatici
 namespace DB

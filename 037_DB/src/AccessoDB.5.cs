@@ -5,9 +5,7 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Linq.Expressions;
 
-using TObject;
 using Utility;
-using BusinessVELTADEX;
 
 namespace DB
 {

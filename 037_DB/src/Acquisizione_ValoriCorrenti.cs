@@ -457,12 +457,12 @@ namespace DB
 		
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Acquisizione_ValoriCorrenti");
+			return TnetSql.ExecuteReader("SELECT * FROM Acquisizione_ValoriCorrenti");
 		}
 		
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Acquisizione_ValoriCorrenti ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Acquisizione_ValoriCorrenti ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -482,7 +482,7 @@ namespace DB
 		{
 			Acquisizione_ValoriCorrenti_Collection col = new Acquisizione_ValoriCorrenti_Collection();
 			
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			
 			cmd.Connection = conn;
@@ -755,7 +755,7 @@ namespace DB
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		#endregion Insert
 		
@@ -794,7 +794,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		#endregion Update
 		
@@ -839,7 +839,7 @@ namespace DB
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		#endregion Delete
 		
@@ -951,7 +951,7 @@ namespace DB
 		/// </summary>
 		public int DeleteByUtente()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommandByUtente());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommandByUtente());
 		}
 
 		#endregion Delete

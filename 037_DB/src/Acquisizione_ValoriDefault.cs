@@ -6,7 +6,6 @@ using System.Text.RegularExpressions;
 using Microsoft.VisualBasic;
 
 using Utility;
-using SOLSANIA.DataAccess;
 
 namespace DB
 {
@@ -339,7 +338,7 @@ namespace DB
 		{
 		
 			string commandText = "SELECT * FROM Acquisizione_ValoriDefault";
-			return BranotorSql.ExecuteReader(commandText);
+			return TnetSql.ExecuteReader(commandText);
 		}
 		
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
@@ -347,7 +346,7 @@ namespace DB
 		
 			string commandText = "SELECT * FROM Acquisizione_ValoriDefault ";
 			commandText += "ORDER BY " + CheckOrder(ColsOrder) +" ";
-			return BranotorSql.ExecuteReader(commandText);
+			return TnetSql.ExecuteReader(commandText);
 		}
 		
 		/// <summary>
@@ -369,7 +368,7 @@ namespace DB
 		public static Acquisizione_ValoriDefault_Collection GetByDataReader(SqlCommand cmd)
 		{
 			var objAcquisizione_ValoriDefault_Collection = new Acquisizione_ValoriDefault_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -559,7 +558,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		/// <summary>
@@ -579,7 +578,7 @@ namespace DB
 		/// </summary>	
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		public SqlCommand GetDeleteCommand()
@@ -611,7 +610,7 @@ namespace DB
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		
 		#region save

@@ -2,7 +2,6 @@ using System.Data;
 using System.Data.SqlClient;
 
 using Utility;
-using SOLSANIA.DataAccess;
 
 namespace DB
 {

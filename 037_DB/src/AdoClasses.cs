@@ -5,10 +5,7 @@ using System.Collections.Generic;
 using System.Globalization;
 using System.Runtime.CompilerServices;
 using System.Xml.Serialization;
-using n.Db.OpenAccess;
-using TD.SessionManager;
 using System.Web;
-using VELTADEX_Crypt;
 namespace DB
 {
     ///<summary>
@@ -89,14 +86,14 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_DirittiLotti");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_DirittiLotti");
         }
         /// <summary>
         /// Returns all rows from the AS_DirittiLotti table.
         /// </summary>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_DirittiLotti ORDER BY " + ColsOrder + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_DirittiLotti ORDER BY " + ColsOrder + " ");
         }
 
 
@@ -114,7 +111,7 @@ namespace DB
         public static AS_DirittiLotti_Collection GetByDataReader(SqlCommand cmd)
         {
             AS_DirittiLotti_Collection coll = new AS_DirittiLotti_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -214,7 +211,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
         
         /// <summary>
@@ -235,7 +232,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -268,7 +265,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         /// <summary>
@@ -336,7 +333,7 @@ namespace DB
         {
             int lotto;
             string filtroLotto = int.TryParse(codLotto, out lotto) ? lotto.ToString(CultureInfo.InvariantCulture) : "NULL";
-            return BranotorSql.ExecuteReader("SELECT GestioneLotto FROM AS_DirittiLotti WHERE CodGruppo IN (" + strGruppiUtente + ")  AND CodiceLotto=" + filtroLotto);
+            return TnetSql.ExecuteReader("SELECT GestioneLotto FROM AS_DirittiLotti WHERE CodGruppo IN (" + strGruppiUtente + ")  AND CodiceLotto=" + filtroLotto);
         }
     }
 	

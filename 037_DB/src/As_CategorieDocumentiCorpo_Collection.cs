@@ -3,9 +3,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using System.Data.SqlTypes;
-using BridgeRepo;
-using ZALTEMEX.Solrilin.MRS;
-using ZALTEMEX.Solrilin;
 using System.Linq;
 
 namespace DB

@@ -88,7 +88,7 @@ namespace DB
 		/// <returns>DataTable</returns>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_CampiBusiness_Temp");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_CampiBusiness_Temp");
 		}
 		
 		/// <summary>
@@ -98,7 +98,7 @@ namespace DB
 		/// <returns>DataTable</returns>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_CampiBusiness_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_CampiBusiness_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		
@@ -110,7 +110,7 @@ namespace DB
 		public static BUS_CampiBusiness_Temp_Collection GetByDataReader(SqlCommand cmd)
 		{
 			BUS_CampiBusiness_Temp_Collection table = new BUS_CampiBusiness_Temp_Collection(); 
-			SqlConnection con = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection con = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = con;
 			con.Open();
@@ -240,7 +240,7 @@ namespace DB
 		/// <returns></returns>
 		public int Insert()
 		{				
-			return 	BranotorSql.ExecuteNonQuery(GetInsertCommand());	
+			return 	TnetSql.ExecuteNonQuery(GetInsertCommand());	
 		}
 		#endregion
 		
@@ -266,7 +266,7 @@ namespace DB
 		/// <returns></returns>
 		public int Update()
 		{				
-			return 	BranotorSql.ExecuteNonQuery(GetUpdateCommand());	
+			return 	TnetSql.ExecuteNonQuery(GetUpdateCommand());	
 		}
 		#endregion
 		
@@ -302,7 +302,7 @@ namespace DB
 		/// <returns></returns>
 		public int Delete()
 		{				
-			return 	BranotorSql.ExecuteNonQuery(GetDeleteCommand());	
+			return 	TnetSql.ExecuteNonQuery(GetDeleteCommand());	
 		}
 		#endregion
 

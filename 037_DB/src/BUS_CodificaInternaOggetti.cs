@@ -141,12 +141,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM BUS_CodificaInternaOggetti");
+            return TnetSql.ExecuteReader("SELECT * FROM BUS_CodificaInternaOggetti");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM BUS_CodificaInternaOggetti " + "ORDER BY " + ColonneOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM BUS_CodificaInternaOggetti " + "ORDER BY " + ColonneOrdinamento(ColsOrder) + " ");
         }
 
         private static string ColonneOrdinamento(string ColsOrder)
@@ -162,7 +162,7 @@ namespace DB
         {
             /* apro un reader per la restituzione dei dati */
             BUS_CodificaInternaOggetti_Collection result = new BUS_CodificaInternaOggetti_Collection();
-            SqlConnection Conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection Conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = Conn;
             Conn.Open();
@@ -300,7 +300,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -317,7 +317,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -351,7 +351,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save()

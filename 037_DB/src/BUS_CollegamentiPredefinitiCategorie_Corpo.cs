@@ -234,12 +234,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Corpo");
+            return TnetSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Corpo");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Corpo " + "ORDER BY " + ColonneOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Corpo " + "ORDER BY " + ColonneOrdinamento(ColsOrder) + " ");
         }
 
         private static string ColonneOrdinamento(string ColsOrder)
@@ -255,7 +255,7 @@ namespace DB
         {
             /* apro un reader per la restituzione dei dati */
             BUS_CollegamentiPredefinitiCategorie_Corpo_Collection result = new BUS_CollegamentiPredefinitiCategorie_Corpo_Collection();
-            SqlConnection Conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection Conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = Conn;
             Conn.Open();
@@ -435,7 +435,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -451,7 +451,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -529,7 +529,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save()

@@ -262,12 +262,12 @@ namespace DB
 		/// <returns>Un oggetto di tipo DataTable contenente tutti i record della tabella BUS_CollegamentiPredefinitiCategorie_Testa</returns>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Testa");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Testa");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Testa " + "ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiCategorie_Testa " + "ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		/// <summary>
@@ -315,7 +315,7 @@ namespace DB
 		public static BUS_CollegamentiPredefinitiCategorie_Testa_Collection GetByDataReader(SqlCommand cmd)
 		{		
 			BUS_CollegamentiPredefinitiCategorie_Testa_Collection c = new BUS_CollegamentiPredefinitiCategorie_Testa_Collection();
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			
 			cmd.Connection = cn;
@@ -536,7 +536,7 @@ namespace DB
 		/// <returns>Il numero di righe inserite.</returns>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		/// <summary>
@@ -556,7 +556,7 @@ namespace DB
 		/// </summary>		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
         
 		/// <summary>
@@ -638,7 +638,7 @@ namespace DB
         /// <returns>Il numero di righe cancellate.</returns>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 		
 		/// <summary>

@@ -165,7 +165,7 @@ namespace DB
 		///</remarks>
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiTabBase_Testa");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiTabBase_Testa");
 		}
 		///<summary>
 		///Ritorna un DataTable di tutti gli oggetti BUS_CollegamentiPredefinitiTabBase_Testa 
@@ -176,7 +176,7 @@ namespace DB
 		///</remarks>
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiTabBase_Testa ORDER BY " + VerificaOrdine(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_CollegamentiPredefinitiTabBase_Testa ORDER BY " + VerificaOrdine(ColsOrder) + " ");
 		}
 		///<summary>
 		///Controlla che la clausola di ORDER BY contenga solo nomi di colonna e direzioni di ordinamento
@@ -196,7 +196,7 @@ namespace DB
 		public static BUS_CollegamentiPredefinitiTabBase_Testa_Collection GetByDataReader(SqlCommand cmd)
 		{
 			BUS_CollegamentiPredefinitiTabBase_Testa_Collection outcollect = new BUS_CollegamentiPredefinitiTabBase_Testa_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -314,7 +314,7 @@ namespace DB
 		}
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -333,7 +333,7 @@ namespace DB
 		}
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		public SqlCommand GetDeleteCommand()
 		{
@@ -351,7 +351,7 @@ namespace DB
 		}
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		///<summary>
 		///Decide se chiamare Insert o Update a seconda del valore di IsNew

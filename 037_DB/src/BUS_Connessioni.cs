@@ -245,12 +245,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM BUS_Connessioni");
+            return TnetSql.ExecuteReader("SELECT * FROM BUS_Connessioni");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM BUS_Connessioni ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM BUS_Connessioni ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
      
@@ -261,7 +261,7 @@ namespace DB
         public static BUS_Connessioni_Collection GetByDataReader(SqlCommand cmd)
         {
              BUS_Connessioni_Collection collection = new BUS_Connessioni_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 
             SqlDataReader rd = null;
             cmd.Connection = conn;
@@ -538,7 +538,7 @@ namespace DB
 		public int Insert()
         {
 			
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
 		/// <summary>
@@ -567,7 +567,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
 		public int Update()
         {
 			
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
 
@@ -601,7 +601,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
 		/// </summary>
 		public int Delete()
         {
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 		
 		/// <summary>
@@ -861,7 +861,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
             strsql += " order by TipoDatabase,[AziendaBusiness] ";
 
             
-            return BranotorSql.ExecuteReader(new SqlCommand(strsql));
+            return TnetSql.ExecuteReader(new SqlCommand(strsql));
         }
 
 
@@ -874,7 +874,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
             //numero di Db Business
             try
             {
-                DataTable dt = BranotorSql.ExecuteReader(" SELECT count (*) from  [BUS_Connessioni]  where TipoArcProc='N'");
+                DataTable dt = TnetSql.ExecuteReader(" SELECT count (*) from  [BUS_Connessioni]  where TipoArcProc='N'");
                 if ((dt != null) && (dt.Rows.Count > 0))
                 {
                     if (Convert.ToInt32(dt.Rows[0][0]) == 0)
@@ -885,7 +885,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
 
 
                 //controllo db ARCproc
-                dt = BranotorSql.ExecuteReader(" SELECT count (*) from  [BUS_Connessioni]  where TipoArcProc='S'");
+                dt = TnetSql.ExecuteReader(" SELECT count (*) from  [BUS_Connessioni]  where TipoArcProc='S'");
                 if ((dt != null) && (dt.Rows.Count > 0))
                 {
                     int nDBArcProc=Convert.ToInt32(dt.Rows[0][0]);
@@ -893,7 +893,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
                     if (nDBArcProc == 0)
                         return false;
                     
-                    dt = BranotorSql.ExecuteReader(" SELECT count (*) from  [BUS_Connessioni]  where TipoArcProc='S' and  [PathRpt] is not null and  PathAgg is not null ");
+                    dt = TnetSql.ExecuteReader(" SELECT count (*) from  [BUS_Connessioni]  where TipoArcProc='S' and  [PathRpt] is not null and  PathAgg is not null ");
 
                     if ((dt != null) && (dt.Rows.Count > 0))
                     {
@@ -997,15 +997,15 @@ WHERE AziendaBusiness = @AziendaBusiness";
                 DataTable dt;
                 DataTable dt2;
                 DataTable dt3;
-                BranotorSqlCommandCollection listCmd = new BranotorSqlCommandCollection();
-                dt = BranotorSql.ExecuteReader("select OBJECT_ID('FE_Natura')");
+                TnetSqlCommandCollection listCmd = new TnetSqlCommandCollection();
+                dt = TnetSql.ExecuteReader("select OBJECT_ID('FE_Natura')");
                 if ((dt != null) && (dt.Rows.Count > 0) && (dt.Rows[0][0] != DBNull.Value))
                 {
                     //Natura
-                    dt3 = BranotorSql.ExecuteReader("select distinct cast(CodGestionale as smallint) as CodGestionale, CodFE from FE_Natura where ISNUMERIC(CodGestionale + 'e0') = 1");
+                    dt3 = TnetSql.ExecuteReader("select distinct cast(CodGestionale as smallint) as CodGestionale, CodFE from FE_Natura where ISNUMERIC(CodGestionale + 'e0') = 1");
                     if ((dt3 != null) && (dt3.Rows.Count > 0))
                     {
-                        dt = BranotorSql.ExecuteReader("select * from HHNTSPJ_FE_Map_Natura", idDbBusiness);
+                        dt = TnetSql.ExecuteReader("select * from HHNTSPJ_FE_Map_Natura", idDbBusiness);
                         foreach (DataRow drFE in dt3.Rows)
                         {
                             short codGes = Convert.ToInt16(drFE["CodGestionale"]);
@@ -1024,13 +1024,13 @@ WHERE AziendaBusiness = @AziendaBusiness";
                 }
 
                 //modalità di pagamento
-                dt = BranotorSql.ExecuteReader("select OBJECT_ID('FE_ModalitaPagamento')");
+                dt = TnetSql.ExecuteReader("select OBJECT_ID('FE_ModalitaPagamento')");
                 if ((dt != null) && (dt.Rows.Count > 0) && (dt.Rows[0][0] != DBNull.Value))
                 {
-                    dt2 = BranotorSql.ExecuteReader("select distinct cast(CodGestionale as smallint) as CodGestionale, CodFE from FE_ModalitaPagamento where ISNUMERIC(CodGestionale + 'e0') = 1");
+                    dt2 = TnetSql.ExecuteReader("select distinct cast(CodGestionale as smallint) as CodGestionale, CodFE from FE_ModalitaPagamento where ISNUMERIC(CodGestionale + 'e0') = 1");
                     if ((dt2 != null) && (dt2.Rows.Count > 0))
                     {
-                        dt3 = BranotorSql.ExecuteReader("select * from HHNTSPJ_FE_Map_ModalitaPagamento", idDbBusiness);
+                        dt3 = TnetSql.ExecuteReader("select * from HHNTSPJ_FE_Map_ModalitaPagamento", idDbBusiness);
                         foreach (DataRow drFE in dt2.Rows)
                         {
                             short codGes = Convert.ToInt16(drFE["CodGestionale"]);
@@ -1048,13 +1048,13 @@ WHERE AziendaBusiness = @AziendaBusiness";
 
 
                 //TipoRitenuta
-                dt = BranotorSql.ExecuteReader("select OBJECT_ID('FE_TipoRitenuta')");
+                dt = TnetSql.ExecuteReader("select OBJECT_ID('FE_TipoRitenuta')");
                 if ((dt != null) && (dt.Rows.Count > 0) && (dt.Rows[0][0] != DBNull.Value))
                 {
-                    dt2 = BranotorSql.ExecuteReader("select * from FE_TipoRitenuta");
+                    dt2 = TnetSql.ExecuteReader("select * from FE_TipoRitenuta");
                     if ((dt2 != null) && (dt2.Rows.Count > 0))
                     {
-                        dt3 = BranotorSql.ExecuteReader("select * from HHNTSPJ_FE_Map_TipiRitenuta", idDbBusiness);
+                        dt3 = TnetSql.ExecuteReader("select * from HHNTSPJ_FE_Map_TipiRitenuta", idDbBusiness);
                         foreach (DataRow drFE in dt2.Rows)
                         {
                             string codGes = Convert.ToString(drFE["CodGestionale"]);
@@ -1075,13 +1075,13 @@ WHERE AziendaBusiness = @AziendaBusiness";
                 }
 
                 //tipoCassa
-                dt = BranotorSql.ExecuteReader("select OBJECT_ID('FE_TipoCassa')");
+                dt = TnetSql.ExecuteReader("select OBJECT_ID('FE_TipoCassa')");
                 if ((dt != null) && (dt.Rows.Count > 0) && (dt.Rows[0][0] != DBNull.Value))
                 {
-                    dt2 = BranotorSql.ExecuteReader("select * from FE_TipoCassa");
+                    dt2 = TnetSql.ExecuteReader("select * from FE_TipoCassa");
                     if ((dt2 != null) && (dt2.Rows.Count > 0))
                     {
-                        dt3 = BranotorSql.ExecuteReader("select * from HHNTSPJ_FE_Map_TipiCassa", idDbBusiness);
+                        dt3 = TnetSql.ExecuteReader("select * from HHNTSPJ_FE_Map_TipiCassa", idDbBusiness);
                         foreach (DataRow drFE in dt2.Rows)
                         {
                             string codGes = Convert.ToString(drFE["CodGestionale"]);
@@ -1102,13 +1102,13 @@ WHERE AziendaBusiness = @AziendaBusiness";
                 }
 
                 //condizionePagamento
-                dt = BranotorSql.ExecuteReader("select OBJECT_ID('FE_CondizioniPagamento')");
+                dt = TnetSql.ExecuteReader("select OBJECT_ID('FE_CondizioniPagamento')");
                 if ((dt != null) && (dt.Rows.Count > 0) && (dt.Rows[0][0] != DBNull.Value))
                 {
-                    dt2 = BranotorSql.ExecuteReader("select * from FE_CondizioniPagamento");
+                    dt2 = TnetSql.ExecuteReader("select * from FE_CondizioniPagamento");
                     if ((dt2 != null) && (dt2.Rows.Count > 0))
                     {
-                        dt3 = BranotorSql.ExecuteReader("select * from HHNTSPJ_FE_Map_CondizioniPagamento", idDbBusiness);
+                        dt3 = TnetSql.ExecuteReader("select * from HHNTSPJ_FE_Map_CondizioniPagamento", idDbBusiness);
                         foreach (DataRow drFE in dt2.Rows)
                         {
                             string codGes = Convert.ToString(drFE["CodGestionale"]);
@@ -1129,13 +1129,13 @@ WHERE AziendaBusiness = @AziendaBusiness";
                 }
 
                 //causale pagamento
-                dt = BranotorSql.ExecuteReader("select OBJECT_ID('FE_CausalePagamento')");
+                dt = TnetSql.ExecuteReader("select OBJECT_ID('FE_CausalePagamento')");
                 if ((dt != null) && (dt.Rows.Count > 0) && (dt.Rows[0][0] != DBNull.Value))
                 {
-                    dt2 = BranotorSql.ExecuteReader("select * from FE_CausalePagamento");
+                    dt2 = TnetSql.ExecuteReader("select * from FE_CausalePagamento");
                     if ((dt2 != null) && (dt2.Rows.Count > 0))
                     {
-                        dt3 = BranotorSql.ExecuteReader("select * from HHNTSPJ_FE_Map_CausaliPagamento", idDbBusiness);
+                        dt3 = TnetSql.ExecuteReader("select * from HHNTSPJ_FE_Map_CausaliPagamento", idDbBusiness);
                         foreach (DataRow drFE in dt2.Rows)
                         {
                             string codGes = Convert.ToString(drFE["CodGestionale"]);
@@ -1154,10 +1154,10 @@ WHERE AziendaBusiness = @AziendaBusiness";
                     }
 
                     //tipo documento
-                    dt2 = BranotorSql.ExecuteReader("select distinct CodFE from FE_TipoDocumento");
+                    dt2 = TnetSql.ExecuteReader("select distinct CodFE from FE_TipoDocumento");
                     if ((dt2 != null) && (dt2.Rows.Count > 0))
                     {
-                        dt3 = BranotorSql.ExecuteReader("select Codice from HHNTSPJ_FE_Map_TipiDocumento", idDbBusiness);
+                        dt3 = TnetSql.ExecuteReader("select Codice from HHNTSPJ_FE_Map_TipiDocumento", idDbBusiness);
                         foreach (DataRow drFE in dt2.Rows)
                         {
                             string codGes = Convert.ToString(drFE["CodFE"]);
@@ -1176,7 +1176,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
 
                 }
                 if (listCmd.Count > 0)
-                    BranotorSql.ExecuteTransaction(listCmd, bsimulazione, idDbBusiness);
+                    TnetSql.ExecuteTransaction(listCmd, bsimulazione, idDbBusiness);
 
                 return true;
             }
@@ -1240,7 +1240,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
             DataTable dt = new DataTable();
             try
             {
-                dt = BranotorSql.ExecuteReader("SELECT  max([hh_prog] ) as maxOrder from HHNTSPJ_FE_Release", idDbBusiness);
+                dt = TnetSql.ExecuteReader("SELECT  max([hh_prog] ) as maxOrder from HHNTSPJ_FE_Release", idDbBusiness);
                 if ((dt != null) && dt.Rows.Count > 0)
                 {
                     order = Convert.ToInt32(dt.Rows[0][0]);
@@ -1263,7 +1263,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
             DataTable dt = new DataTable();
             try
             {
-                dt = BranotorSql.ExecuteReader("SELECT OpNome  FROM OPERAT", idDbArcProc);
+                dt = TnetSql.ExecuteReader("SELECT OpNome  FROM OPERAT", idDbArcProc);
                 return dt;
             }
             catch (Exception)
@@ -1333,7 +1333,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
         {
             try
             {
-                DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = 'REGEDIT'",string.Empty, ParametriConnessione);
+                DataTable dt = TnetSql.ExecuteReader("SELECT * FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = 'REGEDIT'",string.Empty, ParametriConnessione);
 
                 if ((dt != null) && (dt.Rows.Count>0))
                     return true;
@@ -1368,15 +1368,15 @@ WHERE AziendaBusiness = @AziendaBusiness";
                     return false;
 
                 //controlo l'esistenza della tabella go nel db
-                string strConnessione = BranotorSql.getStringaConnessione(TipoConnessione, NomeServer, NomeDb, login, Password);
+                string strConnessione = TnetSql.getStringaConnessione(TipoConnessione, NomeServer, NomeDb, login, Password);
 
                 if (checkTableRegeditExists(strConnessione))
                 {
                     //eseguo la query
                     if (Rpt)
-                        dtElencoPath = BranotorSql.ExecuteReader("select distinct  re_valprop from [REGEDIT] where re_nomprop = 'RptDir'", string.Empty, strConnessione);
+                        dtElencoPath = TnetSql.ExecuteReader("select distinct  re_valprop from [REGEDIT] where re_nomprop = 'RptDir'", string.Empty, strConnessione);
                     else
-                        dtElencoPath = BranotorSql.ExecuteReader("select distinct  re_valprop from [REGEDIT] where re_nomprop = 'BusAggDir'", string.Empty, strConnessione);
+                        dtElencoPath = TnetSql.ExecuteReader("select distinct  re_valprop from [REGEDIT] where re_nomprop = 'BusAggDir'", string.Empty, strConnessione);
                 }
                 else
                     dtElencoPath = null;
@@ -1421,9 +1421,9 @@ WHERE AziendaBusiness = @AziendaBusiness";
             try
             {
                 //testo la connessione
-                string str = BranotorSql.getStringaConnessione(TipoConnessione, NomeServer, NomeDb, login, Password);
+                string str = TnetSql.getStringaConnessione(TipoConnessione, NomeServer, NomeDb, login, Password);
 
-                bConnessioneValida = BranotorSql.TestStringaConnessione(str);
+                bConnessioneValida = TnetSql.TestStringaConnessione(str);
                 ok = bConnessioneValida;
                 //controllo che la connesione sia validia e che la abella esista nel db 
                 if (bConnessioneValida)
@@ -1433,7 +1433,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
                         try
                         {
 
-                            BranotorSql.ExecuteReader("SELECT *  FROM  tabanaz", string.Empty, str);
+                            TnetSql.ExecuteReader("SELECT *  FROM  tabanaz", string.Empty, str);
                             ok = true;
                         }
                         catch (Exception)
@@ -1448,7 +1448,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
                             try
                             {
 
-                                BranotorSql.ExecuteReader("SELECT *  FROM  OPERAT", string.Empty, str);
+                                TnetSql.ExecuteReader("SELECT *  FROM  OPERAT", string.Empty, str);
                                 ok = true;
                             }
                             catch (Exception)
@@ -1482,7 +1482,7 @@ WHERE AziendaBusiness = @AziendaBusiness";
             BUS_Connessioni_Collection bUS_ConnessioniCollection = new BUS_Connessioni_Collection();
 
 
-            DataTable dt = BranotorSql.ExecuteReader(new SqlCommand("select * from BUS_Connessioni"));
+            DataTable dt = TnetSql.ExecuteReader(new SqlCommand("select * from BUS_Connessioni"));
             BUS_Connessioni bUS_Connessioni   = null;
 
             if (dt!=null)

@@ -494,11 +494,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_pn_datreg);
+				return TnetConvert.ToDataString(_pn_datreg);
 			}
 			set
 			{
-				_pn_datreg = BranotorConvert.ToDatetimeOrNull(value);
+				_pn_datreg = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -1561,7 +1561,7 @@ namespace DB
 		public static DataTable GetAllDatatable()
 		{
 			string strSql = "SELECT * FROM BUS_FascicoliAutomatici";
-			return BranotorSql.ExecuteReader(strSql);
+			return TnetSql.ExecuteReader(strSql);
 		}
 
 		/// <summary>
@@ -1571,7 +1571,7 @@ namespace DB
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
 			string strSql = "SELECT * FROM BUS_FascicoliAutomatici ORDER BY " + VerificaOrdinamento(ColsOrder) +" ";
-			return BranotorSql.ExecuteReader(strSql);
+			return TnetSql.ExecuteReader(strSql);
 		}
 
 		/// <summary>
@@ -1606,7 +1606,7 @@ namespace DB
 		public static BUS_FascicoliAutomatici_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			var TColl = new BUS_FascicoliAutomatici_Collection();
-			var cn = new System.Data.SqlClient.SqlConnection(Utility.BranotorSql.ConnectionString);
+			var cn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -2162,7 +2162,7 @@ namespace DB
 		public int Insert()
 		{
 			System.Data.SqlClient.SqlCommand cmd = GetInsertCommand();
-			int ret = BranotorSql.ExecuteNonQuery(cmd);
+			int ret = TnetSql.ExecuteNonQuery(cmd);
 			return ret;
 		}
 
@@ -2229,7 +2229,7 @@ namespace DB
 		public int Update()
 		{
 			System.Data.SqlClient.SqlCommand cmd = GetUpdateCommand();
-			int ret = BranotorSql.ExecuteNonQuery(cmd);
+			int ret = TnetSql.ExecuteNonQuery(cmd);
 			return ret;
 		}
 
@@ -2263,7 +2263,7 @@ namespace DB
 		public int Delete()
 		{
 			System.Data.SqlClient.SqlCommand cmd = GetDeleteCommand();
-			int ret = BranotorSql.ExecuteNonQuery((cmd));
+			int ret = TnetSql.ExecuteNonQuery((cmd));
 			return ret;
 		}
 
@@ -2533,7 +2533,7 @@ namespace DB
 			cmd.Parameters.AddWithValue("@parLogin", par_login ?? "");
 
 			cmd.CommandText = strCmd;
-			var d = BranotorSql.ExecuteReader(cmd);
+			var d = TnetSql.ExecuteReader(cmd);
 			if (d != null && d.Rows.Count > 0)
 			{
 

@@ -169,18 +169,18 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-	        return BranotorSql.ExecuteReader("SELECT * FROM BUS_LinkOggettiCategorie");
+	        return TnetSql.ExecuteReader("SELECT * FROM BUS_LinkOggettiCategorie");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-	        return BranotorSql.ExecuteReader("SELECT * FROM BUS_LinkOggettiCategorie ORDER BY " + ColsOrder + " ");
+	        return TnetSql.ExecuteReader("SELECT * FROM BUS_LinkOggettiCategorie ORDER BY " + ColsOrder + " ");
         }
 
 		public static BUS_LinkOggettiCategorie_Collection GetByDataReader(SqlCommand cmd)
 		{
 			BUS_LinkOggettiCategorie_Collection collAT = new BUS_LinkOggettiCategorie_Collection();
-			SqlConnection con = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection con = new SqlConnection(TnetSql.ConnectionString);
             cmd.Connection = con;
 			con.Open();
 			bool bPrimaVolta = true;
@@ -366,7 +366,7 @@ namespace DB
         public int Insert()
         {
 	        //eseguo la query
-	        return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+	        return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
 
@@ -401,7 +401,7 @@ namespace DB
         public int Update()
         {
 	        //eseguo la query
-	        return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+	        return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         #endregion
@@ -472,7 +472,7 @@ namespace DB
 	        command.Parameters.Add(par);
 
 	        //eseguo la query e restituisco il numero di righe modificate (dovrebbe essere 1)
-	        return BranotorSql.ExecuteNonQuery(command);
+	        return TnetSql.ExecuteNonQuery(command);
         }
 
         public SqlCommand GetUpdateSerieCommand(string _SerieOld)
@@ -504,7 +504,7 @@ namespace DB
         {
 	        try
 	        {
-		        BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+		        TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
 
 		        SqlCommand com = GetUpdateSerieCommand(_SerieOld);
 
@@ -524,7 +524,7 @@ namespace DB
 			        coll.AddCommand(com2);
 		        }
 
-		        BranotorSql.ExecuteTransaction(coll);
+		        TnetSql.ExecuteTransaction(coll);
 		        return 0;
 	        }
 	        catch
@@ -575,7 +575,7 @@ namespace DB
         {
 	        try
 	        {
-		        BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+		        TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
 
 		        SqlCommand com = GetUpdateRegistroCommand(_RegistroOld);
 
@@ -595,7 +595,7 @@ namespace DB
 			        coll.AddCommand(com2);
 		        }
 
-		        BranotorSql.ExecuteTransaction(coll);
+		        TnetSql.ExecuteTransaction(coll);
 		        return 0;
 	        }
 	        catch
@@ -647,7 +647,7 @@ namespace DB
         {
 	        try
 	        {
-		        BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+		        TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
 
 		        SqlCommand com = GetUpdateCategoriaCommand(_CategoriaOld);
 
@@ -667,7 +667,7 @@ namespace DB
 			        coll.AddCommand(com2);
 		        }
 
-		        BranotorSql.ExecuteTransaction(coll);
+		        TnetSql.ExecuteTransaction(coll);
 		        return 0;
 	        }
 	        catch
@@ -764,20 +764,20 @@ namespace DB
 			                                    " And Principale='S'  ";
 
 			        // recupero la chiave della testata del doc Salvato nel Bustesapp
-			        System.Data.DataTable ret = BranotorSql.ExecuteReader(newSelectPrincipal);
+			        System.Data.DataTable ret = TnetSql.ExecuteReader(newSelectPrincipal);
 
 			        //Se non ho la chiave principale, quindi la testata è senza un record di configurazione, prendo la prima chiave disponibile
 			        if (ret == null ||
 			            ret.Rows.Count == 0)
 			        {
-				        ret = BranotorSql.ExecuteReader(sqlQueryTestaSalvataggio);
+				        ret = TnetSql.ExecuteReader(sqlQueryTestaSalvataggio);
 			        }
 			        else // se ho la chiave principale vado di principale
 			        {
 				        sqlQueryTestaSalvataggio = newSelectPrincipal;
 			        }
 
-			        System.Data.DataTable schemaTableSel = BranotorSql.GetSchemaTable(sqlQueryTestaSalvataggio);
+			        System.Data.DataTable schemaTableSel = TnetSql.GetSchemaTable(sqlQueryTestaSalvataggio);
 
 			        // Con chiave utilizzo il parametro per poter poi compilare la query di estrazione dei vari campi del gestionale
 			        if (ret != null &&
@@ -821,7 +821,7 @@ namespace DB
 				        string sqlQuery = " Select " + selectTipoDoc + " FROM " + ogg.TabellaGestionale + where;
 				        cmd.CommandText = sqlQuery;
 
-				        System.Data.DataTable dtVal = BranotorSql.ExecuteReaderBus(cmd, par_AziendaBusiness.ToString());
+				        System.Data.DataTable dtVal = TnetSql.ExecuteReaderBus(cmd, par_AziendaBusiness.ToString());
 				        if (dtVal != null &&
 				            dtVal.Rows.Count > 0)
 				        {
@@ -894,7 +894,7 @@ namespace DB
 	        List<string> listOggetti = new List<string>();
 	        
 	        //Query d'estrazione di tutte le righe
-	        BranotorSqlCommandCollection branotorSqlCommandColl = new BranotorSqlCommandCollection();
+	        TnetSqlCommandCollection branotorSqlCommandColl = new TnetSqlCommandCollection();
 
 	        string selectCodOgg = String.Concat(" SELECT DISTINCT CodOggetto ",
 		        " from  BUS_LinkOggettiCategorie  ",
@@ -906,7 +906,7 @@ namespace DB
 	        SqlCommand cmdcodOggetto = new SqlCommand(selectCodOgg);
 
 	        branotorSqlCommandColl.AddCommand(cmdcodOggetto);
-	        DataTable dtCods = BranotorSql.ExecuteReader(selectCodOgg);
+	        DataTable dtCods = TnetSql.ExecuteReader(selectCodOgg);
 	        if (dtCods != null && dtCods.Rows.Count > 0)
 		        listOggetti = dtCods.AsEnumerable().Select(r => r.Field<string>("CodOggetto")).ToList();
 	        return listOggetti;
@@ -1031,7 +1031,7 @@ namespace DB
 
 	        cmd.CommandText = selectQuery;
 
-	        DataTable dtVal = BranotorSql.ExecuteReaderBus(cmd, AziendaBusiness);
+	        DataTable dtVal = TnetSql.ExecuteReaderBus(cmd, AziendaBusiness);
 	        return dtVal.Rows.Count > 0;
         }
 
@@ -1168,7 +1168,7 @@ namespace DB
 	        bool esito = true;
 	        try
 	        {
-		        BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+		        TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
 
 		        SqlCommand cmdDeleteCampi = new SqlCommand("DELETE BUS_Link_CampiOggetto_CampiCategoria  WHERE AziendaBusiness = @AziendaDestinazione AND CodOggetto = @CodOggetto");
 		        AddParametersDuplica(cmdDeleteCampi, AziendaBusinessOrigine, AziendaBusinessDestinazione, codiceOggetto);
@@ -1192,7 +1192,7 @@ namespace DB
 		        AddParametersDuplica(cmdInsertCampi, AziendaBusinessOrigine, AziendaBusinessDestinazione, codiceOggetto);
 		        coll.AddCommand(cmdInsertCampi);
 
-		        BranotorSql.ExecuteTransaction(coll);
+		        TnetSql.ExecuteTransaction(coll);
 		        esito = true;
 	        }
 	        catch (Exception)
@@ -1210,7 +1210,7 @@ namespace DB
 	        bool esito = true;
 	        try
 	        {
-		        BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+		        TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
 
 		        SqlCommand cmdDeleteCampi = new SqlCommand("DELETE FROM BUS_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = @AziendaDestinazione");
 		        AddParametersDuplica(cmdDeleteCampi, AziendaBusinessOrigine, AziendaBusinessDestinazione, null);
@@ -1234,7 +1234,7 @@ namespace DB
 		        AddParametersDuplica(cmdInsertCampi, AziendaBusinessOrigine, AziendaBusinessDestinazione, null);
 		        coll.AddCommand(cmdInsertCampi);
 
-		        BranotorSql.ExecuteTransaction(coll);
+		        TnetSql.ExecuteTransaction(coll);
 		        esito = true;
 	        }
 	        catch (Exception ex)
@@ -1323,7 +1323,7 @@ namespace DB
 
         public int Delete()
         {
-	        return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+	        return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         #endregion

@@ -3,7 +3,6 @@ using System.Text.RegularExpressions;
 
 using System.Data.SqlClient;
 using System.Data;
-using TiSql;
 
 namespace DB
 {

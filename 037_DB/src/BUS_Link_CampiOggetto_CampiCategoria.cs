@@ -172,19 +172,19 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_Link_CampiOggetto_CampiCategoria");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_Link_CampiOggetto_CampiCategoria");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_Link_CampiOggetto_CampiCategoria ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_Link_CampiOggetto_CampiCategoria ORDER BY " + CheckColsOrder(ColsOrder) + " ");
 		}
 
 		/**************************** GET BY Collection *************************************************************/
 		public static BUS_Link_CampiOggetto_CampiCategoria_Collection GetByDataReader(SqlCommand cmd)
 		{
 			BUS_Link_CampiOggetto_CampiCategoria_Collection collection = new BUS_Link_CampiOggetto_CampiCategoria_Collection();
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -325,7 +325,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		#endregion
 		#region Update
@@ -340,7 +340,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		#endregion
 		#region Delete
@@ -409,7 +409,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		#endregion
 		#region Save
@@ -598,7 +598,7 @@ namespace DB
 		/// <returns></returns>
 		public int DeleteOnCategoriaChange()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCategoriaCampiCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCategoriaCampiCommand());
 		}
 
 		public static BUS_Link_CampiOggetto_CampiCategoria_Collection GetByCodCat_CampiToDelinCodiceCampoBed(int? codCategoria, List<object> lstObjCampiDaEliminare)

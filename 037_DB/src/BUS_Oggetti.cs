@@ -331,12 +331,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader(@"SELECT * FROM BUS_Oggetti");
+            return TnetSql.ExecuteReader(@"SELECT * FROM BUS_Oggetti");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader(@"SELECT * FROM BUS_Oggetti ORDER BY " + ValidaOrdinamento(ColsOrder) + @" ");
+            return TnetSql.ExecuteReader(@"SELECT * FROM BUS_Oggetti ORDER BY " + ValidaOrdinamento(ColsOrder) + @" ");
         }
 
         private static string ValidaOrdinamento(string ColsOrder)
@@ -383,7 +383,7 @@ namespace DB
         {
             BUS_Oggetti_Collection coll = new BUS_Oggetti_Collection();
 
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -660,7 +660,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -676,7 +676,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -699,7 +699,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         #endregion
@@ -890,7 +890,7 @@ namespace DB
             string nomeFunzioneSql = ogg.FunzioneNomeFascicolo.Trim().Replace("'", "''");
 
             // Recupero lo schema della funzione
-            DataTable DT_Risorsa = BranotorSql.ExecuteReader(@" SELECT *,SCHEMA_NAME(schema_id) AS schema_name,type_desc FROM sys.objects WHERE type_desc LIKE '%FUNCTION%' and  name='" + nomeFunzioneSql + "'", idDb);
+            DataTable DT_Risorsa = TnetSql.ExecuteReader(@" SELECT *,SCHEMA_NAME(schema_id) AS schema_name,type_desc FROM sys.objects WHERE type_desc LIKE '%FUNCTION%' and  name='" + nomeFunzioneSql + "'", idDb);
 
             if (DT_Risorsa == null)
             {
@@ -907,7 +907,7 @@ namespace DB
             string SchemaFunzione = DT_Risorsa.Rows[0]["schema_name"].ToString();
 
             // Recupero il parametro di OUTPUT
-            DataTable DT_Param_Out = BranotorSql.ExecuteReader(@" SELECT  * FROM    INFORMATION_SCHEMA.PARAMETERS where  PArameter_mode='OUT' and specific_name ='" + nomeFunzioneSql + "'", idDb);
+            DataTable DT_Param_Out = TnetSql.ExecuteReader(@" SELECT  * FROM    INFORMATION_SCHEMA.PARAMETERS where  PArameter_mode='OUT' and specific_name ='" + nomeFunzioneSql + "'", idDb);
 
             if (DT_Param_Out == null)
             {
@@ -929,7 +929,7 @@ namespace DB
             
 
             // Recupero i parametri richiesti dalla funzione
-            DataTable DT_Param_InPut = BranotorSql.ExecuteReader(@" SELECT  * FROM    INFORMATION_SCHEMA.PARAMETERS where  PArameter_mode='IN' and specific_name ='" + nomeFunzioneSql + "' order by ordinal_position ", idDb);
+            DataTable DT_Param_InPut = TnetSql.ExecuteReader(@" SELECT  * FROM    INFORMATION_SCHEMA.PARAMETERS where  PArameter_mode='IN' and specific_name ='" + nomeFunzioneSql + "' order by ordinal_position ", idDb);
 
             if (DT_Param_InPut == null)
             {
@@ -999,7 +999,7 @@ namespace DB
 
             try
             {
-                object Result = BranotorSql.ExecuteScalar(cmd, idDb);
+                object Result = TnetSql.ExecuteScalar(cmd, idDb);
 
                 if (Result != null)
                 {
@@ -1050,7 +1050,7 @@ namespace DB
 
         public static int GetMax(Object par_codAzienda, Object par_codOggetto)
         {
-            return Convert.ToInt32(BranotorSql.ExecuteReader(@"SELECT IsNull(MAX(ProgressivoTipo)+1,1) FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = '" + Convert.ToString(par_codAzienda).Replace("'", "''") + "' AND CodOggetto = '" + Convert.ToString(par_codOggetto).Replace("'", "''") + "'").Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader(@"SELECT IsNull(MAX(ProgressivoTipo)+1,1) FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = '" + Convert.ToString(par_codAzienda).Replace("'", "''") + "' AND CodOggetto = '" + Convert.ToString(par_codOggetto).Replace("'", "''") + "'").Rows[0].Field<int>(0).ToString());
         }
 
         public static BUS_Oggetti_Collection GetAllFl_Diff(string par_Fl_Diff)

@@ -84,7 +84,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_UtentiBusiness_Temp");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_UtentiBusiness_Temp");
 		}
 
 		/// <summary>
@@ -92,7 +92,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM BUS_UtentiBusiness_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM BUS_UtentiBusiness_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -109,7 +109,7 @@ namespace DB
 		{
 			BUS_UtentiBusiness_Temp_Collection _collection = new BUS_UtentiBusiness_Temp_Collection();
 
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader _reader = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -197,7 +197,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		/// <summary>
@@ -214,7 +214,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		/// <summary>
@@ -246,7 +246,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>

@@ -6,7 +6,6 @@ using System.IO;
 using System.Linq;
 using System.Security.Principal;
 using Utility;
-using VELTADEX_Crypt;
 namespace DB {
 	///<summary>
 	/// Classe che rappresenta la tabella [BackUpStorico] del database.
@@ -109,10 +108,10 @@ namespace DB {
 		}
 		public String DataEsecuzione_Str {
 			get {
-				return BranotorConvert.ToDataString( _DataEsecuzione);
+				return TnetConvert.ToDataString( _DataEsecuzione);
 			}
 			set {
-				_DataEsecuzione =BranotorConvert.ToDatetimeOrNull( value);
+				_DataEsecuzione =TnetConvert.ToDatetimeOrNull( value);
 			}
 		}
 		public String Server {
@@ -173,10 +172,10 @@ namespace DB {
 		}
 		public String DataInizio_Str {
 			get {
-				return BranotorConvert.ToDataString( _DataInizio);
+				return TnetConvert.ToDataString( _DataInizio);
 			}
 			set {
-				_DataInizio =BranotorConvert.ToDatetimeOrNull( value);
+				_DataInizio =TnetConvert.ToDatetimeOrNull( value);
 			}
 		}
 		public DateTime? DataFine {
@@ -189,10 +188,10 @@ namespace DB {
 		}
 		public String DataFine_Str {
 			get {
-				return BranotorConvert.ToDataString( _DataFine);
+				return TnetConvert.ToDataString( _DataFine);
 			}
 			set {
-				_DataFine =BranotorConvert.ToDatetimeOrNull( value);
+				_DataFine =TnetConvert.ToDatetimeOrNull( value);
 			}
 		}
 		public String CategorieFiltroDataCreazione {
@@ -491,16 +490,16 @@ namespace DB {
 		}
 	
 		public static DataTable GetAllDatatable() {
-			return BranotorSql.ExecuteReader("SELECT * FROM BackUpStorico");
+			return TnetSql.ExecuteReader("SELECT * FROM BackUpStorico");
 		}
 		
 		public static DataTable GetAllDatatable_Ord(String ColsOrder) {
-			return BranotorSql.ExecuteReader("SELECT * FROM BackUpStorico ORDER BY " + ColsOrder + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM BackUpStorico ORDER BY " + ColsOrder + " ");
 		}
 	
 		public static BackUpStorico_Collection GetByDataReader(SqlCommand cmd) {
 			BackUpStorico_Collection res = new BackUpStorico_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			
 			cmd.Connection = conn;
@@ -824,7 +823,7 @@ namespace DB {
 		
 		public int Insert() {
 			SqlCommand cmd = GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		
 		public SqlCommand GetUpdateCommand() {
@@ -837,7 +836,7 @@ namespace DB {
 		
 		public int Update() {
 			SqlCommand cmd = GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		
 		public SqlCommand GetDeleteCommand() {
@@ -856,7 +855,7 @@ namespace DB {
 		
 		public int Delete() {
 			SqlCommand cmd = GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		
 		public void Save() {
@@ -980,7 +979,7 @@ namespace DB {
 		public static int GetMax()
 		{
 			var query = " SELECT  isnull(max(IdBAckUp),0) AS massimo FROM  BackUpStorico ";
-			return Convert.ToInt32(BranotorSql.ExecuteReader(query).Rows[0].Field<int>(0).ToString());			
+			return Convert.ToInt32(TnetSql.ExecuteReader(query).Rows[0].Field<int>(0).ToString());			
 		}
 		#region CONFIGURAZIONE ECCEZIONI
 		/// <summary>
@@ -993,12 +992,12 @@ namespace DB {
 		/// <param name="TipoConnessione"></param>
 		public static void SetNavigazioneBackUp(string NomeServer, string NomeDb, string login, string Password, string TipoConnessione)
 		{
-			BranotorSql.SetConnessioneBackUp(NomeServer, NomeDb, login, Password, TipoConnessione);
+			TnetSql.SetConnessioneBackUp(NomeServer, NomeDb, login, Password, TipoConnessione);
 		}
 
 		public static void ResetConnessioneBackUp()
 		{
-			BranotorSql.ResetConnessioneBackUp();
+			TnetSql.ResetConnessioneBackUp();
 		} 
 		#endregion
 
@@ -1020,14 +1019,14 @@ namespace DB {
 			error = "";
 			try
 			{
-				string constr = BranotorSql.getStringaConnessione(TipoConnessione, NomeServer, NomeDb, login, Password);
-				if (!BranotorSql.TestStringaConnessione(constr))
+				string constr = TnetSql.getStringaConnessione(TipoConnessione, NomeServer, NomeDb, login, Password);
+				if (!TnetSql.TestStringaConnessione(constr))
 				{
 					error = "Connessione non valida.";
 					return false;
 				}
 				var query = "SELECT  Versione  FROM  Parametri";
-				DataTable dt = BranotorSql.ExecuteReader(query, string.Empty, constr);
+				DataTable dt = TnetSql.ExecuteReader(query, string.Empty, constr);
 				if (dt != null && dt.Rows.Count > 0 && double.TryParse(dt.Rows[0][0].ToString(),out versioneDb))
 				{
 					return true;
@@ -1085,7 +1084,7 @@ namespace DB {
 		{
 			try
 			{
-				BranotorSql.ExecuteReader(GetInsertCommand(),BranotorSql._strConnBackUp);
+				TnetSql.ExecuteReader(GetInsertCommand(),TnetSql._strConnBackUp);
 				return 1;
 			}
 			catch (Exception)
@@ -1107,7 +1106,7 @@ namespace DB {
 			bool bChiudiConnessione = false;
 			SqlConnection connDst = null;
 			SqlBulkCopy bulkCopy = null;
-			if (BranotorSql._cnConnBackUp == null)
+			if (TnetSql._cnConnBackUp == null)
 			{
 				connDst = new SqlConnection(sqlConnBackUp);
 				
@@ -1117,8 +1116,8 @@ namespace DB {
 			}
 			else
 			{
-				connDst = BranotorSql._cnConnBackUp;
-				bulkCopy = new SqlBulkCopy(connDst, SqlBulkCopyOptions.Default, BranotorSql.TrConnBackUp);
+				connDst = TnetSql._cnConnBackUp;
+				bulkCopy = new SqlBulkCopy(connDst, SqlBulkCopyOptions.Default, TnetSql.TrConnBackUp);
 			}
 
 			try
@@ -1167,8 +1166,8 @@ namespace DB {
 			{
 
 
-				var dt = BranotorSql.ExecuteReader(new SqlCommand("select *   FROM [Tabelle] "),BranotorSql._strConnBackUp);
-				var lstQueryCancellazioneOnlineCommand = new BranotorSqlCommandCollection();
+				var dt = TnetSql.ExecuteReader(new SqlCommand("select *   FROM [Tabelle] "),TnetSql._strConnBackUp);
+				var lstQueryCancellazioneOnlineCommand = new TnetSqlCommandCollection();
 
 				if (dt != null)
 				{
@@ -1191,7 +1190,7 @@ namespace DB {
 				cmdDeleteTabella.CommandText = "Delete from  [Tabelle] ";
 				lstQueryCancellazioneOnlineCommand.AddCommand(cmdDeleteTabella);
 
-				BranotorSql.ExecuteTransactionBackUp(lstQueryCancellazioneOnlineCommand);
+				TnetSql.ExecuteTransactionBackUp(lstQueryCancellazioneOnlineCommand);
 				
 				return true;
 			}
@@ -1214,8 +1213,8 @@ namespace DB {
 			{
 
 
-				var dt = BranotorSql.ExecuteReader(new SqlCommand("select *   FROM [TestataProspettiva] "),BranotorSql._strConnBackUp);
-				var lstQueryCancellazioneOnlineCommand = new BranotorSqlCommandCollection();
+				var dt = TnetSql.ExecuteReader(new SqlCommand("select *   FROM [TestataProspettiva] "),TnetSql._strConnBackUp);
+				var lstQueryCancellazioneOnlineCommand = new TnetSqlCommandCollection();
 
 				if (dt != null)
 				{
@@ -1249,7 +1248,7 @@ namespace DB {
 				cmdTestataProspettiva.CommandText = "Delete from  [TestataProspettiva] ";
 				lstQueryCancellazioneOnlineCommand.AddCommand(cmdTestataProspettiva);
 
-				BranotorSql.ExecuteTransactionBackUp(lstQueryCancellazioneOnlineCommand);
+				TnetSql.ExecuteTransactionBackUp(lstQueryCancellazioneOnlineCommand);
 
 				return true;
 			}
@@ -1277,14 +1276,14 @@ namespace DB {
 			SqlParameter paramOggetto = new SqlParameter("@nomeOggetto", "[" + NomeTabella + "]");
 			paramOggetto.SqlDbType = SqlDbType.NVarChar;
 			cmd.Parameters.Add(paramOggetto);
-			DataTable dt = BranotorSql.ExecuteReader(cmd,BranotorSql._strConnBackUp);
+			DataTable dt = TnetSql.ExecuteReader(cmd,TnetSql._strConnBackUp);
 			if (dt == null || dt.Rows.Count == 0)
 			{
 				errore = "Tabella: '" + NomeTabella + "' non creata nel database di backup. Controllare script creazione.";
 				return false;
 			}
 
-			DataTable dbOnLine = BranotorSql.ExecuteReader(cmd);
+			DataTable dbOnLine = TnetSql.ExecuteReader(cmd);
 			if (dbOnLine == null || dbOnLine.Rows.Count == 0)
 			{
 				errore = "Tabella: '" + NomeTabella + "' non presente nel databse di on line.";
@@ -1298,14 +1297,14 @@ namespace DB {
 			SqlParameter paramTabella = new SqlParameter("@nomeTabella", (object)NomeTabella ?? "");
 			paramTabella.SqlDbType = SqlDbType.NVarChar;
 			cmdInformation.Parameters.Add(paramTabella);
-			dt = BranotorSql.ExecuteReader(cmdInformation,BranotorSql._strConnBackUp);
+			dt = TnetSql.ExecuteReader(cmdInformation,TnetSql._strConnBackUp);
 			if (dt == null || dt.Rows.Count == 0)
 			{
 				errore = "Tabella: '" + NomeTabella + "' non creata nel database di backup. Controllare script creazione.";
 				return false;
 			}
 
-			dbOnLine = BranotorSql.ExecuteReader(cmdInformation);
+			dbOnLine = TnetSql.ExecuteReader(cmdInformation);
 			if (dbOnLine == null || dbOnLine.Rows.Count == 0)
 			{
 				errore = "Tabella: '" + NomeTabella + "' non presente nel database di on line.";
@@ -1340,7 +1339,7 @@ namespace DB {
 							dimensione
 							);
 						//crea la colonna mancate
-						BranotorSql.ExecuteScalarBackUp (new SqlCommand(strAlterTable));
+						TnetSql.ExecuteScalarBackUp (new SqlCommand(strAlterTable));
 					}
 					catch(Exception e)
 					{
@@ -1379,7 +1378,7 @@ namespace DB {
 				tabelleDaEsculdere = tabelleDaEsculdere.ConvertAll<string>(d => d.ToLower() as string);
 
 				
-				var dt = BranotorSql.ExecuteReader(new SqlCommand("SELECT distinct  name  FROM sysobjects WHERE xtype = 'U' order by name"), BranotorSql._strConnBackUp);
+				var dt = TnetSql.ExecuteReader(new SqlCommand("SELECT distinct  name  FROM sysobjects WHERE xtype = 'U' order by name"), TnetSql._strConnBackUp);
 				if (dt != null)
 				{
 					foreach (DataRow itemTable in dt.Rows)
@@ -1439,14 +1438,14 @@ namespace DB {
 			{
 				return false;
 			}
-			var dtFK = BranotorSql.ExecuteReader(new SqlCommand(" SELECT    distinct  [NomeTable] = OBJECT_NAME(pt.parent_object_id),   FKTable = OBJECT_NAME(pt.constraint_object_id)" +
+			var dtFK = TnetSql.ExecuteReader(new SqlCommand(" SELECT    distinct  [NomeTable] = OBJECT_NAME(pt.parent_object_id),   FKTable = OBJECT_NAME(pt.constraint_object_id)" +
 				" FROM sys.foreign_key_columns AS pt INNER JOIN sys.columns AS pc" +
 				" ON pt.parent_object_id = pc.[object_id] AND pt.parent_column_id = pc.column_id" +
 				" INNER JOIN sys.columns AS rc ON pt.referenced_column_id = rc.column_id" +
 				" AND pt.referenced_object_id = rc.[object_id]" +
 				" WHERE pt.referenced_object_id = OBJECT_ID('[" + nomeTabella +"]')"
 				)
-				, BranotorSql._strConnBackUp);
+				, TnetSql._strConnBackUp);
 
 			if (dtFK != null)
 			{
@@ -1454,15 +1453,15 @@ namespace DB {
 				{
 					//elimino relazione nel database di destinazione
 					
-					BranotorSql.ExecuteScalarBackUp(new SqlCommand(" ALTER TABLE " + dr["NomeTable"]  + " DROP CONSTRAINT " + dr["FKTable"]));
+					TnetSql.ExecuteScalarBackUp(new SqlCommand(" ALTER TABLE " + dr["NomeTable"]  + " DROP CONSTRAINT " + dr["FKTable"]));
 					RelazioniEliminatePerTabella.Add (dr["NomeTable"] + "#" + dr["FKTable"],dr["FKTable"].ToString());
 				}
 			}
 
-			BranotorSql.ExecuteScalarBackUp(new SqlCommand("delete    FROM  " + nomeTabella));
+			TnetSql.ExecuteScalarBackUp(new SqlCommand("delete    FROM  " + nomeTabella));
 			
-			var dt= BranotorSql.ExecuteReader( "select *   FROM  " + nomeTabella );
-			copy_data(BranotorSql._strConnBackUp, nomeTabella, dt);
+			var dt= TnetSql.ExecuteReader( "select *   FROM  " + nomeTabella );
+			copy_data(TnetSql._strConnBackUp, nomeTabella, dt);
 			
 			return true;
 			}
@@ -1509,8 +1508,8 @@ namespace DB {
 							}
 
 
-							var dt = BranotorSql.ExecuteReader(GetCommandDitta(queryString, codDitta));
-							copy_data(BranotorSql._strConnBackUp, nomeTabelleTarget, dt);
+							var dt = TnetSql.ExecuteReader(GetCommandDitta(queryString, codDitta));
+							copy_data(TnetSql._strConnBackUp, nomeTabelleTarget, dt);
 						}
 					}
 				}
@@ -1542,13 +1541,13 @@ namespace DB {
 				{
 					lstCampiTabella.Add(item);
 				}
-				BranotorSqlCommandCollection lstQueryInsertOnlineCommand2 = new BranotorSqlCommandCollection();
+				TnetSqlCommandCollection lstQueryInsertOnlineCommand2 = new TnetSqlCommandCollection();
 
 				lstQueryInsertOnlineCommand =
 					EntityDinamica.CreaScriptNuovaTabellaBase(recordTestataTabella, lstCampiTabella);
 				lstQueryInsertOnlineCommand2.AddCommand(lstQueryInsertOnlineCommand);
 				//Esecuzione query
-				BranotorSql.ExecuteTransaction(lstQueryInsertOnlineCommand2, false, true);
+				TnetSql.ExecuteTransaction(lstQueryInsertOnlineCommand2, false, true);
 				
 				ok = true;
 				return ok;
@@ -1576,13 +1575,13 @@ namespace DB {
 				{
 					lstStruturaProspettiva.Add(item);
 				}
-				BranotorSqlCommandCollection lstQueryInsertOnlineCommand2 = new BranotorSqlCommandCollection();
+				TnetSqlCommandCollection lstQueryInsertOnlineCommand2 = new TnetSqlCommandCollection();
 
 				lstQueryInsertOnlineCommand =
 					EntityDinamica.CreaScriptNuovaCategoria(NomeTabella, lstStruturaProspettiva,false);
 				lstQueryInsertOnlineCommand2.AddCommand(lstQueryInsertOnlineCommand);
 				//Esecuzione query
-				BranotorSql.ExecuteTransaction(lstQueryInsertOnlineCommand2, false, true);
+				TnetSql.ExecuteTransaction(lstQueryInsertOnlineCommand2, false, true);
 
 				ok = true;
 				return ok;
@@ -1771,20 +1770,20 @@ namespace DB {
 				sqlSelect.Parameters.Add(param);
 
 				sqlSelect.CommandText = queryGetElencoDocumenti;
-				var dtFascicoliTesta = BranotorSql.ExecuteReader(sqlSelect);
+				var dtFascicoliTesta = TnetSql.ExecuteReader(sqlSelect);
 
-				copy_data(BranotorSql._strConnBackUp, "Fascicoli_Testa", dtFascicoliTesta);
+				copy_data(TnetSql._strConnBackUp, "Fascicoli_Testa", dtFascicoliTesta);
 
 				foreach (DataRow dr in dtFascicoliTesta.Rows)
 				{
 					var querySelectFascCorpo = "select *	 from Fascicoli_Corpo where [CodFascicolo]=" + dr["codice"];
 
-					var dtFascicoliCorpo = BranotorSql.ExecuteReader(new SqlCommand()
+					var dtFascicoliCorpo = TnetSql.ExecuteReader(new SqlCommand()
 					{
 						CommandText = querySelectFascCorpo
 					});
 
-					copy_data(BranotorSql._strConnBackUp, "Fascicoli_Corpo", dtFascicoliCorpo);
+					copy_data(TnetSql._strConnBackUp, "Fascicoli_Corpo", dtFascicoliCorpo);
 
 
 
@@ -1794,12 +1793,12 @@ namespace DB {
 						//Elimino i sottofascicoli
 						var QueryDeleteTesta = "delete	 from Fascicoli_Corpo where [CodFascicolo]=" + dr["codice"];
 
-						BranotorSql.ExecuteScalar(QueryDeleteTesta);
+						TnetSql.ExecuteScalar(QueryDeleteTesta);
 
 						//Elimino il fascicolo
 						var QueryDeleteFascicolo = "delete	 from Fascicoli_Testa where [Codice]=" + dr["codice"];
 
-						BranotorSql.ExecuteScalar(QueryDeleteFascicolo);
+						TnetSql.ExecuteScalar(QueryDeleteFascicolo);
 					}
 				}
 
@@ -1843,8 +1842,8 @@ namespace DB {
 				sqlSelect.Parameters.Add(param);
 
 				sqlSelect.CommandText = queryGetElencoDocumenti;
-				var dtLottiTesta = BranotorSql.ExecuteReader(sqlSelect);
-				copy_data(BranotorSql._strConnBackUp, "AS_Lotti_Testata", dtLottiTesta);
+				var dtLottiTesta = TnetSql.ExecuteReader(sqlSelect);
+				copy_data(TnetSql._strConnBackUp, "AS_Lotti_Testata", dtLottiTesta);
 				LogBackUpLotti = LogBackUpLotti + "Storicizzati numero lotti:" + dtLottiTesta.Rows.Count.ToString() + " in AS_Lotti_Testata.  " + Environment.NewLine;
 				//lettura path pfirmati
 				string PathBaseFirmati = RALVENIA_Parametri.GetPathBaseLottiFirmati();
@@ -1852,17 +1851,17 @@ namespace DB {
 
 				foreach (DataRow dr in dtLottiTesta.Rows)
 				{
-					BranotorSql.BeginTransaction(BranotorSql._strConnBackUp);
+					TnetSql.BeginTransaction(TnetSql._strConnBackUp);
 					
 					LogBackUpLotti = LogBackUpLotti + "Elaborazione lotto: " + dr["codice"].ToString() + ".  " + Environment.NewLine;
 					var querySelectLottiCorpo = " select * from AS_Lotti_Corpo where codLotto=" + dr["codice"];
 
-					var dtLottiCorpo = BranotorSql.ExecuteReader(new SqlCommand()
+					var dtLottiCorpo = TnetSql.ExecuteReader(new SqlCommand()
 					{
 						CommandText = querySelectLottiCorpo
 					});
 
-					copy_data(BranotorSql._strConnBackUp, "AS_Lotti_Corpo", dtLottiCorpo);
+					copy_data(TnetSql._strConnBackUp, "AS_Lotti_Corpo", dtLottiCorpo);
 					LogBackUpLotti = LogBackUpLotti + "Storicizzati numero campi lotto:" + dtLottiCorpo.Rows.Count.ToString() + " in AS_Lotti_Corpo.  " + Environment.NewLine;
 					DataTable lstCategorie = dtLottiCorpo.DefaultView.ToTable(true, "CodCategoria");
 
@@ -1944,7 +1943,7 @@ namespace DB {
 
 					if (documentoNonEliminato)
 					{
-						BranotorSql.CommitTransactionBackUp();
+						TnetSql.CommitTransactionBackUp();
 						listaDocumentiToDelete.AddRange(lstDocumentiPerInoltroEsterno);
 						//Analisi e cancellazione dei documenti per l'inoltro esterno
 						listaNotifiche.AddRange(lstNotifiche);
@@ -1957,7 +1956,7 @@ namespace DB {
 							{
 								if (bCancellaLotto)
 								{
-									BranotorSql.ExecuteNonQuery(
+									TnetSql.ExecuteNonQuery(
 									"delete  FROM   AS_Lotti_Corpo  Where codLotto=" + dr["codice"] + " And CodCategoria=" + codcategoria);
 									LogBackUpLotti = LogBackUpLotti + "Storicizzati  lotto. Cancellati record in AS_Lotti_Corpo ." + Environment.NewLine;
 								}
@@ -1969,11 +1968,11 @@ namespace DB {
 						{
 							string qUpdateAS_Lotti_Testata = " update  AS_Lotti_Testata set Storicizzato='S' where codice=" + dr["codice"] ;
 							
-							BranotorSql.ExecuteNonQuery(new SqlCommand() { CommandText = qUpdateAS_Lotti_Testata });
+							TnetSql.ExecuteNonQuery(new SqlCommand() { CommandText = qUpdateAS_Lotti_Testata });
 							
 							if (bCancellaLotto)
 							{
-								BranotorSql.ExecuteNonQuery("delete  FROM   AS_Lotti_Testata  Where codice=" + dr["codice"]);
+								TnetSql.ExecuteNonQuery("delete  FROM   AS_Lotti_Testata  Where codice=" + dr["codice"]);
 								LogBackUpLotti = LogBackUpLotti + "Storicizzati  lotto. Cancellato lotto  in AS_Lotti_Testata ." + Environment.NewLine;
 							}
 						}
@@ -1984,10 +1983,10 @@ namespace DB {
 					else
 					{
 						//rollback della transazione
-						BranotorSql.RollbackTransactionBackUp(BranotorSql.TrConnBackUp);
+						TnetSql.RollbackTransactionBackUp(TnetSql.TrConnBackUp);
 
-						BranotorSql.ExecuteScalarBacKUp(" delete AS_Lotti_Corpo where codLotto=" + dr["codice"], BranotorSql._strConnBackUp);
-						BranotorSql.ExecuteScalarBacKUp("delete AS_Lotti_Testata where codice=" + dr["codice"], BranotorSql._strConnBackUp);
+						TnetSql.ExecuteScalarBacKUp(" delete AS_Lotti_Corpo where codLotto=" + dr["codice"], TnetSql._strConnBackUp);
+						TnetSql.ExecuteScalarBacKUp("delete AS_Lotti_Testata where codice=" + dr["codice"], TnetSql._strConnBackUp);
 
 
 						//sbianco i campi storici presenti in categorie
@@ -2004,13 +2003,13 @@ namespace DB {
 							string Categoria = "[P_" + tbl.Descrizione + "]";
 
 							//remove atchive
-							BranotorSql.ExecuteScalar("update  " + Categoria +
+							TnetSql.ExecuteScalar("update  " + Categoria +
 								"SET [Storicizzato]= 'N', [Codice backup]='" + CodiceBackUp + "'" +
 								 "  WHERE idcampo in  (" + strdocumenti + ")");
 
-							BranotorSql.ExecuteScalarBacKUp("delete   from " + Categoria +
+							TnetSql.ExecuteScalarBacKUp("delete   from " + Categoria +
 								"  WHERE idcampo in  (" + strdocumenti + ")"
-								, BranotorSql._strConnBackUp);
+								, TnetSql._strConnBackUp);
 
 						}
 					}
@@ -2099,7 +2098,7 @@ namespace DB {
 					string queryGetCampi = "select IdCampo,[Padre Revisione] as rev    FROM  " + Categoria + "  WHERE idcampo in  (" + string.Join(", ", lstDocumenti.ToArray()) + ")";
 
 					cmdsqlSelect.CommandText = queryGetCampi;
-					var dtP_Categoria = BranotorSql.ExecuteReader(cmdsqlSelect);
+					var dtP_Categoria = TnetSql.ExecuteReader(cmdsqlSelect);
 
 					if (bSpostaFile)
 					{
@@ -2188,7 +2187,7 @@ namespace DB {
 				sqlSelect.Parameters.Add(param);
 
 				sqlSelect.CommandText = queryGetElencoDocumenti0;
-				var dtP_Categoria = BranotorSql.ExecuteReader(sqlSelect);
+				var dtP_Categoria = TnetSql.ExecuteReader(sqlSelect);
 
 				LogBackUpCategorie += "Storicciazione categoria : '" + tbl.Descrizione + " Numero record da storicizzare: " + dtP_Categoria.Rows.Count.ToString() + "." + Environment.NewLine;
 
@@ -2253,7 +2252,7 @@ namespace DB {
 				sqlSelect.Parameters.Add(paramDitta);
 
 				sqlSelect.CommandText = queryGetElencoDocumenti0;
-				var dtP_Categoria = BranotorSql.ExecuteReader(sqlSelect);
+				var dtP_Categoria = TnetSql.ExecuteReader(sqlSelect);
 				LogBackUpNotifiche = LogBackUpNotifiche + "Storicciazione categoria : '" + tbl.Descrizione + " Numero record da storicizzare: " + dtP_Categoria.Rows.Count.ToString() + "." + Environment.NewLine;
 
 				var lstNotifiche = new List<Documento>();
@@ -2322,7 +2321,7 @@ namespace DB {
 
 
 						sqlSelect.CommandText = QueryAddDocumenti;
-						var dtP_Categoria = BranotorSql.ExecuteReader(sqlSelect);
+						var dtP_Categoria = TnetSql.ExecuteReader(sqlSelect);
 						if (dtP_Categoria != null && dtP_Categoria.Rows.Count > 0)
 						{
 
@@ -2346,7 +2345,7 @@ namespace DB {
 							if (copiaFileOK && bSpostaRecord)
 							{
 								//Base dati
-								copy_data(BranotorSql._strConnBackUp, nomeTabella, dtP_Categoria);
+								copy_data(TnetSql._strConnBackUp, nomeTabella, dtP_Categoria);
 								var listaIdCampo = dtP_Categoria.Rows.OfType<DataRow>().Select(dr1 => dr1.Field<int>("IdCampo")).ToList();
 
 								//Salvataggio doc
@@ -2356,9 +2355,9 @@ namespace DB {
 								var idDocumentiSalvDoc = String.Join(",", listaIdCampo.Select(x => x.ToString()).ToArray());
 								querySelSalvDoc = querySelSalvDoc + " AND ChiaveRecordCategoria IN (" + idDocumentiSalvDoc + ")";
 								queryStringSalvDoc.CommandText = querySelSalvDoc;
-								var dtP_Categoria_SalvDoc = BranotorSql.ExecuteReader(queryStringSalvDoc);
+								var dtP_Categoria_SalvDoc = TnetSql.ExecuteReader(queryStringSalvDoc);
 
-								copy_data(BranotorSql._strConnBackUp, "BUS_SalvataggioDoc", dtP_Categoria_SalvDoc);
+								copy_data(TnetSql._strConnBackUp, "BUS_SalvataggioDoc", dtP_Categoria_SalvDoc);
 
 
 								//MultiFileAssociazione
@@ -2372,8 +2371,8 @@ namespace DB {
 								paramDittaMultiFile.SqlDbType = SqlDbType.NVarChar;
 								queryStringMultiFile_Associazione.Parameters.Add(paramDittaMultiFile);
 								queryStringMultiFile_Associazione.CommandText = querySelectMultiFile_Associazione;
-								var dtP_Categoria_MultiFileAssociazione = BranotorSql.ExecuteReader(queryStringMultiFile_Associazione);
-								copy_data(BranotorSql._strConnBackUp, "MultiFile_Associazione", dtP_Categoria_MultiFileAssociazione);
+								var dtP_Categoria_MultiFileAssociazione = TnetSql.ExecuteReader(queryStringMultiFile_Associazione);
+								copy_data(TnetSql._strConnBackUp, "MultiFile_Associazione", dtP_Categoria_MultiFileAssociazione);
 
 								//FE_Console
 								SqlCommand queryStringFE_Consolle = new SqlCommand();
@@ -2386,8 +2385,8 @@ namespace DB {
 								paramDittaConsolle.SqlDbType = SqlDbType.NVarChar;
 								queryStringFE_Consolle.Parameters.Add(paramDittaConsolle);
 								queryStringFE_Consolle.CommandText = querySelectsqlFE_Consolle;
-								var dtP_Categoria_FE_Consolle = BranotorSql.ExecuteReader(queryStringFE_Consolle);
-								copy_data(BranotorSql._strConnBackUp, "FE_Consolle", dtP_Categoria_FE_Consolle);
+								var dtP_Categoria_FE_Consolle = TnetSql.ExecuteReader(queryStringFE_Consolle);
+								copy_data(TnetSql._strConnBackUp, "FE_Consolle", dtP_Categoria_FE_Consolle);
 
 								//FE_Consolle_Notifiche
 								SqlCommand queryStringFE_Consolle_Notifiche = new SqlCommand();
@@ -2401,8 +2400,8 @@ namespace DB {
 								" AND FE_Consolle_Notifiche.CodCampoCategoria IN (" + idDocumentiSalvDoc + ")";
 
 								queryStringFE_Consolle_Notifiche.CommandText = querySelQueryStringFE_Consolle_Notifiche;
-								var dtP_Categoria_FE_Consolle_Notifiche = BranotorSql.ExecuteReader(queryStringFE_Consolle_Notifiche);
-								copy_data(BranotorSql._strConnBackUp, "FE_Consolle_Notifiche", dtP_Categoria_FE_Consolle_Notifiche);
+								var dtP_Categoria_FE_Consolle_Notifiche = TnetSql.ExecuteReader(queryStringFE_Consolle_Notifiche);
+								copy_data(TnetSql._strConnBackUp, "FE_Consolle_Notifiche", dtP_Categoria_FE_Consolle_Notifiche);
 
 								//Salvo numero delle notifiche per ogni categoria
 								if (dtP_Categoria_FE_Consolle_Notifiche != null)
@@ -2451,7 +2450,7 @@ namespace DB {
 								cmd.Parameters.Add(param4);
 
 								cmd.CommandText = QueryupdateStoricizzaSql;
-								BranotorSql.ExecuteNonQuery(cmd);
+								TnetSql.ExecuteNonQuery(cmd);
 
 								foreach (DataRow idoc in dtP_Categoria.Rows)
 								{
@@ -2592,7 +2591,7 @@ namespace DB {
 		{
 			string CodiceBackUp = "";
 			var query="SELECT    [CodiceBackUp] FROM [BackUpStorico]  where DBCorrente='S'";
-			var dt = BranotorSql.ExecuteReader(new SqlCommand(query),BranotorSql._strConnBackUp);
+			var dt = TnetSql.ExecuteReader(new SqlCommand(query),TnetSql._strConnBackUp);
 			if (dt != null && dt.Rows.Count > 0)
 			{
 				CodiceBackUp = dt.Rows[0][0].ToString();
@@ -2611,7 +2610,7 @@ namespace DB {
 			List<int> categorieInseritNelFE_ConsolleNotifiche = new List<int>();
 			var query= "SELECT        distinct [CodiceCategoria]  FROM [FE_Consolle_Notifiche]";
 
-			var dt = BranotorSql.ExecuteReader(new SqlCommand(query),BranotorSql._strConnBackUp);
+			var dt = TnetSql.ExecuteReader(new SqlCommand(query),TnetSql._strConnBackUp);
 			if (dt != null && dt.Rows.Count > 0)
 			{
 				categorieInseritNelFE_ConsolleNotifiche = dt.AsEnumerable().Select(x => Convert.ToInt32(x[0])).ToList();
@@ -2627,7 +2626,7 @@ namespace DB {
 		{
 			List<int> categorieInseritNelFE_ConsolleNotifiche = new List<int>();
 			var query = "SELECT     distinct [CodCategoria]  FROM [AS_Lotti_Corpo]";
-			var dt = BranotorSql.ExecuteReader(new SqlCommand(query),BranotorSql._strConnBackUp);
+			var dt = TnetSql.ExecuteReader(new SqlCommand(query),TnetSql._strConnBackUp);
 			if (dt != null && dt.Rows.Count > 0)
 			{
 				categorieInseritNelFE_ConsolleNotifiche = dt.AsEnumerable().Select(x => Convert.ToInt32(x[0])).ToList();
@@ -2666,27 +2665,27 @@ namespace DB {
 
 
 				// Insert intabella
-				BranotorSql.ExecuteNonQuery(" insert into AS_Lotti_Testata (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice where  AS_Lotti_Testata.Codice is null");
+				TnetSql.ExecuteNonQuery(" insert into AS_Lotti_Testata (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice where  AS_Lotti_Testata.Codice is null");
 
 
 				var lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 
 				//Update in tabella
-				BranotorSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Testata SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice ");
+				TnetSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Testata SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.Codice = AS_Lotti_Testata.Codice ");
 
 
 
 				strsql = "select  *  FROM   AS_Lotti_Corpo ";
 				lstCampiSql = GetDatiInTableTmp(strsql, tmpBackUpRestore, sqlDeleteTMP);
 				// Insert intabella
-				BranotorSql.ExecuteNonQuery(" insert into AS_Lotti_Corpo (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Corpo  ON tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  where  AS_Lotti_Corpo.CodLotto is null");
+				TnetSql.ExecuteNonQuery(" insert into AS_Lotti_Corpo (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Corpo  ON tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  where  AS_Lotti_Corpo.CodLotto is null");
 
 
 				lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 				//Update in tabella
-				BranotorSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  ");
+				TnetSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  ");
 
 				return true;
 			}
@@ -2725,14 +2724,14 @@ namespace DB {
 				List<string> lstCampiSql = GetDatiInTableTmp(GetCommandDitta(strsql, codDitta), tmpBackUpRestore, sqlDeleteTMP);
 
 				// Insert intabella
-				BranotorSql.ExecuteNonQuery(" insert into AS_Lotti_Testata (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.codice = AS_Lotti_Testata.codice   where  AS_Lotti_Testata.codice is null");
+				TnetSql.ExecuteNonQuery(" insert into AS_Lotti_Testata (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Testata  ON tmpBackUpRestore.codice = AS_Lotti_Testata.codice   where  AS_Lotti_Testata.codice is null");
 
 
 				var lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 				
 
 				//Update in tabella
-				BranotorSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Testata SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.codice = AS_Lotti_Testata.codice ");
+				TnetSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Testata SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.codice = AS_Lotti_Testata.codice ");
 
 
 
@@ -2742,12 +2741,12 @@ namespace DB {
 				lstCampiSql = GetDatiInTableTmp(GetCommandDitta(strsql, codDitta), tmpBackUpRestore, sqlDeleteTMP);
 
 				//Insert
-				BranotorSql.ExecuteNonQuery(" insert into AS_Lotti_Corpo (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Corpo  ON tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  where  AS_Lotti_Corpo.CodLotto is null");
+				TnetSql.ExecuteNonQuery(" insert into AS_Lotti_Corpo (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN AS_Lotti_Corpo  ON tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  where  AS_Lotti_Corpo.CodLotto is null");
 
 				lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 				//Update in tabella
-				BranotorSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  ");
+				TnetSql.ExecuteNonQuery(" UPDATE  AS_Lotti_Corpo SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodLotto = AS_Lotti_Corpo.CodLotto and   tmpBackUpRestore.CodCategoria = AS_Lotti_Corpo.CodCategoria  and tmpBackUpRestore.CodCampo = AS_Lotti_Corpo.CodCampo  ");
 
 				
 				return true;
@@ -2788,14 +2787,14 @@ namespace DB {
 				List<string> lstCampiSql = GetDatiInTableTmp(GetCommandDitta(strsql, codDitta), tmpBackUpRestore, sqlDeleteTMP);
 
 				//Insert
-				BranotorSql.ExecuteNonQuery(" insert into Fascicoli_Testa (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN Fascicoli_Testa  ON tmpBackUpRestore.Codice = Fascicoli_Testa.Codice   where  Fascicoli_Testa.codice is null");
+				TnetSql.ExecuteNonQuery(" insert into Fascicoli_Testa (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN Fascicoli_Testa  ON tmpBackUpRestore.Codice = Fascicoli_Testa.Codice   where  Fascicoli_Testa.codice is null");
 
 
 				var lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 				#region codice progessivo
 				//Update in tabella
-				BranotorSql.ExecuteNonQuery(" UPDATE  Fascicoli_Testa SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.codice = Fascicoli_Testa.codice ");
+				TnetSql.ExecuteNonQuery(" UPDATE  Fascicoli_Testa SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.codice = Fascicoli_Testa.codice ");
 				#endregion
 
 
@@ -2807,12 +2806,12 @@ namespace DB {
 
 				lstCampiSql = GetDatiInTableTmp(GetCommandDitta(strsql, codDitta), tmpBackUpRestore, sqlDeleteTMP);
 				//Insert
-				BranotorSql.ExecuteNonQuery(" insert into Fascicoli_Corpo (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN Fascicoli_Corpo  ON tmpBackUpRestore.CodFascicolo = Fascicoli_Corpo.CodFascicolo   and   tmpBackUpRestore.CodProspettiva = Fascicoli_Corpo.CodProspettiva  and tmpBackUpRestore.ChiaveProspettiva = Fascicoli_Corpo.ChiaveProspettiva  where  Fascicoli_Corpo.CodFascicolo is null");
+				TnetSql.ExecuteNonQuery(" insert into Fascicoli_Corpo (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN Fascicoli_Corpo  ON tmpBackUpRestore.CodFascicolo = Fascicoli_Corpo.CodFascicolo   and   tmpBackUpRestore.CodProspettiva = Fascicoli_Corpo.CodProspettiva  and tmpBackUpRestore.ChiaveProspettiva = Fascicoli_Corpo.ChiaveProspettiva  where  Fascicoli_Corpo.CodFascicolo is null");
 
 				lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 				//Update in tabella
-				BranotorSql.ExecuteNonQuery(" UPDATE  Fascicoli_Corpo SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodFascicolo = Fascicoli_Corpo.CodFascicolo  and   tmpBackUpRestore.CodProspettiva = Fascicoli_Corpo.CodProspettiva  and tmpBackUpRestore.ChiaveProspettiva = Fascicoli_Corpo.ChiaveProspettiva  ");
+				TnetSql.ExecuteNonQuery(" UPDATE  Fascicoli_Corpo SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodFascicolo = Fascicoli_Corpo.CodFascicolo  and   tmpBackUpRestore.CodProspettiva = Fascicoli_Corpo.CodProspettiva  and tmpBackUpRestore.ChiaveProspettiva = Fascicoli_Corpo.ChiaveProspettiva  ");
 
 
 				return true;
@@ -2848,14 +2847,14 @@ namespace DB {
 				TestataProspettiva tbl = TestataProspettiva.GetByPk(codcategoria);
 				string Categoria = "[P_" + tbl.Descrizione + "]";
 
-				DataTable dtStrutturaProsOnLine =BranotorSql.ExecuteReader( queryStrutturaProspettive);
-				DataTable dtStrutturaProsBackUp = BranotorSql.ExecuteReader(new SqlCommand(queryStrutturaProspettive), BranotorSql._strConnBackUp);
+				DataTable dtStrutturaProsOnLine =TnetSql.ExecuteReader( queryStrutturaProspettive);
+				DataTable dtStrutturaProsBackUp = TnetSql.ExecuteReader(new SqlCommand(queryStrutturaProspettive), TnetSql._strConnBackUp);
 
 
 
 				//Categoria nel db di back up
 				var queryGetCategoriaOnline = "Select * from TestataProspettiva  where Codice= " + codcategoria.ToString();
-				DataTable dtcodCategoria = BranotorSql.ExecuteReader(new SqlCommand(queryGetCategoriaOnline), BranotorSql._strConnBackUp);
+				DataTable dtcodCategoria = TnetSql.ExecuteReader(new SqlCommand(queryGetCategoriaOnline), TnetSql._strConnBackUp);
 				var NomeCategoria = "";
 				if (dtcodCategoria != null && dtcodCategoria.Rows.Count > 0)
 				{
@@ -2949,7 +2948,7 @@ namespace DB {
 
 				var strQuerySelectBackUpCategorie =
 					"select   " + lstProprieta + "  FROM  " + NomeCategoria +" WHERE CodiceDitta=@codDitta";
-				var dtbackup =BranotorSql.ExecuteReader(GetCommandDitta(strQuerySelectBackUpCategorie, codDitta), BranotorSql._strConnBackUp);
+				var dtbackup =TnetSql.ExecuteReader(GetCommandDitta(strQuerySelectBackUpCategorie, codDitta), TnetSql._strConnBackUp);
 
 				//Elimino la tabella
 				var sqlDeleteTMP = "IF EXISTS (SELECT * FROM sysobjects WHERE id = object_id(N'[dbo]." + tmpBackUpRestore +
@@ -2959,15 +2958,15 @@ namespace DB {
 
 				if (dtbackup != null && dtbackup.Rows.Count > 0)
 				{
-					BranotorSql.ExecuteNonQuery(new SqlCommand(sqlDeleteTMP));
+					TnetSql.ExecuteNonQuery(new SqlCommand(sqlDeleteTMP));
 
 					//Create Table in tmp
 					#region Create temporanea
-					BranotorSql.ExecuteNonQuery(new SqlCommand(GetCreateFromDataTableSQL("tmpBackUpRestore", dtbackup)));
+					TnetSql.ExecuteNonQuery(new SqlCommand(GetCreateFromDataTableSQL("tmpBackUpRestore", dtbackup)));
 					#endregion
 
 					//Save data in database
-					copy_data(BranotorSql.ConnectionString, tmpBackUpRestore, dtbackup);
+					copy_data(TnetSql.ConnectionString, tmpBackUpRestore, dtbackup);
 
 
 					#region Insert Nome categoria
@@ -2975,14 +2974,14 @@ namespace DB {
 										   ".IdCampo is null";
 
 
-					BranotorSql.ExecuteNonQuery(sqlCampi);
+					TnetSql.ExecuteNonQuery(sqlCampi);
 
 
 
 					var lstCampiSqlSet = lstProprieta.Split(',').ToList().ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 					//Update
-					BranotorSql.ExecuteNonQuery(" UPDATE  " + Categoria + " SET " +string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where tmpBackUpRestore.CodiceDitta=" + Categoria + ".[CodiceDitta] AND tmpBackUpRestore.IdCampo = " + Categoria + ".IdCampo");
+					TnetSql.ExecuteNonQuery(" UPDATE  " + Categoria + " SET " +string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where tmpBackUpRestore.CodiceDitta=" + Categoria + ".[CodiceDitta] AND tmpBackUpRestore.IdCampo = " + Categoria + ".IdCampo");
 					#endregion
 		
 		
@@ -2993,14 +2992,14 @@ namespace DB {
 					//Insert
 					sqlCampi = " insert into BUS_SalvataggioDoc (" + string.Join(",", lstCampiSql.ToArray()) + ")  SELECT tmpBackUpRestore.*  FROM            tmpBackUpRestore LEFT OUTER JOIN BUS_SalvataggioDoc  ON tmpBackUpRestore.CodiceCategoria = BUS_SalvataggioDoc.CodiceCategoria  and BUS_SalvataggioDoc.[Id]=tmpBackUpRestore.[Id]  where  BUS_SalvataggioDoc.CodiceCategoria is null";
 
-					BranotorSql.ExecuteNonQuery(sqlCampi);
+					TnetSql.ExecuteNonQuery(sqlCampi);
 
 					#region Ricerca obsoleta non univoca
 					lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 					//Update in tabella
 
-					BranotorSql.ExecuteNonQuery(" UPDATE  BUS_SalvataggioDoc SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodiceCategoria = BUS_SalvataggioDoc.CodiceCategoria  and tmpBackUpRestore.ChiaveRecordCategoria = BUS_SalvataggioDoc.ChiaveRecordCategoria    and BUS_SalvataggioDoc.[Id]=tmpBackUpRestore.[Id]");
+					TnetSql.ExecuteNonQuery(" UPDATE  BUS_SalvataggioDoc SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodiceCategoria = BUS_SalvataggioDoc.CodiceCategoria  and tmpBackUpRestore.ChiaveRecordCategoria = BUS_SalvataggioDoc.ChiaveRecordCategoria    and BUS_SalvataggioDoc.[Id]=tmpBackUpRestore.[Id]");
 					#endregion
 					#endregion
 
@@ -3020,12 +3019,12 @@ namespace DB {
 					" AND tmpBackUpRestore.IdAssociazione = MultiFile_Associazione.IdAssociazione " +
 					" where  MultiFile_Associazione.CodiceCategoria is null";
 
-				BranotorSql.ExecuteNonQuery(sqlCampi);
+				TnetSql.ExecuteNonQuery(sqlCampi);
 
 				//Update in tabella
 				lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
-				BranotorSql.ExecuteNonQuery(" UPDATE  MultiFile_Associazione SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.IdAssociazione = MultiFile_Associazione.IdAssociazione  ");
+				TnetSql.ExecuteNonQuery(" UPDATE  MultiFile_Associazione SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.IdAssociazione = MultiFile_Associazione.IdAssociazione  ");
 				#endregion
 
 				#region Console
@@ -3041,12 +3040,12 @@ namespace DB {
 					" AND tmpBackUpRestore.CodiceDitta = FE_Consolle.CodiceDitta " +
 					" AND  tmpBackUpRestore.ID_Record = FE_Consolle.ID_Record  where  FE_Consolle.CodiceCategoria is null";
 
-				BranotorSql.ExecuteNonQuery(sqlCampi);
+				TnetSql.ExecuteNonQuery(sqlCampi);
 
 				//Update in tabella
 				lstCampiSqlSet = lstCampiSql.ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
-				BranotorSql.ExecuteNonQuery(" UPDATE  FE_Consolle SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodiceCategoria = FE_Consolle.CodiceCategoria   AND  tmpBackUpRestore.ID_Record = FE_Consolle.ID_Record   ");
+				TnetSql.ExecuteNonQuery(" UPDATE  FE_Consolle SET " + string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* FROM tmpBackUpRestore )  tmpBackUpRestore  where  tmpBackUpRestore.CodiceCategoria = FE_Consolle.CodiceCategoria   AND  tmpBackUpRestore.ID_Record = FE_Consolle.ID_Record   ");
 				#endregion
 
 				#region FE_Consolle_Notifiche
@@ -3064,7 +3063,7 @@ namespace DB {
 
 				sqlCampi = sqlIdentityInsert + sqlCampi+Environment.NewLine
 				+" set identity_insert FE_Consolle_Notifiche off" + Environment.NewLine;
-				BranotorSql.ExecuteNonQuery(sqlCampi);
+				TnetSql.ExecuteNonQuery(sqlCampi);
 
 				//Update in tabella
 				if (lstCampiSql.Contains("[Id_Notifica]"))
@@ -3078,7 +3077,7 @@ namespace DB {
 					string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select tmpBackUpRestore.* " +
 					"FROM tmpBackUpRestore )  tmpBackUpRestore  where   " +
 					"tmpBackUpRestore.Id_Notifica = FE_Consolle_Notifiche.Id_Notifica   ";
-				BranotorSql.ExecuteNonQuery(sqlUpdateString);
+				TnetSql.ExecuteNonQuery(sqlUpdateString);
 				#endregion
 				}
 
@@ -3117,13 +3116,13 @@ namespace DB {
 
 		private static List<string> GetDatiInTableTmp(SqlCommand cmdSelect, string tmpBackUpRestore, string sqlDeleteTMP)
 		{
-			var dt = BranotorSql.ExecuteReader(cmdSelect, BranotorSql._strConnBackUp);
+			var dt = TnetSql.ExecuteReader(cmdSelect, TnetSql._strConnBackUp);
 
 
-			BranotorSql.ExecuteNonQuery(new SqlCommand(sqlDeleteTMP));
-			BranotorSql.ExecuteNonQuery(new SqlCommand(GetCreateFromDataTableSQL("tmpBackUpRestore", dt)));
+			TnetSql.ExecuteNonQuery(new SqlCommand(sqlDeleteTMP));
+			TnetSql.ExecuteNonQuery(new SqlCommand(GetCreateFromDataTableSQL("tmpBackUpRestore", dt)));
 			
-			copy_data(BranotorSql.ConnectionString, tmpBackUpRestore, dt);
+			copy_data(TnetSql.ConnectionString, tmpBackUpRestore, dt);
 
 			var lstCampiSql = new List<string>();
 			foreach (DataColumn item in dt.Columns)
@@ -3180,7 +3179,7 @@ namespace DB {
 		public object CreateFromDataTable(DataTable table, string _tableName)
 		{
 
-			return BranotorSql.ExecuteNonQuery(GetCreateFromDataTableSQL(_tableName, table));
+			return TnetSql.ExecuteNonQuery(GetCreateFromDataTableSQL(_tableName, table));
 		}
 
 

@@ -3,13 +3,13 @@ using System.Data;
 
 namespace DB
 {
-    public class BackUpStorico_Query: Accesso.EntityQuery
+    public class BackUpStorico_Query: EntityQuery
     {
         public BackUpStorico_Query()
         {
             select = "SELECT * FROM (SELECT * FROM BackUpStorico) AS BackUpStorico" ;
             selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM BackUpStorico) AS BackUpStorico" ;
-            Accesso.EntityQuery_ColumnSqlDbType lColumnSqlDbType = new Accesso.EntityQuery_ColumnSqlDbType() ;
+            EntityQuery_ColumnSqlDbType lColumnSqlDbType = new EntityQuery_ColumnSqlDbType() ;
             lColumnSqlDbType.Add( "IdBAckUp", SqlDbType.Int);
             lColumnSqlDbType.Add( "CodiceBackUp", SqlDbType.NVarChar);
             lColumnSqlDbType.Add( "DataEsecuzione", SqlDbType.DateTime);

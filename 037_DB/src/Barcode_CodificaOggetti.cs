@@ -8,7 +8,7 @@ namespace DB
     /// <summary>
     /// Summary description for Barcode_CodificaOggetti.
     /// </summary>
-    public partial class Barcode_CodificaOggetti : Accesso.EntityGeneric
+    public partial class Barcode_CodificaOggetti : EntityGeneric
     {
         #region Campi Database
 
@@ -111,7 +111,7 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return Accesso.TnetSql.ExecuteReader("SELECT * FROM Barcode_CodificaOggetti") ;
+            return TnetSql.ExecuteReader("SELECT * FROM Barcode_CodificaOggetti") ;
         }
 
         /// <summary>
@@ -119,7 +119,7 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return Accesso.TnetSql.ExecuteReader("SELECT * FROM Barcode_CodificaOggetti ORDER BY " + ControllaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM Barcode_CodificaOggetti ORDER BY " + ControllaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -128,7 +128,7 @@ namespace DB
         public static Barcode_CodificaOggetti_Collection GetByDataReader( SqlCommand cmd)
         {
             Barcode_CodificaOggetti_Collection classColl = new Barcode_CodificaOggetti_Collection();
-            SqlConnection conn = new SqlConnection(Accesso.TnetSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -228,7 +228,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return Accesso.TnetSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         /// <summary>
@@ -252,7 +252,7 @@ namespace DB
 
         public int Update()
         {
-            return Accesso.TnetSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -284,7 +284,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return Accesso.TnetSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
 

@@ -2,13 +2,13 @@ using System.Data;
 
 namespace DB
 {
-    public class Barcode_CodificaOggetti_Query: Accesso.EntityQuery
+    public class Barcode_CodificaOggetti_Query: EntityQuery
     {
         public Barcode_CodificaOggetti_Query()
         {
             select = "SELECT * FROM (SELECT * FROM Barcode_CodificaOggetti) AS Barcode_CodificaOggetti" ;
             selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM Barcode_CodificaOggetti) AS Barcode_CodificaOggetti" ;
-            Accesso.EntityQuery_ColumnSqlDbType lColumnSqlDbType = new Accesso.EntityQuery_ColumnSqlDbType() ;
+            EntityQuery_ColumnSqlDbType lColumnSqlDbType = new EntityQuery_ColumnSqlDbType() ;
             lColumnSqlDbType.Add( "CodiceOggetto", SqlDbType.VarChar);
             lColumnSqlDbType.Add( "CodicePerBarcode", SqlDbType.VarChar);
             ColumnCollectionSqldbtype = lColumnSqlDbType ;

@@ -8,7 +8,7 @@ namespace DB
     /// <summary>
     /// Summary description for Barcode_MappaturaCorpo.
     /// </summary>
-    public partial class Barcode_MappaturaCorpo : Accesso.EntityGeneric
+    public partial class Barcode_MappaturaCorpo : EntityGeneric
     {
         #region Campi Database
 
@@ -277,7 +277,7 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return Accesso.TnetSql.ExecuteReader("SELECT * FROM Barcode_MappaturaCorpo") ;
+            return TnetSql.ExecuteReader("SELECT * FROM Barcode_MappaturaCorpo") ;
         }
 
         /// <summary>
@@ -285,7 +285,7 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return Accesso.TnetSql.ExecuteReader("SELECT * FROM Barcode_MappaturaCorpo ORDER BY " + ControllaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM Barcode_MappaturaCorpo ORDER BY " + ControllaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -294,7 +294,7 @@ namespace DB
         public static Barcode_MappaturaCorpo_Collection GetByDataReader( SqlCommand cmd)
         {
             Barcode_MappaturaCorpo_Collection classColl = new Barcode_MappaturaCorpo_Collection();
-            SqlConnection conn = new SqlConnection(Accesso.TnetSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -481,7 +481,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return Convert.ToInt32(Accesso.TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
         }
 
         /// <summary>
@@ -509,7 +509,7 @@ namespace DB
 
         public int Update()
         {
-            return Accesso.TnetSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -577,7 +577,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return Accesso.TnetSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
 

@@ -91,7 +91,7 @@ namespace DB
 		/// <returns>DataTable</returns>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Barcode_Transcodifiche");
+			return TnetSql.ExecuteReader("SELECT * FROM Barcode_Transcodifiche");
 		}
 		
 		/// <summary>
@@ -101,7 +101,7 @@ namespace DB
 		/// <returns>DataTable</returns>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Barcode_Transcodifiche ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Barcode_Transcodifiche ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		
@@ -113,7 +113,7 @@ namespace DB
 		public static Barcode_Transcodifiche_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Barcode_Transcodifiche_Collection table = new Barcode_Transcodifiche_Collection(); 
-			SqlConnection con = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection con = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = con;
 			con.Open();
@@ -269,7 +269,7 @@ namespace DB
 		/// <returns></returns>
 		public int Insert()
 		{				
-			return Convert.ToInt32(BranotorSql.ExecuteScalar(GetInsertCommand()).ToString());
+			return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
 		}
 		#endregion
 		
@@ -297,7 +297,7 @@ namespace DB
 		/// <returns></returns>
 		public int Update()
 		{				
-			return 	BranotorSql.ExecuteNonQuery(GetUpdateCommand());	
+			return 	TnetSql.ExecuteNonQuery(GetUpdateCommand());	
 		}
 		#endregion
 		
@@ -326,7 +326,7 @@ namespace DB
 		/// <returns></returns>
 		public int Delete()
 		{				
-			return 	BranotorSql.ExecuteNonQuery(GetDeleteCommand());	
+			return 	TnetSql.ExecuteNonQuery(GetDeleteCommand());	
 		}
 		#endregion
 

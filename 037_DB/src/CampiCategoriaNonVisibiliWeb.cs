@@ -107,7 +107,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM CampiCategoriaNonVisibiliWeb");
+			return TnetSql.ExecuteReader("SELECT * FROM CampiCategoriaNonVisibiliWeb");
 		}
 
 		/// <summary>
@@ -115,7 +115,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM CampiCategoriaNonVisibiliWeb ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM CampiCategoriaNonVisibiliWeb ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -132,7 +132,7 @@ namespace DB
 		{
 			CampiCategoriaNonVisibiliWeb_Collection _collection = new CampiCategoriaNonVisibiliWeb_Collection();
 
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader _reader = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -220,7 +220,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		/// <summary>
@@ -237,7 +237,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		/// <summary>
@@ -269,7 +269,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>

@@ -229,19 +229,19 @@ namespace DB
         {
             string sql;
             sql = "SELECT * FROM CampiNotifiche";
-            return BranotorSql.ExecuteReader(sql);
+            return TnetSql.ExecuteReader(sql);
         }
         public static DataTable GetAllDatatable_Ord(String ColsOrder)
         {
             string sql;
             sql = "SELECT * FROM CampiNotifiche ORDER BY " + VerificaOrdinamento(ColsOrder) + " ";
-            return BranotorSql.ExecuteReader(sql);
+            return TnetSql.ExecuteReader(sql);
         }
 
         public static CampiNotifiche_Collection GetByDataReader(SqlCommand cmd)
         {
             CampiNotifiche_Collection collection = new CampiNotifiche_Collection();
-            SqlConnection connection = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection connection = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
 
             cmd.Connection = connection;
@@ -329,7 +329,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -348,7 +348,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -406,7 +406,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save()
@@ -631,7 +631,7 @@ namespace DB
             cmd.Parameters.Add(p);
 
 
-            return Convert.ToInt32(BranotorSql.ExecuteReader(cmd).Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader(cmd).Rows[0].Field<int>(0).ToString());
             
         }
 

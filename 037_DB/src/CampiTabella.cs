@@ -226,13 +226,13 @@ namespace DB {
 		/// Get all record from CampiTabella
 		/// </summary>
 		public static DataTable GetAllDatatable() {
-			return BranotorSql.ExecuteReader( "SELECT * FROM CampiTabella");
+			return TnetSql.ExecuteReader( "SELECT * FROM CampiTabella");
 		}
 		/// <summary>
 		/// Get all record from CampiTabella
 		/// </summary>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder) {
-			return BranotorSql.ExecuteReader("SELECT * FROM CampiTabella ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM CampiTabella ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		private static string VerificaOrdinamento(string colsOrder) {
 			string[] colonne = { Columns.CodTabella, Columns.CodCampo, Columns.Posizione, Columns.Nome, Columns.Tipo, Columns.Lunghezza, Columns.ChiavePrimaria, Columns.ValDefault, Columns.Univoco, Columns.Obbligatorio, Columns.Visibile, Columns.Autoincrementante, Columns.Metadato, Columns.CampoOggettoBus };
@@ -258,7 +258,7 @@ namespace DB {
 		/// </summary>
 		public static CampiTabella_Collection GetByDataReader(SqlCommand cmd) {
 			CampiTabella_Collection entities = new CampiTabella_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -395,7 +395,7 @@ namespace DB {
 		/// Insert CampiTabella
 		/// </summary>
 		public int Insert() {
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 			
 		}
 		/// <summary>
@@ -412,7 +412,7 @@ namespace DB {
 		/// Update CampiTabella.
 		/// </summary>
 		public int Update() {
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 			
 		}
 		public SqlCommand GetDeleteCommand() {
@@ -435,7 +435,7 @@ namespace DB {
 		/// Delete CampiTabella.
 		/// </summary>
 		public int Delete()	 {
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 			
 		}
 		/// <summary>
@@ -638,7 +638,7 @@ namespace DB {
             
             String query = "SELECT min(Posizione) AS minimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
 
-            DataTable dt = BranotorSql.ExecuteReader(query);
+            DataTable dt = TnetSql.ExecuteReader(query);
 
             return Convert.ToInt32(dt.Rows[0].Field<int>(0).ToString());
 
@@ -650,7 +650,7 @@ namespace DB {
 
             String query = "SELECT max(Posizione) AS massimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
 
-            DataTable dt = BranotorSql.ExecuteReader(query);
+            DataTable dt = TnetSql.ExecuteReader(query);
 
             return Convert.ToInt32(dt.Rows[0].Field<int>(0).ToString());
 
@@ -663,7 +663,7 @@ namespace DB {
 
             String query = "SELECT isnull( max(CodCampo),0) AS massimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
 
-            DataTable dt = BranotorSql.ExecuteReader(query);
+            DataTable dt = TnetSql.ExecuteReader(query);
 
             return Convert.ToInt32(dt.Rows[0].Field<int>(0).ToString());
 
@@ -691,7 +691,7 @@ namespace DB {
 
         public static int GetNumCampiTabellaVisibili_Not_Autoincrement(Int32? codiceTabella)
         {
-            return Convert.ToInt32(BranotorSql.ExecuteReader("SELECT COUNT(*) FROM CampiTabella WHERE CodTabella =" + codiceTabella + " AND Visibile='S'  AND Autoincrementante='N'").Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader("SELECT COUNT(*) FROM CampiTabella WHERE CodTabella =" + codiceTabella + " AND Visibile='S'  AND Autoincrementante='N'").Rows[0].Field<int>(0).ToString());
         }
 
         public static CampiTabella_Collection GetNomeCollection_Autoinc(Int32? codiceTabella)

@@ -286,12 +286,12 @@ namespace DB
 		/// </summary>
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			System.Data.DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM CampiTabella_Temp");
+			System.Data.DataTable dt = TnetSql.ExecuteReader("SELECT * FROM CampiTabella_Temp");
 			return dt;
 		}
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			System.Data.DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM CampiTabella_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			System.Data.DataTable dt = TnetSql.ExecuteReader("SELECT * FROM CampiTabella_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 			return dt;
 		}
 		/// <summary>
@@ -309,7 +309,7 @@ namespace DB
 		public static CampiTabella_Temp_Collection GetByDataReader(SqlCommand cmd)
 		{
 			CampiTabella_Temp_Collection coll = new CampiTabella_Temp_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -549,7 +549,7 @@ namespace DB
 
         public int Insert()
         {
-            return (int)BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return (int)TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -564,7 +564,7 @@ namespace DB
 
         public int Update()
         {
-            return (int)BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return (int)TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -612,7 +612,7 @@ namespace DB
 
         public int Delete()
         {
-            return (int)BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return (int)TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
        

@@ -64,11 +64,11 @@ namespace DB
         {
             get
             {
-                return BranotorConvert.ToDataString(DataMinimaScadenzaCertificato);
+                return TnetConvert.ToDataString(DataMinimaScadenzaCertificato);
             }
             set 
             {
-                this._DataMinimaScadenzaCertificato = BranotorConvert.ToDatetimeOrNull(value);
+                this._DataMinimaScadenzaCertificato = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         #endregion
@@ -170,12 +170,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_CheckScadenzaCertificato");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_CheckScadenzaCertificato");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM AS_CheckScadenzaCertificato " + "ORDER BY " + OrdineColonne(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM AS_CheckScadenzaCertificato " + "ORDER BY " + OrdineColonne(ColsOrder) + " ");
         }
 
 
@@ -183,7 +183,7 @@ namespace DB
         {
             AS_CheckScadenzaCertificato_Collection _out = new AS_CheckScadenzaCertificato_Collection();
 
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             cmd.Connection = cn;
             cn.Open();
             SqlDataReader rd = null;
@@ -289,7 +289,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -303,7 +303,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -337,7 +337,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         public void Save()
@@ -413,7 +413,7 @@ namespace DB
                 prmd.SqlDbType = System.Data.SqlDbType.NVarChar;
                 cmdC.Parameters.Add(prmd);
 
-                DataTable dstDati = BranotorSql.ExecuteReader(cmdC);
+                DataTable dstDati = TnetSql.ExecuteReader(cmdC);
                 bool NonPresenti = false;
                 if (dstDati != null)
                 {
@@ -481,7 +481,7 @@ namespace DB
                 SqlParameter prmL = new SqlParameter("@codiceLotto", parCodLotto);
                 prmL.SqlDbType = System.Data.SqlDbType.Int;
                 cmdC.Parameters.Add(prmL);
-                DataTable dstCategorie = BranotorSql.ExecuteReader(cmdC);
+                DataTable dstCategorie = TnetSql.ExecuteReader(cmdC);
                 if (dstCategorie != null)
                 {
                     if (dstCategorie.Rows.Count > 0)

@@ -13,6 +13,7 @@ namespace DB
     {
         internal static string pATH_APPLICAZIONE;
         private const string nOME_FILE_CONN = "Accessodb.ini";
+        public const string TIPO_DB_SQL_SERVER_INTSEC = "SQLSERVER_INTSEC";
         public static string gNomeServer;
         public static string gNomeDb;
         public static string gUserid;

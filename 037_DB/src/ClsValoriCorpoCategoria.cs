@@ -1,5 +1,4 @@
 using System.Data.SqlClient;
-using TEAMNetCrypt;
 
 namespace DB
 {

@@ -195,10 +195,10 @@ public class AS_Solrilin_Parametri : EntityGeneric {
 		return GetByDataReader(new System.Data.SqlClient.SqlCommand("SELECT * FROM AS_Solrilin_Parametri ORDER BY " + CheckOrder(ColsOrder) + " "));
 	}
 	public static System.Data.DataTable GetAllDatatable() {
-		return BranotorSql.ExecuteReader("SELECT * FROM AS_Solrilin_Parametri");
+		return TnetSql.ExecuteReader("SELECT * FROM AS_Solrilin_Parametri");
 	}
 	public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder) {
-		return BranotorSql.ExecuteReader("SELECT * FROM AS_Solrilin_Parametri ORDER BY " + CheckOrder(ColsOrder) + " ");
+		return TnetSql.ExecuteReader("SELECT * FROM AS_Solrilin_Parametri ORDER BY " + CheckOrder(ColsOrder) + " ");
 	}
 
 	// Ammette solo nomi di colonna, virgole, spazi e parentesi quadre nell'ordinamento
@@ -212,7 +212,7 @@ public class AS_Solrilin_Parametri : EntityGeneric {
 	public static AS_Solrilin_Parametri_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd) {
 
 		AS_Solrilin_Parametri_Collection coll = new AS_Solrilin_Parametri_Collection();
-		System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+		System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 		System.Data.SqlClient.SqlDataReader rd = null;
 
 		cmd.Connection = cn;
@@ -383,7 +383,7 @@ public class AS_Solrilin_Parametri : EntityGeneric {
 
 	// Insert new row
 	public int Insert() {
-		return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+		return TnetSql.ExecuteNonQuery(GetInsertCommand());
 	}
 
 	// Get update command
@@ -397,7 +397,7 @@ public class AS_Solrilin_Parametri : EntityGeneric {
 	}
 	// Update the row
 	public int Update() {
-		return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+		return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 	}
 
 	// Get delete command
@@ -421,7 +421,7 @@ public class AS_Solrilin_Parametri : EntityGeneric {
 
 	// Delete row
 	public int Delete() {
-		return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+		return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 	}
 
 	// Save (Insert or Update)

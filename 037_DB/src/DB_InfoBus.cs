@@ -193,7 +193,7 @@ namespace DB
                 SqlCommand cmd = CreateSqlCommandParameter(ListaValoriPrincipali);
                 cmd.CommandText = SQL;
 
-                DataTable dt = BranotorSql.ExecuteReader(cmd);
+                DataTable dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null)
                 {
                     for (int i = 0; i < dt.Rows.Count; i++)
@@ -222,7 +222,7 @@ namespace DB
                     SqlCommand cmd = CreateSqlCommandParameter(ListaValoriPrincipali);
                     cmd.CommandText = SQL;
 
-                    DataTable dt = BranotorSql.ExecuteReader(cmd);
+                    DataTable dt = TnetSql.ExecuteReader(cmd);
                 }
 
                 return true;
@@ -339,7 +339,7 @@ namespace DB
 
             DataTable dt = null;
 
-            dt = BranotorSql.ExecuteReader(cmd);
+            dt = TnetSql.ExecuteReader(cmd);
 
             if (dt == null || dt.Rows.Count == 0 || !pn_datregOld.HasValue || !pn_numregOld.HasValue)
             {
@@ -381,7 +381,7 @@ namespace DB
 
                 cmd.CommandText = query;
 
-                BranotorSql.ExecuteNonQuery(cmd);
+                TnetSql.ExecuteNonQuery(cmd);
             }
             else
             {
@@ -406,7 +406,7 @@ namespace DB
 
                 cmd.CommandText = query;
 
-                BranotorSql.ExecuteNonQuery(cmd);
+                TnetSql.ExecuteNonQuery(cmd);
             }
 
             return true;
@@ -447,7 +447,7 @@ namespace DB
 
             cmd.CommandText = query;
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
 
             if (dt != null && dt.Rows.Count > 0)
             {
@@ -460,7 +460,7 @@ namespace DB
         private static List<Campo> GetElencoCampiBUS(string NomeTabella)
         {
 
-            DataTable dt = BranotorSql.ExecuteReader(
+            DataTable dt = TnetSql.ExecuteReader(
                 "SELECT column_name, data_type " +
                 " FROM information_schema.COLUMNS " +
                 " WHERE table_name LIKE '" + QuotaLiterale(NomeTabella) + "' ");
@@ -482,7 +482,7 @@ namespace DB
         public static List<Campo> GetElencoCampiBUS(string NomeTabella, string DBalternativo)
         {
 
-            DataTable dt = BranotorSql.ExecuteReader(
+            DataTable dt = TnetSql.ExecuteReader(
                 "SELECT column_name, data_type " +
                 " FROM information_schema.COLUMNS " +
                 " WHERE table_name LIKE '" + QuotaLiterale(NomeTabella) + "' "
@@ -515,7 +515,7 @@ namespace DB
             parCampo.SqlDbType = SqlDbType.NVarChar;
             cmd.Parameters.Add(parCampo);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null)
             {
                 return true;
@@ -534,7 +534,7 @@ namespace DB
             parTableName.SqlDbType = SqlDbType.NVarChar;
             cmd.Parameters.Add(parTableName);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null)
             {
                 return true;
@@ -544,7 +544,7 @@ namespace DB
 
         public static string ChekCampo(string tableName, string ColumnName, string dbAlternativo)
         {
-            DataTable dt = BranotorSql.ExecuteReader(
+            DataTable dt = TnetSql.ExecuteReader(
                  "SELECT Data_Type FROM INFORMATION_SCHEMA.COLUMNS " +
                     " WHERE TABLE_NAME = '" + QuotaLiterale(tableName) + "' And column_name='" + QuotaLiterale(ColumnName) + "'", dbAlternativo);
             if (dt.Rows.Count == 0)
@@ -590,7 +590,7 @@ namespace DB
 
             cmd.CommandText = SQL;
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             List<int> res = new List<int>();
 
             if (dt != null)
@@ -615,7 +615,7 @@ namespace DB
             SqlParameter parChiave = new SqlParameter("@ChiaveRecordCategoria", par_ChiaveRecordCategoria) { SqlDbType = SqlDbType.Int };
             cmd.Parameters.Add(parChiave);
 
-            DataTable result = BranotorSql.ExecuteReader(cmd);
+            DataTable result = TnetSql.ExecuteReader(cmd);
             if (result != null && result.Rows != null && result.Rows.Count > 1)
             {
                 esito = false;
@@ -633,7 +633,7 @@ namespace DB
 
             cmd.CommandText = sqlAllQuery;
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             Dictionary<int, List<int>> res = new Dictionary<int, List<int>>();
 
             if (dt != null && dt.Rows.Count > 0)
@@ -667,7 +667,7 @@ namespace DB
                                                                 TipoPrincipale, archiviazioneAutomatica, ArchiviazioneBarcode, codCategoria, out cmd, false);
             cmd.CommandText = sqlGetCategorie;
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             string strUnion = "";
 
             if (dt != null && dt.Rows.Count > 0)
@@ -798,7 +798,7 @@ namespace DB
 
             SqlCommand cmd = CreateSqlCommandParameter(ListaValoriPrincipaleControllati);
             cmd.CommandText = SQL1;
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
 
             if (dt != null && dt.Rows.Count > 0)
             {
@@ -859,7 +859,7 @@ namespace DB
             }
 
             cmd.CommandText = SQL1;
-            return BranotorSql.ExecuteReader(cmd);
+            return TnetSql.ExecuteReader(cmd);
 
         }
         
@@ -944,7 +944,7 @@ namespace DB
 
         public bool ChekCampoBusiness(string campo, string Tabella)
         {
-            DataTable dt = BranotorSql.ExecuteReader(
+            DataTable dt = TnetSql.ExecuteReader(
                  "SELECT column_name " +
                     " FROM information_schema.COLUMNS " +
                     " WHERE table_name LIKE '" + QuotaLiterale(Tabella) + "' " +
@@ -1055,7 +1055,7 @@ namespace DB
                 cmd.Parameters.Add(parRegistro);
             }
             bool trovato = false;
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 trovato = true;
@@ -1076,7 +1076,7 @@ namespace DB
                     cmd.Parameters[parSerie.ParameterName].Value = DBNull.Value;
                 else
                     cmd.Parameters[parSerie.ParameterName].Value = Serie;
-                dt = BranotorSql.ExecuteReader(cmd);
+                dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     trovato = true;
@@ -1090,7 +1090,7 @@ namespace DB
             {
                 //tentativo 2 con serie *
                 cmd.Parameters[parSerie.ParameterName].Value = "*";
-                dt = BranotorSql.ExecuteReader(cmd);
+                dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     serieCorretta = "*";
@@ -1111,7 +1111,7 @@ namespace DB
                 else
                     cmd.Parameters[parSerie.ParameterName].Value = Serie;
 
-                dt = BranotorSql.ExecuteReader(cmd);
+                dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     trovato = true;
@@ -1128,7 +1128,7 @@ namespace DB
                 cmd.Parameters[parRegistro.ParameterName].Value = "*";
                 cmd.Parameters[parSerie.ParameterName].Value = "*";
 
-                dt = BranotorSql.ExecuteReader(cmd);
+                dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     trovato = true;
@@ -1145,7 +1145,7 @@ namespace DB
                 cmd.Parameters[parRegistro.ParameterName].Value = "*";
                 cmd.Parameters[parSerie.ParameterName].Value = "*";
                 cmd.Parameters[parTipologiaOggetto.ParameterName].Value = "";
-                dt = BranotorSql.ExecuteReader(cmd);
+                dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     trovato = true;
@@ -1164,7 +1164,7 @@ namespace DB
                 cmd.Parameters[parRegistro.ParameterName].Value = "*";
                 cmd.Parameters[parSerie.ParameterName].Value = "*";
                 cmd.Parameters[parTipologiaOggetto.ParameterName].Value = "";
-                dt = BranotorSql.ExecuteReader(cmd);
+                dt = TnetSql.ExecuteReader(cmd);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     trovato = true;
@@ -1251,7 +1251,7 @@ namespace DB
 
             parRegistro.SqlDbType = SqlDbType.VarChar;
             cmd.Parameters.Add(parRegistro);
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 return Convert.ToInt32(dt.Rows[0]["ProgressivoTipo"]);
@@ -1259,7 +1259,7 @@ namespace DB
 
             #region se non trovato cerco con serie asterisco
             cmd.Parameters[parSerie.ParameterName].Value = "*";
-            dt = BranotorSql.ExecuteReader(cmd);
+            dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 out_serie = "*";
@@ -1274,7 +1274,7 @@ namespace DB
                 cmd.Parameters[parSerie.ParameterName].Value = DBNull.Value;
             else
                 cmd.Parameters[parSerie.ParameterName].Value = Serie;
-            dt = BranotorSql.ExecuteReader(cmd);
+            dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 out_registro = "*";
@@ -1285,7 +1285,7 @@ namespace DB
             #region se non trovato cerco con entrambi asterisco
             cmd.Parameters[parRegistro.ParameterName].Value = "*";
             cmd.Parameters[parSerie.ParameterName].Value = "*";
-            dt = BranotorSql.ExecuteReader(cmd);
+            dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 out_serie = "*";
@@ -1298,7 +1298,7 @@ namespace DB
             cmd.Parameters[parRegistro.ParameterName].Value = "*";
             cmd.Parameters[parSerie.ParameterName].Value = "*";
             cmd.Parameters[parTipologiaOggetto.ParameterName].Value = "";
-            dt = BranotorSql.ExecuteReader(cmd);
+            dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 out_serie = "*";
@@ -1360,7 +1360,7 @@ namespace DB
             parRegistro.SqlDbType = SqlDbType.VarChar;
             cmd.Parameters.Add(parRegistro);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null)
             {
                 foreach (DataRow dr in dt.Rows)
@@ -1425,7 +1425,7 @@ namespace DB
             parRegistro.SqlDbType = SqlDbType.VarChar;
             cmd.Parameters.Add(parRegistro);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
 
             return dt.AsEnumerable()
                 .Select(dr => new
@@ -1489,7 +1489,7 @@ namespace DB
             SqlCommand cmd = CreateSqlCommandParameter(ListaValoriPrincipaleControllati);
             cmd.CommandText = SQL;
 
-            DataTable dt = BranotorSql.ExecuteReaderBus(cmd, AziendaBusiness);
+            DataTable dt = TnetSql.ExecuteReaderBus(cmd, AziendaBusiness);
             if (dt != null && dt.Rows.Count == 1)
             {
                 return dt.Rows[0];
@@ -1516,7 +1516,7 @@ namespace DB
             SqlCommand cmd = CreateSqlCommandParameter(ListaValoriPrincipaleControllati);
             cmd.CommandText = SQL;
 
-            DataTable dt = BranotorSql.ExecuteReaderBus(cmd, AziendaBusiness);
+            DataTable dt = TnetSql.ExecuteReaderBus(cmd, AziendaBusiness);
             if (dt != null && dt.Rows.Count > 0)
             {
                 return dt.Rows[0][0].ToString();
@@ -1529,7 +1529,7 @@ namespace DB
         {
             SqlCommand cmd = new SqlCommand();
             String strTemp = string.Join(",", ListaValoriPrincipaleControllati.Select(x => "'" + QuotaLiterale(x.Key) + "'").ToArray());
-            DataTable dt = BranotorSql.ExecuteReader(
+            DataTable dt = TnetSql.ExecuteReader(
                  "SELECT column_name, data_type " +
                  "  FROM information_schema.COLUMNS " +
                  "  WHERE table_name LIKE 'BUS_SalvataggioDoc' " +
@@ -1606,7 +1606,7 @@ namespace DB
             parRegistro.SqlDbType = SqlDbType.VarChar;
             cmd.Parameters.Add(parRegistro);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 return dt.Rows[0]["TabellaGestionale"].ToString();
@@ -1622,7 +1622,7 @@ namespace DB
 
             string SQL = "SELECT * FROM BUS_SalvataggioDoc  where CodiceCategoria=" + idCategoria + "and ChiaveRecordCategoria=" + idDocumento;
 
-            return BranotorSql.ExecuteReader(SQL);
+            return TnetSql.ExecuteReader(SQL);
         }
         public static DB_InfoBus Get(int idDocumento, int idCategoria)
         {
@@ -1630,7 +1630,7 @@ namespace DB
 
             string SQL = "SELECT * FROM BUS_SalvataggioDoc  where CodiceCategoria=" + idCategoria + "and ChiaveRecordCategoria=" + idDocumento;
 
-            DataTable dt = BranotorSql.ExecuteReader(SQL);
+            DataTable dt = TnetSql.ExecuteReader(SQL);
             List<Campo> elencocampiBusiness = GetElencoCampiBUS_SalvataggioDoc();
             if (dt != null)
             {
@@ -1670,7 +1670,7 @@ namespace DB
 
             string SQL = "SELECT * FROM BUS_FascicoliAutomatici   where CodFascicolo=" + idFascicolo;
 
-            DataTable dt = BranotorSql.ExecuteReader(SQL);
+            DataTable dt = TnetSql.ExecuteReader(SQL);
             List<Campo> elencocampiBusiness = GetElencoCampiBUS_FascicoliAutomatici();
             if (dt != null)
             {
@@ -1718,7 +1718,7 @@ namespace DB
             errore = string.Empty;
             bool res = true;
 
-            BranotorSqlCommandCollection cmdCollection = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdCollection = new TnetSqlCommandCollection();
 
             try
             {
@@ -1751,7 +1751,7 @@ namespace DB
                 cmdCollection.AddCommand(cmd0);
 
 
-                BranotorSql.ExecuteTransaction(cmdCollection);
+                TnetSql.ExecuteTransaction(cmdCollection);
             }
             catch (Exception err)
             {
@@ -1769,7 +1769,7 @@ namespace DB
 
             List<Campo> elencocampiBusiness = GetElencoCampiBUS_SalvataggioDoc();
 
-            BranotorSqlCommandCollection cmdCollection = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdCollection = new TnetSqlCommandCollection();
 
             try
             {
@@ -1798,7 +1798,7 @@ namespace DB
                 cmdCollection.AddCommand(cmd0);
 
 
-                BranotorSql.ExecuteTransaction(cmdCollection);
+                TnetSql.ExecuteTransaction(cmdCollection);
             }
             catch (Exception err)
             {
@@ -1826,7 +1826,7 @@ namespace DB
                 }
                 #endregion controllo se l'elenco  dei valori passati è nella BUS_SalvataggioDoc
 
-                BranotorSqlCommandCollection cmdCollection = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection cmdCollection = new TnetSqlCommandCollection();
 
 
                 SqlCommand cmd0 = GetInsert(this.CodiceCategoria, this.ChiaveRecordCategoria, true,
@@ -1835,7 +1835,7 @@ namespace DB
 
                 cmdCollection.AddCommand(cmd0);
 
-                BranotorSql.ExecuteTransaction(cmdCollection);
+                TnetSql.ExecuteTransaction(cmdCollection);
 
                 return true;
 
@@ -1860,7 +1860,7 @@ namespace DB
             errore = string.Empty;
             bool res = true;
 
-            BranotorSqlCommandCollection cmdCollection = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdCollection = new TnetSqlCommandCollection();
 
             List<Campo> elencocampiBusiness = GetElencoCampiBUS_SalvataggioDoc();
 
@@ -1909,7 +1909,7 @@ namespace DB
                     }
                 }
 
-                BranotorSql.ExecuteTransaction(cmdCollection);
+                TnetSql.ExecuteTransaction(cmdCollection);
             }
             catch (Exception err)
             {
@@ -1926,7 +1926,7 @@ namespace DB
             errore = string.Empty;
             bool res = true;
 
-            BranotorSqlCommandCollection cmdCollection = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdCollection = new TnetSqlCommandCollection();
 
             List<Campo> elencocampiBusiness = GetElencoCampiBUS_FascicoliAutomatici();
 
@@ -1947,7 +1947,7 @@ namespace DB
                     }
                 }
 
-                BranotorSql.ExecuteTransaction(cmdCollection);
+                TnetSql.ExecuteTransaction(cmdCollection);
             }
             catch (Exception err)
             {
@@ -1964,7 +1964,7 @@ namespace DB
             errore = string.Empty;
             bool res = true;
 
-            BranotorSqlCommandCollection cmdCollection = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdCollection = new TnetSqlCommandCollection();
 
             List<Campo> elencocampiBusiness = GetElencoCampiBUS_FascicoliAutomatici();
 
@@ -2011,7 +2011,7 @@ namespace DB
                     }
                 }
 
-                BranotorSql.ExecuteTransaction(cmdCollection);
+                TnetSql.ExecuteTransaction(cmdCollection);
             }
             catch (Exception err)
             {
@@ -2330,7 +2330,7 @@ namespace DB
             cmd.CommandText = strSQLComandoFinale;
             try
             {
-                BranotorSql.ExecuteNonQuery(cmd);
+                TnetSql.ExecuteNonQuery(cmd);
                 return true;
             }
             catch (Exception err)
@@ -2378,7 +2378,7 @@ namespace DB
             parChiaveRecord.SqlDbType = SqlDbType.Int;
             cmdFilter.Parameters.Add(parChiaveRecord);
 
-            DataTable dtSearch = BranotorSql.ExecuteReader(cmdFilter);
+            DataTable dtSearch = TnetSql.ExecuteReader(cmdFilter);
 
 
 

@@ -2,9 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
-using TNSNTSPJ_Crypt;
 
-using Analisi;
 
 namespace DB
 {
@@ -298,7 +296,7 @@ namespace DB
         /// </summary>
         public static System.Data.DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM DIFF_LinkOggettiCategorie");
+            return TnetSql.ExecuteReader("SELECT * FROM DIFF_LinkOggettiCategorie");
         }
 
         /// <summary>
@@ -308,7 +306,7 @@ namespace DB
         /// per l'ordinamento dei dati ordinate come da sintassi ORDER BY</param>
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM DIFF_LinkOggettiCategorie ORDER BY " + NormalizzaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM DIFF_LinkOggettiCategorie ORDER BY " + NormalizzaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -317,7 +315,7 @@ namespace DB
         public static DIFF_LinkOggettiCategorie_Collection GetByDataReader(SqlCommand cmd)
         {
             DIFF_LinkOggettiCategorie_Collection ret = new DIFF_LinkOggettiCategorie_Collection();
-            using (var conn = new SqlConnection(BranotorSql.ConnectionString))
+            using (var conn = new SqlConnection(TnetSql.ConnectionString))
             {
                 SqlDataReader rd = null;
                 cmd.Connection = conn;
@@ -478,7 +476,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
         #endregion
 
@@ -511,7 +509,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
         #endregion
 
@@ -524,7 +522,7 @@ namespace DB
             try
             {
                 //eliminazione collegamenti campi oggetto - campi categoria
-                BranotorSqlCommandCollection coll_1 = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection coll_1 = new TnetSqlCommandCollection();
 
                 var DeleteDiff = new SqlCommand(
                      @" DELETE FROM DIFF_Link_CampiOggetto_CampiCategoria "
@@ -547,7 +545,7 @@ namespace DB
                 var toto = GetDeleteCommand();
                 coll_1.AddCommand(toto);
 
-                BranotorSql.ExecuteTransaction(coll_1);
+                TnetSql.ExecuteTransaction(coll_1);
 
                 return true;
             }

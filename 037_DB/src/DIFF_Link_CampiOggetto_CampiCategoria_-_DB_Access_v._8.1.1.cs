@@ -1,7 +1,7 @@
 using System;
 namespace DB
 {
-public class DIFF_Link_CampiOggetto_CampiCategoria : DB.EntityGeneric
+public class DIFF_Link_CampiOggetto_CampiCategoria : EntityGeneric
 {
 public struct Columns {
 public const string AziendaBusiness = "AziendaBusiness";
@@ -37,7 +37,7 @@ _NomeCampoBus="";
 public static DIFF_Link_CampiOggetto_CampiCategoria_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 {
 DIFF_Link_CampiOggetto_CampiCategoria_Collection collection = new DIFF_Link_CampiOggetto_CampiCategoria_Collection();
-System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 System.Data.SqlClient.SqlDataReader reader = null;
 cmd.Connection = conn;
 conn.Open();
@@ -135,12 +135,12 @@ return GetByDataReader(cmd);
 
 public static System.Data.DataTable GetAllDatatable()
 {
-return DB.BranotorSql.ExecuteReader("SELECT * FROM DIFF_Link_CampiOggetto_CampiCategoria");
+return TnetSql.ExecuteReader("SELECT * FROM DIFF_Link_CampiOggetto_CampiCategoria");
 }
 
 public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 {
-return DB.BranotorSql.ExecuteReader("SELECT * FROM DIFF_Link_CampiOggetto_CampiCategoria ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+return TnetSql.ExecuteReader("SELECT * FROM DIFF_Link_CampiOggetto_CampiCategoria ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 }
 
 public static DIFF_Link_CampiOggetto_CampiCategoria GetByPk(object par_AziendaBusiness, object par_CodOggetto, object par_TipologiaOggetto, object par_CodCategoria, object par_CodiceCampoBed, object par_Serie, object par_Registro)
@@ -263,7 +263,7 @@ return cmd;
 public int Insert()
 {
 System.Data.SqlClient.SqlCommand cmd = this.GetInsertCommand();
-return DB.BranotorSql.ExecuteNonQuery(cmd);
+return TnetSql.ExecuteNonQuery(cmd);
 }
 
 public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -278,7 +278,7 @@ return cmd;
 public int Update()
 {
 System.Data.SqlClient.SqlCommand cmd = this.GetUpdateCommand();
-return DB.BranotorSql.ExecuteNonQuery(cmd);
+return TnetSql.ExecuteNonQuery(cmd);
 }
 
 public static bool DuplicaAssociazioniOggettoAziende(string AziendaBusinessOrigine, string AziendaBusinessDestinazione, string codiceOggetto)
@@ -287,7 +287,7 @@ bool tutto_ok = true;
 
 try
 {
-DB.BranotorSqlCommandCollection _BranotorColl = new DB.BranotorSqlCommandCollection();
+TnetSqlCommandCollection _BranotorColl = new TnetSqlCommandCollection();
 System.Data.SqlClient.SqlCommand cmd1;
 
 cmd1 = new System.Data.SqlClient.SqlCommand("DELETE DIFF_Link_CampiOggetto_CampiCategoria  WHERE AziendaBusiness = @AziendaBusinessDestinazione AND CodOggetto = @CodOggetto");
@@ -312,7 +312,7 @@ cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
 _BranotorColl.AddCommand(cmd1);
 
-DB.BranotorSql.ExecuteTransaction(_BranotorColl);
+TnetSql.ExecuteTransaction(_BranotorColl);
 
 tutto_ok = true;
 }
@@ -330,7 +330,7 @@ bool tutto_ok = true;
 
 try
 {
-DB.BranotorSqlCommandCollection _BranotorColl = new DB.BranotorSqlCommandCollection();
+TnetSqlCommandCollection _BranotorColl = new TnetSqlCommandCollection();
 System.Data.SqlClient.SqlCommand cmd1;
 
 cmd1 = new System.Data.SqlClient.SqlCommand("DELETE FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessDestinazione");
@@ -351,7 +351,7 @@ cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDest
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
 _BranotorColl.AddCommand(cmd1);
 
-DB.BranotorSql.ExecuteTransaction(_BranotorColl);
+TnetSql.ExecuteTransaction(_BranotorColl);
 
 tutto_ok = true;
 }
@@ -416,7 +416,7 @@ return cmd;
 public int Delete()
 {
 System.Data.SqlClient.SqlCommand cmd = this.GetDeleteCommand();
-return DB.BranotorSql.ExecuteNonQuery(cmd);
+return TnetSql.ExecuteNonQuery(cmd);
 }
 
 public void Save()

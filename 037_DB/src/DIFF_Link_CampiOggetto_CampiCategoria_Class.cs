@@ -1,7 +1,6 @@
 using System;
 using System.Data;
 using System.Data.SqlClient;
-using TanFunzioniBase;
 
 namespace DB
 {
@@ -55,7 +54,7 @@ namespace DB
         public static DIFF_Link_CampiOggetto_CampiCategoria_Collection GetByDataReader(SqlCommand cmd)
         {
             DIFF_Link_CampiOggetto_CampiCategoria_Collection collection = new DIFF_Link_CampiOggetto_CampiCategoria_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader result = null;
             cmd.Connection = cn;
             cn.Open();

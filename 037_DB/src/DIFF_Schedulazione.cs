@@ -4,7 +4,6 @@ using System.Data.SqlClient;
 using Utility;
 using System.Globalization;
 using System.Text.RegularExpressions;
-using SolraDex.Data;
 
 namespace DB
 {

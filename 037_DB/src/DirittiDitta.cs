@@ -3,7 +3,6 @@ using System.Data;
 using System.Data.SqlClient;
 using Utility;
 
-using BusinessLogicLayer;
 
 namespace DB
 {
@@ -206,12 +205,12 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM DirittiDitta");
+			return TnetSql.ExecuteReader("SELECT * FROM DirittiDitta");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM DirittiDitta ORDER BY " + ClausolaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM DirittiDitta ORDER BY " + ClausolaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string ClausolaOrdinamento(string ColsOrder)
@@ -234,7 +233,7 @@ namespace DB
 		public static DirittiDitta_Collection GetByDataReader(SqlCommand cmd)
 		{
 			DirittiDitta_Collection coll = new DirittiDitta_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -345,7 +344,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		#endregion		
@@ -364,7 +363,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 
@@ -396,7 +395,7 @@ namespace DB
 		}
 		public int Delete()
 		{			
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		#endregion		

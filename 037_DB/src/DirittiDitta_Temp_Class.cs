@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
-using TanFunzioniBase;
 
 namespace DB
 {
@@ -216,12 +215,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM DirittiDitta_Temp");
+            return TnetSql.ExecuteReader("SELECT * FROM DirittiDitta_Temp");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM DirittiDitta_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM DirittiDitta_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -243,7 +242,7 @@ namespace DB
         public static DirittiDitta_Temp_Collection GetByDataReader(SqlCommand cmd)
         {
             DirittiDitta_Temp_Collection collection = new DirittiDitta_Temp_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader result = null;
             cmd.Connection = cn;
             cn.Open();
@@ -426,7 +425,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -441,7 +440,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -507,7 +506,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save()

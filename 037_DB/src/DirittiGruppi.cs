@@ -15,7 +15,7 @@ namespace DB
         {
             try {
 
-                DataTable res = BranotorSql.ExecuteReader(sql);
+                DataTable res = TnetSql.ExecuteReader(sql);
                 return res;
             }
             catch (Exception)
@@ -30,7 +30,7 @@ namespace DB
             try
             {
                 DataTable res = new DataTable();
-                using (SqlConnection myConn = new SqlConnection(BranotorSql.ConnectionString))
+                using (SqlConnection myConn = new SqlConnection(TnetSql.ConnectionString))
                 {
                     cmd.Connection = myConn;
                     using (SqlDataAdapter da = new SqlDataAdapter(cmd))
@@ -333,7 +333,7 @@ namespace DB
 		public static DataTable GetAllDatatable()
 		{
 
-			DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM DirittiGruppi");
+			DataTable dt = TnetSql.ExecuteReader("SELECT * FROM DirittiGruppi");
 			return dt;
 		}
 
@@ -344,7 +344,7 @@ namespace DB
 		/// <returns></returns>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM DirittiGruppi ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			DataTable dt = TnetSql.ExecuteReader("SELECT * FROM DirittiGruppi ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 			return dt;
 		}
 
@@ -356,7 +356,7 @@ namespace DB
 		public static DirittiGruppi_Collection GetByDataReader(SqlCommand cmd)
 		{
 			DirittiGruppi_Collection myCollection = new DirittiGruppi_Collection();
-			SqlConnection myConn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection myConn = new SqlConnection(TnetSql.ConnectionString);
 
 			SqlDataReader rd = null;
 
@@ -547,7 +547,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 
@@ -569,7 +569,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 
@@ -634,7 +634,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>

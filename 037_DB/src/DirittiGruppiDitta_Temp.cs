@@ -211,7 +211,7 @@ namespace DB {
     // Ritorna tutti i record di DirittiGruppiDitta_Temp in un datatable
     /// </summary>
     public static DataTable GetAllDatatable() {
-      return BranotorSql.ExecuteReader("SELECT * FROM DirittiGruppiDitta_Temp");
+      return TnetSql.ExecuteReader("SELECT * FROM DirittiGruppiDitta_Temp");
     }
     /// <summary>
     // Ritorna tutti i record di DirittiGruppiDitta_Temp in un datatable con ordinamento della query
@@ -220,7 +220,7 @@ namespace DB {
     /// Colonne di ordinamento
     /// </param>
     public static DataTable GetAllDatatable_Ord(string ColsOrder) {
-      return BranotorSql.ExecuteReader("SELECT * FROM DirittiGruppiDitta_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+      return TnetSql.ExecuteReader("SELECT * FROM DirittiGruppiDitta_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
     }
 
     /// <summary>
@@ -231,7 +231,7 @@ namespace DB {
     /// </param>
     public static DirittiGruppiDitta_Temp_Collection GetByDataReader(SqlCommand cmd) {
       DirittiGruppiDitta_Temp_Collection collection = new DirittiGruppiDitta_Temp_Collection();
-      SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+      SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
       SqlDataReader rd = null;
       cmd.Connection = cn;
       cn.Open();
@@ -354,7 +354,7 @@ namespace DB {
     /// Esegue l'inserimento dell'istanza corrente nel database
     /// </summary>
     public int Insert() {
-      return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+      return TnetSql.ExecuteNonQuery(GetInsertCommand());
     }
 
     /// <summary>
@@ -372,7 +372,7 @@ namespace DB {
     /// Esegue l'aggiornamento dell'istanza corrente nel database
     /// </summary>
     public int Update() {
-      return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+      return TnetSql.ExecuteNonQuery(GetUpdateCommand());
     }
 
     /// <summary>
@@ -412,7 +412,7 @@ namespace DB {
     /// Esegue la delete dell'istanza corrente nel database
     /// </summary>
     public int Delete() {
-      return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+      return TnetSql.ExecuteNonQuery(GetDeleteCommand());
     }
 
     /// <summary>

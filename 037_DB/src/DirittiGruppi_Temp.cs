@@ -237,7 +237,7 @@ namespace DB {
     // Ritorna tutti i record di DirittiGruppi_Temp in un datatable
     /// </summary>
     public static DataTable GetAllDatatable() {
-      return BranotorSql.ExecuteReader("SELECT * FROM DirittiGruppi_Temp");
+      return TnetSql.ExecuteReader("SELECT * FROM DirittiGruppi_Temp");
     }
     /// <summary>
     // Ritorna tutti i record di DirittiGruppi_Temp in un datatable con ordinamento della query
@@ -246,7 +246,7 @@ namespace DB {
     /// Colonne di ordinamento
     /// </param>
     public static DataTable GetAllDatatable_Ord(string ColsOrder) {
-      return BranotorSql.ExecuteReader("SELECT * FROM DirittiGruppi_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+      return TnetSql.ExecuteReader("SELECT * FROM DirittiGruppi_Temp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
     }
 
     /// <summary>
@@ -257,7 +257,7 @@ namespace DB {
     /// </param>
     public static DirittiGruppi_Temp_Collection GetByDataReader(SqlCommand cmd) {
       DirittiGruppi_Temp_Collection collection = new DirittiGruppi_Temp_Collection();
-      SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+      SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
       SqlDataReader rd = null;
       cmd.Connection = cn;
       cn.Open();
@@ -389,7 +389,7 @@ namespace DB {
     /// Esegue l'inserimento dell'istanza corrente nel database
     /// </summary>
     public int Insert() {
-      return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+      return TnetSql.ExecuteNonQuery(GetInsertCommand());
     }
 
     /// <summary>
@@ -407,7 +407,7 @@ namespace DB {
     /// Esegue l'aggiornamento dell'istanza corrente nel database
     /// </summary>
     public int Update() {
-      return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+      return TnetSql.ExecuteNonQuery(GetUpdateCommand());
     }
 
     /// <summary>
@@ -455,7 +455,7 @@ namespace DB {
     /// Esegue la delete dell'istanza corrente nel database
     /// </summary>
     public int Delete() {
-      return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+      return TnetSql.ExecuteNonQuery(GetDeleteCommand());
     }
 
     /// <summary>

@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 
-using BusinessLogicLayer;
 
 namespace DB
 {
@@ -40,7 +39,7 @@ namespace DB
         {
             try
             {
-                BranotorSqlCommandCollection cmdColl = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection cmdColl = new TnetSqlCommandCollection();
                 SqlCommand command = BUS_Ditte.GetDeleteCommand(this.Codice.ToString());
                 cmdColl.AddCommand(command);
                 SqlCommand command1 = DirittiDitta.GetDeleteCommand(this.Codice.ToString());
@@ -91,7 +90,7 @@ namespace DB
                 }
                 SqlCommand command10 = this.GetDeleteCommand();
                 cmdColl.AddCommand(command10);
-                BranotorSql.ExecuteTransaction(cmdColl);
+                TnetSql.ExecuteTransaction(cmdColl);
                 return true;
             }
             catch (Exception ex) { return false; }
@@ -138,7 +137,7 @@ namespace DB
                   cmd.Parameters.Add("@codditta", SqlDbType.VarChar).Value=
                       CodiceDittaBusiness;
                   System.Data.DataTable dtTabana = 
-                      BranotorSql.ExecuteReaderBus(cmd, idBdAzienda);
+                      TnetSql.ExecuteReaderBus(cmd, idBdAzienda);
                   if (dtTabana == null || dtTabana.Rows.Count == 0)
                   {
                       // se non ci sono dati, non faccio niente
@@ -245,7 +244,7 @@ namespace DB
         {
             try
             {
-                BranotorSqlCommandCollection cmdColl = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection cmdColl = new TnetSqlCommandCollection();
                 SqlCommand cmd = new SqlCommand();
                 SqlParameter param = new SqlParameter("@CodiceOrigine",
                     (object)codicedittaMaster);
@@ -275,7 +274,7 @@ namespace DB
                     ",[Scrittura]      ,[ConservazioneSost]            FROM[DirittiGruppiDitta]    Where  [CodiceDitta]= @CodiceOrigine";
                 cmdColl.AddCommand(cmd1);
                 
-                BranotorSql.ExecuteTransaction(cmdColl);
+                TnetSql.ExecuteTransaction(cmdColl);
                 return true;
             }catch(Exception ex)
             {
@@ -369,12 +368,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM Ditte");
+            return TnetSql.ExecuteReader("SELECT * FROM Ditte");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM Ditte ORDER BY " + ClausolaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM Ditte ORDER BY " + ClausolaOrdinamento(ColsOrder) + " ");
         }
 
         private static string ClausolaOrdinamento(string ColsOrder)
@@ -396,7 +395,7 @@ namespace DB
         public static Ditte_Collection GetByDataReader(SqlCommand cmd)
         {
             Ditte_Collection coll = new Ditte_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -482,7 +481,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         #endregion		
@@ -500,7 +499,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         #endregion		
@@ -520,7 +519,7 @@ namespace DB
         }
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         #endregion		

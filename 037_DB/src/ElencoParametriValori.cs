@@ -173,7 +173,7 @@ namespace DB
         {
             string strCmd = "SELECT * FROM ElencoParametriValori";
 
-            return BranotorSql.ExecuteReader(strCmd);
+            return TnetSql.ExecuteReader(strCmd);
         }//GetAllDatatable
 
 
@@ -184,7 +184,7 @@ namespace DB
         {
             string strCmd = "SELECT * FROM ElencoParametriValori ORDER BY " + VerificaOrdinamento(ColsOrder) + " ";
 
-            return BranotorSql.ExecuteReader(strCmd);
+            return TnetSql.ExecuteReader(strCmd);
         }//GetAllDatatable_Ord
 
         /// <summary>
@@ -232,7 +232,7 @@ namespace DB
         {
             ElencoParametriValori_Collection risultato = new ElencoParametriValori_Collection();
             
-            SqlConnection cnDataReader = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cnDataReader = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             
             cmd.Connection = cnDataReader;
@@ -375,7 +375,7 @@ namespace DB
         }
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand() 
@@ -388,7 +388,7 @@ namespace DB
         }
         public int Update() 
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
 
@@ -416,7 +416,7 @@ namespace DB
 
         public int Delete() 
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         public void Save() 
@@ -512,7 +512,7 @@ namespace DB
                 "isnull(max( IdParametriValori ),0) AS massimo" +
                 " FROM  ElencoParametriValori";
 
-            System.Data.DataTable dtApp = (DataTable)BranotorSql.ExecuteReader(query);
+            System.Data.DataTable dtApp = (DataTable)TnetSql.ExecuteReader(query);
             return Convert.ToInt32(dtApp.Rows[0].Field<int>(0).ToString());
 
         }

@@ -8,7 +8,7 @@ public ElencoParametri_Validation()
 }
 }
 
-public class ElencoParametri : DB.EntityGeneric
+public class ElencoParametri : EntityGeneric
 {
 public struct Columns {
 public const string IdParametro = "IdParametro";
@@ -70,18 +70,18 @@ return GetByDataReader(cmd);
 
 public static System.Data.DataTable GetAllDatatable()
 {
-return DB.BranotorSql.ExecuteReader("SELECT * FROM ElencoParametri");
+return TnetSql.ExecuteReader("SELECT * FROM ElencoParametri");
 }
 
 public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 {
-return DB.BranotorSql.ExecuteReader("SELECT * FROM ElencoParametri ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+return TnetSql.ExecuteReader("SELECT * FROM ElencoParametri ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 }
 
 public static ElencoParametri_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 {
 ElencoParametri_Collection collection = new ElencoParametri_Collection();
-System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 System.Data.SqlClient.SqlDataReader reader = null;
 cmd.Connection = conn;
 conn.Open();
@@ -166,7 +166,7 @@ return cmd;
 public int Insert()
 {
 System.Data.SqlClient.SqlCommand cmd = this.GetInsertCommand();
-return DB.BranotorSql.ExecuteNonQuery(cmd);
+return TnetSql.ExecuteNonQuery(cmd);
 }
 
 public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -181,7 +181,7 @@ return cmd;
 public int Update()
 {
 System.Data.SqlClient.SqlCommand cmd = this.GetUpdateCommand();
-return DB.BranotorSql.ExecuteNonQuery(cmd);
+return TnetSql.ExecuteNonQuery(cmd);
 }
 
 public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -201,7 +201,7 @@ return cmd;
 public int Delete()
 {
 System.Data.SqlClient.SqlCommand cmd = this.GetDeleteCommand();
-return DB.BranotorSql.ExecuteNonQuery(cmd);
+return TnetSql.ExecuteNonQuery(cmd);
 }
 
 public void Save()

@@ -48,7 +48,7 @@ namespace DB
             
                 SqlCommand cmd = new SqlCommand(str);
                 cmd.Parameters.AddWithValue("@login", login ?? "");
-                DataTable tabella = BranotorSql.ExecuteReader(cmd);
+                DataTable tabella = TnetSql.ExecuteReader(cmd);
                 if ((tabella != null) && (tabella.Rows.Count > 0))
                 {
                     string codGruppo = "";
@@ -208,7 +208,7 @@ namespace DB
 
                 SqlCommand cmd = new SqlCommand(str);
                 cmd.Parameters.AddWithValue("@login", login ?? "");
-                DataTable tabella = BranotorSql.ExecuteReader(cmd);
+                DataTable tabella = TnetSql.ExecuteReader(cmd);
                 if ((tabella != null) && (tabella.Rows.Count > 0))
                 {
                     int? nOrdinamento = -1;
@@ -330,7 +330,7 @@ namespace DB
                     " and  ([SCRITTURA]='S') " +
                     "  group by strutturaprospettive.Descrizione");
             cmd.Parameters.AddWithValue("@login", login ?? "");
-            DataTable tabella = BranotorSql.ExecuteReader(cmd);
+            DataTable tabella = TnetSql.ExecuteReader(cmd);
             if (tabella != null)
             {
                 foreach (DataRow riga in tabella.Rows)
@@ -347,7 +347,7 @@ namespace DB
                     " and  ([LETTURA]='S') " +
                     "  group by strutturaprospettive.Descrizione");
             cmd.Parameters.AddWithValue("@login", login ?? "");
-            tabella = BranotorSql.ExecuteReader(cmd);
+            tabella = TnetSql.ExecuteReader(cmd);
             if (tabella != null)
             {
                 foreach (DataRow riga in tabella.Rows)
@@ -398,7 +398,7 @@ namespace DB
                 }
                 strNomiParametri = strNomiParametri.Trim();
                 cmd.CommandText = "Select * from  ( select " + strNomiParametri + ") der where  " + EstraiWhereVisibilitaEstesa(login, iCodiceCategoria, true, ClsStrutture.enumPermessi.Scrittura);
-                DataTable tabellaResult = BranotorSql.ExecuteReader(cmd);
+                DataTable tabellaResult = TnetSql.ExecuteReader(cmd);
                 if (tabellaResult != null && tabellaResult.Rows.Count > 0)
                 {
                     return true;
@@ -436,7 +436,7 @@ namespace DB
 
                 }
 
-                lstResult = BranotorSql.ExecuteReader(sql).AsEnumerable()
+                lstResult = TnetSql.ExecuteReader(sql).AsEnumerable()
                             .Select(x => Convert.ToInt32(x[0]))
                             .ToList();
             }
@@ -519,7 +519,7 @@ namespace DB
         {
 
             table = new DataTable();
-            DataTable tb = BranotorSql.ExecuteReader(GetSql_SelectWhereTabellaInnerLotti(strPrefisso, strNomeTabella, icodLotto, CodCategoria));
+            DataTable tb = TnetSql.ExecuteReader(GetSql_SelectWhereTabellaInnerLotti(strPrefisso, strNomeTabella, icodLotto, CodCategoria));
             table = tb;
 
 
@@ -673,7 +673,7 @@ namespace DB
                         {
                             if (ValidaCorpoCategoria(lstStrutturaProspettiva, recordTestataProspettiva.Codice, out errore))
                             {
-                                BranotorSqlCommandCollection noQueryCollections = new BranotorSqlCommandCollection();
+                                TnetSqlCommandCollection noQueryCollections = new TnetSqlCommandCollection();
                                 SqlCommand insTestProsp = rec.GetInsertCommand();
                                 noQueryCollections.AddCommand(insTestProsp);
                                 SqlCommand insCorpProsp;
@@ -815,7 +815,7 @@ namespace DB
                                         }
 
                                     }
-                                    BranotorSql.ExecuteTransaction(noQueryCollections);
+                                    TnetSql.ExecuteTransaction(noQueryCollections);
                                     ret = true;
                                 }
 

@@ -104,7 +104,7 @@ namespace DB {
                             string sRes = ValidaCampiTabella(lstCampiTabella, recordTestataTabella.Codice);
                             if (sRes == "OK.") {
                                 try {
-                                    var scc = new BranotorSqlCommandCollection();
+                                    var scc = new TnetSqlCommandCollection();
                                     var cmdInsertTabellaBase = tabBase.GetInsertCommand();
                                     scc.AddCommand(cmdInsertTabellaBase);
                                     for (int i = 0; i < lstCampiTabella.Count; i++) {
@@ -187,7 +187,7 @@ namespace DB {
                                         }
                                     }
                                     //fine diritti
-                                    BranotorSql.ExecuteTransaction(scc);
+                                    TnetSql.ExecuteTransaction(scc);
                                     ok = true;
                                 }
                                 catch (Exception ex) {
@@ -345,7 +345,7 @@ namespace DB {
         /// <param name="strNomeColonna"></param>
         /// <returns></returns>
         private static string GetNomeConstraintDefault(string strNomeTabella, string strNomeColonna) {
-            return BranotorSql.ExecuteReader("select c.name from sys.all_columns a  inner join sys.tables b on a.object_id = b.object_id inner join sys.default_constraints c  on a.default_object_id = c.object_id where b.name= '" + (strNomeTabella ?? string.Empty).Replace("'", "''") + "' and a.name = '" + (strNomeColonna ?? string.Empty).Replace("'", "''") + "'").Rows[0].Field<string>(0).ToString();
+            return TnetSql.ExecuteReader("select c.name from sys.all_columns a  inner join sys.tables b on a.object_id = b.object_id inner join sys.default_constraints c  on a.default_object_id = c.object_id where b.name= '" + (strNomeTabella ?? string.Empty).Replace("'", "''") + "' and a.name = '" + (strNomeColonna ?? string.Empty).Replace("'", "''") + "'").Rows[0].Field<string>(0).ToString();
         }
 
         /// <summary>
@@ -353,21 +353,21 @@ namespace DB {
         /// </summary>
         /// <returns></returns>
         private static int GetProgressivoTestataStruttura() {
-            return Convert.ToInt32(BranotorSql.ExecuteReader("SELECT MAX(Codice) AS massimo FROM  [TestataProspettiva]").Rows[0].Field<int>(0).ToString()) + 1;
+            return Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(Codice) AS massimo FROM  [TestataProspettiva]").Rows[0].Field<int>(0).ToString()) + 1;
         }
         /// <summary>
         /// SELECT Massimo da tabella StrutturaProspettive per nuova chiave CodScheda
         /// </summary>
         /// <returns></returns>
         private static int GetProgressivoStrutturaProspettiva() {
-            return Convert.ToInt32(BranotorSql.ExecuteReader("SELECT MAX(CodScheda) AS massimo FROM  [StrutturaProspettive]").Rows[0].Field<int>(0).ToString()) + 1;
+            return Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(CodScheda) AS massimo FROM  [StrutturaProspettive]").Rows[0].Field<int>(0).ToString()) + 1;
         }
         /// <summary>
         /// SELECT Massimo da tabella StrutturaProspettive per nuovo NumCampo della scheda
         /// </summary>
         /// <returns></returns>
         private static int GetProgressivoStrutturaProspettiva(int Codice) {
-            var dt = BranotorSql.ExecuteReader("SELECT MAX(NumCampo) AS massimo FROM  [StrutturaProspettive] where CodScheda = " + Codice);
+            var dt = TnetSql.ExecuteReader("SELECT MAX(NumCampo) AS massimo FROM  [StrutturaProspettive] where CodScheda = " + Codice);
             try {
                 return Convert.ToInt32(dt.Rows[0].Field<int>(0).ToString()) + 1;
             }
@@ -384,7 +384,7 @@ namespace DB {
         public static int GetProgressivoTabellaBase(int codCampo, int codTabella) {
             var recordTestataTabella = Tabelle.GetByPk(codTabella);
             var recordCampoTabella = CampiTabella.GetByPk(codTabella, codCampo);
-            var dt = BranotorSql.ExecuteReader("SELECT MAX([" + QuotaNome(recordCampoTabella.Nome) + "]) AS massimo FROM  [" + ClsStrutture.Prefisso.TabBase + QuotaNome(recordTestataTabella.Descrizione) + "]");
+            var dt = TnetSql.ExecuteReader("SELECT MAX([" + QuotaNome(recordCampoTabella.Nome) + "]) AS massimo FROM  [" + ClsStrutture.Prefisso.TabBase + QuotaNome(recordTestataTabella.Descrizione) + "]");
             if (dt.Rows.Count > 0) {
                 try {
                     return Convert.ToInt32(dt.Rows[0].Field<int>(0).ToString()) + 1;
@@ -402,7 +402,7 @@ namespace DB {
         /// <param name="nomeTabella"></param>
         /// <returns></returns>
         public static int GetProgressivoTabellaBase(string nomeCampo, string nomeTabella) {
-            var dt = BranotorSql.ExecuteReader("SELECT MAX([" + (nomeCampo ?? string.Empty).Replace("]", "]]") + "]) AS massimo FROM  [" + ClsStrutture.Prefisso.TabBase + (nomeTabella ?? string.Empty).Replace("]", "]]") + "]");
+            var dt = TnetSql.ExecuteReader("SELECT MAX([" + (nomeCampo ?? string.Empty).Replace("]", "]]") + "]) AS massimo FROM  [" + ClsStrutture.Prefisso.TabBase + (nomeTabella ?? string.Empty).Replace("]", "]]") + "]");
             try {
                 if (dt.Rows.Count > 0) {
                     if (dt.Rows[0].ItemArray[0].ToString().Equals(string.Empty)) {
@@ -425,7 +425,7 @@ namespace DB {
         /// <param name="nomeTabella"></param>
         /// <returns></returns>
         private static int GetProgressivoCategoria(string nomeCampo, string nomeTabella) {
-            var dt = BranotorSql.ExecuteReader("SELECT MAX(" + nomeCampo + ") AS massimo FROM  [" + ClsStrutture.Prefisso.PCategorie + QuotaNome(nomeTabella) + "]");
+            var dt = TnetSql.ExecuteReader("SELECT MAX(" + nomeCampo + ") AS massimo FROM  [" + ClsStrutture.Prefisso.PCategorie + QuotaNome(nomeTabella) + "]");
             try {
                 return Convert.ToInt32(dt.Rows[0].Field<int>(0).ToString()) + 1;
             }
@@ -456,7 +456,7 @@ namespace DB {
                         var codiceDittaSql = (codiceDitta ?? string.Empty).Replace("'", "''");
                         var cmdDeleteDocInseritiDelfascicolo =
                             new SqlCommand("DELETE FROM Fascicoli_Corpo  WHERE CodProspettiva=" + recordTestataProspettiva.Codice + " AND CodiceDitta='" + codiceDittaSql + "'");
-                        var scc = new BranotorSqlCommandCollection();
+                        var scc = new TnetSqlCommandCollection();
                         scc.AddCommand(cmdDeleteDocInseritiDelfascicolo);
                         var associazioniTestaCorpoTestaB = Barcode_MappaturaTesta.GetByCategoria(recordTestataProspettiva.Codice);
                         if (associazioniTestaCorpoTestaB != null) {
@@ -521,7 +521,7 @@ namespace DB {
                                 scc.AddCommand(cmdDrop);
                             }
                         }
-                        BranotorSql.ExecuteTransaction(scc);
+                        TnetSql.ExecuteTransaction(scc);
                     }
                     else {
                         errore = "Errore Categoria: Codice TestataProspettiva nullo.";
@@ -557,14 +557,14 @@ namespace DB {
         /// <returns></returns>
         public static bool EliminaDiritti(ClsStrutture.enumOggettiPerDiritti tipo, int codice) {
             try {
-                BranotorSql.ExecuteTransaction(GetCmdEliminaDiritti(tipo, codice));
+                TnetSql.ExecuteTransaction(GetCmdEliminaDiritti(tipo, codice));
                 return true;
             }
             catch {
                 return false;
             }
         }
-        public static BranotorSqlCommandCollection GetCmdEliminaDiritti(ClsStrutture.enumOggettiPerDiritti tipo, int codice) {
+        public static TnetSqlCommandCollection GetCmdEliminaDiritti(ClsStrutture.enumOggettiPerDiritti tipo, int codice) {
             var strTipo = string.Empty;
             if (tipo == ClsStrutture.enumOggettiPerDiritti.TabellaBase) {
                 strTipo = "T";
@@ -575,7 +575,7 @@ namespace DB {
             else if (tipo == ClsStrutture.enumOggettiPerDiritti.Cartella) {
                 strTipo = "F";
             }
-            var scc = new BranotorSqlCommandCollection();
+            var scc = new TnetSqlCommandCollection();
             var strDitta = "DELETE FROM DirittiGruppi WHERE Tipo='" + strTipo + "' AND Codice=" + codice;
             var strDitta1 = "DELETE FROM DirittiDitta WHERE Tipo='" + strTipo + "' AND Codice=" + codice;
             var cmd = new SqlCommand(strDitta);
@@ -587,7 +587,7 @@ namespace DB {
         public static bool AzzeraCategoriaPerArchiviazioneBarcodeGenerici(int CodCategoria) {
             try {
                 try {
-                    BranotorSql.ExecuteTransaction(GetCmdAzzeraCategoriaPerArchiviazioneBarcodeGenerici(CodCategoria));
+                    TnetSql.ExecuteTransaction(GetCmdAzzeraCategoriaPerArchiviazioneBarcodeGenerici(CodCategoria));
                     return true;
                 }
                 catch {
@@ -603,7 +603,7 @@ namespace DB {
         }
         public static bool CancellaRecordCategoriaAssociatiALotti(string codiceCategoria) {
             try {
-                BranotorSql.ExecuteTransaction(GetCmdCancellaRecordCategoriaAssociatiALotti(codiceCategoria));
+                TnetSql.ExecuteTransaction(GetCmdCancellaRecordCategoriaAssociatiALotti(codiceCategoria));
                 return true;
             }
             catch {
@@ -618,15 +618,15 @@ namespace DB {
         }
         public static bool EliminaAssociazioneCategoriaLotto(int iCodCategoria) {
             try {
-                BranotorSql.ExecuteTransaction(GetCmdEliminaAssociazioneCategoriaLotto(iCodCategoria));
+                TnetSql.ExecuteTransaction(GetCmdEliminaAssociazioneCategoriaLotto(iCodCategoria));
                 return true;
             }
             catch {
                 return false;
             }
         }
-        private static BranotorSqlCommandCollection GetCmdEliminaAssociazioneCategoriaLotto(int iCodCategoria) {
-            var scc = new BranotorSqlCommandCollection();
+        private static TnetSqlCommandCollection GetCmdEliminaAssociazioneCategoriaLotto(int iCodCategoria) {
+            var scc = new TnetSqlCommandCollection();
             var strDitta = "DELETE FROM AS_CampiCategorie  WHERE CodCategoria=" + iCodCategoria;
             var strDitta1 = "DELETE FROM AS_Categorie  WHERE CodCategoria=" + iCodCategoria;
             var cmd = new SqlCommand(strDitta);
@@ -638,7 +638,7 @@ namespace DB {
         #endregion
         public static int GetNumeroRecordTabellaDinamica(ClsStrutture.Prefisso p, string nomeTabella) {
             try {
-                return Convert.ToInt32(BranotorSql.ExecuteReader("SELECT COUNT(*) AS NumeroRecord FROM  [" + p + (nomeTabella ?? string.Empty).Replace("]", "]]") + "]").Rows[0].Field<int>(0).ToString());
+                return Convert.ToInt32(TnetSql.ExecuteReader("SELECT COUNT(*) AS NumeroRecord FROM  [" + p + (nomeTabella ?? string.Empty).Replace("]", "]]") + "]").Rows[0].Field<int>(0).ToString());
             }
             catch {
                 return 0;
@@ -646,7 +646,7 @@ namespace DB {
         }
         private static string GetCategorieAssociateAllaTabellaBase(int? codiceTabellaBase) {
             string strReturn = string.Empty;
-            DataTable dtCategorie = BranotorSql.ExecuteReader(" SELECT Codice, Descrizione" +
+            DataTable dtCategorie = TnetSql.ExecuteReader(" SELECT Codice, Descrizione" +
                                                           " FROM  [TestataProspettiva] " +
                                                           " WHERE (Codice IN ( SELECT DISTINCT CodScheda " +
                                                                             " FROM StrutturaProspettive " +
@@ -660,7 +660,7 @@ namespace DB {
         }
         public static string GetCategorieAssociateAlCampoTabellaBase(int? codiceCampo, int? codiceTabella) {
             string strReturn = string.Empty;
-            DataTable dtCategorie = BranotorSql.ExecuteReader(" SELECT Codice, Descrizione" +
+            DataTable dtCategorie = TnetSql.ExecuteReader(" SELECT Codice, Descrizione" +
                                                           " FROM  [TestataProspettiva] " +
                                                           " WHERE (Codice IN ( SELECT DISTINCT CodScheda " +
                                                                             " FROM StrutturaProspettive " +
@@ -675,7 +675,7 @@ namespace DB {
         }
 
         public static DataTable GetCampiCategorieAssociateAlCampoKeyTabellaBase(int codiceCategoria, int codiceTabella) {
-            return BranotorSql.ExecuteReader("select * from StrutturaProspettive where codScheda= " + codiceCategoria + " and codTabella= " + codiceTabella + " and chiaveprimaria='S'");
+            return TnetSql.ExecuteReader("select * from StrutturaProspettive where codScheda= " + codiceCategoria + " and codTabella= " + codiceTabella + " and chiaveprimaria='S'");
         }
     }
 }

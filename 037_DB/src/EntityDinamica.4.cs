@@ -22,7 +22,7 @@ namespace DB
             {
               if (EntityDinamica.GetCategorieAssociateAllaTabellaBase(recordTabella.Codice) == string.Empty)
               {
-                var branotorSqlCommandCollection = new BranotorSqlCommandCollection();
+                var branotorSqlCommandCollection = new TnetSqlCommandCollection();
 
                 SqlCommand sqlCommand = BUS_LinkCampiTabBaseCampiGestionale.GetDeleteCommand(recordTabella.Codice.Value);
                 branotorSqlCommandCollection.AddCommand(sqlCommand);
@@ -52,7 +52,7 @@ namespace DB
                 sqlCommand = recordTabella.GetDeleteCommand();
                 branotorSqlCommandCollection.AddCommand(sqlCommand);
 
-                BranotorSql.ExecuteTransaction(branotorSqlCommandCollection);
+                TnetSql.ExecuteTransaction(branotorSqlCommandCollection);
               }
               else
               {
@@ -93,7 +93,7 @@ namespace DB
 
     private static int DropColonnaTabDinamica(int? CodiceTabella, int? CodiceCampo, ClsStrutture.Prefisso prefisso)
     {
-      return BranotorSql.ExecuteNonQuery(GetDropColonnaCommand(CodiceTabella, CodiceCampo, prefisso));
+      return TnetSql.ExecuteNonQuery(GetDropColonnaCommand(CodiceTabella, CodiceCampo, prefisso));
         
     }
 
@@ -119,11 +119,23 @@ namespace DB
       return sqlCommand;
     }
 
+    private static SqlCommand GetDropColonnaCommand(int? CodiceTabella, int? CodiceCampo, ClsStrutture.Prefisso prefisso)
+    {
+      SqlCommand sqlCommand = new SqlCommand();
+      var recordTabellaDinamica = Tabelle.GetByPk(CodiceTabella);
+      var recordCampo = CampiTabella.GetByPk(CodiceTabella, CodiceCampo);
+      if (recordTabellaDinamica != null && recordCampo != null)
+      {
+        sqlCommand.CommandText = " ALTER TABLE [" + QuotaNome(prefisso + recordTabellaDinamica.Descrizione) + "] DROP COLUMN [" + QuotaNome(recordCampo.Nome) + "]";
+      }
+      return sqlCommand;
+    }
+
     public static bool ModificaTabellaBase(Tabelle recordTabella, List<CampiTabella> lstCampiTabella, List<DirittiGruppi> lstDirittiGruppi, List<DirittiDitta> lstDirittiDitta, out string errore)
     {
       errore = string.Empty;
       bool bRes = true;
-      var branotorSqlCommandCollection = new BranotorSqlCommandCollection();
+      var branotorSqlCommandCollection = new TnetSqlCommandCollection();
 
       try
       {
@@ -297,7 +309,7 @@ namespace DB
         var sqlCommand6 = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione, ChiavePrimaria, out errore));
         branotorSqlCommandCollection.AddCommand(sqlCommand6);
 
-        BranotorSql.ExecuteTransaction(branotorSqlCommandCollection);
+        TnetSql.ExecuteTransaction(branotorSqlCommandCollection);
       }
       catch (Exception ex)
       {
@@ -319,11 +331,6 @@ namespace DB
     private static string CancellaChiavePrimaria(string nomeTabella)
     {
       return "ALTER TABLE [dbo].[" + QuotaNome(nomeTabella) + "] DROP CONSTRAINT [PK_" + QuotaNome(nomeTabella) + "]";
-    }
-
-    private static string QuotaNome(string nome)
-    {
-      return nome == null ? nome : nome.Replace("]", "]]");
     }
 
     private static string CostruisciDefault(CampiTabella item)

@@ -4,8 +4,6 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Linq;
 using Utility;
-using BNHHNTSP;
-using VELTADEX_Crypt;
 namespace DB
 {
     public static partial class EntityDinamica
@@ -21,7 +19,7 @@ namespace DB
         {
             errore = string.Empty;
             bool esito = true;
-            BranotorSqlCommandCollection tcmNew = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection tcmNew = new TnetSqlCommandCollection();
 
             try
             {
@@ -517,7 +515,7 @@ namespace DB
                 if (recordTestataProspettiva.Codice != 0)
                 {
                     DirittiGruppi_Collection dirGr = DirittiGruppi.GetByTipoCodice("C", recordTestataProspettiva.Codice);
-                    BranotorSqlCommandCollection tcmInner = new BranotorSqlCommandCollection();
+                    TnetSqlCommandCollection tcmInner = new TnetSqlCommandCollection();
                     if (dirGr != null)
                     {
 
@@ -710,7 +708,7 @@ namespace DB
                     }
                 }
                 #endregion
-                BranotorSql.ExecuteTransaction(tcmNew);
+                TnetSql.ExecuteTransaction(tcmNew);
 
 
 
@@ -787,7 +785,7 @@ namespace DB
                                                  statoDocumento, bcount, bMULTIFILE_SELEZIONATI_SEMPRE_VISIBILI);
             try
             {
-                DataTable dt = BranotorSql.ExecuteReader(query);
+                DataTable dt = TnetSql.ExecuteReader(query);
                 table = dt;
             }
             catch

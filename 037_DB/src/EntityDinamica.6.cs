@@ -4,7 +4,6 @@ using System.Linq;
 using System.Data.SqlClient;
 using Utility;
 using System.Data;
-using VELTADEX_Crypt;
 
 namespace DB
 {

@@ -154,7 +154,7 @@ namespace DB
         /// <returns>Numero di record inseriti</returns>
         public static int InsertTabDinamicaTabelleBase(Int32 iCodice, List<ClsValoriCorpoTabellaBase> lstValori, Boolean bTestEsistenza)
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommandTabellaBase(iCodice, lstValori, bTestEsistenza));
+            return TnetSql.ExecuteNonQuery(GetInsertCommandTabellaBase(iCodice, lstValori, bTestEsistenza));
         }
         #endregion
 
@@ -188,7 +188,7 @@ namespace DB
             sqlCmd.Parameters.Add("@CodiceCategoria", SqlDbType.Int).Value = idCategoria;
             sqlCmd.Parameters.Add("@idCampo", SqlDbType.Int).Value = idDocumento;
             sqlCmd.CommandType = CommandType.StoredProcedure;
-            DataTable dt=BranotorSql.ExecuteReader(sqlCmd);
+            DataTable dt=TnetSql.ExecuteReader(sqlCmd);
             if (dt!=null && dt.Rows.Count>0)
             {
                 return  dt.Rows[0][0].ToString();
@@ -241,7 +241,7 @@ namespace DB
             SqlParameter param2 = new SqlParameter("@codditta", codditta); param2.SqlDbType = SqlDbType.NVarChar;
             sqlCmd.Parameters.Add(param2);
             sqlCmd.CommandText = strQuery;
-            DataTable dttmp = BranotorSql.ExecuteReader(sqlCmd);
+            DataTable dttmp = TnetSql.ExecuteReader(sqlCmd);
             if (dttmp == null || dttmp.Rows.Count == 0)
             {
                 if(!numeroProtocolloChek.HasValue)
@@ -259,7 +259,7 @@ namespace DB
             SqlParameter param2x = new SqlParameter("@serie", prot.Serie); param2x.SqlDbType = SqlDbType.NVarChar;
             sqlCmd2.Parameters.Add(param2x);
             sqlCmd2.CommandText = strQuery2;
-            DataTable dt2 = BranotorSql.ExecuteReader(sqlCmd2);
+            DataTable dt2 = TnetSql.ExecuteReader(sqlCmd2);
             foreach (DataRow dr in dt2.Rows)
             {
                 Int32 id = Convert.ToInt32(dr["Codice"].ToString());
@@ -302,7 +302,7 @@ namespace DB
                     sqlCmd3.Parameters.Add(param1_3tris);
                 }
                 sqlCmd3.CommandText = strQuery3;
-                DataTable dt3 = BranotorSql.ExecuteReader(sqlCmd3);
+                DataTable dt3 = TnetSql.ExecuteReader(sqlCmd3);
                 if (dt3 != null && dt3.Rows.Count > 0)
                 {
                     TrovatoDuplicato = true;
@@ -318,7 +318,7 @@ namespace DB
 
         public static void AssegnaProtocolloProtocollo(Int32 par_ProtocoloID, Int32 numeroProtocollo, String tipoProtocollo, String serieProtocollo, String codDitta, String _login)
         {
-            BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
             SqlCommand sqlCmd3 = new SqlCommand();
             String strQuery = " update Protocollo set" +
             " [NumeroProtocollo]=@NumeroProtocollo " +
@@ -336,9 +336,9 @@ namespace DB
 
             coll.AddCommand(sqlCmd3);
 
-            BranotorSql.ExecuteTransaction(coll);
+            TnetSql.ExecuteTransaction(coll);
             String errore = "";
-            LOG_ATTIVITA_BUSINESSFILE.LogAttivita(codDitta, _login, LOG_TIPO_OPERAZIONE.MODIFICA_PROTOCOLLO_DOCUMENTO, "OPERAZIONE EFFETTUTA",BranotorSql.GetSqlQuery(sqlCmd3), "UpdateProtocollo", ref errore);
+            LOG_ATTIVITA_BUSINESSFILE.LogAttivita(codDitta, _login, LOG_TIPO_OPERAZIONE.MODIFICA_PROTOCOLLO_DOCUMENTO, "OPERAZIONE EFFETTUTA",TnetSql.GetSqlQuery(sqlCmd3), "UpdateProtocollo", ref errore);
 
 
         
@@ -348,7 +348,7 @@ namespace DB
         {
 
             
-            BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
             Utility.ClsStrutture.Prefisso prefisso = Utility.ClsStrutture.Prefisso.scat;
             TestataProspettiva testata = TestataProspettiva.GetByPk(iCodiceCategoria);
             SqlCommand sqlCmd = new SqlCommand();
@@ -393,9 +393,9 @@ namespace DB
 
             coll.AddCommand(sqlCmd3);
 
-            BranotorSql.ExecuteTransaction(coll);
+            TnetSql.ExecuteTransaction(coll);
             String errore = "";
-            LOG_ATTIVITA_BUSINESSFILE.LogAttivita(codDitta, _login, LOG_TIPO_OPERAZIONE.MODIFICA_PROTOCOLLO_DOCUMENTO, "OPERAZIONE EFFETTUTA",BranotorSql.GetSqlQuery(sqlCmd3), "UpdateProtocollo", ref errore);
+            LOG_ATTIVITA_BUSINESSFILE.LogAttivita(codDitta, _login, LOG_TIPO_OPERAZIONE.MODIFICA_PROTOCOLLO_DOCUMENTO, "OPERAZIONE EFFETTUTA",TnetSql.GetSqlQuery(sqlCmd3), "UpdateProtocollo", ref errore);
 
 
         
@@ -410,7 +410,7 @@ namespace DB
 
 
 
-            BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
             SqlCommand sqlCmd = GetInsertCommandCategorie(iProgressivo, iCodice, lstValori);
             coll.AddCommand(sqlCmd);
             Boolean bAttivaGeneraProgressivo = true;
@@ -471,7 +471,7 @@ namespace DB
 
             try
             {
-                BranotorSql.ExecuteTransaction(coll);
+                TnetSql.ExecuteTransaction(coll);
                 if (par_ProtocoloID > 0 & bAttivaGeneraProgressivo)
                 {
                     Boolean TrovatoDuplicato = false;
@@ -508,7 +508,7 @@ namespace DB
                         SqlParameter paramIdCampo = new SqlParameter("@idCampo", (object)strIdCampo ?? DBNull.Value);
                         paramIdCampo.SqlDbType = SqlDbType.Int;
                         sqlCmdDelete.Parameters.Add(paramIdCampo);
-                        BranotorSql.ExecuteNonQuery(sqlCmdDelete);
+                        TnetSql.ExecuteNonQuery(sqlCmdDelete);
                         return false;
                     }
                 }
@@ -669,7 +669,7 @@ namespace DB
         {
             if (prefisso == Utility.ClsStrutture.Prefisso.scat)
             {
-                return Convert.ToInt32(BranotorSql.ExecuteReader("SELECT MAX(IdCampo) AS massimo FROM  [" + prefisso.ToString() + strNomeTabella + "]").Rows[0].Field<Int32>(0).ToString()) + 1;
+                return Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(IdCampo) AS massimo FROM  [" + prefisso.ToString() + strNomeTabella + "]").Rows[0].Field<Int32>(0).ToString()) + 1;
             }
             return -1;
         }
@@ -686,7 +686,7 @@ namespace DB
         /// <returns></returns>
         public static int UpdateTabDinamica(Int32 iCodice, List<ClsValoriCorpoCategoria> lstValori, List<Utility.ClsFiltroGenerico> lstFiltri)
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommandCategoria(iCodice, lstValori, lstFiltri));
+            return TnetSql.ExecuteNonQuery(GetUpdateCommandCategoria(iCodice, lstValori, lstFiltri));
         }
 
         /// <summary>
@@ -698,7 +698,7 @@ namespace DB
         /// <returns></returns>
         public static int UpdateTabDinamica(Int32 iCodice, List<ClsValoriCorpoTabellaBase> lstValori, List<Utility.ClsFiltroGenerico> lstFiltri)
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommandTabellaBase(iCodice, lstValori, lstFiltri));
+            return TnetSql.ExecuteNonQuery(GetUpdateCommandTabellaBase(iCodice, lstValori, lstFiltri));
         }
 
         private static SqlCommand GetUpdateCommandTabellaBase(Int32 iCodice, List<ClsValoriCorpoTabellaBase> lstValori, List<Utility.ClsFiltroGenerico> lstFiltri)

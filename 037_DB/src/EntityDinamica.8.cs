@@ -107,23 +107,23 @@ namespace DB
 
         public static int DeleteTabDinamicaTabBase(int iCodice, List<ClsFiltroGenerico> lstFiltri)
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommandTabelleBase(iCodice, lstFiltri));
+            return TnetSql.ExecuteNonQuery(GetDeleteCommandTabelleBase(iCodice, lstFiltri));
         }
 
         public static int DeleteTabDinamicaCategorie(int iCodice, List<ClsFiltroGenerico> lstFiltri)
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommandCategorie(iCodice, lstFiltri));
+            return TnetSql.ExecuteNonQuery(GetDeleteCommandCategorie(iCodice, lstFiltri));
         }
         public static int DeleteTabDinamica(long instid, string nomeTabella)
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand(instid, nomeTabella));
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand(instid, nomeTabella));
         }
         public static bool IsTabellaEsistente(string strNomeTabella)
         {
             try
             {
                 strNomeTabella = strNomeTabella.Trim();
-                int a = Convert.ToInt32(BranotorSql.ExecuteReader("SELECT COUNT(*) FROM [" + EscapeIdentificatoreSql(strNomeTabella) + "]").Rows[0].Field<int>(0).ToString());
+                int a = Convert.ToInt32(TnetSql.ExecuteReader("SELECT COUNT(*) FROM [" + EscapeIdentificatoreSql(strNomeTabella) + "]").Rows[0].Field<int>(0).ToString());
                 return true;
             }
             catch (Exception Ex)
@@ -137,7 +137,7 @@ namespace DB
             cm.Parameters.Add(new SqlParameter("@Descrizione", nomeTabella ?? string.Empty));
             try
             {
-                DataTable Tabella = BranotorSql.ExecuteReader(cm);
+                DataTable Tabella = TnetSql.ExecuteReader(cm);
                 if (Tabella.Rows.Count > 0)
                 {
                     return Convert.ToInt64(Tabella.Rows[0].Field<int>(0).ToString());
@@ -155,7 +155,7 @@ namespace DB
         }
         static private int GetPermessoIndirettoTabBase(string sql)
         {
-            DataTable Tabella = BranotorSql.ExecuteReader(sql);
+            DataTable Tabella = TnetSql.ExecuteReader(sql);
             int a;
             try
             {
@@ -223,7 +223,7 @@ namespace DB
             }
             cm.CommandText = sql;
 
-            DataTable Tabella = BranotorSql.ExecuteReader(cm);
+            DataTable Tabella = TnetSql.ExecuteReader(cm);
             int a;
             try
             {
@@ -249,7 +249,7 @@ namespace DB
             {
                 SqlCommand cm = new SqlCommand("SELECT [PathFile],FirmaDigitale FROM [" + EscapeIdentificatoreSql("P_" + descrizioneCat) + "] WHERE [PathFile]<>'' AND CodiceDitta=@CodiceDitta");
                 cm.Parameters.Add(new SqlParameter("@CodiceDitta", codiceDitta ?? string.Empty));
-                return BranotorSql.ExecuteReader(cm);
+                return TnetSql.ExecuteReader(cm);
             }
 
             return null;
@@ -260,7 +260,7 @@ namespace DB
             cartellaScollegati = string.Empty;
             SqlCommand cm = new SqlCommand("SELECT CartellaScollegati FROM Utenti WHERE Login=@Login");
             cm.Parameters.Add(new SqlParameter("@Login", login ?? string.Empty));
-            DataTable dtLetto = BranotorSql.ExecuteReader(cm);
+            DataTable dtLetto = TnetSql.ExecuteReader(cm);
             if (dtLetto.Rows.Count > 0)
             {
                 foreach (DataRow rw in dtLetto.Rows)
@@ -285,7 +285,7 @@ namespace DB
 
             try
             {
-                return BranotorSql.ExecuteReader(cm);
+                return TnetSql.ExecuteReader(cm);
             }
             catch (Exception)
             {
@@ -300,7 +300,7 @@ namespace DB
 
             try
             {
-                return BranotorSql.ExecuteReader(sqlK, idDBalternativo);
+                return TnetSql.ExecuteReader(sqlK, idDBalternativo);
             }
             catch (Exception)
             {
@@ -332,7 +332,7 @@ namespace DB
             pars.SqlDbType = SqlDbType.Int;
             cm.Parameters.Add(pars);
 
-            DataTable tbl = BranotorSql.ExecuteReader(cm);
+            DataTable tbl = TnetSql.ExecuteReader(cm);
             if (tbl != null && tbl.Rows.Count > 0 && tbl.Rows[0][0] != DBNull.Value)
             {
                 data = Convert.ToDateTime(tbl.Rows[0][0]);
@@ -366,7 +366,7 @@ namespace DB
             pars.SqlDbType = SqlDbType.Int;
             cm.Parameters.Add(pars);
 
-            DataTable tbl = BranotorSql.ExecuteReader(cm);
+            DataTable tbl = TnetSql.ExecuteReader(cm);
             if (tbl != null && tbl.Rows.Count > 0 && tbl.Rows[0][0] != DBNull.Value)
             {
                 data = Convert.ToDateTime(tbl.Rows[0][0]);
@@ -437,7 +437,7 @@ namespace DB
                 }
 
 
-                DataTable dt = BranotorSql.ExecuteReader(strSql);
+                DataTable dt = TnetSql.ExecuteReader(strSql);
                 if (dt.Rows.Count > 0)
                 {
                     strPathFile = dt.AsEnumerable().Select(rw => new Documento()
@@ -500,7 +500,7 @@ namespace DB
                 {
                     strFiltro = CostruisciFiltri(Lstfiltri, " AND ");
                 }
-                DataTable dt = BranotorSql.ExecuteReader(strSqlF + strSqlT + strFiltro);
+                DataTable dt = TnetSql.ExecuteReader(strSqlF + strSqlT + strFiltro);
                 if (dt.Rows.Count > 0)
                 {
                     dataModifica = DateTime.Parse(dt.Rows[0][0].ToString());
@@ -560,7 +560,7 @@ namespace DB
                 {
                     strFiltro = CostruisciFiltri(Lstfiltri, " AND ");
                 }
-                DataTable dt = BranotorSql.ExecuteReader(strSqlF + strSqlT + strFiltro + " Order by DataUltimaModifica ");
+                DataTable dt = TnetSql.ExecuteReader(strSqlF + strSqlT + strFiltro + " Order by DataUltimaModifica ");
                 if (dt.Rows.Count > 0)
                 {
                     strPathFile = dt.Rows[0][0].ToString();
@@ -584,7 +584,7 @@ namespace DB
                                            + strSqlT +
                                            " WHERE        (FirmaDigitale = N'S') AND ([Data scadenza certificato] = CONVERT(DATETIME, '2099-12-31 00:00:00', 102) or [Data scadenza certificato]  is null)";
 
-                dt = BranotorSql.ExecuteReader(strSqlinCondition);
+                dt = TnetSql.ExecuteReader(strSqlinCondition);
 
 
                 return bRetVal;
@@ -614,7 +614,7 @@ namespace DB
                                             "        )" +
                                             "   AND CHARINDEX('.xml', PathFile) > 0";
 
-                dt = BranotorSql.ExecuteReader(strSqlinCondition);
+                dt = TnetSql.ExecuteReader(strSqlinCondition);
 
 
                 return bRetVal;
@@ -655,7 +655,7 @@ namespace DB
                 cmd.Parameters.Add(pCodDitta);
 
 
-                BranotorSql.ExecuteReader(cmd);
+                TnetSql.ExecuteReader(cmd);
 
 
                 return bRetVal;
@@ -694,7 +694,7 @@ namespace DB
                 pCodDitta.SqlDbType = SqlDbType.NVarChar;
                 cmd.Parameters.Add(pCodDitta);
 
-                BranotorSql.ExecuteReader(cmd);
+                TnetSql.ExecuteReader(cmd);
 
                 return bRetVal;
             }

@@ -261,7 +261,7 @@ namespace DB
 
             String strSelect = "SELECT rtrim(ltrim(T1.NomeFileOriginale)) as NomeFileOriginaleRegola ,T1.* ";
 
-            StrutturaProspettive struttura = StrutturaProspettive.GetByCodice(idCategoria);
+            StrutturaProspettive_Collection struttura = StrutturaProspettive.GetByCodice(idCategoria);
             //FROM 
             String strFrom = "FROM  [" + ClsStrutture.Prefisso.PRO_ + testataProspettive.Descrizione + "] T1 LEFT OUTER JOIN BUS_SalvataggioDoc T2 ON T1.IdCampo = T2.ChiaveRecordCategoria  AND T2.CodiceCategoria = " + idCategoria.ToString() + " AND T2.PRINCIPALE = 'S' ";
 

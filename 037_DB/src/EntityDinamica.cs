@@ -20,7 +20,7 @@ namespace DB
             try
             {
                 SqlCommand cmd = new SqlCommand();
-                DataTable dt = BranotorSql.ExecuteReader(" SELECT AS_Lotti_Testata.Codice,  AS_Lotti_Testata.Stato " +
+                DataTable dt = TnetSql.ExecuteReader(" SELECT AS_Lotti_Testata.Codice,  AS_Lotti_Testata.Stato " +
                                                      " FROM   AS_Lotti_Corpo INNER JOIN " +
                                                      "                  AS_Lotti_Testata ON AS_Lotti_Corpo.CodLotto = AS_Lotti_Testata.Codice " +
                                                      " WHERE (AS_Lotti_Corpo.CodCategoria = " + codcategoria + ") AND(AS_Lotti_Corpo.CodCampo " + 
@@ -53,7 +53,7 @@ namespace DB
                 if (nomeCategoria != "")
                 {
                     SqlCommand cmd = new SqlCommand();
-                    DataTable dt = BranotorSql.ExecuteReader(" select [IdCampo] " +
+                    DataTable dt = TnetSql.ExecuteReader(" select [IdCampo] " +
                                                          " from   [" + "P_" + nomeCategoria + "] " +
                                                          " Where   " +
                                                          " [IdCampo] in  (" + string.Join(",", listaDocumenti.Select(x => x.ToString()).ToArray()) + " )" +
@@ -91,7 +91,7 @@ namespace DB
                     if (nomeCategoria != "")
                     {
                         SqlCommand cmd = new SqlCommand();
-                        DataTable dt = BranotorSql.ExecuteReader(" select [IdCampo] "+
+                        DataTable dt = TnetSql.ExecuteReader(" select [IdCampo] "+
                                                              " from   ["+"P_"+ nomeCategoria + "] "+
                                                              " Where   "+
                                                              " [IdCampo] in  (" + string.Join(",", listaDoc.Value.Select(x => x.ToString()).ToArray()) + " ) " +
@@ -165,7 +165,7 @@ namespace DB
                 cmd.Parameters.AddWithValue("@codDitta", codiceditta);
                 cmd.CommandText = sql;
 
-                DataTable dtCampoUnivoco = BranotorSql.ExecuteReader(cmd);
+                DataTable dtCampoUnivoco = TnetSql.ExecuteReader(cmd);
                 if (dtCampoUnivoco != null && dtCampoUnivoco.Rows.Count > 0)
                 {
                     return false;
@@ -194,7 +194,7 @@ namespace DB
                     return false;
                 }
 
-                 BranotorSql.ExecuteNonQuery(" update  ["+ "P_" + nomeCategoria + "] "+
+                 TnetSql.ExecuteNonQuery(" update  ["+ "P_" + nomeCategoria + "] "+
                                                   " Set [Ultima Revisione]='S' , "+
                                                   " [Padre Revisione] = [IdCampo]");
 
@@ -237,7 +237,7 @@ namespace DB
 
                 try
                 {
-                    BranotorSql.ExecuteNonQuery(cmd);
+                    TnetSql.ExecuteNonQuery(cmd);
                 }
                 catch (SqlException sqlEx)
                 {
@@ -261,7 +261,7 @@ namespace DB
         {
             errore = string.Empty;
             bool res = true;
-            BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
             try
             {
                 /// elimino i fascicoli associati
@@ -334,7 +334,7 @@ namespace DB
 
                 coll.AddCommand(cmdDelDoc);
 
-                BranotorSql.ExecuteTransaction(coll);
+                TnetSql.ExecuteTransaction(coll);
             }
             catch (Exception ex)
             {
@@ -407,7 +407,7 @@ namespace DB
                 {
                     sql += " where[Documento Criptato] = 'N'";
                 }
-                dtElencoRecord = BranotorSql.ExecuteReader(sql);
+                dtElencoRecord = TnetSql.ExecuteReader(sql);
                 return true;
             }
             catch (Exception ex)
@@ -449,7 +449,7 @@ namespace DB
                 cmd.Parameters.AddWithValue("@pathFile", pathfile ?? string.Empty);
                 cmd.Parameters.AddWithValue("@codDitta", codDitta ?? string.Empty);
 
-                BranotorSql.ExecuteNonQuery(cmd);
+                TnetSql.ExecuteNonQuery(cmd);
                 return true;
             }
             catch (Exception ex)
@@ -521,7 +521,7 @@ namespace DB
                 }
                 strRes += "(" + where + ")";
             }
-            return Convert.ToInt32(BranotorSql.ExecuteReader(strRes).Rows[0][0].ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader(strRes).Rows[0][0].ToString());
         }
 
         /// <summary>
@@ -601,7 +601,7 @@ namespace DB
                 }
                 strRes += "(" + where + ")";
             }
-            return BranotorSql.ExecuteReader(strRes);
+            return TnetSql.ExecuteReader(strRes);
         }
 
         /// <summary>
@@ -683,7 +683,7 @@ namespace DB
                 }
                 strRes += "(" + where + ")";
             }
-            return BranotorSql.ExecuteReader(strRes);
+            return TnetSql.ExecuteReader(strRes);
         }
 
         /// <summary>
@@ -722,7 +722,7 @@ namespace DB
 
             if (!string.IsNullOrEmpty(join))
             {
-                DataTable dtrecord = BranotorSql.ExecuteReader(sql + "  AND  " + join );
+                DataTable dtrecord = TnetSql.ExecuteReader(sql + "  AND  " + join );
 
                 if(dtrecord!= null && dtrecord.Rows.Count >0)
                 {
@@ -734,7 +734,7 @@ namespace DB
 
             if (!string.IsNullOrEmpty(join))
             {
-                DataTable dtrecord = BranotorSql.ExecuteReader(sql + "  AND  " + join);
+                DataTable dtrecord = TnetSql.ExecuteReader(sql + "  AND  " + join);
 
                 if (dtrecord != null && dtrecord.Rows.Count > 0)
                 {
@@ -746,7 +746,7 @@ namespace DB
 
             if (!string.IsNullOrEmpty(join))
             {
-                DataTable dtrecord = BranotorSql.ExecuteReader(sql + "  AND  " + join);
+                DataTable dtrecord = TnetSql.ExecuteReader(sql + "  AND  " + join);
 
                 if (dtrecord != null && dtrecord.Rows.Count > 0)
                 {
@@ -778,7 +778,7 @@ namespace DB
                          "  FROM [" + ClsStrutture.Prefisso.Categoria + tp.Descrizione + "] WHERE idcampo IN (" + iddoc + ")";
 
 
-                    dtdocumenti = BranotorSql.ExecuteReader(sqlcompleto);
+                    dtdocumenti = TnetSql.ExecuteReader(sqlcompleto);
                 }
 
                 return true;
@@ -907,7 +907,7 @@ namespace DB
                 }
 
 
-                lstIddocumenti = BranotorSql.ExecuteReader(sql).AsEnumerable().Select(x => Convert.ToInt32(x[0])).ToList();
+                lstIddocumenti = TnetSql.ExecuteReader(sql).AsEnumerable().Select(x => Convert.ToInt32(x[0])).ToList();
             }
             catch
             {
@@ -917,7 +917,7 @@ namespace DB
             return lstIddocumenti;
         }
 
-        public static string EstraiWhereVisibilitaEstesa(string login, int idCategoria, bool bFiltraPermessi, ClsStrutture.enumPermessi sPermesso)
+        public static string EstraiWhereVisibilitaEstesa(string login, int idCategoria, bool bFiltraPermessi, ClsStrutture.enumPermessi sPermesso = ClsStrutture.enumPermessi.Nessuno)
         {
             string whereMultiFileGruppo = EstraiWhereVisibilitaUtenteByGruppo(login, idCategoria, bFiltraPermessi, sPermesso);
             string whereMultiFileUtente = EstraiWhereVisibilitaUtenteByUtente(login, idCategoria, bFiltraPermessi, sPermesso);

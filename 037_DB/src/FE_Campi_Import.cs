@@ -195,18 +195,18 @@ namespace DB
 
         public static System.Data.DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_Campi_Import");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_Campi_Import");
         }
 
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_Campi_Import ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_Campi_Import ORDER BY " + CheckColsOrder(ColsOrder) + " ");
         }
 
         public static FE_Campi_Import_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
         {
             FE_Campi_Import_Collection result = new FE_Campi_Import_Collection();
-            System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+            System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
             System.Data.SqlClient.SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -318,7 +318,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -332,7 +332,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -351,7 +351,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         public void Save()

@@ -4,7 +4,6 @@ using System;
 using System.Data;
 using System.Collections.Generic;
 using System.Data.SqlClient;
-using DataBase;
 
 	
 #endregion

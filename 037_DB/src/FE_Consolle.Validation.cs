@@ -2,7 +2,6 @@
 
 using System.Xml.Serialization;
 
-using DataBase;
 
 
 

@@ -169,10 +169,10 @@ namespace DB {
         
         public string DataInvioSdi_Str {
             get {
-                return BranotorConvert.ToDataString(this._DataInvioSdi);
+                return TnetConvert.ToDataString(this._DataInvioSdi);
             }
             set {
-                this._DataInvioSdi = BranotorConvert.ToDatetimeOrNull(value);
+                this._DataInvioSdi = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         
@@ -187,10 +187,10 @@ namespace DB {
         
         public string DataPresaInCaricoPA_Str {
             get {
-                return BranotorConvert.ToDataString(this._DataPresaInCaricoPA);
+                return TnetConvert.ToDataString(this._DataPresaInCaricoPA);
             }
             set {
-                this._DataPresaInCaricoPA = BranotorConvert.ToDatetimeOrNull(value);
+                this._DataPresaInCaricoPA = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         
@@ -214,10 +214,10 @@ namespace DB {
         
         public string DataGenerazioneXML_Str {
             get {
-                return BranotorConvert.ToDataString(this._DataGenerazioneXML);
+                return TnetConvert.ToDataString(this._DataGenerazioneXML);
             }
             set {
-                this._DataGenerazioneXML = BranotorConvert.ToDatetimeOrNull(value);
+                this._DataGenerazioneXML = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         
@@ -241,10 +241,10 @@ namespace DB {
         
         public string DocData_Str {
             get {
-                return BranotorConvert.ToDataString(this._DocData);
+                return TnetConvert.ToDataString(this._DocData);
             }
             set {
-                this._DocData = BranotorConvert.ToDatetimeOrNull(value);
+                this._DocData = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         
@@ -349,10 +349,10 @@ namespace DB {
         
         public string dataregistrazione_Str {
             get {
-                return BranotorConvert.ToDataString(this._dataregistrazione);
+                return TnetConvert.ToDataString(this._dataregistrazione);
             }
             set {
-                this._dataregistrazione = BranotorConvert.ToDatetimeOrNull(value);
+                this._dataregistrazione = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         
@@ -617,16 +617,16 @@ namespace DB {
         }
         
         public static System.Data.DataTable GetAllDatatable() {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_Consolle");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_Consolle");
         }
         
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder) {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_Consolle ORDER BY " + GetOrderByClause(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_Consolle ORDER BY " + GetOrderByClause(ColsOrder) + " ");
         }
         
         public static FE_Consolle_Collection GetByDataReader(SqlCommand cmd) {
             FE_Consolle_Collection retItem = new FE_Consolle_Collection();
-            SqlConnection cnn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cnn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cnn;
             cnn.Open();
@@ -950,7 +950,7 @@ namespace DB {
         }
         
         public int Insert() {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
         
         public SqlCommand GetUpdateCommand() {
@@ -973,7 +973,7 @@ namespace DB {
         }
         
         public int Update() {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
         
         public SqlCommand GetDeleteCommand() {
@@ -992,7 +992,7 @@ namespace DB {
         }
         
         public int Delete() {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
         
         public void Save() {
@@ -1187,13 +1187,13 @@ namespace DB {
                     par.Add(lFiltriFe[i].Campo.ToString());
                     par.Add(lFiltriFe[i].Value);
                     //se è between
-                    if (lFiltriFe[i].TipoFiltro.ToString().Trim().ToUpper() == Utility.TipoFiltro.BETWEEN.ToString().Trim().ToUpper())
+                    if (lFiltriFe[i].TipoFiltro.ToString().Trim().ToUpper() == Utility.TipoFiltro.AddWhereBetween.ToString().Trim().ToUpper())
                     {
                         par.Add(lFiltriFe[i].Value1);
                     }
 
                     q.GetType()
-                        .GetMethod(lFiltriFe[i].TipoFiltro.ToString() + (lFiltriFe[i].TipoFiltro.ToString().Trim().ToUpper() != Utility.TipoFiltro.BETWEEN.ToString().Trim().ToUpper() && lFiltriFe[i].TipoCampoData ? "Data" : ""))
+                        .GetMethod(lFiltriFe[i].TipoFiltro.ToString() + (lFiltriFe[i].TipoFiltro.ToString().Trim().ToUpper() != Utility.TipoFiltro.AddWhereBetween.ToString().Trim().ToUpper() && lFiltriFe[i].TipoCampoData ? "Data" : ""))
                         .Invoke(q, par.ToArray());
                 }
             }
@@ -1335,7 +1335,7 @@ namespace DB {
         /// </summary>
         public static int GetMaxCodice()
         {
-            DataTable dts = BranotorSql.ExecuteReader("SELECT max(ID_Record) AS massimo FROM  [FE_Consolle] ");
+            DataTable dts = TnetSql.ExecuteReader("SELECT max(ID_Record) AS massimo FROM  [FE_Consolle] ");
 
             int retItem = 0;
             if (dts != null && dts.Rows.Count > 0)
@@ -1361,7 +1361,7 @@ WHERE C.CodiceDitta='" + par_CodiceDitta.ToString().Replace("'", "''") + "'";
             }
 
 
-            DataTable retItem = BranotorSql.ExecuteReader(strquery);
+            DataTable retItem = TnetSql.ExecuteReader(strquery);
 
             return retItem;
         }

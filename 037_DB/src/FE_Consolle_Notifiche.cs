@@ -82,8 +82,8 @@ public class FE_Consolle_Notifiche : EntityGeneric
 			
 		 public string DataArrivoMail_Str
 		{
-			get {return BranotorConvert.ToDataString(_DataArrivoMail);}
-			set {_DataArrivoMail = BranotorConvert.ToDatetimeOrNull(value);}
+			get {return TnetConvert.ToDataString(_DataArrivoMail);}
+			set {_DataArrivoMail = TnetConvert.ToDatetimeOrNull(value);}
 		}
 
 
@@ -631,7 +631,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
 		/// <returns></returns>
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_Consolle_Notifiche");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_Consolle_Notifiche");
 		}
 		/// <summary>
 		/// permette di ordinare la tabella passando il 'ORDER BY ' come parametro
@@ -640,14 +640,14 @@ public class FE_Consolle_Notifiche : EntityGeneric
 		/// <returns></returns>
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_Consolle_Notifiche ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_Consolle_Notifiche ORDER BY " + CheckColsOrder(ColsOrder) + " ");
 		}
 		
 		
 		public static FE_Consolle_Notifiche_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			FE_Consolle_Notifiche_Collection c = new FE_Consolle_Notifiche_Collection();
-            System.Data.SqlClient.SqlConnection cnn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+            System.Data.SqlClient.SqlConnection cnn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = null;
 			
 			cmd.Connection = cnn;
@@ -710,7 +710,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
 		/// </summary>
 		public int Insert()
 		{
-			return Convert.ToInt32(BranotorSql.ExecuteScalar(GetInsertCommand()).ToString());
+			return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
 		}
 		
 		public System.Data.SqlClient.SqlCommand GetInsertCommand()
@@ -727,7 +727,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
 		public static int GetMaxCodice(){
 			string strCommandText = "SELECT max(Id_Notifica) AS massimo FROM  [FE_Consolle_Notifiche] ";
 
-            System.Data.DataTable dt = BranotorSql.ExecuteReader(strCommandText);
+            System.Data.DataTable dt = TnetSql.ExecuteReader(strCommandText);
 
 			int rVal = 0;
 			if (dt != null && dt.Rows.Count > 0){
@@ -742,7 +742,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -760,7 +760,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -897,7 +897,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
             cmd.CommandText = strCommandText;
             cmd.Parameters.Add("@ID_Record", System.Data.SqlDbType.Int).Value = ID_Record;
 
-            BranotorSql.ExecuteNonQuery(cmd);
+            TnetSql.ExecuteNonQuery(cmd);
             
         }
 		
@@ -909,7 +909,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
             cmd.Parameters.Add("@idRecordNew", System.Data.SqlDbType.Int).Value = idRecordNew;
             cmd.Parameters.Add("@idRecordOld", System.Data.SqlDbType.Int).Value = idRecordOld;
 
-            BranotorSql.ExecuteNonQuery(cmd);
+            TnetSql.ExecuteNonQuery(cmd);
             
         }
 
@@ -927,7 +927,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
             cmd.CommandText = strCommandText;
             cmd.Parameters.Add("@idRecord", System.Data.SqlDbType.Int).Value = par_ID_Record;
 
-            return BranotorSql.ExecuteReader(cmd);
+            return TnetSql.ExecuteReader(cmd);
 
             
         }
@@ -993,13 +993,13 @@ public class FE_Consolle_Notifiche : EntityGeneric
         {
             try
             {
-                BranotorSqlCommandCollection transazione = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection transazione = new TnetSqlCommandCollection();
                 transazione.AddCommand(GetInsertCommand1()); // salvo la notifica
                 if (bAggiornaConsolle)
                 {
                     transazione.AddCommand(_fe_consolle.GetInsertCommand()); // aggiorno la consolle
                 }
-                BranotorSql.ExecuteTransaction(transazione);
+                TnetSql.ExecuteTransaction(transazione);
                 return true;
             }
             catch (Exception ex)
@@ -1158,7 +1158,7 @@ public class FE_Consolle_Notifiche : EntityGeneric
 			CodiceDittaParam.SqlDbType = System.Data.SqlDbType.VarChar;
 			cmd.Parameters.Add(CodiceDittaParam);
 			
-			dtableRet= BranotorSql.ExecuteReader(cmd);
+			dtableRet= TnetSql.ExecuteReader(cmd);
 
 			if (dtableRet != null && dtableRet.Rows.Count >0 )
 			{

@@ -106,7 +106,7 @@ namespace DB
 
 		public static int GetMaxCodice()
 		{
-			DataTable dt = BranotorSql.ExecuteReader("SELECT isnull(max(Id_Notifica),0) AS massimo FROM  [FE_Consolle_Notifiche_passive] ");
+			DataTable dt = TnetSql.ExecuteReader("SELECT isnull(max(Id_Notifica),0) AS massimo FROM  [FE_Consolle_Notifiche_passive] ");
 			Int32 temp = 0;
 			if (dt != null && dt.Rows.Count > 0)
 			{
@@ -148,7 +148,7 @@ namespace DB
 				mypar.SqlDbType = System.Data.SqlDbType.VarChar;
             mycommand.Parameters.Add(mypar);
 			
-			DataTable dt = BranotorSql.ExecuteReader(mycommand);
+			DataTable dt = TnetSql.ExecuteReader(mycommand);
 			if (dt != null && dt.Rows.Count > 0)
 			{
 				foreach (DataRow dr in dt.Rows)
@@ -194,7 +194,7 @@ namespace DB
 				mypar.SqlDbType = System.Data.SqlDbType.VarChar;
             mycommand.Parameters.Add(mypar);
 			
-			return BranotorSql.ExecuteReaderBus(mycommand, IdDb);
+			return TnetSql.ExecuteReaderBus(mycommand, IdDb);
 
         }
 		#endregion
@@ -252,8 +252,8 @@ namespace DB
 		// Gestione formato Stringa per i campi di tipo Data
 		public string DataArrivoMail_Str
 		{
-			get { return BranotorConvert.ToDataString(_DataArrivoMail); }
-			set { _DataArrivoMail = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_DataArrivoMail); }
+			set { _DataArrivoMail = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public string FileXml
@@ -519,7 +519,7 @@ namespace DB
 		/// <returns>ritrna la collection</returns>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader(@"SELECT * FROM FE_Consolle_Notifiche_Passive");
+			return TnetSql.ExecuteReader(@"SELECT * FROM FE_Consolle_Notifiche_Passive");
 		}
 		
 		/// <summary>
@@ -529,7 +529,7 @@ namespace DB
 		/// <returns>ritrna la collection</returns>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader(@"SELECT * FROM FE_Consolle_Notifiche_Passive ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader(@"SELECT * FROM FE_Consolle_Notifiche_Passive ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		
 		/// <summary>
@@ -541,7 +541,7 @@ namespace DB
 		{
 
 			FE_Consolle_Notifiche_Passive_Collection FE_Consolle_Notifiche_PassiveCollection = new FE_Consolle_Notifiche_Passive_Collection();
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader reader = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -773,7 +773,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return Convert.ToInt32(BranotorSql.ExecuteScalar(GetInsertCommand()).ToString());
+			return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
 		}
 		
 		/// <summary>
@@ -795,7 +795,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());	
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());	
 		}
 		
 		/// <summary>
@@ -824,7 +824,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		
 		public void Save()

@@ -153,12 +153,12 @@ namespace DB
 		public static DataTable GetAllDatatable()
 		{
 			const string sqlSelect = "SELECT * FROM FE_Provider";
-			return BranotorSql.ExecuteReader(sqlSelect);
+			return TnetSql.ExecuteReader(sqlSelect);
 		}
 		
 		public static DataTable GetAllDatatable_Ord ( string ColsOrder )
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_Provider ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_Provider ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		// Ammette nell'ordinamento solo nomi di colonna, parentesi quadre, punti, virgole e spazi
@@ -173,7 +173,7 @@ namespace DB
 		{
 			FE_Provider_Collection recs = new FE_Provider_Collection();
 
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -330,7 +330,7 @@ namespace DB
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 		
 		public SqlCommand GetUpdateCommand() {
@@ -345,7 +345,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -371,7 +371,7 @@ namespace DB
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 		public void Save()

@@ -126,12 +126,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderDittaImp");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderDittaImp");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderDittaImp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderDittaImp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -140,7 +140,7 @@ namespace DB
         public static FE_ProviderDittaImp_Collection GetByDataReader(SqlCommand cmd)
         {
             FE_ProviderDittaImp_Collection lista = new FE_ProviderDittaImp_Collection();
-            SqlConnection cnn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cnn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cnn;
             cnn.Open();
@@ -253,7 +253,7 @@ namespace DB
         /// Se si utilizzano le transazioni usare GetInsertCommand e passare il comando al gestore </remarks>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         /// <summary>
@@ -289,7 +289,7 @@ namespace DB
         /// </remarks>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -321,7 +321,7 @@ namespace DB
         /// </remarks>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         /// <summary>

@@ -85,8 +85,8 @@ namespace DB
 
         public string DataOperazione_Str
         {
-            get { return BranotorConvert.ToDataString(_DataOperazione); }
-            set { _DataOperazione = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataOperazione); }
+            set { _DataOperazione = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public String sDataOperazione
@@ -210,12 +210,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderLogAccessi");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderLogAccessi");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderLogAccessi ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderLogAccessi ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -224,7 +224,7 @@ namespace DB
         public static FE_ProviderLogAccessi_Collection GetByDataReader(SqlCommand cmd)
         {
             FE_ProviderLogAccessi_Collection lista = new FE_ProviderLogAccessi_Collection();
-            SqlConnection cnn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cnn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cnn;
             cnn.Open();
@@ -361,7 +361,7 @@ namespace DB
         /// Se si utilizzano le transazioni usare GetInsertCommand e passare il comando al gestore </remarks>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         /// <summary>
@@ -402,7 +402,7 @@ namespace DB
         /// </remarks>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -434,7 +434,7 @@ namespace DB
         /// </remarks>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         /// <summary>
@@ -516,7 +516,7 @@ namespace DB
             #region Corpo del metodo
             string comando = " SELECT     ISNULL(MAX(idLog), 0) AS massimo " +
                 " FROM         FE_ProviderLogAccessi ";
-            DataTable dt = BranotorSql.ExecuteReader(comando);
+            DataTable dt = TnetSql.ExecuteReader(comando);
             int nuovoMax = 0;
             if ((dt != null) && (dt.Rows.Count > 0))
             {

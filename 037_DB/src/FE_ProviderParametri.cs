@@ -82,7 +82,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderParametri");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderParametri");
 		}
 
 		/// <summary>
@@ -91,7 +91,7 @@ namespace DB
 		/// <param name="ColsOrder">Nome del campo da ordinare</param>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-		    return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderParametri ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
+		    return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderParametri ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
 		}
 
 		/// <summary>
@@ -110,7 +110,7 @@ namespace DB
 		{
 			FE_ProviderParametri_Collection coll = new FE_ProviderParametri_Collection();
       
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);	  
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);	  
 			SqlDataReader reader = null;
 	      
 			cmd.Connection = conn;
@@ -222,7 +222,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		/// <summary>
@@ -242,7 +242,7 @@ namespace DB
 		/// </summary>		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		/// <summary>
@@ -267,7 +267,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>

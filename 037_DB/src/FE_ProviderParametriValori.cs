@@ -76,7 +76,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderParametriValori");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderParametriValori");
 		}
 
 		/// <summary>
@@ -85,7 +85,7 @@ namespace DB
 		/// <param name="ColsOrder">Nome del campo da ordinare</param>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-		    return BranotorSql.ExecuteReader("SELECT * FROM FE_ProviderParametriValori ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
+		    return TnetSql.ExecuteReader("SELECT * FROM FE_ProviderParametriValori ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
 		}
 
 		/// <summary>
@@ -104,7 +104,7 @@ namespace DB
 		{
 			FE_ProviderParametriValori_Collection coll = new FE_ProviderParametriValori_Collection();
       
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);	  
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);	  
 			SqlDataReader reader = null;
 	      
 			cmd.Connection = conn;
@@ -213,7 +213,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		/// <summary>
@@ -233,7 +233,7 @@ namespace DB
 		/// </summary>		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		/// <summary>
@@ -261,7 +261,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>

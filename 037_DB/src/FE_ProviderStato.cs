@@ -6,7 +6,6 @@ using System.Data.SqlTypes;
 
 namespace DB 
 {
-     using Analisi;
 
     public class FE_ProviderStato : EntityGeneric
     {

@@ -203,7 +203,7 @@ namespace DB {
 		/// </summary>
 		public static DataTable GetAllDatatable() {
 			
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_Stati" );
+			return TnetSql.ExecuteReader("SELECT * FROM FE_Stati" );
 		}
 		
 		/// <summary>
@@ -212,7 +212,7 @@ namespace DB {
 		/// </summary>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder) {
 			
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_Stati ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_Stati ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
 		}
 
 		/// <summary>
@@ -257,7 +257,7 @@ namespace DB {
 		/// </summary>
 		public static FE_Stati_Collection GetByDataReader(SqlCommand cmd) {
 			FE_Stati_Collection myCollection = new FE_Stati_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rdr = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -392,7 +392,7 @@ namespace DB {
 		}
 		
 		public int Insert() {
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		public SqlCommand GetUpdateCommand() {
@@ -404,7 +404,7 @@ namespace DB {
 		}
 		
 		public int Update() {
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		public SqlCommand GetDeleteCommand() {
@@ -423,7 +423,7 @@ namespace DB {
 		}
 		
 		public int Delete() {
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		
 		public void Save() {
@@ -590,7 +590,7 @@ SELECT *
 FROM FE_Stati
 ORDER BY [order]";
 
-            return BranotorSql.ExecuteReader(sql);
+            return TnetSql.ExecuteReader(sql);
         }
     }
 }

@@ -3,7 +3,6 @@ using System.Data.SqlTypes;
 
 namespace DB 
 {
-     using Analisi;
 
 	
 	#region Validation

@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using DB;
-using MasterUtility;
 
 namespace DB
 {
@@ -255,7 +254,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_TipoDocumento");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_TipoDocumento");
 		}	
 		/// <summary>
 		/// Ritorna una DataTable contenente tutti i record della tabella ordinati in base alla stringa ColsOrder.
@@ -263,7 +262,7 @@ namespace DB
      
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-			return BranotorSql.ExecuteReader("SELECT * FROM FE_TipoDocumento ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
+			return TnetSql.ExecuteReader("SELECT * FROM FE_TipoDocumento ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
 		}	
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -280,7 +279,7 @@ namespace DB
         public static FE_TipoDocumento_Collection GetByDataReader(SqlCommand cmd)
         {
 			FE_TipoDocumento_Collection collection = new FE_TipoDocumento_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -447,7 +446,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return Convert.ToInt32(BranotorSql.ExecuteScalar(GetInsertCommand()).ToString());
+			return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
 		}
 		/// <summary>
 		/// Ritorna un SqlCommand che effettua l'aggiornamento in tabella del record attuale.
@@ -465,7 +464,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		/// <summary>
 		/// Ritorna un SqlCommand che effettua la cancellazione in tabella del record attuale.
@@ -490,7 +489,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		/// <summary>
 		/// Deduce se è necessario effettuare un inserimento o aggiornamento e richiama il metodo opportuno.

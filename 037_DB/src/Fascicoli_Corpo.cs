@@ -418,7 +418,7 @@ namespace DB
 		/// <returns>DataTable.</returns>
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Fascicoli_Corpo");
+			return TnetSql.ExecuteReader("SELECT * FROM Fascicoli_Corpo");
 		}
 		#endregion
 
@@ -430,7 +430,7 @@ namespace DB
 		/// <returns>Collection tipizzata di tipo <see cref="System.Data.DataTable"/>.</returns>
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Fascicoli_Corpo ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Fascicoli_Corpo ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		#endregion
 
@@ -448,7 +448,7 @@ namespace DB
 		public static Fascicoli_Corpo_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			Fascicoli_Corpo_Collection coll = new Fascicoli_Corpo_Collection();
-			System.Data.SqlClient.SqlConnection myConnection = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection myConnection = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader dr = null;
 			cmd.Connection = myConnection;
 			myConnection.Open();
@@ -608,7 +608,7 @@ namespace DB
 		/// <returns>Un valore Integer che rappresenta il numero di records modificati/inseriti/eliminati.</returns>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 		/// <summary>
@@ -628,7 +628,7 @@ namespace DB
 		/// <returns>Un valore Integer che rappresenta il numero di records modificati/inseriti/eliminati.</returns>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
         public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -679,7 +679,7 @@ namespace DB
 		/// <returns>Un valore Integer che rappresenta il numero di records modificati/inseriti/eliminati.</returns>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 		/// <summary>
@@ -746,7 +746,7 @@ namespace DB
         {
             try
             {
-                BranotorSqlCommandCollection boDocCmd = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection boDocCmd = new TnetSqlCommandCollection();
                 System.Data.SqlClient.SqlCommand CommandDelete = new System.Data.SqlClient.SqlCommand();
 
                 System.Data.SqlClient.SqlParameter prm_CodiceDitta = new System.Data.SqlClient.SqlParameter("@CodiceDitta", codiceDitta);
@@ -769,7 +769,7 @@ namespace DB
                 {
                     boDocCmd.AddCommand(ent.GetInsertCommand());
                 }
-                BranotorSql.ExecuteTransaction(boDocCmd);
+                TnetSql.ExecuteTransaction(boDocCmd);
                 return true;
             }
             catch

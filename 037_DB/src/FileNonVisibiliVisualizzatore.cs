@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using DB;
-using MasterUtility;
 
 namespace DB
 {
@@ -87,12 +86,12 @@ namespace DB
 		}	
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FileNonVisibiliVisualizzatore");
+			return TnetSql.ExecuteReader("SELECT * FROM FileNonVisibiliVisualizzatore");
 		}	
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM FileNonVisibiliVisualizzatore ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
+			return TnetSql.ExecuteReader("SELECT * FROM FileNonVisibiliVisualizzatore ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
 		}	
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -106,7 +105,7 @@ namespace DB
 		public static FileNonVisibiliVisualizzatore_Collection GetByDataReader(SqlCommand cmd)
 		{
 			FileNonVisibiliVisualizzatore_Collection collection = new FileNonVisibiliVisualizzatore_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -209,7 +208,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		/// <summary>
 		/// Ritorna un SqlCommand che effettua l'aggiornamento in tabella del record attuale.
@@ -227,7 +226,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		/// <summary>
 		/// Ritorna un SqlCommand che effettua la cancellazione in tabella del record attuale.
@@ -252,7 +251,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		/// <summary>
 		/// Deduce se è necessario effettuare un inserimento o aggiornamento e richiama il metodo opportuno.

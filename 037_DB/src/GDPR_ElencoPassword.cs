@@ -130,12 +130,12 @@ namespace DB
         /// <returns>DataTable</returns>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM GDPR_ElencoPassword");
+            return TnetSql.ExecuteReader("SELECT * FROM GDPR_ElencoPassword");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM GDPR_ElencoPassword ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM GDPR_ElencoPassword ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -162,7 +162,7 @@ namespace DB
         public static GDPR_ElencoPassword_Collection GetByDataReader(SqlCommand cmd)
         {
             GDPR_ElencoPassword_Collection col = new GDPR_ElencoPassword_Collection();
-            SqlConnection connessione = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection connessione = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = connessione;
             connessione.Open();
@@ -287,7 +287,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
         #endregion
 
@@ -315,7 +315,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
         #endregion
 
@@ -346,7 +346,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
         #endregion
 
@@ -424,7 +424,7 @@ namespace DB
 
         public static int GetMax()
         {
-            return Convert.ToInt32(BranotorSql.ExecuteReader(" SELECT  isnull(max([id]),0) AS massimo FROM  GDPR_ElencoPassword ").Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader(" SELECT  isnull(max([id]),0) AS massimo FROM  GDPR_ElencoPassword ").Rows[0].Field<int>(0).ToString());
         }
 
         #region metodo PasswordUsata

@@ -83,10 +83,10 @@ namespace DB
 
         public String Data_Str
         {
-            get { return BranotorConvert.ToDataString(_Data); }
+            get { return TnetConvert.ToDataString(_Data); }
             set
             {
-                _Data = BranotorConvert.ToDatetimeOrNull(value);
+                _Data = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -224,7 +224,7 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader(@"SELECT * FROM GDPR_Log");
+            return TnetSql.ExecuteReader(@"SELECT * FROM GDPR_Log");
         }
         /// <summary>
         /// Torna la DataTable di tutti gli elementi della classe GDPR_Log ordinati secondo i campi passati
@@ -233,7 +233,7 @@ namespace DB
         {
             if (!IsValidSqlIdentifierList(ColsOrder))
                 throw new ArgumentException("Elenco colonne non valido", "ColsOrder");
-            return BranotorSql.ExecuteReader(@"SELECT * FROM GDPR_Log ORDER BY " + ColsOrder + " ");
+            return TnetSql.ExecuteReader(@"SELECT * FROM GDPR_Log ORDER BY " + ColsOrder + " ");
         }
 
 
@@ -245,7 +245,7 @@ namespace DB
         {
             GDPR_Log_Collection coll = new GDPR_Log_Collection();
 
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
             cn.Open();
@@ -486,7 +486,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
 
@@ -507,7 +507,7 @@ namespace DB
         /// </summary>
         public Int32 Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -536,7 +536,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
 
@@ -657,7 +657,7 @@ namespace DB
                             " FROM " +
                             "  GDPR_Log ";
 
-            return Convert.ToInt32(BranotorSql.ExecuteReader(sSql).Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader(sSql).Rows[0].Field<int>(0).ToString());
         }
 
         public static List<string> GetDistinctCollection(string nomecolonna)
@@ -669,7 +669,7 @@ namespace DB
 
             string query = "SELECT distinct " + nomecolonna + " FROM GDPR_Log ";
 
-            DataTable dt = BranotorSql.ExecuteReader(query);
+            DataTable dt = TnetSql.ExecuteReader(query);
 
             if ((dt != null) && (dt.Rows.Count > 0))
             {
@@ -724,11 +724,11 @@ namespace DB
             {
                 qry.AddWhereUguale("IdMacchina", par_IdMacchina);
             }
-            if (par_OperatoreData != TipoFiltro.Nessuno && par_DataDa != DateTime.MinValue)
+            if (par_OperatoreData != TipoFiltro.NessunFiltro && par_DataDa != DateTime.MinValue)
             {
                 switch (par_OperatoreData)
                 {
-                    case TipoFiltro.Uguale:
+                    case TipoFiltro.AddWhereUguale:
                         {
                             DateTime d_da = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 0, 0, 0);
                             DateTime d_a = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 23, 59, 59);
@@ -736,7 +736,7 @@ namespace DB
                             qry.AddWhereMinore("Data", d_a);
                         }
                         break;
-                    case TipoFiltro.Intervallo:
+                    case TipoFiltro.AddWhereBetween:
                         {
                             qry.AddWhereMaggiore("Data", par_DataDa);
                             if (par_DataA != DateTime.MinValue)
@@ -746,7 +746,7 @@ namespace DB
                             }
                         }
                         break;
-                    case TipoFiltro.DiversoDa:
+                    case TipoFiltro.AddWhereDiverso:
                         {
                             DateTime d_da = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 23, 59, 59);
                             DateTime d_a = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 0, 0, 0);
@@ -754,24 +754,24 @@ namespace DB
                             qry.AddWhereMinore("Data", d_a);
                         }
                         break;
-                    case TipoFiltro.Contiene:
+                    case TipoFiltro.AddWhereLike:
                         {
                             DateTime d_da = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 23, 59, 59);
                             qry.AddWhereMaggiore("Data", d_da);
                         }
                         break;
-                    case TipoFiltro.MaggioreUguale:
+                    case TipoFiltro.AddWhereMaggioreUguale:
                         {
                             qry.AddWhereMaggioreUguale("Data", par_DataDa);
                         }
                         break;
-                    case TipoFiltro.MinoreUguale:
+                    case TipoFiltro.AddWhereMinoreUguale:
                         {
                             DateTime d_a = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 23, 59, 59);
                             qry.AddWhereMinoreUguale("Data", d_a);
                         }
                         break;
-                    case TipoFiltro.Minore:
+                    case TipoFiltro.AddWhereMinore:
                         {
                             qry.AddWhereMinore("Data", par_DataDa);
                         }
@@ -788,7 +788,7 @@ namespace DB
         {
             GDPR_Log_Collection coll = new GDPR_Log_Collection();
 
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
             cn.Open();
@@ -897,7 +897,7 @@ namespace DB
 
             cmd.CommandText = strq;
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
 
             if (dt != null && dt.Rows.Count > 0)
                 return InsertLog(ClsStrutture.enumTipoProvenienzaLog.Utente, _Login, _evento, _Note, codiceDitta, _CodiceCategoria, idCampo, NomefileCancellato);

@@ -191,12 +191,12 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM GDPR_ParametriCategorie");
+			return TnetSql.ExecuteReader("SELECT * FROM GDPR_ParametriCategorie");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM GDPR_ParametriCategorie ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM GDPR_ParametriCategorie ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -211,7 +211,7 @@ namespace DB
 		public static GDPR_ParametriCategorie_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			GDPR_ParametriCategorie_Collection myColl = new GDPR_ParametriCategorie_Collection();
-			System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -372,7 +372,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		public SqlCommand GetUpdateCommand()
@@ -386,7 +386,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -420,7 +420,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		public void Save()
@@ -557,7 +557,7 @@ namespace DB
 		public static GDPR_ParametriCategorie_Collection GetByDataReaderDecodifica(System.Data.SqlClient.SqlCommand cmd)
 		{
 			GDPR_ParametriCategorie_Collection myColl = new GDPR_ParametriCategorie_Collection();
-			System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();

@@ -38,7 +38,7 @@ namespace DB
         public static Gruppi_AssociazioneUtenti_Collection GetByDataReaderGruppi(SqlCommand cmd)
         {
             Gruppi_AssociazioneUtenti_Collection collection = new Gruppi_AssociazioneUtenti_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
 
             cmd.Connection = conn;
@@ -225,7 +225,7 @@ namespace DB
 		/// </summary>
         public static  DataTable GetAllDatatable ()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Gruppi_AssociazioneUtenti");
+			return TnetSql.ExecuteReader("SELECT * FROM Gruppi_AssociazioneUtenti");
 		}
 
 		/// <summary>
@@ -233,7 +233,7 @@ namespace DB
 		/// </summary>
         public static  DataTable GetAllDatatable_Ord (string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Gruppi_AssociazioneUtenti ORDER BY " + VerificaOrdinamento(ColsOrder)+  " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Gruppi_AssociazioneUtenti ORDER BY " + VerificaOrdinamento(ColsOrder)+  " ");
 		}
 
 		/// <summary>
@@ -244,7 +244,7 @@ namespace DB
         public static  Gruppi_AssociazioneUtenti_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Gruppi_AssociazioneUtenti_Collection collection = new Gruppi_AssociazioneUtenti_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd=null;
 			
 			cmd.Connection = conn;
@@ -346,7 +346,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 		/// <summary>
@@ -367,7 +367,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 
@@ -410,7 +410,7 @@ namespace DB
 		/// </summary>
 		public int  Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 

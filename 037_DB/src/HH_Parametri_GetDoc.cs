@@ -227,12 +227,12 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM HH_Parametri_GetDoc");
+            return TnetSql.ExecuteReader("SELECT * FROM HH_Parametri_GetDoc");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM HH_Parametri_GetDoc ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM HH_Parametri_GetDoc ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -250,7 +250,7 @@ namespace DB
         public static HH_Parametri_GetDoc_Collection GetByDataReader(SqlCommand cmd)
         {
             HH_Parametri_GetDoc_Collection objCollectionHH_Parametri_GetDoc = new HH_Parametri_GetDoc_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = cn;
             cn.Open();
@@ -427,7 +427,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return Convert.ToInt32(BranotorSql.ExecuteScalar(GetInsertCommand()).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -444,7 +444,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -467,7 +467,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
         /// <summary>
@@ -645,7 +645,7 @@ namespace DB
             select = "SELECT * FROM (SELECT * FROM HH_Parametri_GetDoc) AS HH_Parametri_GetDoc";
             selectTop1 = "SELECT * FROM (SELECT Top 1 * FROM HH_Parametri_GetDoc) AS HH_Parametri_GetDoc";
 
-            DB.EntityQuery_ColumnSqlDbType col = new DB.EntityQuery_ColumnSqlDbType();
+            EntityQuery_ColumnSqlDbType col = new EntityQuery_ColumnSqlDbType();
             col.Add("Id", SqlDbType.Int);
             col.Add("NomeTabDDTEmessi", SqlDbType.VarChar);
             col.Add("CampoCodClienteDDTEm", SqlDbType.VarChar);

@@ -7,7 +7,7 @@ using System.Text.RegularExpressions;
 namespace DB
 { 
 	/// <summary>Implementa i metodi e le proprietà per accedere alla tabella KEY_DatiLicenza nel database sottoforma di oggetto anzichè di dataset</summary>
-	/// <remarks>Eredita da EntityGeneric e utilizza BranotorSql per le connessioni SQL</remarks>
+	/// <remarks>Eredita da EntityGeneric e utilizza TnetSql per le connessioni SQL</remarks>
 	public class KEY_DatiLicenza : EntityGeneric
 	{
 		#region "members"
@@ -285,17 +285,17 @@ namespace DB
 		}
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM KEY_DatiLicenza");
+			return TnetSql.ExecuteReader("SELECT * FROM KEY_DatiLicenza");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM KEY_DatiLicenza ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM KEY_DatiLicenza ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		public static KEY_DatiLicenza_Collection GetByDataReader(SqlCommand cmd)
 		{
 			KEY_DatiLicenza_Collection obj = new KEY_DatiLicenza_Collection();
 			
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;  
 			cn.Open();
@@ -499,7 +499,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		public SqlCommand GetUpdateCommand() 
@@ -514,7 +514,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -538,7 +538,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		

@@ -123,16 +123,16 @@ namespace DB
 		}
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM KEY_ModuliAcquistati");
+			return TnetSql.ExecuteReader("SELECT * FROM KEY_ModuliAcquistati");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM KEY_ModuliAcquistati ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
+			return TnetSql.ExecuteReader("SELECT * FROM KEY_ModuliAcquistati ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
 		}
 		public static KEY_ModuliAcquistati_Collection GetByDataReader(SqlCommand cmd)
 		{
 			KEY_ModuliAcquistati_Collection res=new KEY_ModuliAcquistati_Collection();
-			SqlConnection cn= new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn= new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd=null;
 			cmd.Connection=cn;
 			cn.Open();
@@ -226,7 +226,7 @@ namespace DB
 		public int Insert()
 		{
 			SqlCommand cmd=GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -239,7 +239,7 @@ namespace DB
 		public int Update()
 		{
 			SqlCommand cmd=GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		public SqlCommand GetDeleteCommand()
 		{
@@ -272,7 +272,7 @@ namespace DB
 		public int Delete()
 		{
 			SqlCommand cmd=GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		public void Save()
 		{

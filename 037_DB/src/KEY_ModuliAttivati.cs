@@ -66,7 +66,7 @@ namespace DB
                 "                SELECT Distinct NomeMacchina FROM KEY_ModuliAttivati order by NomeMacchina";
             SqlCommand sqlDaEseguire = new SqlCommand();
             sqlDaEseguire.CommandText = sql;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }
 
@@ -76,7 +76,7 @@ namespace DB
             string sql = "SELECT Distinct NomeMacchina, IdMacchina FROM KEY_ModuliAttivati order by NomeMacchina";
             SqlCommand sqlDaEseguire = new SqlCommand();
             sqlDaEseguire.CommandText = sql;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }       
         
@@ -90,7 +90,7 @@ namespace DB
             SqlCommand sqlDaEseguire = new SqlCommand();
             sqlDaEseguire.CommandText = sql;
             sqlDaEseguire.Parameters.Add("@NomeMacchina", SqlDbType.VarChar).Value = nomeMacchina ?? string.Empty;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }
 
@@ -100,7 +100,7 @@ namespace DB
             string sql = "SELECT Distinct NomeModulo FROM KEY_ModuliAttivati order by NomeModulo";
             SqlCommand sqlDaEseguire = new SqlCommand();
             sqlDaEseguire.CommandText = sql;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }
 
@@ -116,7 +116,7 @@ namespace DB
             sqlDaEseguire.CommandText = sql;
             sqlDaEseguire.Parameters.Add("@NomeMacchina", SqlDbType.VarChar).Value = nomeMacchina ?? string.Empty;
             sqlDaEseguire.Parameters.Add("@IdMacchina", SqlDbType.VarChar).Value = idMacchina ?? string.Empty;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }
 
@@ -126,7 +126,7 @@ namespace DB
             string sql = "SELECT Distinct NomeMacchina FROM KEY_ModuliAttivati order by NomeMacchina";
             SqlCommand sqlDaEseguire = new SqlCommand();
             sqlDaEseguire.CommandText = sql;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }
 
@@ -139,7 +139,7 @@ namespace DB
                 "                SELECT Distinct NomeModulo FROM KEY_ModuliAttivati order by NomeModulo";
             SqlCommand sqlDaEseguire = new SqlCommand();
             sqlDaEseguire.CommandText = sql;
-            DataTable dt = BranotorSql.ExecuteReaderBus(sqlDaEseguire, "");
+            DataTable dt = TnetSql.ExecuteReaderBus(sqlDaEseguire, "");
             return dt;
         }
 
@@ -190,13 +190,13 @@ namespace DB
             if (filtroModulo)
                 sqlDaEffettuare.Parameters.Add("@NomeModulo", SqlDbType.VarChar).Value = nomeModulo;
 
-            return BranotorSql.ExecuteNonQuery(sqlDaEffettuare);
+            return TnetSql.ExecuteNonQuery(sqlDaEffettuare);
         }
 
         public static bool InsertModuliAttivati(int id, string nomeMacchina, string idMacchina, List<string> codModuliDaAttivare, DateTime dataAttivazione)
         {
             // Inizializzo la transazione di inserimenti.
-            BranotorSqlCommandCollection cmdColl = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdColl = new TnetSqlCommandCollection();
 
             foreach (string codMod in codModuliDaAttivare)
             {
@@ -214,7 +214,7 @@ namespace DB
             }
 
             //attivo Transaction
-            BranotorSql.ExecuteTransaction(cmdColl);
+            TnetSql.ExecuteTransaction(cmdColl);
             return true;
         }
 
@@ -262,8 +262,8 @@ namespace DB
 
         public string DataAttivazione_Str
         {
-            get { return BranotorConvert.ToDataString(_DataAttivazione); }
-            set { _DataAttivazione = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataAttivazione); }
+            set { _DataAttivazione = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public int NN_Id
@@ -329,18 +329,18 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return (BranotorSql.ExecuteReader("SELECT * FROM KEY_ModuliAttivati"));
+            return (TnetSql.ExecuteReader("SELECT * FROM KEY_ModuliAttivati"));
         }
 
         public static DataTable GetAllDatatable_Ord(String ColsOrder)
         {
-            return (BranotorSql.ExecuteReader("SELECT * FROM KEY_ModuliAttivati ORDER BY " + ColsOrder + " "));
+            return (TnetSql.ExecuteReader("SELECT * FROM KEY_ModuliAttivati ORDER BY " + ColsOrder + " "));
         }
 
         public static KEY_ModuliAttivati_Collection GetByDataReader(SqlCommand cmd)
         {
             KEY_ModuliAttivati_Collection list = new KEY_ModuliAttivati_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -465,7 +465,7 @@ namespace DB
         public int Insert()
         {
             SqlCommand cmd = GetInsertCommand();
-            return BranotorSql.ExecuteNonQuery(cmd);
+            return TnetSql.ExecuteNonQuery(cmd);
         }
 
         public SqlCommand GetUpdateCommand()
@@ -482,7 +482,7 @@ namespace DB
         public int Update()
         {
             SqlCommand cmd = GetUpdateCommand();
-            return BranotorSql.ExecuteNonQuery(cmd);
+            return TnetSql.ExecuteNonQuery(cmd);
         }
 
         public SqlCommand GetDeleteCommand()
@@ -540,7 +540,7 @@ namespace DB
         public int Delete()
         {
             SqlCommand cmd = GetDeleteCommand();
-            return BranotorSql.ExecuteNonQuery(cmd);
+            return TnetSql.ExecuteNonQuery(cmd);
         }
 
         public void Save()

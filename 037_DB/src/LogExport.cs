@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Text.RegularExpressions;
 using System.Data.SqlClient;
 using System.Data;
-using Alrorel.Library.VELTADEX_Crypt;
 
 namespace DB
 {

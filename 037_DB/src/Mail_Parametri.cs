@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
-using TConfigSql;
 using System.Collections.Generic;
 
 namespace DB

@@ -158,7 +158,7 @@ namespace DB
 		/// </summary>
         public static  DataTable GetAllDatatable ()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Metadato");
+			return TnetSql.ExecuteReader("SELECT * FROM Metadato");
 		}
 
 		/// <summary>
@@ -166,7 +166,7 @@ namespace DB
 		/// </summary>
         public static  DataTable GetAllDatatable_Ord (string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Metadato ORDER BY " + VerificaOrdinamento(ColsOrder)+  " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Metadato ORDER BY " + VerificaOrdinamento(ColsOrder)+  " ");
 		}
 
 		/// <summary>
@@ -177,7 +177,7 @@ namespace DB
         public static  Metadato_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Metadato_Collection collection = new Metadato_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd=null;
 			
 			cmd.Connection = conn;
@@ -302,7 +302,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 		/// <summary>
@@ -323,7 +323,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 
@@ -354,7 +354,7 @@ namespace DB
 		/// </summary>
 		public int  Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 

@@ -247,7 +247,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM MultiFile_Associazione");
+			return TnetSql.ExecuteReader("SELECT * FROM MultiFile_Associazione");
 		}
 		
 		/// <summary>
@@ -255,7 +255,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable_Ord( String ColsOrder )
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM MultiFile_Associazione ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM MultiFile_Associazione ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}		
 		/// <summary>
 		/// Controlla che l'ordinamento contenga solo nomi di colonna, spazi e virgole
@@ -279,7 +279,7 @@ namespace DB
 		public static MultiFile_Associazione_Collection GetByDataReader( SqlCommand cmd )
 		{
 		    MultiFile_Associazione_Collection coll = new MultiFile_Associazione_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -442,7 +442,7 @@ Columns.IdAssociazione + ", " +			Columns.CodiceCategoria + ", " +			Columns.Cod
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		/// <summary>
 		/// Restituisce il comando SQL per aggiornare un record di questa classe di tipo SqlCommand
@@ -468,7 +468,7 @@ Columns.IdAssociazione + " = @IdAssociazione";
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		/// <summary>
@@ -499,7 +499,7 @@ Columns.IdAssociazione + " = @IdAssociazione";
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		/// <summary>
 		/// Salva i dati nel database
@@ -572,7 +572,7 @@ Columns.IdAssociazione + " = @IdAssociazione";
 		/// </summary>
 		public static int GetMax()
 		{
-			return Convert.ToInt32(BranotorSql.ExecuteReader(" SELECT " +
+			return Convert.ToInt32(TnetSql.ExecuteReader(" SELECT " +
 " isnull(max(" + Columns.IdAssociazione + "),0) AS massimo " +
 "FROM " +
 " MultiFile_Associazione " ).Rows[0].Field<int>(0  ).ToString());
@@ -610,9 +610,9 @@ Columns.IdAssociazione + " = @IdAssociazione";
 				par1.SqlDbType = System.Data.SqlDbType.Int;
 				cmd1.Parameters.Add(par1);
 				cmd1.CommandText = "DELETE BUS_SalvataggioDoc WHERE IdAssociazioneMultifile = @par_IdAssociazioneMultifile";
-				BranotorSql.ExecuteNonQuery(cmd1);
+				TnetSql.ExecuteNonQuery(cmd1);
 			}
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		#endregion
 		#region Insert
@@ -623,7 +623,7 @@ Columns.IdAssociazione + " = @IdAssociazione";
 		public int InsertWithBus()
 		{
 			//inserisco il record
-			int ris = BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			int ris = TnetSql.ExecuteNonQuery(GetInsertCommand());
 			if (ris > 0)
 			{
 				//prendo il record della tabella base
@@ -743,7 +743,7 @@ Columns.IdAssociazione + " = @IdAssociazione";
 				strIns += strCols;
 
 				cmd.CommandText = strIns;
-				ris = BranotorSql.ExecuteNonQuery(cmd);
+				ris = TnetSql.ExecuteNonQuery(cmd);
 						
 			}
 			return ris;

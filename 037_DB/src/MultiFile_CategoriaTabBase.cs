@@ -136,14 +136,14 @@ namespace DB {
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM MultiFile_CategoriaTabBase");
+            return TnetSql.ExecuteReader("SELECT * FROM MultiFile_CategoriaTabBase");
         }
         /// <summary>
         /// Returns a DataTable with all records ordered by...
         /// </summary>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM MultiFile_CategoriaTabBase ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM MultiFile_CategoriaTabBase ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 		/// <summary>
 		/// Returns a Collection of MultiFile_CategoriaTabBase with the rows of a DataReader of the Type MultiFile_CategoriaTabBase.
@@ -151,7 +151,7 @@ namespace DB {
 		public static MultiFile_CategoriaTabBase_Collection GetByDataReader(SqlCommand cmd)
 		{
 			MultiFile_CategoriaTabBase_Collection coll = new MultiFile_CategoriaTabBase_Collection();
-			SqlConnection conn= new SqlConnection( BranotorSql.ConnectionString );			
+			SqlConnection conn= new SqlConnection( TnetSql.ConnectionString );			
 		    SqlDataReader rd= null;
 			cmd.Connection=conn;
 			conn.Open();			
@@ -271,7 +271,7 @@ namespace DB {
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		/// <summary>
 		/// Gets the update command.
@@ -294,7 +294,7 @@ namespace DB {
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());			
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());			
 		}
 		
 		/// <summary>
@@ -334,7 +334,7 @@ namespace DB {
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
         /// <summary>
         /// Saves a record. Performs an Update if the record is present in the database , an Insert if the record isn't present.
@@ -431,7 +431,7 @@ ORDER BY M.ordine";
             SqlParameter prm = new SqlParameter("CodiceCategoria",SqlDbType.Int);
             prm.Value=par_CodiceCategoria;
             cmd.Parameters.Add(prm);            
-            return BranotorSql.ExecuteReader(cmd);
+            return TnetSql.ExecuteReader(cmd);
         }
         /// <summary>
         /// Ritorna il successivo ordine per una categoria
@@ -450,7 +450,7 @@ WHERE CodiceCategoria=@CodiceCategoria";
             prm.Value=par_CodiceCategoria;
             cmd.Parameters.Add(prm);
 
-            return Convert.ToInt32(BranotorSql.ExecuteReader(cmd).Rows[0][0]);
+            return Convert.ToInt32(TnetSql.ExecuteReader(cmd).Rows[0][0]);
         }
 
         /// <summary>
@@ -478,7 +478,7 @@ WHERE CodiceCategoria=@CodiceCategoria
             cmd.Parameters.Add(prm);
 
             int MyPos = 0;
-            MyPos = Convert.ToInt32(BranotorSql.ExecuteReader(cmd).Rows[0][0]);
+            MyPos = Convert.ToInt32(TnetSql.ExecuteReader(cmd).Rows[0][0]);
 
             // cerco la posizione dell'elemento precedente/successivo
             cmd = new SqlCommand();
@@ -513,7 +513,7 @@ ORDER BY ordine ASC";
             cmd.Parameters.Add(prm);
 
             // se ho trovato un elemento aggiorno la sua posizione
-            DataTable dtSwap = BranotorSql.ExecuteReader(cmd);
+            DataTable dtSwap = TnetSql.ExecuteReader(cmd);
             if (dtSwap != null && dtSwap.Rows.Count > 0)
             {
                 // aggiorno la posizione della tabella corrente
@@ -533,7 +533,7 @@ WHERE CodiceCategoria=@CodiceCategoria
                 prm = new SqlParameter("ordine", SqlDbType.Int);
                 prm.Value = Convert.ToInt32(dtSwap.Rows[0]["ordine"]);
                 cmd.Parameters.Add(prm);
-                BranotorSql.ExecuteNonQuery(cmd);
+                TnetSql.ExecuteNonQuery(cmd);
 
                 // aggiorno la posizione della tabella scambiata
                 cmd = new SqlCommand();
@@ -552,7 +552,7 @@ WHERE CodiceCategoria=@CodiceCategoria
                 prm = new SqlParameter("ordine", SqlDbType.Int);
                 prm.Value = MyPos;
                 cmd.Parameters.Add(prm);
-                BranotorSql.ExecuteNonQuery(cmd);
+                TnetSql.ExecuteNonQuery(cmd);
 
             }
 

@@ -136,14 +136,14 @@ namespace DB {
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM MultiFile_ViewCampiTabBase");
+            return TnetSql.ExecuteReader("SELECT * FROM MultiFile_ViewCampiTabBase");
         }
         /// <summary>
         /// Returns a DataTable with all records ordered by...
         /// </summary>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM MultiFile_ViewCampiTabBase ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM MultiFile_ViewCampiTabBase ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 		/// <summary>
 		/// Returns a Collection of MultiFile_ViewCampiTabBase with the rows of a DataReader of the Type MultiFile_ViewCampiTabBase.
@@ -151,7 +151,7 @@ namespace DB {
 		public static MultiFile_ViewCampiTabBase_Collection GetByDataReader(SqlCommand cmd)
 		{
 			MultiFile_ViewCampiTabBase_Collection coll = new MultiFile_ViewCampiTabBase_Collection();
-			SqlConnection conn= new SqlConnection( BranotorSql.ConnectionString );			
+			SqlConnection conn= new SqlConnection( TnetSql.ConnectionString );			
 		    SqlDataReader rd= null;
 			cmd.Connection=conn;
 			conn.Open();			
@@ -272,7 +272,7 @@ namespace DB {
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		/// <summary>
 		/// Gets the update command.
@@ -296,7 +296,7 @@ namespace DB {
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());			
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());			
 		}
 		
 		/// <summary>
@@ -346,7 +346,7 @@ namespace DB {
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
         /// <summary>
         /// Saves a record. Performs an Update if the record is present in the database , an Insert if the record isn't present.
@@ -420,7 +420,7 @@ namespace DB {
             prm.SqlDbType = SqlDbType.Int;
             cmd.Parameters.Add(prm);
             cmd.CommandText = SQL;
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
                 return (from x in dt.AsEnumerable() select x[0].ToString()).ToList();
@@ -451,7 +451,7 @@ WHERE C.CodTabella=@CodTabella";
             prm.Value = par_CodiceTabBase;
             cmd.Parameters.Add(prm);
 
-            return BranotorSql.ExecuteReader(cmd);
+            return TnetSql.ExecuteReader(cmd);
         }
         /// <summary>
         /// Cancella i campi visibili per tab
@@ -472,7 +472,7 @@ WHERE CodiceCategoria=@CodiceCategoria
             prm = new SqlParameter("CodiceTabBase", SqlDbType.Int);
             prm.Value = par_CodiceTabBase;
             cmd.Parameters.Add(prm);
-            BranotorSql.ExecuteNonQuery(cmd);
+            TnetSql.ExecuteNonQuery(cmd);
 
             return true;
         }

@@ -274,10 +274,10 @@ namespace DB
         public string OpDatscad_Str
         {
             get {
-                return BranotorConvert.ToDataString(_OpDatscad);
+                return TnetConvert.ToDataString(_OpDatscad);
             }
             set {
-                this._OpDatscad = BranotorConvert.ToDatetimeOrNull(value);
+                this._OpDatscad = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         public System.Nullable<System.DateTime> OpDatulac
@@ -292,10 +292,10 @@ namespace DB
         public string OpDatulac_Str
         {
             get {
-                return BranotorConvert.ToDataString(_OpDatulac);
+                return TnetConvert.ToDataString(_OpDatulac);
             }
             set {
-                this._OpDatulac = BranotorConvert.ToDatetimeOrNull(value);
+                this._OpDatulac = TnetConvert.ToDatetimeOrNull(value);
             }
         }
         public string OpIscrmus
@@ -551,7 +551,7 @@ namespace DB
         /// <returns>DataTable con i record di OPERAT.</returns>
         public static DataTable GetAllDatatable()
         {			
-            return BranotorSql.ExecuteReader("SELECT * FROM OPERAT");
+            return TnetSql.ExecuteReader("SELECT * FROM OPERAT");
         }
         
         /// <summary>
@@ -561,7 +561,7 @@ namespace DB
         /// <returns>DataTable con i record di OPERAT.</returns>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {			
-            return BranotorSql.ExecuteReader("SELECT * FROM OPERAT ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM OPERAT ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
         
         private static readonly Regex OrdinamentoValido = new Regex(@"^\s*\[?\w+\]?(\s+(ASC|DESC))?(\s*,\s*\[?\w+\]?(\s+(ASC|DESC))?)*\s*$", RegexOptions.IgnoreCase);
@@ -585,7 +585,7 @@ namespace DB
         public static OPERAT_Collection GetByDataReader(SqlCommand cmd)
         {
             OPERAT_Collection res = new OPERAT_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -781,7 +781,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
         
         /// <summary>
@@ -801,7 +801,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -823,7 +823,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
         
         #endregion
@@ -952,7 +952,7 @@ namespace DB
         public static OPERAT_Collection GetByDataReader(SqlCommand cmd, string idDb)
         {
             OPERAT_Collection res = new OPERAT_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+            SqlConnection conn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();

@@ -1,5 +1,4 @@
 using System.Data.SqlClient;
-using Business;
 using DB;
 
 namespace DB

@@ -119,7 +119,7 @@ namespace DB
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		#endregion
 
@@ -136,7 +136,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		#endregion
 
@@ -184,7 +184,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		#endregion
 
@@ -247,11 +247,11 @@ namespace DB
 
 		public static DataTable GetAllDatatable() 
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Outlook_Business_Default");
+			return TnetSql.ExecuteReader("SELECT * FROM Outlook_Business_Default");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder) 
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Outlook_Business_Default ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Outlook_Business_Default ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -287,7 +287,7 @@ namespace DB
 		public static Outlook_Business_Default_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Outlook_Business_Default_Collection result = new Outlook_Business_Default_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 
 			cmd.Connection = conn;
@@ -484,7 +484,7 @@ namespace DB
 		public static Outlook_Business_Default_Collection GetByDataReaderPers(SqlCommand cmd)
 		{
 			Outlook_Business_Default_Collection result = new Outlook_Business_Default_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 
 			cmd.Connection = conn;
@@ -567,7 +567,7 @@ namespace DB
 		#region ======================== Salvataggio Principale + Dettaglio
 		public static void Salva (Outlook_Business_Default_Collection listaDettaglio, int codice, string Tipo)
 		{
-		BranotorSqlCommandCollection cmdList = new BranotorSqlCommandCollection();
+		TnetSqlCommandCollection cmdList = new TnetSqlCommandCollection();
 		// prima cancello tutto quello che trovo associato a quella categoria e tipo
 		Outlook_Business_Default_Collection DEFAULT_dettaglio = GetByTestata(
 			codice, Tipo);
@@ -587,7 +587,7 @@ namespace DB
 			}
 		}
 
-		BranotorSql.ExecuteTransaction(cmdList);
+		TnetSql.ExecuteTransaction(cmdList);
 		}
 
 		#endregion

@@ -2,8 +2,7 @@ using System;
 using System.Data.SqlClient;
 using System.Data;
 using Utility;
-using anagFunction;
-using Utility.ClsStrutture;
+using static Utility.ClsStrutture;
 namespace DB
 {
      	/// <summary>
@@ -90,7 +89,7 @@ namespace DB
                 if (specifico)
                     add += " and codice=" + codice ;
 
-                DataTable dt = BranotorSql.ExcuteTransactionDataReader(new SqlCommand(
+                DataTable dt = TnetSql.ExcuteTransactionDataReader(new SqlCommand(
                  aggiuntaDinamica +
                                " IF EXISTS (select * from progressivi " + add + " ) " +
                                                 "begin " +
@@ -262,12 +261,12 @@ namespace DB
         /// <returns></returns>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM Progressivi");
+            return TnetSql.ExecuteReader("SELECT * FROM Progressivi");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader(@"SELECT * FROM Progressivi ORDER BY " + ColsOrder + " ");
+            return TnetSql.ExecuteReader(@"SELECT * FROM Progressivi ORDER BY " + ColsOrder + " ");
         }
 
         /// <summary>
@@ -279,7 +278,7 @@ namespace DB
         {
             Progressivi_Collection collection = new Progressivi_Collection();
             SqlDataReader rd = null;
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             cmd.Connection = cn;
             cn.Open();
 
@@ -380,7 +379,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         /// <summary>
@@ -401,7 +400,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         /// <summary>
@@ -432,7 +431,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         /// <summary>

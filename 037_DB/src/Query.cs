@@ -4,7 +4,6 @@ using System.Data.SqlClient;
 using System.Data;
 
 using Utility;
-using BNHHNTSP;
 
 public class EntityGeneric
 {

@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using System.Data;
 using System.Data.SqlClient;
 using System.Linq;
-using VELTADEX_Crypt;
-using BNHHNTSP.Costanti;
 using Utility;
 
 namespace DB {

@@ -268,11 +268,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_UltimaModificaTipiDocumento);
+				return TnetConvert.ToDataString(_UltimaModificaTipiDocumento);
 			}
 			set
 			{
-				_UltimaModificaTipiDocumento = BranotorConvert.ToDatetimeOrNull(value);
+				_UltimaModificaTipiDocumento = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 		
@@ -913,7 +913,7 @@ namespace DB
         ///</summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RALVENIA_Parametri");
+			return TnetSql.ExecuteReader("SELECT * FROM RALVENIA_Parametri");
 		}
 		
         /// <summary>
@@ -921,7 +921,7 @@ namespace DB
         ///</summary>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RALVENIA_Parametri ORDER BY " + ColsOrder + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM RALVENIA_Parametri ORDER BY " + ColsOrder + " ");
 		}
 		
         /// <summary>
@@ -930,7 +930,7 @@ namespace DB
         public static RALVENIA_Parametri_Collection GetByDataReader(SqlCommand cmd)
         {
             RALVENIA_Parametri_Collection coll = new RALVENIA_Parametri_Collection();
-            SqlConnection conne = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conne = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conne;
  
@@ -1293,7 +1293,7 @@ namespace DB
         ///</summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		} 
 		
         /// <summary>
@@ -1314,7 +1314,7 @@ namespace DB
         ///</summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		} 
 		
         /// <summary>
@@ -1347,7 +1347,7 @@ namespace DB
         ///</summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		} 
 		
         /// <summary>
@@ -1593,7 +1593,7 @@ namespace DB
 		{
 			string valore = null;
 
-			DataTable tb = BranotorSql.ExecuteReader("select CodiceChk from RALVENIA_Parametri");
+			DataTable tb = TnetSql.ExecuteReader("select CodiceChk from RALVENIA_Parametri");
 			if (tb.Rows.Count > 0)
 				if (tb.Rows[0]["CodiceChk"] != null)
 					valore = tb.Rows[0]["CodiceChk"].ToString();
@@ -1611,7 +1611,7 @@ namespace DB
 				SqlParameter par = new SqlParameter("@codice", codice);
 				cmd.Parameters.Add(par);
 
-				BranotorSql.ExecuteNonQuery(cmd);
+				TnetSql.ExecuteNonQuery(cmd);
 				return true;
 			}
 			catch (Exception ex)

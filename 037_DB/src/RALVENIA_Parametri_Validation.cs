@@ -1,7 +1,6 @@
 using System.Data.SqlClient;
 
 using Utility;
-using SOLSANIA.DataAccess;
 
 namespace DB
 {

@@ -3,8 +3,6 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using System.Text.RegularExpressions;
-using UtilitySOLNONEX;
-using DBManager;
 
 
 namespace DB
@@ -140,19 +138,19 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM RecentPerMacchina");
+            return TnetSql.ExecuteReader("SELECT * FROM RecentPerMacchina");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM RecentPerMacchina ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
+            return TnetSql.ExecuteReader("SELECT * FROM RecentPerMacchina ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
         }
 
         public static RecentPerMacchina_Collection GetByDataReader(SqlCommand cmd)
         {
             RecentPerMacchina_Collection l = new RecentPerMacchina_Collection();
             SqlDataReader rd = null;
-            SqlConnection cn=new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn=new SqlConnection(TnetSql.ConnectionString);
             cmd.Connection = cn;
             cn.Open();
             bool first = true;
@@ -257,7 +255,7 @@ namespace DB
         }
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
         public SqlCommand GetUpdateCommand()
         {
@@ -270,7 +268,7 @@ namespace DB
         }
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -292,7 +290,7 @@ namespace DB
         }
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
         public void Save()
         {

@@ -3,8 +3,6 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using System.Text.RegularExpressions;
-using UtilitySOLNONEX;
-using DBManager;
 
 namespace DB
 {
@@ -143,19 +141,19 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM RecentPerUtente");
+            return TnetSql.ExecuteReader("SELECT * FROM RecentPerUtente");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM RecentPerUtente ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
+            return TnetSql.ExecuteReader("SELECT * FROM RecentPerUtente ORDER BY " + VerificaOrdinamento(ColsOrder) +" ");
         }
 
         public static RecentPerUtente_Collection GetByDataReader(SqlCommand cmd)
         {
             RecentPerUtente_Collection l = new RecentPerUtente_Collection();
             SqlDataReader rd = null;
-            SqlConnection cn=new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn=new SqlConnection(TnetSql.ConnectionString);
             cmd.Connection = cn;
             cn.Open();
             bool first = true;
@@ -260,7 +258,7 @@ namespace DB
         }
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
         public SqlCommand GetUpdateCommand()
         {
@@ -273,7 +271,7 @@ namespace DB
         }
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -295,7 +293,7 @@ namespace DB
         }
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
         public void Save()
         {

@@ -148,7 +148,7 @@ namespace DB
 		/// </summary>
         public static  DataTable GetAllDatatable ()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Recent");
+			return TnetSql.ExecuteReader("SELECT * FROM Recent");
 		}
 
 		/// <summary>
@@ -156,7 +156,7 @@ namespace DB
 		/// </summary>
         public static  DataTable GetAllDatatable_Ord (string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Recent ORDER BY " + VerificaOrdinamento(ColsOrder)+  " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Recent ORDER BY " + VerificaOrdinamento(ColsOrder)+  " ");
 		}
 
 		/// <summary>
@@ -167,7 +167,7 @@ namespace DB
         public static  Recent_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Recent_Collection collection = new Recent_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd=null;
 			
 			cmd.Connection = conn;
@@ -281,7 +281,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 		/// <summary>
@@ -302,7 +302,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 
@@ -345,7 +345,7 @@ namespace DB
 		/// </summary>
 		public int  Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 

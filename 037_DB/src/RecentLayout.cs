@@ -86,18 +86,18 @@ public class RecentLayout : EntityGeneric
 
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RecentLayout" );
+			return TnetSql.ExecuteReader("SELECT * FROM RecentLayout" );
 		}
 
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RecentLayout ORDER BY " + VerificaOrdine(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM RecentLayout ORDER BY " + VerificaOrdine(ColsOrder) + " ");
 		}
 
 		public static RecentLayout_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			RecentLayout_Collection myList = new RecentLayout_Collection();
-			System.Data.SqlClient.SqlConnection myConn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection myConn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = default(System.Data.SqlClient.SqlDataReader);
 			cmd.Connection = myConn;
 			myConn.Open();
@@ -228,7 +228,7 @@ public class RecentLayout : EntityGeneric
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -242,7 +242,7 @@ public class RecentLayout : EntityGeneric
 		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -277,7 +277,7 @@ public class RecentLayout : EntityGeneric
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		
 		public void Save()

@@ -115,16 +115,16 @@ public bool IsNew {
 		}
 
 		public static System.Data.DataTable GetAllDatatable() {
-			return BranotorSql.ExecuteReader(@"SELECT * FROM RegolaNomeFile");
+			return TnetSql.ExecuteReader(@"SELECT * FROM RegolaNomeFile");
 		}
 
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder) {
-			return BranotorSql.ExecuteReader(@"SELECT * FROM RegolaNomeFile ORDER BY " + VerificaOrdinamento(ColsOrder) + @" ");
+			return TnetSql.ExecuteReader(@"SELECT * FROM RegolaNomeFile ORDER BY " + VerificaOrdinamento(ColsOrder) + @" ");
 		}
 
 		public static RegolaNomeFile_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd) {
 			RegolaNomeFile_Collection coll = new RegolaNomeFile_Collection();
-			System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection conn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -211,7 +211,7 @@ public bool IsNew {
 
 		public int Insert() {
 			System.Data.SqlClient.SqlCommand cmd = GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		public System.Data.SqlClient.SqlCommand GetUpdateCommand() {
@@ -224,7 +224,7 @@ public bool IsNew {
 
 		public int Update() {
 			System.Data.SqlClient.SqlCommand cmd = GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		public System.Data.SqlClient.SqlCommand GetDeleteCommand() {
@@ -245,7 +245,7 @@ public bool IsNew {
 
 		public int Delete() {
 			System.Data.SqlClient.SqlCommand cmd = GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		public void Save() {

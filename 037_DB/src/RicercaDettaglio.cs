@@ -156,18 +156,18 @@ public class RicercaDettaglio : EntityGeneric
 
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RicercaDettaglio" );
+			return TnetSql.ExecuteReader("SELECT * FROM RicercaDettaglio" );
 		}
 
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RicercaDettaglio ORDER BY " + VerificaOrdine(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM RicercaDettaglio ORDER BY " + VerificaOrdine(ColsOrder) + " ");
 		}
 
 		public static RicercaDettaglio_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			RicercaDettaglio_Collection myList = new RicercaDettaglio_Collection();
-			System.Data.SqlClient.SqlConnection myConn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection myConn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = default(System.Data.SqlClient.SqlDataReader);
 			cmd.Connection = myConn;
 			myConn.Open();
@@ -313,7 +313,7 @@ public class RicercaDettaglio : EntityGeneric
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -327,7 +327,7 @@ public class RicercaDettaglio : EntityGeneric
 		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -355,7 +355,7 @@ public class RicercaDettaglio : EntityGeneric
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		
 		public void Save()

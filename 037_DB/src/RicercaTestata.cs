@@ -137,11 +137,11 @@ namespace DB {
 		#region Datatable
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RicercaTestata");
+			return TnetSql.ExecuteReader("SELECT * FROM RicercaTestata");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM RicercaTestata ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM RicercaTestata ORDER BY " + CheckColsOrder(ColsOrder) + " ");
 
 		}
 
@@ -157,7 +157,7 @@ namespace DB {
 		public static RicercaTestata_Collection GetByDataReader(SqlCommand cmd)
 		{
 			RicercaTestata_Collection coll = new RicercaTestata_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 
 			cmd.Connection = cn;
 			cn.Open();
@@ -285,7 +285,7 @@ namespace DB {
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		#endregion
 		
@@ -304,7 +304,7 @@ namespace DB {
 		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		#endregion
 		
@@ -328,7 +328,7 @@ namespace DB {
 		
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		#endregion
 		#region SAVE
@@ -401,7 +401,7 @@ namespace DB {
 
     public static int GetMax()
         {
-        return Convert.ToInt32( BranotorSql.ExecuteReader(" SELECT  isnull(max(IdTestataRicerca),0) AS massimo FROM  RicercaTestata ").Rows[0].Field<int>(0).ToString());
+        return Convert.ToInt32( TnetSql.ExecuteReader(" SELECT  isnull(max(IdTestataRicerca),0) AS massimo FROM  RicercaTestata ").Rows[0].Field<int>(0).ToString());
     }
 
     public int DeleteAll()
@@ -421,7 +421,7 @@ namespace DB {
     
 		cmd.CommandText = "DELETE RicercaDettaglio  WHERE IdTestataRicerca = @IdTestataRicerca";
 
-        return BranotorSql.ExecuteNonQuery(cmd);
+        return TnetSql.ExecuteNonQuery(cmd);
         }
 
 

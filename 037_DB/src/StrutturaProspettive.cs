@@ -156,13 +156,13 @@ namespace DB {
         }
 
         public static int GetPosizioneMassima(object par_CodScheda) {
-            return Convert.ToInt32(BranotorSql.ExecuteReader("SELECT max(Posizione) AS massimo FROM  [StrutturaProspettive] where [CodScheda] = "+Convert.ToInt32(par_CodScheda)).Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader("SELECT max(Posizione) AS massimo FROM  [StrutturaProspettive] where [CodScheda] = "+Convert.ToInt32(par_CodScheda)).Rows[0].Field<int>(0).ToString());
         }
 
         public static int GetMaxNumCampo(object codiceCategoria) {
             int res;
             try{
-                res = BranotorSql.ExecuteReader("SELECT max(NumCampo) AS massimo FROM  [StrutturaProspettive] where [CodScheda] = "+Convert.ToInt32(codiceCategoria)).Rows[0].Field<int>(0);
+                res = TnetSql.ExecuteReader("SELECT max(NumCampo) AS massimo FROM  [StrutturaProspettive] where [CodScheda] = "+Convert.ToInt32(codiceCategoria)).Rows[0].Field<int>(0);
                 res = Convert.ToInt32(res.ToString());
             } catch {
                 res=0;
@@ -476,13 +476,13 @@ namespace DB {
         public static DataTable GetAllDatatable() {
             String select = "SELECT * FROM StrutturaProspettive";
 
-            return BranotorSql.ExecuteReader(select);
+            return TnetSql.ExecuteReader(select);
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder) {
             String select = "SELECT * FROM StrutturaProspettive ORDER BY " + ColonneOrdinamento(ColsOrder) + " ";
 
-            return BranotorSql.ExecuteReader(select);
+            return TnetSql.ExecuteReader(select);
         }
 
         private static String ColonneOrdinamento(string colsOrder) {
@@ -522,7 +522,7 @@ namespace DB {
         public static StrutturaProspettive_Collection GetByDataReader(SqlCommand cmd) {
             StrutturaProspettive_Collection rVal = new StrutturaProspettive_Collection();
 
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
 
             cmd.Connection = conn;
@@ -676,7 +676,7 @@ namespace DB {
         // start Insert
         public int Insert() {
 
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
         // end Insert
 
@@ -697,7 +697,7 @@ namespace DB {
         // start Update
         public int Update() {
 
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
         // end Update
 
@@ -724,7 +724,7 @@ namespace DB {
 
         // start Delete
         public int Delete() {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
         // end Delete
 

@@ -76,8 +76,8 @@ namespace DB {
 
         public String ValoreData_Str
         {
-            get { return BranotorConvert.ToDataString(_ValoreData); }
-            set { _ValoreData = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_ValoreData); }
+            set { _ValoreData = TnetConvert.ToDatetimeOrNull(value); }
         }
         #endregion
 		
@@ -150,11 +150,11 @@ namespace DB {
 		#region Datatable
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM T_Tmp_Multifile");
+			return TnetSql.ExecuteReader("SELECT * FROM T_Tmp_Multifile");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM T_Tmp_Multifile ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM T_Tmp_Multifile ORDER BY " + CheckColsOrder(ColsOrder) + " ");
 
 		}
 
@@ -170,7 +170,7 @@ namespace DB {
 		public static T_Tmp_Multifile_Collection GetByDataReader(SqlCommand cmd)
 		{
 			T_Tmp_Multifile_Collection coll = new T_Tmp_Multifile_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 
 			cmd.Connection = cn;
 			cn.Open();
@@ -297,7 +297,7 @@ namespace DB {
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		#endregion
 		
@@ -316,7 +316,7 @@ namespace DB {
 		
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		#endregion
 		
@@ -330,7 +330,7 @@ namespace DB {
 		
 		public int Delete( )
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		#endregion
 		#region SAVE
@@ -382,7 +382,7 @@ namespace DB {
     #endregion
     public static int Delete(Guid key)
     {
-        return BranotorSql.ExecuteNonQuery(GetDeleteCommandByKey(key));
+        return TnetSql.ExecuteNonQuery(GetDeleteCommandByKey(key));
 
     }
 

@@ -46,13 +46,13 @@ namespace DB {
 		{
             
             if (UsabackUp)
-                BranotorSql.ConnectionString = BranotorSql._strConnBackUp;
+                TnetSql.ConnectionString = TnetSql._strConnBackUp;
             
 			Tabelle_Collection oReturn =
 				GetByDataReader(new SqlCommand("SELECT * FROM Tabelle ORDER BY " + VerificaOrdinamento(ColsOrder) + " "));
             
             if (UsabackUp)
-                BranotorSql.ResetStringaConnessione();
+                TnetSql.ResetStringaConnessione();
             
 			return oReturn;
 		}
@@ -92,7 +92,7 @@ namespace DB {
 			myParam1.SqlDbType = SqlDbType.VarChar;
 			cmd.Parameters.Add(myParam1);
 
-			DataTable miaDataTable = BranotorSql.ExecuteReader(cmd);
+			DataTable miaDataTable = TnetSql.ExecuteReader(cmd);
             if (miaDataTable != null)
             {
                 //ritorno la lista dei codici dei file
@@ -117,7 +117,7 @@ namespace DB {
 			myParam1.SqlDbType = SqlDbType.VarChar;
 			cmd.Parameters.Add(myParam1);
 
-			DataTable miaDataTable = BranotorSql.ExecuteReader(cmd);
+			DataTable miaDataTable = TnetSql.ExecuteReader(cmd);
             if (miaDataTable != null)
             {
                 //ritorno la lista dei codici dei file
@@ -173,7 +173,7 @@ namespace DB {
 
         public static int GetProgressivo()
         {
-            return (Convert.ToInt32(BranotorSql.ExecuteReader("SELECT MAX(Codice) AS massimo FROM  [Tabelle]").Rows[0].Field<int>(0).ToString())) + 1;
+            return (Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(Codice) AS massimo FROM  [Tabelle]").Rows[0].Field<int>(0).ToString())) + 1;
         }
         #endregion Public Methods
 
@@ -308,12 +308,12 @@ namespace DB {
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Tabelle");
+			return TnetSql.ExecuteReader("SELECT * FROM Tabelle");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM Tabelle ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM Tabelle ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string colsOrder)
@@ -352,7 +352,7 @@ namespace DB {
 		public static Tabelle_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Tabelle_Collection coll = new Tabelle_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			
 			cmd.Connection = conn;
@@ -493,7 +493,7 @@ namespace DB {
 
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		public SqlCommand GetUpdateCommand()
@@ -512,7 +512,7 @@ namespace DB {
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand()
@@ -536,7 +536,7 @@ namespace DB {
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		public void Save()
@@ -639,7 +639,7 @@ namespace DB {
             prmCodiceTabella.SqlDbType = SqlDbType.Int;
             cmd_Colonne_Tabelle.Parameters.Add(prmCodiceTabella);
                             
-            DataTable dtCampiTabella_TabellaGestionale_DescrDatiAssociabili = BranotorSql.ExecuteReader(cmd_Colonne_Tabelle);
+            DataTable dtCampiTabella_TabellaGestionale_DescrDatiAssociabili = TnetSql.ExecuteReader(cmd_Colonne_Tabelle);
             if (dtCampiTabella_TabellaGestionale_DescrDatiAssociabili == null)
             {
                 sErrore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Errore_BusTabLinkCampi_1Arg);
@@ -743,7 +743,7 @@ namespace DB {
             cmd.CommandText = strSQL;
 
             //carico la tabella di origine
-            DataTable dtDatiTabellaOrigine = BranotorSql.ExecuteReaderBus(cmd, AziendaBusiness);
+            DataTable dtDatiTabellaOrigine = TnetSql.ExecuteReaderBus(cmd, AziendaBusiness);
             CampiTabella_Collection collCampiTabDinamiche = CampiTabella.GetByCodice(this.Codice.Value);
 
             //for con righe di dtDatiTabellaOrigine
@@ -823,7 +823,7 @@ namespace DB {
             prmCodiceTabella.SqlDbType = SqlDbType.Int;
             cmd.Parameters.Add(prmCodiceTabella);
 
-            DataTable dtCampiUnivoci_senza_link = BranotorSql.ExecuteReader(cmd);
+            DataTable dtCampiUnivoci_senza_link = TnetSql.ExecuteReader(cmd);
 
             if (dtCampiUnivoci_senza_link != null && dtCampiUnivoci_senza_link.Rows.Count>0)
             {
@@ -838,7 +838,7 @@ namespace DB {
 
             cmd.CommandText = query;
 
-            DataTable dtCampiUnivoci = BranotorSql.ExecuteReader(cmd);
+            DataTable dtCampiUnivoci = TnetSql.ExecuteReader(cmd);
 
             if(dtCampiUnivoci != null)
             {
@@ -846,7 +846,7 @@ namespace DB {
                 {
                     query = "SELECT COUNT([" + tabellaUnivoca["CampoTabellaGestionale"] + "]) FROM [" + tabellaUnivoca["TabellaGestionale"] + "]" + WhereGestionale +
                             "GROUP BY [" + tabellaUnivoca["TabellaGestionale"] + "] HAVING COUNT(*) > 1";
-                    dtCampiUnivoci_senza_link = BranotorSql.ExecuteReader(cmd);
+                    dtCampiUnivoci_senza_link = TnetSql.ExecuteReader(cmd);
 
                     if (dtCampiUnivoci_senza_link == null)
                     {
@@ -903,7 +903,7 @@ namespace DB {
             SqlParameter param = new SqlParameter("CodiceCategoria", SqlDbType.Int);
             param.Value = par_CodiceCategoria;
             cmd.Parameters.Add(param);
-            return BranotorSql.ExecuteReader(cmd);
+            return TnetSql.ExecuteReader(cmd);
         }
 
         #endregion

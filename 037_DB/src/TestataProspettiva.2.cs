@@ -113,12 +113,12 @@ namespace DB
         }
         public static System.Data.DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM TestataProspettiva");
+            return TnetSql.ExecuteReader("SELECT * FROM TestataProspettiva");
         }
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
         {
             VerificaOrdinamento(ColsOrder);
-            return BranotorSql.ExecuteReader("SELECT * FROM TestataProspettiva ORDER BY " + ColsOrder + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM TestataProspettiva ORDER BY " + ColsOrder + " ");
         }
 
         private static void VerificaOrdinamento(string ColsOrder)
@@ -135,7 +135,7 @@ namespace DB
         public static TestataProspettiva_Collection GetByDataReader(SqlCommand cmd)
         {
             TestataProspettiva_Collection coll = new TestataProspettiva_Collection() ;
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader myReader = null;
             cmd.Connection = conn;
             conn.Open();
@@ -295,7 +295,7 @@ namespace DB
         #region INIZIO-INSERT
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
         #endregion
 
@@ -324,7 +324,7 @@ namespace DB
         #region INIZIO-UPDATE
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
         #endregion
 
@@ -349,7 +349,7 @@ namespace DB
         #region INIZIO-DELETE
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
         #endregion
 

@@ -17,7 +17,7 @@ namespace DB
             bool rigaCreata = false;
             int prog = 0;
 
-            DataTable dso = BranotorSql.ExecuteReader(commSql);
+            DataTable dso = TnetSql.ExecuteReader(commSql);
             if (dso == null)
             {
                 rigaCreata = true;
@@ -38,7 +38,7 @@ namespace DB
             {
                 //inserisco una riga di Default
                 commSql = "INSERT INTO Progressivi (Tipologia, Codice, Progressivo) Values ('C', 0, 0)";
-                BranotorSql.ExecuteNonQuery(commSql);
+                TnetSql.ExecuteNonQuery(commSql);
             }
 
 
@@ -122,7 +122,7 @@ namespace DB
             cmd.Parameters.Add(parDitta);
 
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
 
             if (dt != null)
             {
@@ -196,7 +196,7 @@ namespace DB
             parDitta.SqlDbType = SqlDbType.VarChar;
             cmd.Parameters.Add(parDitta);
 
-            DataTable dt = BranotorSql.ExecuteReader(cmd);
+            DataTable dt = TnetSql.ExecuteReader(cmd);
             if (dt != null && dt.Rows.Count > 0)
             {
 

@@ -88,7 +88,7 @@ namespace DB
         public static TipiFileGestiti_Collection GetByDataReaderGruppi(SqlCommand cmd)
         {
             TipiFileGestiti_Collection myCollection = new TipiFileGestiti_Collection();
-            SqlConnection myConn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection myConn = new SqlConnection(TnetSql.ConnectionString);
 
             SqlDataReader rd = null;
 
@@ -279,7 +279,7 @@ namespace DB
 		public static DataTable GetAllDatatable()
 		{
 
-			DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM TipiFileGestiti");
+			DataTable dt = TnetSql.ExecuteReader("SELECT * FROM TipiFileGestiti");
 			return dt;
 		}
 
@@ -290,7 +290,7 @@ namespace DB
 		/// <returns></returns>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM TipiFileGestiti ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			DataTable dt = TnetSql.ExecuteReader("SELECT * FROM TipiFileGestiti ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 			return dt;
 		}
 
@@ -302,7 +302,7 @@ namespace DB
 		public static TipiFileGestiti_Collection GetByDataReader(SqlCommand cmd)
 		{
 			TipiFileGestiti_Collection myCollection = new TipiFileGestiti_Collection();
-			SqlConnection myConn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection myConn = new SqlConnection(TnetSql.ConnectionString);
 
 			SqlDataReader rd = null;
 
@@ -447,7 +447,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 
@@ -469,7 +469,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 
@@ -521,7 +521,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		/// <summary>

@@ -148,7 +148,7 @@ public static System.Data.DataTable GetCategoriaByUtenteDitta(object par_Utente,
         {
             cmd.Parameters.AddWithValue("@CodCategoria", codCategoria);
         }
-        return DB.BranotorSql.ExecuteReader(cmd);
+        return TnetSql.ExecuteReader(cmd);
 
     }
 
@@ -457,11 +457,11 @@ public static UtenteVisibilita_Collection GetAllCollection_Ord(string ColsOrder)
 	}
 public static DataTable GetAllDatatable()
 	{
-		return BranotorSql.ExecuteReader("SELECT * FROM UtenteVisibilita");
+		return TnetSql.ExecuteReader("SELECT * FROM UtenteVisibilita");
 	}
 public static DataTable GetAllDatatable_Ord(string ColsOrder)
 	{
-		return BranotorSql.ExecuteReader("SELECT * FROM UtenteVisibilita ORDER BY " + ColsOrder + " ");
+		return TnetSql.ExecuteReader("SELECT * FROM UtenteVisibilita ORDER BY " + ColsOrder + " ");
 	}
 #endregion
 #region OrgangnoRiportatoSuDataTable_e_DataSource
@@ -469,7 +469,7 @@ public static DataTable GetAllDatatable_Ord(string ColsOrder)
 public static DB.UtenteVisibilita_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 	{
 		DB.UtenteVisibilita_Collection result = new DB.UtenteVisibilita_Collection();
-		System.Data.SqlClient.SqlConnection conn = new SqlConnection(DB.BranotorSql.ConnectionString);
+		System.Data.SqlClient.SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 		System.Data.SqlClient.SqlDataReader reader = null;
 		cmd.Connection = conn;
 
@@ -707,7 +707,7 @@ public System.Data.SqlClient.SqlCommand GetInsertCommand()
 	}
 public int Insert()
 	{
-		return System.Convert.ToInt32(BranotorSql.ExecuteScalar(GetInsertCommand()).ToString());
+		return System.Convert.ToInt32(TnetSql.ExecuteScalar(GetInsertCommand()).ToString());
 	}
 public System.Data.SqlClient.SqlCommand GetUpdateCommand()
 		{
@@ -732,7 +732,7 @@ public System.Data.SqlClient.SqlCommand GetUpdateCommand()
 		}
 public int Update()
 	{
-		return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+		return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 	}
 
 	public  System.Data.SqlClient.SqlCommand  GetDeleteCommand()
@@ -759,7 +759,7 @@ public int Update()
 	public int Delete()
 		{
 
-		return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+		return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 	public void Save()
 		{

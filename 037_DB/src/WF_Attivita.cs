@@ -3,7 +3,6 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Collections.Generic;
 using System.Reflection;
-using BranotorSarl;
 namespace DB
 {
 	public class WF_Attivita : EntityGeneric
@@ -88,8 +87,8 @@ namespace DB
 		/// </summary>
 		public string dataCreazione_Str
 		{
-			get{return BranotorConvert.ToDataString(_dataCreazione);}
-			set{_dataCreazione = BranotorConvert.ToDatetimeOrNull(value);}
+			get{return TnetConvert.ToDataString(_dataCreazione);}
+			set{_dataCreazione = TnetConvert.ToDatetimeOrNull(value);}
 		}
 		/// <summary>
 		/// <para>DATETIME NULL</para>
@@ -104,8 +103,8 @@ namespace DB
 		/// </summary>
 		public string dataPrevistaChiusura_Str
 		{
-			get{return BranotorConvert.ToDataString(_dataPrevistaChiusura);}
-			set{_dataPrevistaChiusura = BranotorConvert.ToDatetimeOrNull(value);}
+			get{return TnetConvert.ToDataString(_dataPrevistaChiusura);}
+			set{_dataPrevistaChiusura = TnetConvert.ToDatetimeOrNull(value);}
 		}
 		/// <summary>
 		/// <para>DATETIME NULL</para>
@@ -120,8 +119,8 @@ namespace DB
 		/// </summary>
 		public string dataChiusura_Str
 		{
-			get{return BranotorConvert.ToDataString(_dataChiusura);}
-			set{_dataChiusura = BranotorConvert.ToDatetimeOrNull(value);}
+			get{return TnetConvert.ToDataString(_dataChiusura);}
+			set{_dataChiusura = TnetConvert.ToDatetimeOrNull(value);}
 		}
 		/// <summary>
 		/// <para>VARCHAR(50) NULL</para>
@@ -337,16 +336,16 @@ namespace DB
 		}
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM WF_Attivita");
+			return TnetSql.ExecuteReader("SELECT * FROM WF_Attivita");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM WF_Attivita ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM WF_Attivita ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		public static WF_Attivita_Collection GetByDataReader(SqlCommand cmd)
 		{
 			WF_Attivita_Collection rowColl = new WF_Attivita_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -590,7 +589,7 @@ namespace DB
 		}
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -620,7 +619,7 @@ namespace DB
 		}
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		public SqlCommand GetDeleteCommand()
 		{
@@ -640,7 +639,7 @@ namespace DB
 		}
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		public void Save()
 		{
@@ -699,7 +698,7 @@ namespace DB
 
 		public static int GetMax()
 		{
-			return  Convert.ToInt32 (BranotorSql.ExecuteReader ( " SELECT  isnull(max(IdAttivitaWorkFlow),0) AS massimo FROM  WF_Attivita ").Rows[0].Field<int>  (0).ToString() );
+			return  Convert.ToInt32 (TnetSql.ExecuteReader ( " SELECT  isnull(max(IdAttivitaWorkFlow),0) AS massimo FROM  WF_Attivita ").Rows[0].Field<int>  (0).ToString() );
 		}
 
 		/// <summary>
@@ -754,7 +753,7 @@ namespace DB
 		   public static DB.WF_Attivita_Collection GetByDataReaderPersonalizzato(SqlCommand cmd)
 		  {
 		      WF_Attivita_Collection rowColl = new WF_Attivita_Collection();
-		      SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+		      SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 		      SqlDataReader rd = null;
 		      cmd.Connection = conn;
 		      conn.Open();
@@ -860,7 +859,7 @@ namespace DB
 		}
 
 		public void InsertUpdateAll(){
-			BranotorSqlCommandCollection commands = new BranotorSqlCommandCollection();
+			TnetSqlCommandCollection commands = new TnetSqlCommandCollection();
 			foreach(WF_Attivita rowWF_Attivita in this) {
 				if (rowWF_Attivita.IsNew)
 				{
@@ -870,14 +869,14 @@ namespace DB
 					commands.AddCommand(rowWF_Attivita.GetUpdateCommand());
 				}
 			}
-			BranotorSql.ExecuteTransaction(commands);
+			TnetSql.ExecuteTransaction(commands);
 		}
 		public void InserAll(){
-			BranotorSqlCommandCollection commands = new BranotorSqlCommandCollection();
+			TnetSqlCommandCollection commands = new TnetSqlCommandCollection();
 			foreach(WF_Attivita rowWF_Attivita in this) {
 				commands.AddCommand(rowWF_Attivita.GetInsertCommand());
 			}
-			BranotorSql.ExecuteTransaction(commands);
+			TnetSql.ExecuteTransaction(commands);
 		}
 	}
 }

@@ -4,7 +4,6 @@ using Microsoft.VisualBasic;
 using System.Data.Sql;
 using System.Data;
 using System.Collections.Generic;
-using TEAMNetCrypt;
 
 namespace DB
 {	

@@ -288,12 +288,12 @@ namespace DB
 		}
 
 		public static DataTable GetAllDatatable(){
-			DataTable outTable = BranotorSql.ExecuteReader("SELECT * FROM WF_Mod_Corpo");
+			DataTable outTable = TnetSql.ExecuteReader("SELECT * FROM WF_Mod_Corpo");
 			return outTable;
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder){
-			DataTable outTable = BranotorSql.ExecuteReader("SELECT * FROM WF_Mod_Corpo ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			DataTable outTable = TnetSql.ExecuteReader("SELECT * FROM WF_Mod_Corpo ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 			return outTable;
 		}
 
@@ -319,7 +319,7 @@ namespace DB
 
 		public static WF_Mod_Corpo_Collection GetByDataReader(SqlCommand cmd){
 			var outColl = new WF_Mod_Corpo_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -478,7 +478,7 @@ namespace DB
 		}
 
 		public int Insert(){
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 
 		public SqlCommand GetUpdateCommand(){
@@ -490,7 +490,7 @@ namespace DB
 		}
 
 		public int Update(){
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 
 		public SqlCommand GetDeleteCommand(){
@@ -507,7 +507,7 @@ namespace DB
 		}
 
 		public int Delete(){
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 		public void Save(){
@@ -607,7 +607,7 @@ namespace DB
 		}
 
 		public static int GetMax(){
-			return Convert.ToInt32(BranotorSql.ExecuteReader(" SELECT  isnull(max(wmc_codice),0) AS massimo FROM  WF_Mod_Corpo ").Rows[0].Field<int>(0));
+			return Convert.ToInt32(TnetSql.ExecuteReader(" SELECT  isnull(max(wmc_codice),0) AS massimo FROM  WF_Mod_Corpo ").Rows[0].Field<int>(0));
 		}
 
 		public System.Data.SqlClient.SqlCommand GetDeleteCommandByTestata(){
@@ -648,7 +648,7 @@ namespace DB
 		#region GetByDataReaderPersonalizzata
 		public static WF_Mod_Corpo_Collection GetByDataReaderPersonalizzato(SqlCommand cmd){
 			var outColl = new WF_Mod_Corpo_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();

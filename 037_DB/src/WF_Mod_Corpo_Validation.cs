@@ -1,7 +1,6 @@
 using System.Data.SqlClient;
 using Microsoft.VisualBasic;
 using System.Data.Sql;
-using TEAMNetCrypt;
 
 namespace DB
 {	

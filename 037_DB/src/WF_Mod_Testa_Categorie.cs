@@ -117,12 +117,12 @@ namespace DB
 
 		public static DataTable GetAllDatatable() 
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM WF_Mod_Testa_Categorie");
+			return TnetSql.ExecuteReader("SELECT * FROM WF_Mod_Testa_Categorie");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder) 
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM WF_Mod_Testa_Categorie ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM WF_Mod_Testa_Categorie ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		private static string VerificaOrdinamento(string ColsOrder)
@@ -138,7 +138,7 @@ namespace DB
 		{
 			
 			WF_Mod_Testa_Categorie_Collection cCollection = new WF_Mod_Testa_Categorie_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;	
 			
 			cmd.Connection = conn;
@@ -236,7 +236,7 @@ namespace DB
 		public int Insert()
 		{
 			SqlCommand cmd = GetInsertCommand();
-			return BranotorSql.ExecuteNonQuery(cmd); 
+			return TnetSql.ExecuteNonQuery(cmd); 
 		}
 
 		#endregion
@@ -254,7 +254,7 @@ namespace DB
 		public int Update()
 		{
 			SqlCommand cmd = GetUpdateCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		#endregion
 	
@@ -279,7 +279,7 @@ namespace DB
 		public int Delete()
 		{
 			SqlCommand cmd = GetDeleteCommand();
-			return BranotorSql.ExecuteNonQuery(cmd);
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 		#endregion
 

@@ -33,7 +33,7 @@ namespace DB
 		" WHERE     ( A.CodOggetto = @CodOggetto) AND (A.CodTipoDocumento = @CodTipoDocumento)");
 		cmd.Parameters.Add(new SqlParameter ("@CodOggetto", (par_CodOggetto == null)? System.DBNull.Value : par_CodOggetto){SqlDbType = System.Data.SqlDbType.VarChar});
 		cmd.Parameters.Add(new SqlParameter ("@CodTipoDocumento", (par_CodTipoDocumento == null)? System.DBNull.Value : par_CodTipoDocumento){SqlDbType = System.Data.SqlDbType.VarChar});
-		System.Data.DataTable dtFrom = DB.TnetSql.ExecuteReader (cmd);
+		System.Data.DataTable dtFrom = TnetSql.ExecuteReader (cmd);
 			Dictionary<Int32, String> retDict = new Dictionary<Int32, String>();
 			if (dtFrom != null)
 				retDict = dtFrom.AsEnumerable().Select(dr => new KeyValuePair<Object, Object>(dr["Codice"],dr["Descrizione"])).ToDictionary(kvp => (Int32)kvp.Key, kvp => (String)kvp.Value);
@@ -141,7 +141,7 @@ namespace DB
 		/// </summary>
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			return DB.TnetSql.ExecuteReader("SELECT * FROM XMLGest_LinkOggettiCategorie_Testa");
+			return TnetSql.ExecuteReader("SELECT * FROM XMLGest_LinkOggettiCategorie_Testa");
 		}
 
 		/// <summary>
@@ -149,7 +149,7 @@ namespace DB
 		/// </summary>
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return DB.TnetSql.ExecuteReader("SELECT * FROM XMLGest_LinkOggettiCategorie_Testa ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
+			return TnetSql.ExecuteReader("SELECT * FROM XMLGest_LinkOggettiCategorie_Testa ORDER BY "+VerificaOrdinamento(ColsOrder)+" ");
 		}
 
 		/// <summary>
@@ -167,7 +167,7 @@ namespace DB
 		public static XMLGest_LinkOggettiCategorie_Testa_Collection GetByDataReader(SqlCommand cmd)
 		{
 			XMLGest_LinkOggettiCategorie_Testa_Collection coll = new XMLGest_LinkOggettiCategorie_Testa_Collection();
-			SqlConnection conn = new SqlConnection(DB.TnetSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader dr = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -247,7 +247,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return DB.TnetSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		/// <summary>
 		/// Restituisce SqlCommand per l'update del record.
@@ -266,7 +266,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return DB.TnetSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		#region Delete
@@ -289,7 +289,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return DB.TnetSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		#endregion

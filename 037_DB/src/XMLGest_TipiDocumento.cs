@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
-using TsUtility;
 
 namespace DB
 {
@@ -81,11 +80,11 @@ namespace DB
 		}
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM XMLGest_TipiDocumento");
+			return TnetSql.ExecuteReader("SELECT * FROM XMLGest_TipiDocumento");
 		}
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM XMLGest_TipiDocumento ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM XMLGest_TipiDocumento ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
 		}
 
 		// ammette solo nomi di colonna, virgole, spazi e parentesi quadre nell'ordinamento
@@ -100,7 +99,7 @@ namespace DB
 		public static XMLGest_TipiDocumento_Collection GetByDataReader(SqlCommand cmd)
 		{
 			XMLGest_TipiDocumento_Collection collection = new XMLGest_TipiDocumento_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -183,7 +182,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		public SqlCommand GetUpdateCommand()
 		{
@@ -197,7 +196,7 @@ namespace DB
 		}
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		public SqlCommand GetDeleteCommand()
 		{
@@ -215,7 +214,7 @@ namespace DB
 		}
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		public void Save()
 		{

@@ -22,14 +22,14 @@ namespace DB
         public static bool AggiornaStruturaTabellaIndiciConservazione(Object idTipoDcumento, ref string Error)
         {
 
-            BranotorSqlCommandCollection collAlter = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection collAlter = new TnetSqlCommandCollection();
             String cmdLeggiCampi = " select CodCampo,Descrizione, Tipo,Lunghezza from AS_TipiDocumento_Corpo where CodTipoDocumento=@idTipoDcumento";
             SqlCommand Dcmd = new SqlCommand() { CommandText = cmdLeggiCampi };
             SqlParameter Dpar = new SqlParameter("@idTipoDcumento", idTipoDcumento);
             Dpar.SqlDbType = System.Data.SqlDbType.Int;
             Dcmd.Parameters.Add(Dpar);
-            System.Data.DataTable Ddt_mascheraTestataTipiEletto = BranotorSql.ExecuteReader(Dcmd);
-            System.Data.DataTable Ddt = BranotorSql.ExecuteReader("SELECT column_name,DATA_TYPE,CHARACTER_MAXIMUM_LENGTH\t\tFROM INFORMATION_SCHEMA.columns\t\tWHERE table_name = 'AS_IndiciConser'");
+            System.Data.DataTable Ddt_mascheraTestataTipiEletto = TnetSql.ExecuteReader(Dcmd);
+            System.Data.DataTable Ddt = TnetSql.ExecuteReader("SELECT column_name,DATA_TYPE,CHARACTER_MAXIMUM_LENGTH\t\tFROM INFORMATION_SCHEMA.columns\t\tWHERE table_name = 'AS_IndiciConser'");
             
           foreach (DataRow Drow in Ddt_mascheraTestataTipiEletto.Rows)
           {
@@ -95,7 +95,7 @@ namespace DB
 
             if (collAlter.Count > 0)
             { 
-              BranotorSql.ExecuteTransaction(collAlter);
+              TnetSql.ExecuteTransaction(collAlter);
             }
            return true;
         }
@@ -119,7 +119,7 @@ namespace DB
             SqlParameter Dpar = new SqlParameter("@Codice", idLotto);
             Dpar.SqlDbType = System.Data.SqlDbType.Int;
             Dcmd.Parameters.Add(Dpar);
-            System.Data.DataTable Ddt_mascheraTestataTipiEletto = BranotorSql.ExecuteReader(Dcmd);
+            System.Data.DataTable Ddt_mascheraTestataTipiEletto = TnetSql.ExecuteReader(Dcmd);
 
             String strInsert = "INSERT INTO [AS_IndiciConser]   ([Id]  ,[CodiceLotto] ,[CodiceTipoDocumento]  ,[NomeFile]  ,[Id_Notifica] ,[Id_PadreNotifica] ,[MessageId]        ,[DataNotifica]  ,[Tipo]   ,[IdCategoria]           ,[IdCampo]\t              ,[CodiceDitta]";
             String strValueInsert = " SELECT isnull ( MAX( [Id]),0 )+1   ,@CodiceLotto , @CodiceTipoDocumento  ,@NomeFile  ,@identificativonotifica,@iddocumentopadre  ,@messaggeid  ,@datanotifica   , @tiponotifica        ,@IdCategoria           ,@IdCampo\t              ,@CodiceDitta";
@@ -248,7 +248,7 @@ namespace DB
         {
             try
             {
-                BranotorSql.ExecuteTransaction(collInsertIndiciRicerca);
+                TnetSql.ExecuteTransaction(collInsertIndiciRicerca);
                 ResetInsert(null);
                 return true;
             }
@@ -307,7 +307,7 @@ namespace DB
                 parCod0.Value = _parCodiceTipoDocumento;
                 cmdFiltriVisibilita0.Parameters.Add(parCod0);
 
-                System.Data.DataTable dtVisibilita0 = BranotorSql.ExcuteTransactionDataReader(cmdFiltriVisibilita0);
+                System.Data.DataTable dtVisibilita0 = TnetSql.ExcuteTransactionDataReader(cmdFiltriVisibilita0);
 
                 if (dtVisibilita0 == null || dtVisibilita0.Rows.Count == 0)
                 {
@@ -315,7 +315,7 @@ namespace DB
                     strCmdFiltriVisibilita0 = "select  * From AS_VisibilitaVerificatore Where   CodiceTipoDocumento=@CodiceTipoDocumento";
                     cmdFiltriVisibilita0.CommandText = strCmdFiltriVisibilita0;
 
-                    dtVisibilita0 = BranotorSql.ExcuteTransactionDataReader(cmdFiltriVisibilita0);
+                    dtVisibilita0 = TnetSql.ExcuteTransactionDataReader(cmdFiltriVisibilita0);
                     if (dtVisibilita0 == null || dtVisibilita0.Rows.Count == 0)
                     {
                         Errore = "Utente non abilitato a visualizzare il tipo documento.";
@@ -327,7 +327,7 @@ namespace DB
                         strCmdFiltriVisibilita0 = "select CodCampo,Tipo from AS_TipiDocumento_Corpo  where CodTipoDocumento=@CodiceTipoDocumento and DataInizioValiditaDocumenti='S'";
                         cmdFiltriVisibilita0.CommandText = strCmdFiltriVisibilita0;
 
-                        DataTable dtfildatitipodati = BranotorSql.ExcuteTransactionDataReader(cmdFiltriVisibilita0);
+                        DataTable dtfildatitipodati = TnetSql.ExcuteTransactionDataReader(cmdFiltriVisibilita0);
                         if (dtfildatitipodati != null && dtfildatitipodati.Rows.Count > 0)
                         {
                             string[] anni = dtVisibilita0.AsEnumerable().Select(s => s.Field<int>("Anno").ToString()).ToArray();
@@ -433,7 +433,7 @@ namespace DB
             cmd.CommandText = strCmd;
 
 
-            DtRisultati = BranotorSql.ExcuteTransactionDataReader(cmd);
+            DtRisultati = TnetSql.ExcuteTransactionDataReader(cmd);
 
             return DtRisultati;
         }
@@ -458,7 +458,7 @@ namespace DB
                 parCodice.Value = par_CodiceLotto;
                 cmdIndiciConser.Parameters.Add(parCodice);
 
-                DataTable dt = BranotorSql.ExcuteTransactionDataReader(cmdIndiciConser);
+                DataTable dt = TnetSql.ExcuteTransactionDataReader(cmdIndiciConser);
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     string queryCampi = "";
@@ -487,7 +487,7 @@ namespace DB
                     cmdDati.Parameters.Add(parIdCateg);
 
 
-                    DataTable dtIndici = BranotorSql.ExcuteTransactionDataReader(cmdDati);
+                    DataTable dtIndici = TnetSql.ExcuteTransactionDataReader(cmdDati);
 
                     if (dtIndici != null && dtIndici.Rows.Count > 0)
                     {

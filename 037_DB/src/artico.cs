@@ -2,13 +2,12 @@ using System;
 using System.Data;
 using System.Data.SqlClient;
 
-using VELTADEX_Crypt;
 
 
 
 namespace DB
 {
-	public sealed class artico : TNT_Crypt.MyModelDB.EntityGeneric
+	public sealed class artico : EntityGeneric
 	{
 		#region Campi
 
@@ -364,8 +363,8 @@ namespace DB
 		}
 		public string ar_ultagg_Str
 		{ 
-			get { return TNT_Crypt.TnetConvert.ToDataString(this._ar_ultagg); }
-			set { this._ar_ultagg = TNT_Crypt.TnetConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(this._ar_ultagg); }
+			set { this._ar_ultagg = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		/// <summary>
@@ -390,8 +389,8 @@ namespace DB
 		}
 		public string ar_datins_Str
 		{ 
-			get { return TNT_Crypt.TnetConvert.ToDataString(this._ar_datins); }
-			set { this._ar_datins = TNT_Crypt.TnetConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(this._ar_datins); }
+			set { this._ar_datins = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public Int32? ar_orins

@@ -91,12 +91,12 @@ namespace DB
 		/// </summary>
 		public static System.Data.DataTable GetAllDatatable()
 		{
-			System.Data.DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM Decodifica");
+			System.Data.DataTable dt = TnetSql.ExecuteReader("SELECT * FROM Decodifica");
 			return dt;
 		}
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			System.Data.DataTable dt = BranotorSql.ExecuteReader("SELECT * FROM Decodifica ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			System.Data.DataTable dt = TnetSql.ExecuteReader("SELECT * FROM Decodifica ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 			return dt;
 		}
 		/// <summary>
@@ -114,7 +114,7 @@ namespace DB
 		public static Decodifica_Collection GetByDataReader(SqlCommand cmd)
 		{
 			Decodifica_Collection coll = new Decodifica_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -220,7 +220,7 @@ namespace DB
 
         public int Insert()
         {
-            return (int)BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return (int)TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -235,7 +235,7 @@ namespace DB
 
         public int Update()
         {
-            return (int)BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return (int)TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -259,7 +259,7 @@ namespace DB
 
         public int Delete()
         {
-            return (int)BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return (int)TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
        

@@ -186,8 +186,8 @@ namespace DB
 		/// </summary>
 		public string ca_ultagg_Str
 		{
-			get { return BranotorConvert.ToDataString(this._ca_ultagg); }
-			set { this._ca_ultagg = BranotorConvert.ToDatetimeOrNull(value); }		
+			get { return TnetConvert.ToDataString(this._ca_ultagg); }
+			set { this._ca_ultagg = TnetConvert.ToDatetimeOrNull(value); }		
 		}
 		/// <summary>
 		/// Nome fisico colonna: <code>ca_opnome</code>.
@@ -213,8 +213,8 @@ namespace DB
 		/// </summary>
 		public string ca_dataes_Str
 		{
-			get { return BranotorConvert.ToDataString(this._ca_dataes); }
-			set { this._ca_dataes = BranotorConvert.ToDatetimeOrNull(value); }		
+			get { return TnetConvert.ToDataString(this._ca_dataes); }
+			set { this._ca_dataes = TnetConvert.ToDatetimeOrNull(value); }		
 		}
 		/// <summary>
 		/// Nome fisico colonna: <code>ca_oraes</code>.
@@ -267,8 +267,8 @@ namespace DB
 		/// </summary>
 		public string ca_dataprev_Str
 		{
-			get { return BranotorConvert.ToDataString(this._ca_dataprev); }
-			set { this._ca_dataprev = BranotorConvert.ToDatetimeOrNull(value); }		
+			get { return TnetConvert.ToDataString(this._ca_dataprev); }
+			set { this._ca_dataprev = TnetConvert.ToDatetimeOrNull(value); }		
 		}
 		/// <summary>
 		/// Nome fisico colonna: <code>ca_oraprev</code>.
@@ -361,8 +361,8 @@ namespace DB
 		/// </summary>
 		public string ca_servdtua_Str
 		{
-			get { return BranotorConvert.ToDataString(this._ca_servdtua); }
-			set { this._ca_servdtua = BranotorConvert.ToDatetimeOrNull(value); }		
+			get { return TnetConvert.ToDataString(this._ca_servdtua); }
+			set { this._ca_servdtua = TnetConvert.ToDatetimeOrNull(value); }		
 		}
 		/// <summary>
 		/// Nome fisico colonna: <code>ca_servdeleted</code>.
@@ -415,8 +415,8 @@ namespace DB
 		/// </summary>
 		public string ca_clirdtua_Str
 		{
-			get { return BranotorConvert.ToDataString(this._ca_clirdtua); }
-			set { this._ca_clirdtua = BranotorConvert.ToDatetimeOrNull(value); }		
+			get { return TnetConvert.ToDataString(this._ca_clirdtua); }
+			set { this._ca_clirdtua = TnetConvert.ToDatetimeOrNull(value); }		
 		}
 		/// <summary>
 		/// Nome fisico colonna: <code>ca_opinc2</code>.
@@ -1183,7 +1183,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM cract");
+			return TnetSql.ExecuteReader("SELECT * FROM cract");
 		}
 		
 		/// <summary>
@@ -1193,7 +1193,7 @@ namespace DB
 		/// </summary>
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM cract ORDER BY " + ControllaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM cract ORDER BY " + ControllaOrdinamento(ColsOrder) + " ");
 		}
 
 		/// <summary>
@@ -1218,7 +1218,7 @@ namespace DB
 		public static cract_Collection GetByDataReader(SqlCommand cmd)
 		{
 			cract_Collection rivalue = new cract_Collection();
-			SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader dataR = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -1266,7 +1266,7 @@ namespace DB
 		public static cract_Collection GetByDataReader(SqlCommand cmd, string idDb)
 		{
 			cract_Collection elenco = new cract_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+			SqlConnection conn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
 			SqlDataReader reader = null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -1723,7 +1723,7 @@ namespace DB
 		/// </returns>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}		
 		#endregion Insert
 		#region GetUpdateCommand
@@ -1750,7 +1750,7 @@ namespace DB
 		/// </returns>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}		
 		#endregion Update
 		#region GetDeleteCommand
@@ -1793,7 +1793,7 @@ namespace DB
 		/// </returns>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
 		#endregion Delete

@@ -1,8 +1,6 @@
 using System;
-using BaseFP;
 using System.Data;
 using System.Data.SqlClient;
-using Business;
 
 
 namespace DB

@@ -97,18 +97,18 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_DEC_RegimeFiscale");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_DEC_RegimeFiscale");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_DEC_RegimeFiscale ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_DEC_RegimeFiscale ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         public static FE_DEC_RegimeFiscale_Collection GetByDataReader(SqlCommand cmd)
         {
             FE_DEC_RegimeFiscale_Collection fE_DEC_RegimeFiscale_Collection = new FE_DEC_RegimeFiscale_Collection();
-            SqlConnection sqlConnection = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection sqlConnection = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader sqlDataReader = null;
             cmd.Connection = sqlConnection;
             sqlConnection.Open();
@@ -201,7 +201,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -215,7 +215,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -238,7 +238,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         public void Save()

@@ -98,18 +98,18 @@ namespace DB
 
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_DEC_TipoDocumento");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_DEC_TipoDocumento");
         }
 
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM FE_DEC_TipoDocumento ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM FE_DEC_TipoDocumento ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
         }
 
         public static FE_DEC_TipoDocumento_Collection GetByDataReader(SqlCommand cmd)
         {
             FE_DEC_TipoDocumento_Collection fE_DEC_TipoDocumento_Collection = new FE_DEC_TipoDocumento_Collection();
-            SqlConnection sqlConnection = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection sqlConnection = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader sqlDataReader = null;
             cmd.Connection = sqlConnection;
             sqlConnection.Open();
@@ -202,7 +202,7 @@ namespace DB
 
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -216,7 +216,7 @@ namespace DB
 
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -239,7 +239,7 @@ namespace DB
 
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         public void Save()

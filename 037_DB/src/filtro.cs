@@ -4,7 +4,6 @@ using System.Data.SqlClient;
 using System.Data.Common;
 using System.Collections.Generic;
 using System.Linq;
-using VELTADEX_Crypt;
 using Utility;
 
 namespace DB

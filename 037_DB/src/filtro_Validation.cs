@@ -2,7 +2,6 @@ using System;
 using System.Data.SqlTypes;
 using System.Data.SqlClient;
 using System.Dynamic;
-using Converter = Utility.Converter;
 using System.Data.Common;
 
 namespace DB

@@ -1,7 +1,5 @@
 using System;
 using DB;
-using BaseFP;
-using Business;
 
 namespace DB
 {

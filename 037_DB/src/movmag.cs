@@ -642,8 +642,8 @@ namespace DB
 		// metodi extra
 		public string mm_ultagg_Str
 		{
-			get { return BranotorConvert.ToDataString(_mm_ultagg); }
-			set { _mm_ultagg = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mm_ultagg); }
+			set { _mm_ultagg = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		private Decimal? _mm_perqta;
@@ -725,8 +725,8 @@ namespace DB
 		// metodi extra
 		public string mm_datini_Str
 		{
-			get { return BranotorConvert.ToDataString(_mm_datini); }
-			set { _mm_datini = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mm_datini); }
+			set { _mm_datini = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		private DateTime? _mm_datfin;
@@ -738,8 +738,8 @@ namespace DB
 		// metodi extra
 		public string mm_datfin_Str
 		{
-			get { return BranotorConvert.ToDataString(_mm_datfin); }
-			set { _mm_datfin = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mm_datfin); }
+			set { _mm_datfin = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		private string _mm_actipo;
@@ -1392,12 +1392,12 @@ namespace DB
 
 		public static DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM movmag");
+			return TnetSql.ExecuteReader("SELECT * FROM movmag");
 		}
 
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM movmag ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM movmag ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 
 		/// <summary>
@@ -1417,7 +1417,7 @@ namespace DB
 		public static movmag_Collection GetByDataReader(SqlCommand cmd)
 		{
 			movmag_Collection movmagColl = new movmag_Collection();
-			SqlConnection _conn = new SqlConnection(BranotorSql.ConnectionString);
+			SqlConnection _conn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rdr = null;
 			cmd.Connection = _conn;
 			_conn.Open();
@@ -2728,7 +2728,7 @@ namespace DB
 		
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
 		}
 		
 		public SqlCommand GetUpdateCommand()
@@ -2879,7 +2879,7 @@ namespace DB
 
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
 		}
 		public SqlCommand GetDeleteCommand()
 		{
@@ -2941,7 +2941,7 @@ namespace DB
 
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
 		}
 
 		public void Save()
@@ -3146,7 +3146,7 @@ namespace DB
 			cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
 			cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
 
-			return BranotorSql.ExecuteReaderBus(cmd, idDb);
+			return TnetSql.ExecuteReaderBus(cmd, idDb);
 		}
 
 		public static DataTable GetDistinctCommesse_movmag(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -3167,7 +3167,7 @@ namespace DB
 			cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
 			cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
 
-			return BranotorSql.ExecuteReaderBus(cmd, idDb);
+			return TnetSql.ExecuteReaderBus(cmd, idDb);
 		}
 
 		public static DataTable GetDistinctCentri(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -3190,7 +3190,7 @@ namespace DB
 			cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
 			cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
 
-			return BranotorSql.ExecuteReaderBus(cmd, idDb);
+			return TnetSql.ExecuteReaderBus(cmd, idDb);
 		}
 
 		public static DataTable GetDistinctCentri_movmag(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -3211,7 +3211,7 @@ namespace DB
 			cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
 			cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
 
-			return BranotorSql.ExecuteReaderBus(cmd, idDb);
+			return TnetSql.ExecuteReaderBus(cmd, idDb);
 		}
 
 		public static DataTable GetDistinctArticoli(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -3234,7 +3234,7 @@ namespace DB
 			cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
 			cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
 
-			return BranotorSql.ExecuteReaderBus(cmd, idDb);
+			return TnetSql.ExecuteReaderBus(cmd, idDb);
 		}
 
 		public static DataTable GetDistinctArticoli_movmag(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -3254,7 +3254,7 @@ namespace DB
 			cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
 			cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
 
-			return BranotorSql.ExecuteReaderBus(cmd, idDb);
+			return TnetSql.ExecuteReaderBus(cmd, idDb);
 		}
 
 		public static DataTable GetAllDatatable(object par_codditt, object par_mm_tipork, object par_mm_anno, object par_mm_serie, object par_mm_numdoc, string idD)
@@ -3298,7 +3298,7 @@ namespace DB
 		public static movmag_Collection GetByDataReader(SqlCommand cmd, string idDb)
 		{
 			movmag_Collection movmagColl = new movmag_Collection();
-			SqlConnection conn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+			SqlConnection conn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
 
 			SqlDataReader rdr = null;
 

@@ -5,7 +5,7 @@ using System.Data.SqlClient;
 
 namespace DB
 {
-    public class movoff : DB.EntityGeneric
+    public class movoff : EntityGeneric
     {
 		#region Fields
 		
@@ -185,8 +185,8 @@ namespace DB
 
         public string mo_datcons_Str
         {
-            get { return BranotorConvert.ToDataString(this._mo_datcons); }
-            set { this._mo_datcons = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(this._mo_datcons); }
+            set { this._mo_datcons = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<Int16> mo_consggconf
@@ -347,8 +347,8 @@ namespace DB
 
         public string mo_ultagg_Str
         {
-            get { return BranotorConvert.ToDataString(this._mo_ultagg); }
-            set { this._mo_ultagg = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(this._mo_ultagg); }
+            set { this._mo_ultagg = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<decimal> mo_perqta
@@ -467,8 +467,8 @@ namespace DB
 
         public string mo_datconf_Str
         {
-            get { return BranotorConvert.ToDataString(this._mo_datconf); }
-            set { this._mo_datconf = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(this._mo_datconf); }
+            set { this._mo_datconf = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<Int16> mo_codmsos
@@ -1248,12 +1248,12 @@ namespace DB
 
         public static System.Data.DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM movoff");
+            return TnetSql.ExecuteReader("SELECT * FROM movoff");
         }
 
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM movoff ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM movoff ORDER BY " + CheckColsOrder(ColsOrder) + " ");
         }
 
         private static string CheckColsOrder(string ColsOrder)
@@ -1269,7 +1269,7 @@ namespace DB
         {
             movoff_Collection account = new movoff_Collection();
 
-            SqlConnection conn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection conn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
@@ -1979,7 +1979,7 @@ namespace DB
 
         public int Insert()
         {
-			return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -1993,7 +1993,7 @@ namespace DB
 
         public int Update()
         {
-			return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -2082,7 +2082,7 @@ namespace DB
 
         public int Delete()
         {
-			return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         public void Save()
@@ -2166,7 +2166,7 @@ namespace DB
             _cmd.Parameters.Add("@td_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
             _cmd.Parameters.Add("@td_vers", System.Data.SqlDbType.Int).Value = par_tm_vers;
 
-            return BranotorSql.ExecuteReaderBus(_cmd, idDb);
+            return TnetSql.ExecuteReaderBus(_cmd, idDb);
         }
 
         public static string GetLeadByOfferta(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, object par_tm_vers, string idDb)
@@ -2187,7 +2187,7 @@ namespace DB
             _cmd.Parameters.Add("@td_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
             _cmd.Parameters.Add("@td_vers", System.Data.SqlDbType.Int).Value = par_tm_vers;
 
-            System.Data.DataTable tbl = BranotorSql.ExecuteReaderBus(_cmd, idDb);
+            System.Data.DataTable tbl = TnetSql.ExecuteReaderBus(_cmd, idDb);
             if (tbl != null && tbl.Rows.Count > 0)
             {
                 return tbl.Rows[0][0].ToString();
@@ -2216,7 +2216,7 @@ namespace DB
             _cmd.Parameters.Add("@td_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
             _cmd.Parameters.Add("@td_vers", System.Data.SqlDbType.Int).Value = par_tm_vers;
 
-            System.Data.DataTable tbl = BranotorSql.ExecuteReaderBus(_cmd, idDb);
+            System.Data.DataTable tbl = TnetSql.ExecuteReaderBus(_cmd, idDb);
             if (tbl != null && tbl.Rows.Count > 0)
             {
                 return tbl.Rows[0][0].ToString();
@@ -2243,7 +2243,7 @@ namespace DB
             _cmd.Parameters.Add("@mo_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
             _cmd.Parameters.Add("@mo_vers", System.Data.SqlDbType.Int).Value = par_tm_vers;
 
-            return BranotorSql.ExecuteReaderBus(_cmd, idDb);
+            return TnetSql.ExecuteReaderBus(_cmd, idDb);
         }
 
         public static System.Data.DataTable GetRighe(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, object par_tm_vers, string idDb)
@@ -2264,7 +2264,7 @@ namespace DB
             _cmd.Parameters.Add("@mo_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
             _cmd.Parameters.Add("@mo_vers", System.Data.SqlDbType.Int).Value = par_tm_vers;
 
-            return BranotorSql.ExecuteReaderBus(_cmd, idDb);
+            return TnetSql.ExecuteReaderBus(_cmd, idDb);
         }
         #endregion
 		

@@ -216,8 +216,8 @@ namespace DB
 		///</summary>
     public string mo_datcons_Str
     {
-			get { return BranotorConvert.ToDataString(_mo_datcons); }
-			set { _mo_datcons = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mo_datcons); }
+			set { _mo_datcons = TnetConvert.ToDatetimeOrNull(value); }
     }
 		///<summary>
 		///Indica il magazzino1.
@@ -670,8 +670,8 @@ namespace DB
 		///</summary>
     public string mo_datconsor_Str
     {
-			get { return BranotorConvert.ToDataString(_mo_datconsor); }
-			set { _mo_datconsor = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mo_datconsor); }
+			set { _mo_datconsor = TnetConvert.ToDatetimeOrNull(value); }
     }
 		///<summary>
 		///Indica il codice cliente.
@@ -722,8 +722,8 @@ namespace DB
 		///</summary>
     public string mo_ultagg_Str
     {
-			get { return BranotorConvert.ToDataString(_mo_ultagg); }
-			set { _mo_ultagg = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mo_ultagg); }
+			set { _mo_ultagg = TnetConvert.ToDatetimeOrNull(value); }
     }
 		///<summary>
 		///Indica la percentuale articolo in caso di KIT.
@@ -1168,8 +1168,8 @@ namespace DB
 		///</summary>
     public string mo_dtvaldb_Str
     {
-			get { return BranotorConvert.ToDataString(_mo_dtvaldb); }
-			set { _mo_dtvaldb = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mo_dtvaldb); }
+			set { _mo_dtvaldb = TnetConvert.ToDatetimeOrNull(value); }
     }
 		///<summary>
 		///Indica versione coll.e(uso interno).
@@ -1212,8 +1212,8 @@ namespace DB
 		///</summary>
     public string mo_datini_Str
     {
-			get { return BranotorConvert.ToDataString(_mo_datini); }
-			set { _mo_datini = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mo_datini); }
+			set { _mo_datini = TnetConvert.ToDatetimeOrNull(value); }
     }
 		///<summary>
 		///Indica data conclusione testa commessa.
@@ -1228,8 +1228,8 @@ namespace DB
 		///</summary>
     public string mo_datfin_Str
     {
-			get { return BranotorConvert.ToDataString(_mo_datfin); }
-			set { _mo_datfin = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_mo_datfin); }
+			set { _mo_datfin = TnetConvert.ToDatetimeOrNull(value); }
     }
 		///<summary>
 		///Indica codice taglia.<br/>
@@ -2157,12 +2157,12 @@ namespace DB
 
     public static System.Data.DataTable GetAllDatatable()
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM movord");
+			return TnetSql.ExecuteReader("SELECT * FROM movord");
 		}
 
     public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return BranotorSql.ExecuteReader("SELECT * FROM movord ORDER BY " + VerificaColsOrder(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM movord ORDER BY " + VerificaColsOrder(ColsOrder) + " ");
 		}
 
 		/// <summary>
@@ -2180,7 +2180,7 @@ namespace DB
     public static DB.movord_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			DB.movord_Collection d = new movord_Collection();
-            using (System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString))
+            using (System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString))
             {
                 System.Data.SqlClient.SqlDataReader rd = null;
                 cmd.Connection = cn;
@@ -3632,7 +3632,7 @@ namespace DB
 		/// <returns>intero con il numero di record inseriti</returns>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		/// <summary>
@@ -3654,7 +3654,7 @@ namespace DB
 		/// <returns>intero con il numero di record tabella aggiornati</returns>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		/// <summary>
@@ -3740,7 +3740,7 @@ namespace DB
 		/// <returns>intero con il numero di record tabella  eliminati</returns>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 	
 		/// <summary>
@@ -4134,7 +4134,7 @@ namespace DB
     public static DB.movord_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd, string idDb)
 		{
 			DB.movord_Collection d = new DB.movord_Collection();
-            using (System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb)))
+            using (System.Data.SqlClient.SqlConnection cn = new System.Data.SqlClient.SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb)))
             {
                 System.Data.SqlClient.SqlDataReader rd = null;
                 cmd.Connection = cn;
@@ -4180,7 +4180,7 @@ namespace DB
       cmd.Parameters.Add("@codditt", System.Data.SqlDbType.VarChar).Value = par_codditt;
       cmd.Parameters.Add("@nnr_numContr", System.Data.SqlDbType.Int).Value = par_nnr_numContr;
 
-      return DB.BranotorSql.ExecuteReaderBus(cmd, idDb);
+      return TnetSql.ExecuteReaderBus(cmd, idDb);
     }
 
     /// <summary>
@@ -4202,7 +4202,7 @@ namespace DB
       cmd.Parameters.Add("@mo_serie", System.Data.SqlDbType.VarChar).Value = par_tm_serie;
       cmd.Parameters.Add("@mo_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
 
-      return DB.BranotorSql.ExecuteReaderBus(cmd, idDb);
+      return TnetSql.ExecuteReaderBus(cmd, idDb);
     }
 
     public static DataTable GetDistinctCommesse(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -4222,7 +4222,7 @@ namespace DB
       cmd.Parameters.Add("@mo_serie", System.Data.SqlDbType.VarChar).Value = par_tm_serie;
       cmd.Parameters.Add("@mo_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
 
-      return DB.BranotorSql.ExecuteReaderBus(cmd, idDb);
+      return TnetSql.ExecuteReaderBus(cmd, idDb);
     }
 
     public static DataTable GetDistinctCentri(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, string idDb)
@@ -4242,7 +4242,7 @@ namespace DB
       cmd.Parameters.Add("@mo_serie", System.Data.SqlDbType.VarChar).Value = par_tm_serie;
       cmd.Parameters.Add("@mo_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
 
-      return DB.BranotorSql.ExecuteReaderBus(cmd, idDb);
+      return TnetSql.ExecuteReaderBus(cmd, idDb);
     }
 
     /// <summary>
@@ -4264,7 +4264,7 @@ namespace DB
       cmd.Parameters.Add("@mo_serie", System.Data.SqlDbType.VarChar).Value = par_tm_serie;
       cmd.Parameters.Add("@mo_numord", System.Data.SqlDbType.Int).Value = par_tm_numdoc;
 
-      return DB.BranotorSql.ExecuteReaderBus(cmd, idDb);
+      return TnetSql.ExecuteReaderBus(cmd, idDb);
     }
 
 		#region definizioni struct per nomi colonne

@@ -111,11 +111,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_op_ultagg);
+				return TnetConvert.ToDataString(_op_ultagg);
 			}
 			set
 			{
-				_op_ultagg = BranotorConvert.ToDatetimeOrNull(value);
+				_op_ultagg = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -177,11 +177,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_op_datopp);
+				return TnetConvert.ToDataString(_op_datopp);
 			}
 			set
 			{
-				_op_datopp = BranotorConvert.ToDatetimeOrNull(value);
+				_op_datopp = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -195,11 +195,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_op_servdtua);
+				return TnetConvert.ToDataString(_op_servdtua);
 			}
 			set
 			{
-				_op_servdtua = BranotorConvert.ToDatetimeOrNull(value);
+				_op_servdtua = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -237,11 +237,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_op_clirdtua);
+				return TnetConvert.ToDataString(_op_clirdtua);
 			}
 			set
 			{
-				_op_clirdtua = BranotorConvert.ToDatetimeOrNull(value);
+				_op_clirdtua = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -255,11 +255,11 @@ namespace DB
 		{
 			get
 			{
-				return BranotorConvert.ToDataString(_op_datchiu);
+				return TnetConvert.ToDataString(_op_datchiu);
 			}
 			set
 			{
-				_op_datchiu = BranotorConvert.ToDatetimeOrNull(value);
+				_op_datchiu = TnetConvert.ToDatetimeOrNull(value);
 			}
 		}
 
@@ -684,20 +684,20 @@ namespace DB
 
 		static public System.Data.DataTable GetAllDatatable()
 		{
-			return  BranotorSql.ExecuteReader("SELECT * FROM opportun");
+			return  TnetSql.ExecuteReader("SELECT * FROM opportun");
 
 		}
 
 		static public System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return  BranotorSql.ExecuteReader("SELECT * FROM opportun ORDER BY " + CheckColsOrder(ColsOrder) + " ");
+			return  TnetSql.ExecuteReader("SELECT * FROM opportun ORDER BY " + CheckColsOrder(ColsOrder) + " ");
 
 		}
 
 		static public opportun_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
 		{
 			opportun_Collection answer = new opportun_Collection();
-			System.Data.SqlClient.SqlConnection SqlConnection1 = new System.Data.SqlClient.SqlConnection(BranotorSql.ConnectionString);
+			System.Data.SqlClient.SqlConnection SqlConnection1 = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 			System.Data.SqlClient.SqlDataReader rd = null;
 			cmd.Connection = SqlConnection1;
 			SqlConnection1.Open();
@@ -982,7 +982,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 
 		public System.Data.SqlClient.SqlCommand GetUpdateCommand()
@@ -999,7 +999,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 
 		public System.Data.SqlClient.SqlCommand GetDeleteCommand()
@@ -1029,7 +1029,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 
         /// <summary>
@@ -1167,7 +1167,7 @@ namespace DB
 		static public opportun_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd, string idDb)
 		{
 			opportun_Collection answer = new opportun_Collection();
-			System.Data.SqlClient.SqlConnection SqlConnection1 = new System.Data.SqlClient.SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+			System.Data.SqlClient.SqlConnection SqlConnection1 = new System.Data.SqlClient.SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
 			System.Data.SqlClient.SqlDataReader rd = null;
 			cmd.Connection = SqlConnection1;
 			SqlConnection1.Open();

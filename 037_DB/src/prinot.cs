@@ -822,10 +822,10 @@ namespace DB {
         /// </summary>
         public string pn_datreg_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_datreg); }
+            get { return TnetConvert.ToDataString(this._pn_datreg); }
             set
             {
-                this._pn_datreg = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_datreg = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -954,10 +954,10 @@ namespace DB {
         /// </summary>
         public string pn_datdoc_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_datdoc); }
+            get { return TnetConvert.ToDataString(this._pn_datdoc); }
             set
             {
-                this._pn_datdoc = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_datdoc = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1338,10 +1338,10 @@ namespace DB {
         /// </summary>
         public string pn_dtcomiva_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_dtcomiva); }
+            get { return TnetConvert.ToDataString(this._pn_dtcomiva); }
             set
             {
-                this._pn_dtcomiva = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_dtcomiva = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1362,10 +1362,10 @@ namespace DB {
         /// </summary>
         public string pn_dtvaluta_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_dtvaluta); }
+            get { return TnetConvert.ToDataString(this._pn_dtvaluta); }
             set
             {
-                this._pn_dtvaluta = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_dtvaluta = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1386,10 +1386,10 @@ namespace DB {
         /// </summary>
         public string pn_datini_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_datini); }
+            get { return TnetConvert.ToDataString(this._pn_datini); }
             set
             {
-                this._pn_datini = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_datini = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1410,10 +1410,10 @@ namespace DB {
         /// </summary>
         public string pn_datfin_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_datfin); }
+            get { return TnetConvert.ToDataString(this._pn_datfin); }
             set
             {
-                this._pn_datfin = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_datfin = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1434,10 +1434,10 @@ namespace DB {
         /// </summary>
         public string pn_ultagg_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_ultagg); }
+            get { return TnetConvert.ToDataString(this._pn_ultagg); }
             set
             {
-                this._pn_ultagg = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_ultagg = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1494,10 +1494,10 @@ namespace DB {
         /// </summary>
         public string pn_dtcomplaf_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_dtcomplaf); }
+            get { return TnetConvert.ToDataString(this._pn_dtcomplaf); }
             set
             {
-                this._pn_dtcomplaf = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_dtcomplaf = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -1722,10 +1722,10 @@ namespace DB {
         /// </summary>
         public string pn_ieddatregr_Str
         {
-            get { return BranotorConvert.ToDataString(this._pn_ieddatregr); }
+            get { return TnetConvert.ToDataString(this._pn_ieddatregr); }
             set
             {
-                this._pn_ieddatregr = BranotorConvert.ToDatetimeOrNull(value);
+                this._pn_ieddatregr = TnetConvert.ToDatetimeOrNull(value);
             }
         }
 
@@ -2524,7 +2524,7 @@ namespace DB {
         /// </summary>
         public static DataTable GetAllDatatable ()
         {
-            DataTable dt = BranotorSql.ExecuteReader(@"SELECT * FROM prinot");
+            DataTable dt = TnetSql.ExecuteReader(@"SELECT * FROM prinot");
             return dt;
         }
        
@@ -2533,7 +2533,7 @@ namespace DB {
         /// </summary>
         public static DataTable GetAllDatatable_Ord (string ColsOrder)
         {
-            DataTable dt = BranotorSql.ExecuteReader(@"SELECT * FROM prinot ORDER BY " + VerificaOrdinamento(ColsOrder) + @" ");
+            DataTable dt = TnetSql.ExecuteReader(@"SELECT * FROM prinot ORDER BY " + VerificaOrdinamento(ColsOrder) + @" ");
             return dt;
         }
 
@@ -2559,7 +2559,7 @@ namespace DB {
         public static prinot_Collection GetByDataReader(SqlCommand cmd)
         {
             prinot_Collection result = new prinot_Collection();
-            SqlConnection SQLcn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection SQLcn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
             cmd.Connection = SQLcn;
             SQLcn.Open();
@@ -3229,7 +3229,7 @@ namespace DB {
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
         #endregion
         #region Update
@@ -3251,7 +3251,7 @@ namespace DB {
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
         #endregion
         #region Delete
@@ -3303,7 +3303,7 @@ namespace DB {
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
         #endregion
         #region Save
@@ -3484,7 +3484,7 @@ namespace DB {
             cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = par_pn_datreg;
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = par_pn_numreg;
 
-            return BranotorSql.ExecuteReaderBus(cmdBus, idDb);
+            return TnetSql.ExecuteReaderBus(cmdBus, idDb);
         }
 
         /// <summary>
@@ -3516,7 +3516,7 @@ namespace DB {
             cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = par_dataReg;
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = par_numReg;
 
-            return BranotorSql.ExecuteReaderBus(cmdBus, idDb);
+            return TnetSql.ExecuteReaderBus(cmdBus, idDb);
         }
 		
 		/// <summary>
@@ -3610,7 +3610,7 @@ namespace DB {
             cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = System.DateTime.Now.ToString(par_pn_datreg.ToString());
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = (int)par_pn_numreg;
 
-            return BranotorSql.ExecuteReaderBus(cmdBus, idDb);
+            return TnetSql.ExecuteReaderBus(cmdBus, idDb);
         }
 
         /// <summary>
@@ -3632,7 +3632,7 @@ namespace DB {
             cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = System.DateTime.Now.ToString(par_pn_datreg.ToString());
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = (int)par_pn_numreg;
             
-            return BranotorSql.ExecuteReaderBus(cmdBus, idDb);
+            return TnetSql.ExecuteReaderBus(cmdBus, idDb);
         }
         
         /// <summary>
@@ -3650,7 +3650,7 @@ namespace DB {
             cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = par_pn_datreg;
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = par_pn_numreg;
 
-            return BranotorSql.ExecuteReaderBus(cmdBus, idDb);
+            return TnetSql.ExecuteReaderBus(cmdBus, idDb);
         }
 
         /// <summary>
@@ -3663,7 +3663,7 @@ namespace DB {
         public static prinot_Collection GetByDataReader(SqlCommand cmd, string idDb)
         {
             prinot_Collection result = new prinot_Collection();
-            SqlConnection SQLcn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+            SqlConnection SQLcn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
             SqlDataReader rd = null;
             cmd.Connection = SQLcn;
             SQLcn.Open();

@@ -1,5 +1,4 @@
 using System;
-using NTSNet;
 
 namespace DB
 {

@@ -5,7 +5,7 @@ using DB;
 namespace DB
 {
 
-	public partial class tabanaz : BranotorDbOrm.EntityGeneric
+	public partial class tabanaz : EntityGeneric
 	{
 		
 		public static tabanaz_Collection GetAllCollection()
@@ -18,11 +18,11 @@ namespace DB
         }
         public static System.Data.DataTable GetAllDatatable()
         {
-            return BranotorDbOrm.BranotorSql.ExecuteReader("SELECT * FROM tabanaz");
+            return TnetSql.ExecuteReader("SELECT * FROM tabanaz");
         }
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorDbOrm.BranotorSql.ExecuteReader("SELECT * FROM tabanaz ORDER BY " + CheckColsOrder(ColsOrder) +" ");
+            return TnetSql.ExecuteReader("SELECT * FROM tabanaz ORDER BY " + CheckColsOrder(ColsOrder) +" ");
         }
         private static string CheckColsOrder(string ColsOrder)
         {
@@ -35,7 +35,7 @@ namespace DB
         public static tabanaz_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
         {
             tabanaz_Collection Coll = new tabanaz_Collection();
-            System.Data.SqlClient.SqlConnection Conn = new System.Data.SqlClient.SqlConnection(BranotorDbOrm.BranotorSql.ConnectionString);
+            System.Data.SqlClient.SqlConnection Conn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 
             System.Data.SqlClient.SqlDataReader rdr = null;
             cmd.Connection = Conn;

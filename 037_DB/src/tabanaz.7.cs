@@ -40,7 +40,7 @@ namespace DB
         /// </returns>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(this.GetInsertCommand());
         }
 
         /// <summary>
@@ -246,7 +246,7 @@ namespace DB
         /// </returns>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(this.GetUpdateCommand());
         }
 
         /// <summary>
@@ -280,7 +280,7 @@ namespace DB
         /// </returns>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(this.GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(this.GetDeleteCommand());
         }
 
         /// <summary>

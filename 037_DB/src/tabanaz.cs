@@ -208,7 +208,7 @@ namespace DB
 		{
 			tabanaz_Collection coll = new tabanaz_Collection();
 
-			SqlConnection conn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+			SqlConnection conn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
 			SqlDataReader rdr=null;
 			cmd.Connection = conn;
 			conn.Open();
@@ -478,8 +478,8 @@ namespace DB
 		}
 		public string tb_dtulliq_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulliq); }
-			set { _tb_dtulliq = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulliq); }
+			set { _tb_dtulliq = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<decimal> tb_plafond
@@ -555,8 +555,8 @@ namespace DB
 		}
 		public string tb_dtullg_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtullg); }
-			set { _tb_dtullg = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtullg); }
+			set { _tb_dtullg = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<int> tb_rgullg
@@ -590,8 +590,8 @@ namespace DB
 		}
 		public string tb_dtulel_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulel); }
-			set { _tb_dtulel = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulel); }
+			set { _tb_dtulel = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<int> tb_rgulel
@@ -607,8 +607,8 @@ namespace DB
 		}
 		public string tb_dtulgm_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulgm); }
-			set { _tb_dtulgm = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulgm); }
+			set { _tb_dtulgm = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<int> tb_riulgm
@@ -636,8 +636,8 @@ namespace DB
 		}
 		public string tb_dtulap_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulap); }
-			set { _tb_dtulap = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulap); }
+			set { _tb_dtulap = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtulst
@@ -647,8 +647,8 @@ namespace DB
 		}
 		public string tb_dtulst_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulst); }
-			set { _tb_dtulst = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulst); }
+			set { _tb_dtulst = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtatsw
@@ -658,8 +658,8 @@ namespace DB
 		}
 		public string tb_dtatsw_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtatsw); }
-			set { _tb_dtatsw = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtatsw); }
+			set { _tb_dtatsw = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<int> tb_oratsw
@@ -675,8 +675,8 @@ namespace DB
 		}
 		public string tb_dtavsw_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtavsw); }
-			set { _tb_dtavsw = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtavsw); }
+			set { _tb_dtavsw = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<int> tb_oravsw
@@ -692,8 +692,8 @@ namespace DB
 		}
 		public string tb_dtulrv_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulrv); }
-			set { _tb_dtulrv = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulrv); }
+			set { _tb_dtulrv = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtulsv
@@ -703,8 +703,8 @@ namespace DB
 		}
 		public string tb_dtulsv_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulsv); }
-			set { _tb_dtulsv = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulsv); }
+			set { _tb_dtulsv = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<decimal> tb_recuiva
@@ -726,8 +726,8 @@ namespace DB
 		}
 		public string tb_dtulrci_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulrci); }
-			set { _tb_dtulrci = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulrci); }
+			set { _tb_dtulrci = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtulrcv
@@ -737,8 +737,8 @@ namespace DB
 		}
 		public string tb_dtulrcv_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulrcv); }
-			set { _tb_dtulrcv = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulrcv); }
+			set { _tb_dtulrcv = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<int> tb_rgulrci
@@ -760,8 +760,8 @@ namespace DB
 		}
 		public string tb_dtulaca_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulaca); }
-			set { _tb_dtulaca = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulaca); }
+			set { _tb_dtulaca = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_datnasc
@@ -771,8 +771,8 @@ namespace DB
 		}
 		public string tb_datnasc_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_datnasc); }
-			set { _tb_datnasc = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_datnasc); }
+			set { _tb_datnasc = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public string tb_locnasc
@@ -824,8 +824,8 @@ namespace DB
 		}
 		public string tb_dtulppj_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulppj); }
-			set { _tb_dtulppj = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulppj); }
+			set { _tb_dtulppj = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtulmrp
@@ -835,8 +835,8 @@ namespace DB
 		}
 		public string tb_dtulmrp_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulmrp); }
-			set { _tb_dtulmrp = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulmrp); }
+			set { _tb_dtulmrp = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<decimal> tb_plafond2
@@ -858,8 +858,8 @@ namespace DB
 		}
 		public string tb_dtulplaf_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulplaf); }
-			set { _tb_dtulplaf = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulplaf); }
+			set { _tb_dtulplaf = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtulplaf2
@@ -869,8 +869,8 @@ namespace DB
 		}
 		public string tb_dtulplaf2_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulplaf2); }
-			set { _tb_dtulplaf2 = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulplaf2); }
+			set { _tb_dtulplaf2 = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public Nullable<DateTime> tb_dtulplaf3
@@ -880,8 +880,8 @@ namespace DB
 		}
 		public string tb_dtulplaf3_Str
 		{
-			get { return BranotorConvert.ToDataString(_tb_dtulplaf3); }
-			set { _tb_dtulplaf3 = BranotorConvert.ToDatetimeOrNull(value); } 
+			get { return TnetConvert.ToDataString(_tb_dtulplaf3); }
+			set { _tb_dtulplaf3 = TnetConvert.ToDatetimeOrNull(value); } 
 		}
 
 		public string tb_codattx

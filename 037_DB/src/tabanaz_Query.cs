@@ -3,7 +3,6 @@ using System.Data;
 using System.Data.SqlTypes;
 using System.Data.SqlClient;
 using System.Dynamic;
-using Converter = Utility.Converter;
 
 using System.Data.Common;
 

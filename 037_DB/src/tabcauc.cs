@@ -552,8 +552,8 @@ namespace DB
 
         public string tb_cdatini_Str
         {
-            get { return BranotorConvert.ToDataString(_tb_cdatini); }
-            set { _tb_cdatini = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_tb_cdatini); }
+            set { _tb_cdatini = TnetConvert.ToDatetimeOrNull(value); }
 
         }
 
@@ -565,8 +565,8 @@ namespace DB
 
         public string tb_cdatfin_Str
         {
-            get { return BranotorConvert.ToDataString(_tb_cdatfin); }
-            set { _tb_cdatfin = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_tb_cdatfin); }
+            set { _tb_cdatfin = TnetConvert.ToDatetimeOrNull(value); }
 
         }
 
@@ -1598,7 +1598,7 @@ namespace DB
         {
 
             tabcauc_Collection _tabcauc_coll = new tabcauc_Collection();
-            SqlConnection myConnection = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+            SqlConnection myConnection = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
 
             SqlDataReader rd = null;
             cmd.Connection = myConnection;
@@ -1700,19 +1700,19 @@ namespace DB
 
         public static System.Data.DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM tabcauc");
+            return TnetSql.ExecuteReader("SELECT * FROM tabcauc");
         }
 
         public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM tabcauc ORDER BY " + CheckOrderBy(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM tabcauc ORDER BY " + CheckOrderBy(ColsOrder) + " ");
         }
 
         public static tabcauc_Collection GetByDataReader(SqlCommand cmd)
         {
 
             tabcauc_Collection _tabcauc_coll = new tabcauc_Collection();
-            SqlConnection myConnection = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection myConnection = new SqlConnection(TnetSql.ConnectionString);
 
             SqlDataReader rd = null;
             cmd.Connection = myConnection;
@@ -2639,7 +2639,7 @@ namespace DB
         public int Insert()
         {
      
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
 
         }
 
@@ -2658,7 +2658,7 @@ namespace DB
         public int Update()
         {
        
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 
         }
 
@@ -2686,7 +2686,7 @@ namespace DB
         public int Delete()
         {
 
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 
         }
 

@@ -2,15 +2,8 @@ using System;
 using System.Data.SqlClient;
 using System.Data.SqlTypes;
 using System.Linq.Expressions;
-using System.Data.Entity;
-using System.Data.Entity.ModelConfiguration;
-using System.Data.Entity.ModelConfiguration.Conventions;
 using System.Data.Common;
 
-using BNExceptions;
-using NTS.Utility;
-using NTSSTP;
-using log = NTS.Utility.Log;
 // ReSharper disable once CheckNamespace
 namespace DB
 {

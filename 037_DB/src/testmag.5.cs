@@ -1,6 +1,4 @@
 using System;
-using Borsa;
-using FuncUtil;
 using System.Data.SqlClient;
 
 namespace DB {

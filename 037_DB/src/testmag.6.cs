@@ -2,7 +2,6 @@ using System;
 using System.Data;
 using System.Data.Common;
 using System.Data.SqlClient;
-using TNSql;
 namespace DB
 {
     /* ################################################################ */
@@ -265,7 +264,7 @@ namespace DB
             cmd.Parameters.Add("@codditt", SqlDbType.VarChar).Value = par_codditt;
             cmd.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = par_dataReg;
             cmd.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = par_numReg;
-            return BranotorSql.ExecuteReaderBus(cmd, idDb);
+            return TnetSql.ExecuteReaderBus(cmd, idDb);
         }
 
         // METODI
@@ -295,7 +294,7 @@ namespace DB
             cmd.Parameters.Add("@tm_anno", SqlDbType.Int).Value = par_tm_anno;
             cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
             cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
-            return BranotorSql.ExecuteReaderBus(cmd, idDb);
+            return TnetSql.ExecuteReaderBus(cmd, idDb);
         }
         public static System.Data.DataTable GetDistinctCentri(Object par_codditt, Object par_tm_tipork, Object par_tm_anno, Object par_tm_serie, Object par_tm_numdoc, string idDb)
         {
@@ -323,7 +322,7 @@ namespace DB
             cmd.Parameters.Add("@tm_anno", SqlDbType.Int).Value = par_tm_anno;
             cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
             cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
-            return BranotorSql.ExecuteReaderBus(cmd, idDb);
+            return TnetSql.ExecuteReaderBus(cmd, idDb);
         }
         public static System.Data.DataTable GetDistinctArticoli(Object par_codditt, Object par_tm_tipork, Object par_tm_anno, Object par_tm_serie, Object par_tm_numdoc, string idDb)
         {
@@ -354,7 +353,7 @@ namespace DB
             cmd.Parameters.Add("@tm_anno", SqlDbType.Int).Value = par_tm_anno;
             cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
             cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
-            return BranotorSql.ExecuteReaderBus(cmd, idDb);
+            return TnetSql.ExecuteReaderBus(cmd, idDb);
         }
         
         public static System.Data.DataTable GetByNotePrelievo(Object par_codditt, Object par_tm_tipork, Object par_tm_anno, Object par_tm_serie, Object par_tm_numdoc, string idDb)
@@ -373,7 +372,7 @@ namespace DB
             cmd.Parameters.Add("@tm_anno", SqlDbType.Int).Value = par_tm_anno;
             cmd.Parameters.Add("@tm_serie", SqlDbType.VarChar).Value = par_tm_serie;
             cmd.Parameters.Add("@tm_numdoc", SqlDbType.Int).Value = par_tm_numdoc;
-            return BranotorSql.ExecuteReaderBus(cmd, idDb);
+            return TnetSql.ExecuteReaderBus(cmd, idDb);
         }
 
         #endregion
@@ -398,7 +397,7 @@ namespace DB
         public static testmag_Collection GetByDataReader(SqlCommand cmd, string idDb)
         {
             testmag_Collection collectionResult = new testmag_Collection();
-            SqlConnection conn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+            SqlConnection conn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
             SqlDataReader reader = null;
             cmd.Connection = conn;
             conn.Open();

@@ -34,7 +34,7 @@ namespace DB
 		{ 
 		
 		  testmag_Collection   TestmagCollection = new testmag_Collection();
-		  System.Data.SqlClient.SqlConnection Cn = new System.Data.SqlClient.SqlConnection(DB.TnetSql.ConnectionString);
+		  System.Data.SqlClient.SqlConnection Cn = new System.Data.SqlClient.SqlConnection(TnetSql.ConnectionString);
 		  System.Data.SqlClient.SqlDataReader dr = null;
 		  cmd.Connection = Cn;
 

@@ -165,8 +165,8 @@ namespace DB
         /// </summary>
         public string td_datord_Str
         {
-            get { return BranotorConvert.ToDataString(_td_datord); }
-            set { _td_datord = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_td_datord); }
+            set { _td_datord = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public string td_riferim
@@ -210,8 +210,8 @@ namespace DB
         /// </summary>
         public string td_datcons_Str
         {
-            get { return BranotorConvert.ToDataString(_td_datcons); }
-            set { _td_datcons = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_td_datcons); }
+            set { _td_datcons = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public short? td_consggconf
@@ -399,8 +399,8 @@ namespace DB
         /// </summary>
         public string td_datevas_Str
         {
-            get { return BranotorConvert.ToDataString(_td_datevas); }
-            set { _td_datevas = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_td_datevas); }
+            set { _td_datevas = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public DateTime? td_datconf
@@ -414,8 +414,8 @@ namespace DB
         /// </summary>
         public string td_datconf_Str
         {
-            get { return BranotorConvert.ToDataString(_td_datconf); }
-            set { _td_datconf = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_td_datconf); }
+            set { _td_datconf = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public string td_oprila
@@ -435,8 +435,8 @@ namespace DB
         /// </summary>
         public string td_datrila_Str
         {
-            get { return BranotorConvert.ToDataString(_td_datrila); }
-            set { _td_datrila = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_td_datrila); }
+            set { _td_datrila = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public string td_porto
@@ -570,8 +570,8 @@ namespace DB
         /// </summary>
         public string td_ultagg_Str
         {
-            get { return BranotorConvert.ToDataString(_td_ultagg); }
-            set { _td_ultagg = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_td_ultagg); }
+            set { _td_ultagg = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public decimal? td_bolliv
@@ -1881,7 +1881,7 @@ namespace DB
         /// </summary>
         public static DataTable GetAllDatatable()
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM testoff");
+            return TnetSql.ExecuteReader("SELECT * FROM testoff");
         }
 
         /// <summary>
@@ -1890,7 +1890,7 @@ namespace DB
         /// <param name="ColsOrder">Campi per la clausola order by (ad es. campo [ASC | DESC])</param>
         public static DataTable GetAllDatatable_Ord(string ColsOrder)
         {
-            return BranotorSql.ExecuteReader("SELECT * FROM testoff ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
+            return TnetSql.ExecuteReader("SELECT * FROM testoff ORDER BY " + ValidaOrdinamento(ColsOrder) + " ");
         }
 
         /// <summary>
@@ -1900,7 +1900,7 @@ namespace DB
         public static testoff_Collection GetByDataReader(SqlCommand cmd)
         {
             testoff_Collection table = new testoff_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.ConnectionString);
+            SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
             SqlDataReader rd = null;
 
             cmd.Connection = cn;
@@ -2264,7 +2264,7 @@ namespace DB
         /// </summary>
         public int Insert()
         {
-            return BranotorSql.ExecuteNonQuery(GetInsertCommand());            
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());            
         }
 
         /// <summary>
@@ -2287,7 +2287,7 @@ namespace DB
         /// </summary>
         public int Update()
         {
-            return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         /// <summary>
@@ -2326,7 +2326,7 @@ namespace DB
         /// </summary>
         public int Delete()
         {
-            return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
             
         }
         /// <summary>
@@ -2450,7 +2450,7 @@ namespace DB
         public static testoff_Collection GetByDataReader(SqlCommand cmd, string idDb)
         {
             testoff_Collection table = new testoff_Collection();
-            SqlConnection cn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+            SqlConnection cn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
             SqlDataReader rd = null;
 
             cmd.Connection = cn;

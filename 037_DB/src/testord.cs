@@ -337,8 +337,8 @@ namespace DB
 		
 		public string td_datord_Str
 		{
-			get { return DB.BranotorConvert.ToDataString(_td_datord); }
-			set { _td_datord = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_td_datord); }
+			set { _td_datord = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public string td_riferim
@@ -361,8 +361,8 @@ namespace DB
 		
 		public string td_datcons_Str
 		{
-			get { return DB.BranotorConvert.ToDataString(_td_datcons); }
-			set { _td_datcons = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_td_datcons); }
+			set { _td_datcons = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public short? td_codpaga
@@ -379,8 +379,8 @@ namespace DB
 		
 		public string td_datapag_Str
 		{
-			get { return DB.BranotorConvert.ToDataString(_td_datapag); }
-			set { _td_datapag = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_td_datapag); }
+			set { _td_datapag = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public short? td_codagen
@@ -595,8 +595,8 @@ namespace DB
 		
 		public string td_datpar_Str
 		{
-			get { return DB.BranotorConvert.ToDataString(_td_datpar); }
-			set { _td_datpar = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_td_datpar); }
+			set { _td_datpar = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public string td_flspinc
@@ -775,8 +775,8 @@ namespace DB
 		
 		public string td_ultagg_Str
 		{
-			get { return DB.BranotorConvert.ToDataString(_td_ultagg); }
-			set { _td_ultagg = BranotorConvert.ToDatetimeOrNull(value); }
+			get { return TnetConvert.ToDataString(_td_ultagg); }
+			set { _td_ultagg = TnetConvert.ToDatetimeOrNull(value); }
 		}
 
 		public short? td_vettor2
@@ -2401,12 +2401,12 @@ namespace DB
 		
 		public static DataTable GetAllDatatable()
 		{
-			return DB.BranotorSql.ExecuteReader("SELECT * FROM testord");
+			return TnetSql.ExecuteReader("SELECT * FROM testord");
 		}
 		
 		public static DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-			return DB.BranotorSql.ExecuteReader("SELECT * FROM testord ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+			return TnetSql.ExecuteReader("SELECT * FROM testord ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
 		}
 		
 		/// <summary>
@@ -2434,7 +2434,7 @@ namespace DB
 		public static testord_Collection GetByDataReader(SqlCommand cmd)
 		{
 			testord_Collection coll = new testord_Collection();
-			SqlConnection cn = new SqlConnection(DB.BranotorSql.ConnectionString);
+			SqlConnection cn = new SqlConnection(TnetSql.ConnectionString);
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();
@@ -3173,7 +3173,7 @@ namespace DB
 		/// </summary>
 		public int Insert()
 		{
-			return BranotorSql.ExecuteNonQuery(GetInsertCommand());
+			return TnetSql.ExecuteNonQuery(GetInsertCommand());
 		}
 		
 		/// <summary>
@@ -3194,7 +3194,7 @@ namespace DB
 		/// </summary>
 		public int Update()
 		{
-			return BranotorSql.ExecuteNonQuery(GetUpdateCommand());
+			return TnetSql.ExecuteNonQuery(GetUpdateCommand());
 		}
 		
 		///<summary>
@@ -3249,7 +3249,7 @@ namespace DB
 		/// </summary>
 		public int Delete()
 		{
-			return BranotorSql.ExecuteNonQuery(GetDeleteCommand());
+			return TnetSql.ExecuteNonQuery(GetDeleteCommand());
 		}
 		
 		/// <summary>
@@ -3357,7 +3357,7 @@ namespace DB
             SqlCommand cmd = new System.Data.SqlClient.SqlCommand{CommandText = strCommand} ;
             cmd.Parameters.Add("@codditt", SqlDbType.VarChar).Value = par_codditt;
             cmd.Parameters.Add("@nnc_numcontr", SqlDbType.Int).Value = par_nnc_numcontr;
-            return BranotorSql.ExecuteReaderBus(cmd, idDb);        
+            return TnetSql.ExecuteReaderBus(cmd, idDb);        
         }
         
         public static testord GetByPk(
@@ -3393,7 +3393,7 @@ namespace DB
 		public static testord_Collection GetByDataReader(SqlCommand cmd, string idDb)
 		{
 			testord_Collection coll = new testord_Collection();
-			SqlConnection cn = new SqlConnection(BranotorSql.GetScringaconnessioneDbAlternativo(idDb));
+			SqlConnection cn = new SqlConnection(TnetSql.GetScringaconnessioneDbAlternativo(idDb));
 			SqlDataReader rd = null;
 			cmd.Connection = cn;
 			cn.Open();

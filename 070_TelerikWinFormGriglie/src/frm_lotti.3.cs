@@ -4,7 +4,6 @@ using System.Linq;
 using System.Windows.Forms;
 using GestoreMessaggi;
 using GestoreFramework;
-using Quickstart;
 using Utility;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
@@ -61,7 +60,7 @@ namespace TelerikWinFormGriglie
                 ddlOperatoreStato.DataSource = Operatori;
                 ddlOperatoreStato.DisplayMember = "Value";
                 ddlOperatoreStato.ValueMember = "Key";
-                ddlOperatoreStato.SelectedValue = TipoFiltro.Uguale;
+                ddlOperatoreStato.SelectedValue = TipoFiltro.AddWhereUguale;
 
                 Dictionary<string,string> StatoC = new Dictionary<string,string>();
                 StatoC.Add("", "");
@@ -74,7 +73,7 @@ namespace TelerikWinFormGriglie
                 ddlOperatoreStatoConservazione.DataSource = Operatori;
                 ddlOperatoreStatoConservazione.DisplayMember = "Value";
                 ddlOperatoreStatoConservazione.ValueMember = "Key";
-                ddlOperatoreStatoConservazione.SelectedValue = TipoFiltro.Uguale;
+                ddlOperatoreStatoConservazione.SelectedValue = TipoFiltro.AddWhereUguale;
 
                 List<string> TipiWS = ClsASLottiTestata.GetTipiWS();
                 TipiWS.Insert(0, "");
@@ -151,12 +150,12 @@ namespace TelerikWinFormGriglie
         private ClsASLottiTestata_Collection GetLottiFiltrati()
         {
             string Codice = txtCodice.Text;
-            TipoFiltro OperatoreCodice = TipoFiltro.__ND;
+            TipoFiltro OperatoreCodice = TipoFiltro.NessunFiltro;
             if (!string.IsNullOrEmpty(Codice))
             {
                 OperatoreCodice = (TipoFiltro)ddlOperatoreCodici.SelectedValue;
 
-                if (OperatoreCodice == TipoFiltro.Contiene)
+                if (OperatoreCodice == TipoFiltro.AddWhereLike)
                 {
                     Codice = "%" + Codice + "%";
                 }
@@ -211,37 +210,37 @@ namespace TelerikWinFormGriglie
             }
 
 
-            TipoFiltro OperatoreDataInserimento = TipoFiltro.__ND;
+            TipoFiltro OperatoreDataInserimento = TipoFiltro.NessunFiltro;
             object DataInserimentoDa = null;
             object DataInserimentoA = null;
-            if (OperatoreDataInserimento != TipoFiltro.__ND)
+            if (OperatoreDataInserimento != TipoFiltro.NessunFiltro)
             {
                 DataInserimentoDa = dtDataCreazioneDa.Value;
-                if (OperatoreDataInserimento == TipoFiltro.DaA)
+                if (OperatoreDataInserimento == TipoFiltro.AddWhereBetween)
                 {
                     DataInserimentoA = dtDataCreazionaA.Value;
                 }
             }
 
-            TipoFiltro OperatoreDataFirma = TipoFiltro.__ND;
+            TipoFiltro OperatoreDataFirma = TipoFiltro.NessunFiltro;
             object DataFirmaDa = null;
             object DataFirmaA = null;
-            if (OperatoreDataFirma != TipoFiltro.__ND)
+            if (OperatoreDataFirma != TipoFiltro.NessunFiltro)
             {
                 DataFirmaDa = dtDataFirmaDa.Value; 
-                if (OperatoreDataFirma == TipoFiltro.DaA)
+                if (OperatoreDataFirma == TipoFiltro.AddWhereBetween)
                 {
                     DataFirmaA = dtDataFirmaA.Value;
                 }
             }
 
-            TipoFiltro OperatoreDataTrasferimento = TipoFiltro.__ND;
+            TipoFiltro OperatoreDataTrasferimento = TipoFiltro.NessunFiltro;
             object DataTrasferimentoDa = null;
             object DataTrasferimentoA = null;
-            if (OperatoreDataTrasferimento != TipoFiltro.__ND)
+            if (OperatoreDataTrasferimento != TipoFiltro.NessunFiltro)
             {
                 DataTrasferimentoDa = dtDataChiusuraDa.Value;
-                if (OperatoreDataTrasferimento == TipoFiltro.DaA)
+                if (OperatoreDataTrasferimento == TipoFiltro.AddWhereBetween)
                 {
                     DataTrasferimentoA = dtDataChiusuraA.Value;
                 }
@@ -335,7 +334,7 @@ namespace TelerikWinFormGriglie
                     PathLog = PathLog + "LogChiusuraLotti_" + idProcesso + ".log";
                 }
                 string Errori = string.Empty;
-                if (!Lotto.ValidaChiusuraLotto(ref lstSelezionati, false, true, ref PathLog, ref Errori))
+                if (!Lotto.ValidaChiusuraLotto(out lstSelezionati, false, true, ref PathLog, out Errori))
                 {
                     string PathErroriChiusure = PathLog.Replace("LogChiusuraLotti_", "ErroriChiusuraLotti_");
                     ClsDebug.ScriviLog(PathErroriChiusure, Errori);

@@ -11,8 +11,6 @@ using GestoreMessaggi;
 using Utility;
 using GestoreFiles;
 using Telerik.WinControls.UI.Docking;
-using GestoreBF;
-using QuickStart;
 
 
 namespace TelerikWinFormGriglie
@@ -153,7 +151,7 @@ namespace TelerikWinFormGriglie
                 if (String.IsNullOrEmpty(FiltroCodLotti))
                 {
                     string pers = String.Empty;
-                    ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)ClsParametriPersonalizzazioni.Paramtri.ComportamentoMaschera, GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref pers);
+                    ClsElencoParametriValori.GetValore((ClsParametriPersonalizzazioni.Paramtri)ClsParametriPersonalizzazioni.Paramtri.ComportamentoMaschera, GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out pers);
 
                     if (pers.ToUpper() == "N")
                     {
@@ -302,7 +300,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                if ((TipoFiltro)ddlOperatoreDatatCreazione.SelectedValue == TipoFiltro.RANGE)
+                if ((TipoFiltro)ddlOperatoreDatatCreazione.SelectedValue == TipoFiltro.AddWhereBetween)
                 {
                     dtDataCreazionaA.Value = System.DateTime.Now;
                     txtDataCreazioneA.Visible = true;
@@ -326,7 +324,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                if ((TipoFiltro)ddlOperatoreDatatChiusura.SelectedValue == TipoFiltro.RANGE)
+                if ((TipoFiltro)ddlOperatoreDatatChiusura.SelectedValue == TipoFiltro.AddWhereBetween)
                 {
                     dtDataChiusuraA.Value = System.DateTime.Now;
                     txtDataChiusuraA.Visible = true;
@@ -350,7 +348,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                if ((TipoFiltro)ddlOperatoreDataFirma.SelectedValue == TipoFiltro.RANGE)
+                if ((TipoFiltro)ddlOperatoreDataFirma.SelectedValue == TipoFiltro.AddWhereBetween)
                 {
                     dtDataFirmaA.Value = System.DateTime.Now;
                     txtDataFirmaA.Visible = true;
@@ -374,7 +372,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                if ((TipoFiltro)ddlOperatoreAnnoImp.SelectedValue == TipoFiltro.RANGE)
+                if ((TipoFiltro)ddlOperatoreAnnoImp.SelectedValue == TipoFiltro.AddWhereBetween)
                 {
                     ddlAnnoA.Visible = true;
                     txtAnnoAlabel.Visible = true;
@@ -622,7 +620,7 @@ namespace TelerikWinFormGriglie
 
                         lErrore = "";
 
-                        if (!AppoggioTestata.PreparaFirmaLotto(ref PathFileDocTemp, ref PathDir, ref lErrore))
+                        if (!AppoggioTestata.PreparaFirmaLotto(out PathFileDocTemp, out PathDir, out lErrore))
                         {
                             ClsGestioneMessaggi.GeneraErrore(this, chiamante, lErrore, ClsStrutture.enumTipoErrore.err_fatal);
                             preparato = false;

@@ -13,6 +13,9 @@ namespace System.Data.SqlClient
         static readonly Regex Pieces = new Regex(@"'(?:[^']|'')*'|""(?:[^""]|"""")*""|\[(?:[^\]]|\]\])*\]|--[^\r\n]*|/\*.*?\*/", RegexOptions.Singleline);
         static readonly Regex Restore = new Regex(@"([\u0001\u0002])(\d+)\1");
 
+        // Bracketed names that are no names: the schema dbo, the filegroup PRIMARY and column types ([nvarchar](50), [int], ...).
+        static readonly Regex Bare = new Regex(@"^\[(?:dbo|PRIMARY|n?varchar|int|smallint|bigint|float|datetime|bit|decimal|numeric)\]$", Options);
+
         // T-SQL form -> MariaDB form.
         static readonly KeyValuePair<Regex, string>[] Rules =
         {
@@ -24,6 +27,15 @@ namespace System.Data.SqlClient
             Rule(@"\bdbo\s*\.\s*", ""),                 // dbo.Table: MariaDB has no schemas
             Rule(@"(\u0001\d+\u0001)\s*\+", "$1 ||"),   // 'text' + x
             Rule(@"\+(\s*N?\u0001\d+\u0001)", "||$1"),  // x + 'text'
+            // DDL: column types and table options
+            Rule(@"\bIDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)", "AUTO_INCREMENT"),
+            Rule(@"\bN?VARCHAR\s*\(\s*MAX\s*\)|\bNTEXT\b", "LONGTEXT"),
+            Rule(@"\bVARBINARY\s*\(\s*MAX\s*\)", "LONGBLOB"),
+            Rule(@"\bUNIQUEIDENTIFIER\b", "CHAR(36)"),
+            Rule(@"\bFLOAT\b(?!\s*\()", "DOUBLE"),       // float is 8 bytes in T-SQL
+            Rule(@"\bDATETIME\b(?!\s*\()", "DATETIME(3)"),
+            Rule(@"\bBIT\b", "BOOLEAN"),
+            Rule(@"\b(?:NON)?CLUSTERED\b|\bON\s+PRIMARY\b", ""),
         };
 
         // SELECT [DISTINCT] TOP n / TOP (n): becomes LIMIT n at the end of that SELECT.
@@ -40,8 +52,9 @@ namespace System.Data.SqlClient
             var pieces = new List<string>();
             string text = Pieces.Replace(sql, m =>
             {
-                if (m.Value.Equals("[dbo]", StringComparison.OrdinalIgnoreCase)) return "dbo";
-                pieces.Add(m.Value.StartsWith("--") ? "/*" + m.Value.Substring(2).Replace("*/", "* /") + " */" : m.Value);
+                if (Bare.IsMatch(m.Value)) return m.Value.Substring(1, m.Value.Length - 2);
+                string piece = m.Value[0] == '[' ? "[" + m.Value.Substring(1, m.Value.Length - 2).TrimEnd() + "]" : m.Value; // [name ]: trailing blanks don't count
+                pieces.Add(piece.StartsWith("--") ? "/*" + piece.Substring(2).Replace("*/", "* /") + " */" : piece);
                 char mark = m.Value[0] == '\'' ? '\u0001' : '\u0002';
                 return mark + (pieces.Count - 1).ToString() + mark;
             });

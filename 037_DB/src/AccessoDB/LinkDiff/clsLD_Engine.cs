@@ -5,7 +5,6 @@ using System.Data;
 using System.Data.Sql;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
-using BNHHNTSP;
 using Utility;
 
 namespace AccessoDB.LinkDiff

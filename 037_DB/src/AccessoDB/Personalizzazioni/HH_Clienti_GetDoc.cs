@@ -4,7 +4,6 @@ using System.Data;
 using System.Data.SqlClient;
 using System.Text.RegularExpressions;
 
-using BNHHNTSP;
 
 namespace AccessoDB.Personalizzazioni
 {

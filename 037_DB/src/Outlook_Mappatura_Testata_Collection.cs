@@ -1,0 +1,19 @@
+using System;
+using System.Collections.Generic;
+
+namespace DB
+{
+	[Serializable()]
+	public class Outlook_Mappatura_Testata_Collection : List<Outlook_Mappatura_Testata>
+	{
+		private int _totaleRighePerPaginazione;
+		public Outlook_Mappatura_Testata_Collection():base()
+		{
+		}
+		public int TotaleRighePerPaginazione
+		{
+			set {_totaleRighePerPaginazione=value;}
+			get {return _totaleRighePerPaginazione;}
+		}
+	}
+}
