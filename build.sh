@@ -6,4 +6,4 @@ dotnet build BusinessFile.slnx -nologo -clp:ErrorsOnly
 [ "${1:-}" = test ] || exit 0
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 cd bin/Debug
-MONO_IOMAP=all xvfb-run -a mono "$runner" Tests.dll -noshadow -xml ../TestResults.xml
+MONO_IOMAP=all xvfb-run -a mono "$runner" Tests.dll -noshadow -parallel none -xml ../TestResults.xml

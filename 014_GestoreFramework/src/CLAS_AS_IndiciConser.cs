@@ -80,8 +80,8 @@ namespace GestoreFramework
         }
         public String DataNotifica_Str
         {
-            get { return BranotorConvert.ToDataString(_DataNotifica); }
-            set { _DataNotifica = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataNotifica); }
+            set { _DataNotifica = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         //-- Tipo --

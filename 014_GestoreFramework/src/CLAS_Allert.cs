@@ -52,8 +52,8 @@ namespace GestoreFramework
         }
         public String DataAllert_Str
         {
-            get { return BranotorConvert.ToDataString(_DataAllert); }
-            set { _DataAllert = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataAllert); }
+            set { _DataAllert = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         //-- TipoAllert --

@@ -7,7 +7,6 @@ using System.Linq;
 using System.Xml;
 using GestoreMessaggi;
 using GestoreFiles;
-using GestoreArchSost;
 
 namespace GestoreFramework
 {
@@ -143,8 +142,8 @@ namespace GestoreFramework
 
         public string DataCreazione_Str
         {
-            get { return BranotorConvert.ToDataString(_DataCreazione); }
-            set { _DataCreazione = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataCreazione); }
+            set { _DataCreazione = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<System.DateTime> DataChiusura
@@ -155,8 +154,8 @@ namespace GestoreFramework
 
         public string DataChiusura_Str
         {
-            get { return BranotorConvert.ToDataString(_DataChiusura); }
-            set { _DataChiusura = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataChiusura); }
+            set { _DataChiusura = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<System.DateTime> DataFirma
@@ -167,8 +166,8 @@ namespace GestoreFramework
 
         public string DataFirma_Str
         {
-            get { return BranotorConvert.ToDataString(_DataFirma); }
-            set { _DataFirma = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_DataFirma); }
+            set { _DataFirma = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<int> InizioProgressivo
@@ -191,8 +190,8 @@ namespace GestoreFramework
 
         public string InizioProgressivoData_Str
         {
-            get { return BranotorConvert.ToDataString(_InizioProgressivoData); }
-            set { _InizioProgressivoData = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_InizioProgressivoData); }
+            set { _InizioProgressivoData = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public Nullable<System.DateTime> FineProgressivoData
@@ -203,8 +202,8 @@ namespace GestoreFramework
 
         public string FineProgressivoData_Str
         {
-            get { return BranotorConvert.ToDataString(_FineProgressivoData); }
-            set { _FineProgressivoData = BranotorConvert.ToDatetimeOrNull(value); }
+            get { return TnetConvert.ToDataString(_FineProgressivoData); }
+            set { _FineProgressivoData = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public string ValoreCampoRottura

@@ -4,7 +4,6 @@ namespace GestoreFramework
     using System.Collections.Generic;
     using Utility;
     using GestoreMessaggi;
-    using GestoreArchSost;
     using DB;
 
     [Serializable()]
@@ -266,7 +265,7 @@ namespace GestoreFramework
                 DB.BUS_LinkOggettiCategorie_Collection itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
                 string sErrore = "";
 
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, par_registro, ref itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, par_registro, out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item1 in itemsLinkOggetti)
@@ -283,7 +282,7 @@ namespace GestoreFramework
 
                 itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
 
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", "*", ref itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", "*", out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item2 in itemsLinkOggetti)
@@ -297,7 +296,7 @@ namespace GestoreFramework
                     }
                 }
                 itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, "*", ref itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, "*", out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item3 in itemsLinkOggetti)
@@ -311,7 +310,7 @@ namespace GestoreFramework
                     }
                 }
                 itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", par_registro, ref itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", par_registro, out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item4 in itemsLinkOggetti)
@@ -952,7 +951,7 @@ namespace GestoreFramework
                             DB.CampiTabella campoTabBase = DB.CampiTabella.GetByCodiceNumCampo(codTabella, t.CodCampo);
                             int ilunghCampoBus = 0; int.TryParse(filtroCampi.tipo, out ilunghCampoBus);
                             string sDescErrore = string.Empty;
-                            if (!Utility.ClsUtilityCompareCampi.ConfrontaCampi(campoTabBase.Tipo, campoTabBase.Lunghezza, filtroCampi.descrizione, ilunghCampoBus, ref sDescErrore))
+                            if (!Utility.ClsUtilityCompareCampi.ConfrontaCampi(campoTabBase.Tipo, campoTabBase.Lunghezza, filtroCampi.descrizione, ilunghCampoBus, out sDescErrore))
                             {
                                 campiTabellaAssociati1A1ConDiscordanza += t.CampoOggettoBus + Environment.NewLine;
                             }

@@ -2,9 +2,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.IO;
-using DB = GestoreFE400.DB;
 using Utility;
-using BranotorCore;
 
 namespace GestoreFramework
 {
@@ -122,7 +120,7 @@ namespace GestoreFramework
 
         private DB.AS_IndiciPacchetti ValorizzaRecord()
         {
-            DB.AS_IndiciPacchetti Item = new GestoreFE400.DB.AS_IndiciPacchetti();
+            DB.AS_IndiciPacchetti Item = new DB.AS_IndiciPacchetti();
 
             Item.Id_Indice = this.Id_Indice;
             Item.Tipo = this.Tipo;
@@ -234,7 +232,7 @@ namespace GestoreFramework
             string Metodo = GetChiamante(NomeClasse, MetodoCorrente);
             try
             {
-                DB.AS_IndiciPacchetti objDb = GestoreFE400.DB.AS_IndiciPacchetti.GetByPk(codice);
+                DB.AS_IndiciPacchetti objDb = DB.AS_IndiciPacchetti.GetByPk(codice);
                 if (objDb != null)
                     return ValorizzaClasseByDB(objDb);
                 else
@@ -415,7 +413,7 @@ namespace GestoreFramework
                 }
                 if (nuovoPath != "")
                 {
-                    GestoreFiles.ClsGestoreFiles.CopiaFile(pathFile, nuovoPath, Utility.TipoImpersonator.NtService);
+                    GestoreFiles.ClsGestoreFiles.CopiaFile(pathFile, nuovoPath, TipoImpersonator.NtService);
                 }
                 else
                 {

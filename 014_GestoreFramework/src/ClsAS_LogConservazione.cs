@@ -1,8 +1,6 @@
 using System;
 using System.Collections.Generic;
-using DB = GestoreFE400.DB;
 using Utility;
-using BranotorCore;
 
 namespace GestoreFramework
 {
@@ -49,8 +47,8 @@ namespace GestoreFramework
 
         public string Data_Str
         {
-            get { return _Data.ToDataString(); }
-            set { _Data = value.ToDatetimeOrNull(); }
+            get { return TnetConvert.ToDataString(_Data); }
+            set { _Data = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         private string _Parametri;
@@ -98,7 +96,7 @@ namespace GestoreFramework
 
         private DB.AS_LogConservazione ValorizzaRecord()
         {
-            DB.AS_LogConservazione Item = new GestoreFE400.DB.AS_LogConservazione();
+            DB.AS_LogConservazione Item = new DB.AS_LogConservazione();
 
             Item.LogConservazioneID = this.LogConservazioneID;
             Item.Utente = this.Utente;
@@ -129,14 +127,14 @@ namespace GestoreFramework
             return Item;
         }
 
-        public static Boolean Insert(TipoOperazioneConservazione TipoElaborazione, RisultatoOperazione Risultato, string Parametri, string Descrizione, string DittaImprontaInformatica)
+        public static Boolean Insert(TipoOperazioneConservazione TipoElaborazione, RisultatoOperazione Risultato, string Parametri, string Descrizione, string DittaImprontaInformatica = null)
         {
             string MetodoCorrente = "Insert";
             string Metodo = GetChiamante(NomeClasse, MetodoCorrente);
 
             try
             {
-                DB.AS_LogConservazione Item = new GestoreFE400.DB.AS_LogConservazione();
+                DB.AS_LogConservazione Item = new DB.AS_LogConservazione();
                 Item.Ditta = ClsFramework.CodiceDitta;
                 Item.Utente = ClsFramework.Login;
                 Item.TipoElaborazione = TipoElaborazione.ToString();
@@ -198,7 +196,7 @@ namespace GestoreFramework
             string Metodo = GetChiamante(NomeClasse, MetodoCorrente);
             try
             {
-                DB.AS_LogConservazione objDb = GestoreFE400.DB.AS_LogConservazione.GetByPk(codice);
+                DB.AS_LogConservazione objDb = DB.AS_LogConservazione.GetByPk(codice);
                 if (objDb != null)
                     return ValorizzaClasseByDB(objDb);
                 else

@@ -5,20 +5,13 @@ using System.Linq;
 using System.Text;
 using System.Xml;
 using System.Xml.Serialization;
-using DataBaseManager;
 using GestoreMessaggi;
-using VELTADEX_Crypt;
 using Utility;
 using System.Data;
 
-using Zentenia;
 using Utility;
 using DB;
-using PEC;
-using AccessoDB.DataBase;
-using AccessoDB.DataBase.Entity;
 using System.Data.SqlClient;
-using BEManagerLocale;
 
 namespace GestoreFramework
 {

@@ -1,19 +1,12 @@
 using System;
 using System.Collections.Generic;
 using System.Xml.Serialization;
-using DataBaseManager;
 using GestoreMessaggi;
-using VELTADEX_Crypt;
 using Utility;
 
-using Zentenia;
 using Utility;
 using DB;
-using PEC;
-using AccessoDB.DataBase;
-using AccessoDB.DataBase.Entity;
 using System.Data.SqlClient;
-using BEManagerLocale;
 
 namespace GestoreFramework
 {

@@ -53,7 +53,7 @@ namespace GestoreFramework
                 bool blogin_utente_admin = false;
                 bool bNonGestireIdPasswordWindows = false;
                 String loginBS = "";
-                if (!ClsSecurity.ValidaLoginBusinessFile(opbj.LOGIN, loginBS, opbj.CODDITTABF, ref blogin_utente_admin, false, bNonGestireIdPasswordWindows, provenienza, ref RichiediCambioPassword))
+                if (!ClsSecurity.ValidaLoginBusinessFile(opbj.LOGIN, loginBS, opbj.CODDITTABF, out blogin_utente_admin, false, bNonGestireIdPasswordWindows, provenienza, ref RichiediCambioPassword))
                 {
 
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore("", "", "Utente non abilitato. ", Utility.ClsStrutture.enumTipoErrore.ErroreRiconosciuto);

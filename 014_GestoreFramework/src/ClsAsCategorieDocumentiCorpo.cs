@@ -491,7 +491,7 @@ namespace GestoreFramework
 			string Err1 = "";
 			if (Valida(tmpCategoria, collCampiAss, codClasseRaggruppamento, out Err1, true))
 			{
-				return tmpCollRecDb.Save(codiceCategoria, codTipoDocumento, codClasseRaggruppamento,bRendiCampiObbligatoriIncategoria, ref Err);
+				return tmpCollRecDb.Save(codiceCategoria, codTipoDocumento, codClasseRaggruppamento,bRendiCampiObbligatoriIncategoria, out Err);
 			}
 			else
 			{
@@ -592,7 +592,7 @@ namespace GestoreFramework
 																			   tmpCampoCategoria.CategoriaLunghezza,
 																			   tmpCampoCategoria.Tipo,
 																			   tmpCampoCategoria.Lunghezza,
-																			   ref msgErrore))
+																			   out msgErrore))
 						{
 							msgEsisteCoerenza = msgEsisteCoerenza + msgErrore + Environment.NewLine;
 						}

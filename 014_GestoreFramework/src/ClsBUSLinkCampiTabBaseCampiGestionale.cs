@@ -86,7 +86,7 @@ namespace GestoreFramework
                 int t;
                 int.TryParse(filtrogestionale.tipo, out t);
 
-                if (Utility.ClsUtilityCompareCampi.ConfrontaCampi(b1.Tipo, b1.Lunghezza, filtrogestionale.descrizione, t, ref messaggio) == false)
+                if (Utility.ClsUtilityCompareCampi.ConfrontaCampi(b1.Tipo, b1.Lunghezza, filtrogestionale.descrizione, t, out messaggio) == false)
                 {
                     DB.Tabelle tbl = DB.Tabelle.GetByPk(b1.CodTabella);
                     messaggio = " Il confronto tra  il campo " + b1.Nome + " della tabella " + tbl.Descrizione +

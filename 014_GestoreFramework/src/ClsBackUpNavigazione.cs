@@ -32,7 +32,7 @@ namespace GestoreFramework
                     if (!ClsFramework.TrovaVersioneDatabase(out VersioneDBCorrente))
                         return false;
                     double VersioneBackup = 0;
-                    if (!DB.BackUpStorico.versioneDb(NomeServer, NomeDb, userid, PasswordDb, TipoDB, ref VersioneBackup, ref error))
+                    if (!DB.BackUpStorico.versioneDb(NomeServer, NomeDb, userid, PasswordDb, TipoDB, out VersioneBackup, out error))
                         return false;
                     if (VersioneDBCorrente != VersioneBackup)
                     {

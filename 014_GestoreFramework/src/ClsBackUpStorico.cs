@@ -1,13 +1,9 @@
 using System;
 using System.Data;
 using System.Data.SqlClient;
-using MsgBox;
 using SytaVan;
-using SytaVan.Web;
 using System.Collections.Generic;
 using System.IO;
-using TNTconvert;
-using SytaVan.CreaTabelle.Xml;
 using GestoreMessaggi;
 using Utility;
 using GestoreFiles;
@@ -568,13 +564,13 @@ namespace GestoreFramework
                 log = string.Format("Creazione database effettuata." + Environment.NewLine);
                 classeGestDB.SetDbBackUp(this.Server, this.Db, this.Login, this.Password, this.TipoAutenticazione);
                 string err = "";
-                if (!DB.BackUpStorico.DeleteAllTabelleBase(ref err))
+                if (!DB.BackUpStorico.DeleteAllTabelleBase(out err))
                 {
                     log += "Errore in fase di eliminazione valori iniziali,. Err:"+ err + Environment.NewLine;
                     classeGestDB.ResetDbBackUp();
                     return false;
                 }
-                if (!DB.BackUpStorico.DeleteAllCategorie(ref err))
+                if (!DB.BackUpStorico.DeleteAllCategorie(out err))
                 {
                     log += "Errore in fase di eliminazione valori iniziali. Err:" + err + Environment.NewLine;
                     classeGestDB.ResetDbBackUp();
@@ -595,20 +591,20 @@ namespace GestoreFramework
                     return false;
                 }
                 lstElencoTabelle.RemoveAll(x =>x.Trim() =="" );
-                if (!DB.BackUpStorico.InsertIntoTabelle(lstElencoTabelle, ref err))
+                if (!DB.BackUpStorico.InsertIntoTabelle(lstElencoTabelle, out err))
                 {
                     log += "Errore in fase di insert dei valori di configurazione. Err:" + err + Environment.NewLine;
                     classeGestDB.ResetDbBackUp();
                     return false;
                 }
-                if(!DB.BackUpStorico.CreaTabelleBase(this.TabelleDiBaseStoricizza, ClsFramework.CodiceDitta, ref err))
+                if(!DB.BackUpStorico.CreaTabelleBase(this.TabelleDiBaseStoricizza, ClsFramework.CodiceDitta, out err))
                 {
                     log += "Errore in fase di creazione tabelle di base Err:" + err + Environment.NewLine;
                     classeGestDB.ResetDbBackUp();
                     return false;
                 }
                 log += "Creazione tabelle di base effettuata." + err + Environment.NewLine;
-                if (!DB.BackUpStorico.CreaCategorie(ref err))
+                if (!DB.BackUpStorico.CreaCategorie(out err))
                 {
                     log += "Errore in fase di creazione delle categorie. Err:" + err + Environment.NewLine;
                     classeGestDB.ResetDbBackUp();
@@ -617,7 +613,7 @@ namespace GestoreFramework
                
                 log += "Creazione delle categorie effetuata." + err + Environment.NewLine;
 
-                if (!DB.BackUpStorico.BackUpVerificaTabelleFisse(ref err))
+                if (!DB.BackUpStorico.BackUpVerificaTabelleFisse(out err))
                 {
                     log += "Errore. Err:" + err + Environment.NewLine;
                     classeGestDB.ResetDbBackUp();
@@ -631,7 +627,7 @@ namespace GestoreFramework
              
                 if (this.FascicoliStoricizza)
                 {
-                    if(!DB.BackUpStorico.BackFascicoli(ClsFramework.CodiceDitta , this.DataInizio.Value, this.DataFine.Value, this.FascicoliStoricizzaManuali, this.FascicoliStoricizzaAutomatici, this.FascicoliFiltroDataApertura, this.FascicoloCancellaNonVuoto, ref err))
+                    if(!DB.BackUpStorico.BackFascicoli(ClsFramework.CodiceDitta , this.DataInizio.Value, this.DataFine.Value, this.FascicoliStoricizzaManuali, this.FascicoliStoricizzaAutomatici, this.FascicoliFiltroDataApertura, this.FascicoloCancellaNonVuoto, out err))
                     {
                         log += "Errore in fase di storicizzazione dei fascicoli. Err:" + err + Environment.NewLine;
                         classeGestDB.ResetDbBackUp();
@@ -642,7 +638,7 @@ namespace GestoreFramework
                 List<Documento> lstIdLotto = new List<Documento>();
                 if (this.LottiStoricizza)
                 {
-                    if (!DB.BackUpStorico.BackUpLotti(ClsFramework.CodiceDitta, this.CartellaBackupIndicizzati, this.DataInizio.Value, this.DataFine.Value, this.LottiCancellaDaDb, this.CategoriaCancellaRecord, this.CodiceBackUp, ref lstIdCategorieConFile, ref lstIdLotto, ref err, ref log))
+                    if (!DB.BackUpStorico.BackUpLotti(ClsFramework.CodiceDitta, this.CartellaBackupIndicizzati, this.DataInizio.Value, this.DataFine.Value, this.LottiCancellaDaDb, this.CategoriaCancellaRecord, this.CodiceBackUp, ref lstIdCategorieConFile, ref lstIdLotto, out err, ref log))
                     {
                         log += "Errore in fase di creazione delle categorie. Err:" + err + Environment.NewLine;
                         classeGestDB.ResetDbBackUp();
@@ -655,7 +651,7 @@ namespace GestoreFramework
                 {
                     if (!String.IsNullOrEmpty(codice))
                     {
-                        if (! DB.BackUpStorico.BackUpCategorie(Convert.ToInt32(codice), ClsFramework.CodiceDitta, this.DataInizio.Value ,this.DataFine.Value, this.CategorieFiltroDataCreazione,ref lstIdCategorieConFile, this.CartellaBackupIndicizzati, this.CategoriaCancellaRecord,this.CodiceBackUp , ref lstIdLotto, ref err,ref log))
+                        if (! DB.BackUpStorico.BackUpCategorie(Convert.ToInt32(codice), ClsFramework.CodiceDitta, this.DataInizio.Value ,this.DataFine.Value, this.CategorieFiltroDataCreazione,ref lstIdCategorieConFile, this.CartellaBackupIndicizzati, this.CategoriaCancellaRecord,this.CodiceBackUp , ref lstIdLotto, out err,ref log))
                         {
                             log += "Errore in fase di storicizzazione delle categorie. Err:" + err + Environment.NewLine;
                             classeGestDB.ResetDbBackUp();
@@ -671,7 +667,7 @@ namespace GestoreFramework
                         List<string> lstIdDoc = lstIdCategorieConFile.Where(x =>x.idCategoria == IdCategorie).Select(x => x.idDocumento.ToString()).ToList();
                         string idDocIn = String.Join(", ", lstIdDoc.ToArray());
 
-                        if (!DB.BackUpStorico.BackUpNotifiche(IdCategorie, ClsFramework.CodiceDitta, idDocIn, this.CartellaBackupIndicizzati, this.CategoriaCancellaRecord, this.CodiceBackUp, ref lstIdLotto, ref err, ref log))
+                        if (!DB.BackUpStorico.BackUpNotifiche(IdCategorie, ClsFramework.CodiceDitta, idDocIn, this.CartellaBackupIndicizzati, this.CategoriaCancellaRecord, this.CodiceBackUp, ref lstIdLotto, out err, ref log))
                         {
                             log += "Errore in fase di storicizzazione delle notifiche . Err:" + err + Environment.NewLine;
                             return false;
@@ -688,7 +684,7 @@ namespace GestoreFramework
                         {
                             string descCategoria = categoria.Descrizione;
                             string errore = "";
-                            if (!DB.EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore (ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, descCategoria, Convert.ToInt32(doc.idCategoria), Convert.ToInt32(doc.idDocumento), 0, ref errore))
+                            if (!DB.EntityDinamica.EseguiCancellazioneDocumento(ClsSecurity.IsUtenteAmministratore (ClsFramework.Login), ClsFramework.Login, ClsFramework.CodiceDitta, descCategoria, Convert.ToInt32(doc.idCategoria), Convert.ToInt32(doc.idDocumento), 0, out errore))
                             {
                                 log += " Errore nella cancellazione del documento con id: '" + doc.idDocumento + "' della categoria: '" + descCategoria + "'. Err:" + errore + Environment.NewLine;
                             }
@@ -776,7 +772,7 @@ namespace GestoreFramework
                     int val = 0;
                     if (int.TryParse(id, out val))
                     {
-                        if (DB.BackUpStorico.RestoreCategorie(val, ClsFramework.CodiceDitta, ref errDinamico, ref log))
+                        if (DB.BackUpStorico.RestoreCategorie(val, ClsFramework.CodiceDitta, out errDinamico, ref log))
                         {
                             log += "Restore categoria: " + val +" effettuato." + Environment.NewLine;
                         }
@@ -788,7 +784,7 @@ namespace GestoreFramework
                     }
                 }
                 
-                if(DB.BackUpStorico.restoreLotti(ClsFramework.CodiceDitta, ref errDinamico))
+                if(DB.BackUpStorico.restoreLotti(ClsFramework.CodiceDitta, out errDinamico))
                 {
                     log += "Restore lotti effettuato." + Environment.NewLine;
 
@@ -798,7 +794,7 @@ namespace GestoreFramework
                     log += "Restore lotti non effettuato correttamente." +
                                 " Errore : '" + errDinamico + "'" + Environment.NewLine;
                 }
-                if(DB.BackUpStorico.restoreFascicoli(ClsFramework.CodiceDitta, ref errDinamico))
+                if(DB.BackUpStorico.restoreFascicoli(ClsFramework.CodiceDitta, out errDinamico))
                 { log += "Restore Fascicoli effettuato." + Environment.NewLine; }
                 else
                 {

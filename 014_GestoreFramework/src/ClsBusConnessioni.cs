@@ -9,7 +9,6 @@ using DB;
 using System.Windows.Forms;
 using Utility;
 
-using GestoreUtility;
 
 
 #endregion
@@ -169,14 +168,14 @@ namespace GestoreFramework
         {
             string strErrore = string.Empty;
             bConnessioneValida = false;
-            return DB.BUS_Connessioni.GetElencoPathAgg(isArcProc, isBusiness, server, dB, login, password, tipoDatabase, ref bConnessioneValida, ref dtPathAgg, ref Err);
+            return DB.BUS_Connessioni.GetElencoPathAgg(isArcProc, isBusiness, server, dB, login, password, tipoDatabase, out bConnessioneValida, ref dtPathAgg, ref Err);
         }
 
         public bool GetElencoPathRpt(out bool bConnessioneValida, ref DataTable dtPathAgg, ref string Err)
         {
             string strErrore = string.Empty;
             bConnessioneValida = false;
-            return DB.BUS_Connessioni.GetElencoPathRpt(isArcProc, isBusiness, server, dB, login, password, tipoDatabase, ref bConnessioneValida, ref dtPathAgg, ref Err);
+            return DB.BUS_Connessioni.GetElencoPathRpt(isArcProc, isBusiness, server, dB, login, password, tipoDatabase, out bConnessioneValida, ref dtPathAgg, ref Err);
         }
 
         public bool ValidaDati()
@@ -629,7 +628,7 @@ namespace GestoreFramework
             string eventLoc = Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
             try
             {
-                return DB.BUS_Connessioni.GetIndexFileAggiornamentoBusiness(ClsFramework.PATH_APPLICAZIONE + "AggBusiness", ref strErrore);
+                return DB.BUS_Connessioni.GetIndexFileAggiornamentoBusiness(ClsFramework.PATH_APPLICAZIONE + "AggBusiness", out strErrore);
 
             }
             catch (Exception exp)
@@ -797,9 +796,9 @@ namespace GestoreFramework
             try
             {
                 string PathAggiornamenti = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, "AggBarcode");
-                if (DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, PathAggiornamenti, "Business_Barcode_Personal.xml", ref strErrore))
+                if (DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, PathAggiornamenti, "Business_Barcode_Personal.xml", out strErrore))
                 {
-                    if (DB.BUS_Connessioni.AggiornaBusinessFilePerBusiness(idDbBusiness, PathAggiornamenti, "BF_Barcode_Personal.xml", ref strErrore))
+                    if (DB.BUS_Connessioni.AggiornaBusinessFilePerBusiness(idDbBusiness, PathAggiornamenti, "BF_Barcode_Personal.xml", out strErrore))
                     {
 
                         return true;
@@ -837,7 +836,7 @@ namespace GestoreFramework
                 else
                     PathAggiornamenti += "AggBusiness";
 
-                if (DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, PathAggiornamenti, ref  strErrore))
+                if (DB.BUS_Connessioni.AggiornamentoBusiness(idDbBusiness, bSimulazione, PathAggiornamenti, out  strErrore))
                 {
                     return true;
                 }

@@ -145,7 +145,7 @@ namespace GestoreFramework
                     string errore = string.Empty;
                     errore = string.Empty;
                     if (!DB.EntityDinamica.EseguiSalvataggioCategoria(operazione, testataProspettiva, lstCorpoCategoria, lstDirittiGruppi, lstDirittiDitta, 
-                        lstRegolaNomeFile, lstUtenteVisibilita, test_as_categoria, lstAssCampiCategoria, lstCodBarcodeMappature, ref errore))
+                        lstRegolaNomeFile, lstUtenteVisibilita, test_as_categoria, lstAssCampiCategoria, lstCodBarcodeMappature, out errore))
                     {
                         if (!errore.Equals(string.Empty))
                             ClsGestioneMessaggi.GeneraErrore(
@@ -237,7 +237,7 @@ namespace GestoreFramework
 
                     if (fileCollegatiRecordCategoria != null && fileCollegatiRecordCategoria.Rows.Count > 0)
                     {
-                        if (!GestoreFiles.ClsGestoreFiles.TrovaCartellaFileDeassociati(ref pathBase, ClsStrutture.enumTipoScollegamento.ScollegaFileFisicamente))
+                        if (!GestoreFiles.ClsGestoreFiles.TrovaCartellaFileDeassociati(out pathBase, ClsStrutture.enumTipoScollegamento.ScollegaFileFisicamente))
                             return false;
 
                         foreach (DataRow file in fileCollegatiRecordCategoria.Rows)
@@ -270,7 +270,7 @@ namespace GestoreFramework
 
                         if (!DB.EntityDinamica.EliminaCategoria(ClsFramework.CodiceDitta, testataProspettiva, lstCorpoCategoria,
                             lstDirittiDitta, lstDirittiGruppi, lstRegolaNomeFile, lstUtenteVisibilita, categoriaAssociazione,
-                            lstAssCampiCategorie, lstBarcodeMappatura, ref Errore))
+                            lstAssCampiCategorie, lstBarcodeMappatura, out Errore))
                         {
                             GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messaggioErrore, Errore, ClsStrutture.enumTipoErrore.erroreGenerico);
                             return false;
@@ -366,7 +366,7 @@ namespace GestoreFramework
             {
                 DataTable dt = new DataTable();
 
-                dt = DB.EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, ref err);
+                dt = DB.EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, out err);
                 return dt;
             }
             catch (Exception ex)
@@ -405,7 +405,7 @@ namespace GestoreFramework
                     bVisibilita = false;
 
                 return DB.EntityDinamica.ControlloEsistenzaRecordInCategoria(bIsPaginato, iTop, Convert.ToInt32(TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr,
-                    bVisibilita, ClsFramework.Login, Convert.ToInt32(TestataCAT.Codice), ref sErrore);
+                    bVisibilita, ClsFramework.Login, Convert.ToInt32(TestataCAT.Codice), out sErrore);
             }
             catch (Exception ex)
             {
@@ -576,8 +576,8 @@ namespace GestoreFramework
         /// <param name="campiVisibili">Campi visibili</param>
         /// <returns>DataTable con i dati estratti</returns>
         public DataTable GetRecordCategoria(bool bIsPaginato, int iTop,
-                                      List<ClsFiltroGenerico> lstFiltro, string filtroAndOr,
-                                      string[] ordinamento, string campiVisibili)
+                                      List<ClsFiltroGenerico> lstFiltro, string filtroAndOr = " AND ",
+                                      string[] ordinamento = null, string campiVisibili = "")
         {
             string NomeMetodo = "GetRecordCategoria";
             string messErrore = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
@@ -600,7 +600,7 @@ namespace GestoreFramework
                     bVisibilita = false;
 
                 dt = DB.EntityDinamica.GetCategoria(bIsPaginato, iTop, Convert.ToInt32(TestataCAT.Codice), lstFiltro, ordinamento, campiVisibili, filtroAndOr,
-                    bVisibilita, ClsFramework.Login, Convert.ToInt32(TestataCAT.Codice), ref sErrore);
+                    bVisibilita, ClsFramework.Login, Convert.ToInt32(TestataCAT.Codice), out sErrore);
 
                 if (sErrore.Equals(string.Empty))
                     return dt;
@@ -2426,7 +2426,7 @@ namespace GestoreFramework
                     foreach (CorpoAssCategoriaTipoDocumento assCorpo in _associazioneTipoDocumento.CorpoAssociazione)
                     {
                         if (!Utility.ClsUtilityCompareCampi.ConfrontaCampiTipo(assCorpo.CatDescrizione, assCorpo.CatTipo, assCorpo.CatLunghezza, assCorpo.TPTipo, assCorpo.TPLunghezza,
-                            ref compTipoCatCampiTD))
+                            out compTipoCatCampiTD))
                             compColonneCatCampiTD += assCorpo.CatDescrizione;
                     }
 
@@ -3269,7 +3269,7 @@ namespace GestoreFramework
                     return false;
                 }
 
-                if (!GestoreFiles.ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref pathBase))
+                if (!GestoreFiles.ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out pathBase))
                 {
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messaggioErrore,
                         "ATTENZIONE: non è stata impostata la cartella base per i file indicizzati e, quindi, non sarà possibile indicizzare, ricercare o effettuare altre operazioni con le categorie." + Environment.NewLine + "Contattare l'amministratore!",
@@ -3859,7 +3859,7 @@ namespace GestoreFramework
 
                 //rinomino la thumb
                 string extension = "";
-                GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileArchiviato, ref extension);
+                GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileArchiviato, out extension);
                 
                 string thumbPath = "";
                 if(extension.ToLower()==".pdf")

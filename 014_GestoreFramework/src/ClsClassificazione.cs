@@ -1,12 +1,9 @@
 using System;
-using DB = Gestionali_basic.DB;
 using GestoreMessaggi;
 using System.Collections.Generic;
 using Utility;
 using System.Linq;
-using TNetUtility;
 using GestoreFiles;
-using NtsCrypt;
 
 namespace GestoreFramework
 {

@@ -310,7 +310,7 @@ namespace GestoreFramework
                  int nTipoNum = 0;
                  Int32.TryParse(Colonna.tipo, out nTipoNum);
 
-                 if (!(ClsUtilityCompareCampi.ConfrontaCampi(Campo.Tipo, Campo.Lunghezza, Colonna.descrizione, nTipoNum, ref sMsgApp)))
+                 if (!(ClsUtilityCompareCampi.ConfrontaCampi(Campo.Tipo, Campo.Lunghezza, Colonna.descrizione, nTipoNum, out sMsgApp)))
                  {
                     DB.Tabelle TabellaApp =DB.Tabelle.GetByPk(Campo.CodScheda);
                      if (TabellaApp!=null)

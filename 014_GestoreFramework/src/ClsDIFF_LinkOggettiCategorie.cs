@@ -4,7 +4,6 @@ using Microsoft.SqlServer.Server;
 using System.Data.SqlTypes;
 using GestoreMessaggi;
 using Utility;
-using ZalvoLia.XmlCompatFatturaPA;
 using System.Xml.Schema;
 using System.Data.SqlClient;
 using System.DirectoryServices;

@@ -306,7 +306,7 @@ namespace GestoreFramework
                 if (ret && codice != 0)
                 {
                     DB.DirittiGruppi_Collection dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodice(tipo, codice);
-                    BranotorSqlCommandCollection trans = new BranotorSqlCommandCollection();
+                    TnetSqlCommandCollection trans = new TnetSqlCommandCollection();
 
                     if (dirittiGruppiColl != null)
                     {
@@ -326,7 +326,7 @@ namespace GestoreFramework
                     }
 
 
-                    BranotorSql.ExecuteTransaction(trans);
+                    TnetSql.ExecuteTransaction(trans);
                 }
             }
             catch (Exception ex)
@@ -359,7 +359,7 @@ namespace GestoreFramework
                 if (ret)
                 {
                     DB.DirittiGruppi_Collection dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodiceGruppo(tipo, codGruppo);
-                    BranotorSqlCommandCollection trans = new BranotorSqlCommandCollection();
+                    TnetSqlCommandCollection trans = new TnetSqlCommandCollection();
 
                     if (dirittiGruppiColl != null)
                     {
@@ -380,7 +380,7 @@ namespace GestoreFramework
                     }
 
 
-                    BranotorSql.ExecuteTransaction(trans);
+                    TnetSql.ExecuteTransaction(trans);
                 }
             }
             catch (Exception ex)
@@ -392,11 +392,11 @@ namespace GestoreFramework
             return ret;
         }
 
-        public static BranotorSqlCommandCollection SqlCommandSetDirittiGruppoDaGruppo(List<ClsDirittiGruppi> lst, string codGruppo)
+        public static TnetSqlCommandCollection SqlCommandSetDirittiGruppoDaGruppo(List<ClsDirittiGruppi> lst, string codGruppo)
         {
             string NomeMetodo = "SqlCommandSetDirittiGruppoDaGruppo";
             string NomeFunzione = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
-            BranotorSqlCommandCollection trans = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection trans = new TnetSqlCommandCollection();
             bool ret = true;
             try
             {

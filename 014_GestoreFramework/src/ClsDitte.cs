@@ -469,7 +469,7 @@ namespace GestoreFramework
                         //in questo caso NON deve effettuare la delete
                         if (!ditta.Codice.Equals("DEFAULT"))
                         {
-                            TnetSqlCommand comando = ditta.GetDeleteCommand();
+                            System.Data.SqlClient.SqlCommand comando = ditta.GetDeleteCommand();
                             tnetCommandColl.AddCommand(comando);
                         }
                     }
@@ -486,7 +486,7 @@ namespace GestoreFramework
                         DB.Ditte ditta = new DB.Ditte();
                         ditta.Codice = ts.Codice;
                         ditta.Descrizione = ts.Descrizione;
-                        TnetSqlCommand comando = ditta.GetInsertCommand();
+                        System.Data.SqlClient.SqlCommand comando = ditta.GetInsertCommand();
                         tnetCommandColl.AddCommand(comando);
                     }
                 }
@@ -521,7 +521,7 @@ namespace GestoreFramework
                     //in questo caso NON deve effettuare la delete
                     if (!ditta_Find.Codice.Equals("DEFAULT"))
                     {
-                        TnetSqlCommand comando = ditta_Find.GetDeleteCommand();
+                        System.Data.SqlClient.SqlCommand comando = ditta_Find.GetDeleteCommand();
                         tnetCommandColl.AddCommand(comando);
                     }
                 }
@@ -535,7 +535,7 @@ namespace GestoreFramework
                     DB.Ditte dittaDB = new DB.Ditte();
                     dittaDB.Codice = ditta.Codice;
                     dittaDB.Descrizione = ditta.Descrizione;
-                    TnetSqlCommand comando = dittaDB.GetInsertCommand();
+                    System.Data.SqlClient.SqlCommand comando = dittaDB.GetInsertCommand();
                     tnetCommandColl.AddCommand(comando);
                 }
                 //-------------FINE------------------INSERIMENTO DELLE DITTA---------------------------------------------//

@@ -3,7 +3,6 @@ using ChilkatWrapper;
 using DB;
 using GestoreFiles;
 using GestoreMessaggi;
-using GestoreSessione;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -247,6 +246,11 @@ namespace GestoreFramework
             }
         }
 
+
+        public static ClsDocumento GetDocumentoById(int codCategoria)
+        {
+            return GetDocumentoById(codCategoria, 0);
+        }
 
         public static ClsDocumento GetDocumentoById(int codCategoria, int codDocumento)
         {
@@ -540,7 +544,7 @@ namespace GestoreFramework
                         {
                             var nomeF = "";
 
-                            ClsGestoreFiles.TrovaNomeFileInPath(dt.Rows[0]["PathFile"].ToString().Trim(), ref nomeF);
+                            ClsGestoreFiles.TrovaNomeFileInPath(dt.Rows[0]["PathFile"].ToString().Trim(), out nomeF);
                             //nomeFileOriginale e' vuoto => mi prendo il nomeFile calcolato dalla regola
                             documento.ValoriCorpo.Find(c => (c.CorpoCat.Nome.Equals("NomeFileOriginale"))).Valore = nomeF;
                         }

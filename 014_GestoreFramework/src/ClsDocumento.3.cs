@@ -430,7 +430,7 @@ namespace GestoreFramework
                         {
                             gruppoPassato = false;
                         }
-                        return DB.EntityDinamica.GetCategoria(false, codCategoria, listaFiltri, string.Empty, strCampiSelect, " AND ", gruppoPassato, ClsFramework.Login, codCategoria, ref strIdMaster);
+                        return DB.EntityDinamica.GetCategoria(false, codCategoria, listaFiltri, string.Empty, strCampiSelect, " AND ", gruppoPassato, ClsFramework.Login, codCategoria, out strIdMaster);
                     }
                 }
 
@@ -595,7 +595,7 @@ namespace GestoreFramework
             {
                 pathfile = this.pathCompletoFile;
             }
-            if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathfile, ref strExt))
+            if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathfile, out strExt))
             {
                 if (strExt.Equals(".p7m") || strExt.Equals(".tsd"))
                 {
@@ -620,7 +620,7 @@ namespace GestoreFramework
             string strExt = "";
             string messaggioerrore = "";
             string pathFileDaVerificare = pathCompletoFile;
-            if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileDaVerificare, ref strExt) && strExt.ToLower().Equals(".xml"))
+            if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileDaVerificare, out strExt) && strExt.ToLower().Equals(".xml"))
             {
                 if (GestoreFiles.ClsGestoreFiles.EsistenzaFile(pathCompletoFile, false))
                 {

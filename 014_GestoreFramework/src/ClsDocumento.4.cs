@@ -8,7 +8,6 @@ using ChilkatWrapper;
 using Utility;
 using GestoreFiles;
 using GestoreMessaggi;
-using GestoreArchSost;
 using DB;
 using Newtonsoft.Json;
 
@@ -40,7 +39,7 @@ namespace GestoreFramework
                 string NewPathPerDbRelativo = "";
                 string NewPathPerDbAssoluto = "";
 
-                if (!ClsGestoreFiles.GetNewPathRelativo(Convert.ToInt32(idCategoria), PathfileFirmato, true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref NewPathPerDbRelativo, ref NewPathPerDbAssoluto))
+                if (!ClsGestoreFiles.GetNewPathRelativo(Convert.ToInt32(idCategoria), PathfileFirmato, true, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), out NewPathPerDbRelativo, out NewPathPerDbAssoluto))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this.senderPerGestore, "", Utility.clsErrori.enumTipoErrore.ERR838);
                     return false;
@@ -154,7 +153,7 @@ namespace GestoreFramework
             try
             {
                 bool permessoUtenteTipoDocumento = false;
-                if (this.GetPermessoDocumento(Convert.ToInt32(IdCategoria), this, ref permessoUtenteTipoDocumento) != Utility.ClsStrutture.enumPermessi.Scrittura && !permessoUtenteTipoDocumento)
+                if (ClsDocumento.GetPermessoDocumento(Convert.ToInt32(IdCategoria), this, ref permessoUtenteTipoDocumento) != Utility.ClsStrutture.enumPermessi.Scrittura && !permessoUtenteTipoDocumento)
                 {
                     Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ERR841, ClsFramework.Login, ClsCategoria.TrovaNomeCategoria(idCategoria.Value));
                     return false;

@@ -9,7 +9,6 @@ using Utility;
 using GestoreMessaggi;
 using System.Xml.Linq;
 using System.Xml.Serialization;
-using GestoreArchSost;
 using GestoreFiles;
 using GestoreFramework;
 
@@ -62,7 +61,7 @@ namespace GestoreFramework
                     return false;
                 }
 
-                GestoreFiles.ClsGestoreFiles.senderStatico = this.senderStatico;
+                GestoreFiles.ClsGestoreFiles.senderStatico = ClsDocumento.senderStatico;
                 bool hasPermessoEstesoDoc = false;
                 if ((!bAssociazioneDifferita) && (!ClsFramework.IsBypassControlliDocFascicoli))
                 {
@@ -80,7 +79,7 @@ namespace GestoreFramework
                         if (!hasPermessoEstesoDoc)
                         {
                             strMsg = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.erNoPermessiSuCategoria);
-                            GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this.senderPerGestore, m, clsErrori.enumTipoErrore.erNoPermessiSuCategoria, ClsStrutture.enumTipoErrore.eAvviso, ClsFramework.Login, DB.ClsCategoria.TrovaNomeCategoria(this.idCategoria.Value));
+                            GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this.senderPerGestore, m, clsErrori.enumTipoErrore.erNoPermessiSuCategoria, ClsStrutture.enumTipoErrore.eAvviso, ClsFramework.Login, ClsCategoria.TrovaNomeCategoria(this.idCategoria.Value));
                             return false;
                         }
                     }
@@ -227,7 +226,7 @@ namespace GestoreFramework
                 // la select viene eseguita dalla FileSystem perchè ci sono dei controlli sulle date dei file
                 string pathRelativo = String.Empty;
                 if (!ClsGestoreFiles.GetNewPathRelativo(Convert.ToInt32(this.idCategoria), nomeFile,
-                    IsFirmato, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), ref pathRelativo, ref newPathSalvataggio))
+                    IsFirmato, ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita(), out pathRelativo, out newPathSalvataggio))
                 {
                     strMsg = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.erErroreRecuperoPathFile);
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this.senderPerGestore, m, clsErrori.enumTipoErrore.erErroreRecuperoPathFile, ClsStrutture.enumTipoErrore.eAvviso);
@@ -251,7 +250,7 @@ namespace GestoreFramework
                         if (lst1 != null)
                         { campo = string.Join(", ", lst1.ToArray()); }
                         strMsg = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.erNoPermessiEstesiInserimentoCategoria);
-                        GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this.senderPerGestore, m, clsErrori.enumTipoErrore.erNoPermessiEstesiInserimentoCategoria, ClsStrutture.enumTipoErrore.eAvviso, ClsFramework.Login, DB.ClsCategoria.TrovaNomeCategoria(this.idCategoria.Value), campo);
+                        GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this.senderPerGestore, m, clsErrori.enumTipoErrore.erNoPermessiEstesiInserimentoCategoria, ClsStrutture.enumTipoErrore.eAvviso, ClsFramework.Login, ClsCategoria.TrovaNomeCategoria(this.idCategoria.Value), campo);
                         return false;
                     }
                 }
@@ -297,12 +296,12 @@ namespace GestoreFramework
                             }
 
                             string estensioneFileOriginale = string.Empty;
-                            if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(newPathSalvataggio, ref estensioneFileOriginale))
+                            if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(newPathSalvataggio, out estensioneFileOriginale))
                                 if (!this.IsXmlFirmato && (estensioneFileOriginale.Equals(".p7m")
                                     || estensioneFileOriginale.Equals(".tsd")))
                                 {
                                     string estensioneOriginaleDocientifica = "";
-                                    if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathRelativo, ref estensioneOriginaleDocientifica))
+                                    if (GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathRelativo, out estensioneOriginaleDocientifica))
                                     {
                                         // provvedo all'estrazione del file originale e ne verifico i controlli sull estensione
                                         if (ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(pathAssolutoSalvato, out pdfEstratto, estensioneOriginaleDocientifica, FromFE, true))
@@ -369,10 +368,10 @@ namespace GestoreFramework
                     int idProg = 0;
                     string msg = String.Empty;
                     // fase 4.0-1 ottenimento valore del campo di autoincremento
-                    if (!DB.Progressivi.TrovaProgressivo(ClsStrutture.enumTipologiaProgressivo.Documenti, this.IdCategoria, ref idProg, ref msg))
+                    if (!DB.Progressivi.TrovaProgressivo(ClsStrutture.enumTipologiaProgressivo.Documenti, this.IdCategoria, out idProg, out msg))
                     {
                         strMsg = msg;
-                        GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this.senderStatico, m, msg, ClsStrutture.enumTipoErrore.eAvviso);
+                        GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(ClsDocumento.senderStatico, m, msg, ClsStrutture.enumTipoErrore.eAvviso);
                         return false;
                     }
 
@@ -402,7 +401,7 @@ namespace GestoreFramework
                     }
 
                     // FASE 4.1 : Creo la Lista delle Occurrences da inserire nella tabella dinamica 
-                    List<DB.ClsValoriCorpoCategoria> lCorpo = this.GetListValoriCorpoCategoria(ValoriCorpo);
+                    List<DB.ClsValoriCorpoCategoria> lCorpo = ClsDocumento.GetListValoriCorpoCategoria(ValoriCorpo);
 
                     // INSERIMENTO
                     int Tipografico = 0; string msgResult = String.Empty;
@@ -508,7 +507,7 @@ namespace GestoreFramework
                         List<Utility.ClsFiltroGenerico> filtri = GetFiltri();
                         list.Remove(Ditta);
                         list.Remove(idCampo);
-                        List<DB.ClsValoriCorpoCategoria> lCorpo = this.GetListValoriCorpoCategoria(list);
+                        List<DB.ClsValoriCorpoCategoria> lCorpo = ClsDocumento.GetListValoriCorpoCategoria(list);
                         DB.EntityDinamica.UpdateTabDinamica(Convert.ToInt32(this.IdCategoria), lCorpo, filtri);
                         ClsGDPR_Log.InsertLogEvento(ClsStrutture.enumEventoLog.inModificaDocumento, this.IdCategoria.Value, this.idDocumento.Value, ClsStrutture.enumEventoLogNote.None);
 
@@ -523,7 +522,7 @@ namespace GestoreFramework
 
                         string docfisico = ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("PathFile")).Valore;
                         string nomeDocFisc = "";
-                        if(ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref nomeDocFisc))
+                        if(ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out nomeDocFisc))
                         {
                             nomeDocFisc = string.Format("{0}\\{1}", nomeDocFisc, docfisico);
                         }
@@ -573,7 +572,7 @@ namespace GestoreFramework
                         ValoriCorpoDocumento idCampo = listFiliata.Find(c => c.CorpoCat.Nome.Equals("IdCampo"));
                         listFiliata.Remove(Ditta);
                         listFiliata.Remove(idCampo);
-                        List<DB.ClsValoriCorpoCategoria> lCorpo = this.GetListValoriCorpoCategoria(listFiliata);
+                        List<DB.ClsValoriCorpoCategoria> lCorpo = ClsDocumento.GetListValoriCorpoCategoria(listFiliata);
                         DB.EntityDinamica.UpdateTabDinamica(Convert.ToInt32(this.IdCategoria), lCorpo, filtri);
 
                         ClsGDPR_Log.InsertLogEvento(ClsStrutture.enumEventoLog.inModificaDocumento, this.IdCategoria.Value, this.idDocumento.Value, ClsStrutture.enumEventoLogNote.None);

@@ -5,16 +5,11 @@ using Utility;
 using SytaVan;
 using System.Linq;
 using DB;
-using GestoreFramework.GestoreFiles;
-using NTSArchSostitutiva;
+using GestoreFiles;
 using static Utility.ClsStrutture;
 using System.Timers;
 using System.Net.Mail;
-using static GestoreFramework.ClsPEC_ANAC_MySQl;
-using VELTADEX_Crypt;
 using GestoreMessaggi;
-using GestoreArchSost;
-using static GestoreFramework.ClsLogAttivita;
 using static Utility.clsErrori;
 using Newtonsoft.Json;
 
@@ -557,7 +552,7 @@ namespace GestoreFramework
 		public bool IsInLotto(out int codLottoAssociato)
 		{
 			codLottoAssociato = -1;
-			return ClsArchiviazSostitutiva.IsRecordAssociatoALotto(ClsFramework.CodiceDitta, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento), ref codLottoAssociato);
+			return ClsArchiviazSostitutiva.IsRecordAssociatoALotto(ClsFramework.CodiceDitta, Convert.ToInt32(IdCategoria), Convert.ToInt32(IdDocumento), out codLottoAssociato);
 		}
 
 		public bool IsInLottoAperto()

@@ -45,7 +45,7 @@ namespace GestoreFramework
                                                                     Convert.ToInt32(this.idCategoria), 
                                                                     Convert.ToInt32(this.idDocumento), 
                                                                     codLottoAssociato, 
-                                                                    ref XMLRisultato))
+                                                                    out XMLRisultato))
                 {
                      ClsGestioneMessaggi.GeneraErrore(senderPerGestore, Sorgente, clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ERRORE_CANCELLAZIONE_RECORD, XMLRisultato), ClsStrutture.enumTipoErrore.ERRORE);
                     return false;
@@ -550,7 +550,7 @@ namespace GestoreFramework
                         objFD.InizializzaOggettoFirmaDigitale();
                         if (objFD.IstanziaOggettoFirmaDigitale())
                         {
-                            return (objFD.GetDataScadenzaCerificato(pathFile, bImpersonat, out dataOraScadenza, out errore));
+                            return (objFD.GetDataScadenzaCerificato(pathFile, bImpersonat, out dataOraScadenza, ref errore));
                         }
                         else
                         {
@@ -565,7 +565,7 @@ namespace GestoreFramework
                 }
                 if (Path.GetExtension(pathFile).ToUpper() == (".xml").ToUpper())
                 {
-                    return objFD.GetDataScadenzaCerificatoXml(pathFile, bImpersonat, out dataOraScadenza, out errore);
+                    return objFD.GetDataScadenzaCerificatoXml(pathFile, bImpersonat, out dataOraScadenza, ref errore);
                 }
                 errore += "Per il tipo file non è possibile estrarre dalla firma le informazioni sulla data.";
                 return false;
@@ -605,7 +605,7 @@ namespace GestoreFramework
                     objFD.InizializzaOggettoFirmaDigitale();
                     if (objFD.IstanziaOggettoFirmaDigitale())
                     {
-                        return (objFD.GetCodFiscale_Nome_CognomeByFirma(pathFile, bImpersonat, out CodFiscale, out Nome, out Cognome, out Paese, out errore));
+                        return (objFD.GetCodFiscale_Nome_CognomeByFirma(pathFile, bImpersonat, out CodFiscale, out Nome, out Cognome, out Paese, ref errore));
                     }
                     else
                     {
@@ -615,7 +615,7 @@ namespace GestoreFramework
                 }
                 else if (Path.GetExtension(pathFile).ToUpper() == (".xml").ToUpper())
                 {
-                    return ClsDigitalSign.GetCodFiscale_Nome_CognomeByFirmaXML(pathFile, bImpersonat, out CodFiscale, out Nome, out Cognome, out Paese, out errore);
+                    return ClsDigitalSign.GetCodFiscale_Nome_CognomeByFirmaXML(pathFile, bImpersonat, out CodFiscale, out Nome, out Cognome, out Paese, ref errore);
                 }
                 else
                 {
@@ -654,7 +654,7 @@ namespace GestoreFramework
                     objFD.InizializzaOggettoFirmaDigitale();
                     if (objFD.IstanziaOggettoFirmaDigitale())
                     {
-                        return (objFD.GetDataOraFirma(pathFile, bImpersonat, out dataOraFirma, out errore));
+                        return (objFD.GetDataOraFirma(pathFile, bImpersonat, out dataOraFirma, ref errore));
                     }
                     else
                     {
@@ -664,7 +664,7 @@ namespace GestoreFramework
                 }
                 else if (Path.GetExtension(pathFile).ToUpper() == (".xml").ToUpper())
                 {
-                    return ClsDigitalSign.GetDataOraXML(pathFile, bImpersonat, out dataOraFirma, out errore);
+                    return ClsDigitalSign.GetDataOraXML(pathFile, bImpersonat, out dataOraFirma, ref errore);
                 }
                 else
                 {
@@ -818,7 +818,7 @@ namespace GestoreFramework
         }
 
 
-        public void LoadStreamFromfile(string pathFile, bool bImpersonator)
+        public void LoadStreamFromfile(string pathFile, bool bImpersonator = false)
         {
             try
             {
@@ -869,7 +869,7 @@ namespace GestoreFramework
         /// <summary>
         /// DowloadFile - copia il file secondo path specificato
         /// </summary>
-        public bool DowloadFile(string PathDestinazione, bool bImpersonator)
+        public bool DowloadFile(string PathDestinazione, bool bImpersonator = false)
         {
             string nomeFile = PathDestinazione;
             if (ClsGestoreFiles.EsistenzaFile(PathDestinazione, bImpersonator))

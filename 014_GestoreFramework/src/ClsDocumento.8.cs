@@ -52,7 +52,7 @@ namespace GestoreFramework
 
                 string nomeZip = PathBase.Trim() + @"\" + sNomeFile;
                 string estensione = "";
-                if (!GestoreFiles.ClsGestoreFiles.TrovaEstensione(nomeZip, ref estensione))
+                if (!GestoreFiles.ClsGestoreFiles.TrovaEstensione(nomeZip, out estensione))
                 {
                     nomeZip += ".zip";
                 }
@@ -701,7 +701,7 @@ namespace GestoreFramework
             try
             {
                 List<Documento> listaFiles = new List<Documento>();
-                if (DB.EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, ref listaFiles))
+                if (DB.EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, out listaFiles))
                 {
                     ListaPathFile = listaFiles.Select(x => x.nomeFile).ToList();
                     foreach (string ff in ListaPathFile)
@@ -753,7 +753,7 @@ namespace GestoreFramework
             try
             {
                 List<Documento> listaFiles = new List<Documento>();
-                if (DB.EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, ref listaFiles))
+                if (DB.EntityDinamica.GetPathFileByCategoria(login, codDitta, strAziendaBus, idCategoria, lstFiltri, bTutti, bPrimo, out listaFiles))
                 {
                     if (GestoreFiles.ClsGestoreFiles.EsistenzaFile(pathZip, false))
                     {

@@ -1,6 +1,5 @@
 namespace GestoreFramework
 {
-    using GestoreArchSost;
     using GestoreFiles;
     using GestoreMessaggi;
     using System;
@@ -11,7 +10,6 @@ namespace GestoreFramework
     using System.Xml;
     using System.Xml.Serialization;
     using Utility;
-    using Utility.Utils;
 
     public partial class ClsDocumento : Cls_Base, IDisposable, ICloneable
     {
@@ -498,13 +496,13 @@ namespace GestoreFramework
 
                 if (listFE_MappaturaDettaglio == null)
                 {
-                    var categoria = Utility.TestaCategoria.GetByPk(this.idCategoria.Value);
+                    var categoria = TestaCategoria.GetByPk(this.idCategoria.Value);
                     strErrori += Utility.clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.nonCiSonoMappatureFeSuqestaCategoria, new string[] { categoria.Descrizione });
                     return false;
                 }
                 if (listFE_MappaturaDettaglio.Count == 0)
                 {
-                    var categoria = Utility.TestaCategoria.GetByPk(this.idCategoria.Value);
+                    var categoria = TestaCategoria.GetByPk(this.idCategoria.Value);
                     strErrori += Utility.clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.nonCiSonoMappatureFeSuqestaCategoria, new string[] { categoria.Descrizione });
                     return false;
                 }
@@ -521,7 +519,7 @@ namespace GestoreFramework
                 }
                 if (!trovato)
                 {
-                    var categoria = Utility.TestaCategoria.GetByPk(this.idCategoria.Value);
+                    var categoria = TestaCategoria.GetByPk(this.idCategoria.Value);
                     strErrori += Utility.clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.nonCiSonoMappatureFeSuqestaCategoria, new string[] { categoria.Descrizione });
                     return false;
                 }

@@ -3,24 +3,20 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Data;
 using System.Data.OleDb;
-using Utility.BusinessLogic;
 using DB;
 using Utility;
 using System.IO;
 using Microsoft.Win32;
 using System.Xml.Schema;
 using System.Xml.XPath;
-using Chilkat;
 using GestoreMessaggi;
 using GestoreFiles;
 using System.Security.Principal;
 using System.Data.SqlClient;
 using System.Data.SqlTypes;
-using Utility.Classes;
-using Utility.ClsStrutture;
+using static Utility.ClsStrutture;
 using System.Security.Cryptography;
 using ZalvoLia;
-using VELTADEX_Crypt;
 
 namespace GestoreFramework
 {
@@ -299,7 +295,7 @@ namespace GestoreFramework
 
             try
             {
-                if (!objDigitalSign.GetSmartCardCertificate(ref idCertificatoFirma, ref handleZero))
+                if (!objDigitalSign.GetSmartCardCertificate(out idCertificatoFirma, out handleZero))
                 {
                     return false;
                 }
@@ -315,7 +311,7 @@ namespace GestoreFramework
                     }
 
                     string tmpValue = "";
-                    if (!objDigitalSign.x509GetInfo(true, handle, ref tmpValue))
+                    if (!objDigitalSign.x509GetInfo(true, handle, out tmpValue))
                     {
                         return false;
                     }
@@ -326,7 +322,7 @@ namespace GestoreFramework
                     }
 
 
-                    if (!objDigitalSign.x509GetInfo(false, handle, ref tmpValue))
+                    if (!objDigitalSign.x509GetInfo(false, handle, out tmpValue))
                     {
                         return false;
                     }
@@ -620,6 +616,10 @@ namespace GestoreFramework
            
         }
 
+
+        public ClsDocumento()
+        {
+        }
 
         public ClsDocumento(object senderPerGestore):base(senderPerGestore)
         {

@@ -308,7 +308,7 @@ namespace GestoreFramework
                             string id=String.Empty;
                             int iProgressivoID = 0;
                             if (!global::DB.Progressivi.TrovaProgressivo(Utility.ClsStrutture.enumTipologiaProgressivo.GestoreBF_BUS_SalvataggioDoc, null,
-                                ref iProgressivoID, ref id))
+                                out iProgressivoID, out id))
                             {
                                 return false;
                             }

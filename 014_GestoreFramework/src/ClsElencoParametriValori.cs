@@ -1,6 +1,6 @@
 using System;
 using System.Collections.Generic;
-using Utility.ClsStrutture;
+using static Utility.ClsStrutture;
 
 
 namespace GestoreFramework

@@ -6,7 +6,6 @@ using Utility;
 using GestoreMessaggi;
 using GestoreFiles;
 using DB;
-using BFCom.Prestatore;
 using System.Xml.Serialization;
 
 namespace GestoreFramework
@@ -344,12 +343,12 @@ namespace GestoreFramework
             GestoreFiles.ClsGestoreFiles.TrovaEstensione(fileXmlToInvioFE, out estensione);
 
             bfirmato = false;
-            if (estensione.Equals(ClsGestoreFiles.getEstensionFileFirmato()) | estensione.Equals(ClsGestoreFiles.getEstensionTSDFileFirmato()))
+            if (estensione.Equals(ClsGestoreFiles.GetEstensioneFileFirmato()) | estensione.Equals(ClsGestoreFiles.GetEstensioneFileMarcatoTemporalmente()))
             {
                 bfirmato = true;
 
                 ClsSecurity objSecurity = new ClsSecurity();
-                if (ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(objSecurity, fileXmlToInvioFE, out xmlNoFirmaFileXmlToInvioFE,
+                if (ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(fileXmlToInvioFE, out xmlNoFirmaFileXmlToInvioFE,
                                                 estensione, true))
                 {
                     if (string.IsNullOrEmpty(xmlNoFirmaFileXmlToInvioFE))
@@ -398,7 +397,7 @@ namespace GestoreFramework
                 ClsXml objClsXml = new ClsXml();
                 if (ClsParametri.getControllaValidazioneXml())
                 {
-                    if (!objClsXml.ValidazioneXml(xmlNoFirmaFileXmlToInvioFE, objClsXml._XmlFatturaElettronica_v1_1, out strError))
+                    if (!objClsXml.ValidazioneXml(xmlNoFirmaFileXmlToInvioFE, objClsXml.XsdFatturaElettronica_v1_1, ref strError))
                     {
                         MsgError = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Errore_1304, strError);
                         if (bViewMessage)
@@ -439,7 +438,7 @@ namespace GestoreFramework
                 ClsXml objClsXml = new ClsXml();
                 if (ClsParametri.getControllaValidazioneXml())
                 {
-                    if (!objClsXml.ValidazioneXml(xmlNoFirmaFileXmlToInvioFE, objClsXml._XmlFatturaElettronica_v1_2, out strError))
+                    if (!objClsXml.ValidazioneXml(xmlNoFirmaFileXmlToInvioFE, objClsXml.XsdFatturaElettronica_v1_2, ref strError))
                     {
                         MsgError = (MsgError + clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Errore_1304, strError));
                         if (bViewMessage)
@@ -501,7 +500,7 @@ namespace GestoreFramework
                 }
                 return false;
             }
-            TestaCategoria objCategoria = ClsDocumentale.TestaCategoria.GetByPk(tipodocFe.CodiceCategoria);
+            TestaCategoria objCategoria = TestaCategoria.GetByPk(tipodocFe.CodiceCategoria);
 
             if (objCategoria == null)
             {
@@ -541,14 +540,14 @@ namespace GestoreFramework
 
             if (bfirmato)
             {
-                doc.ValorizzaAttributiFEdaFile("", xmlNoFirmaFileXmlToInvioFE, bValorizzaDatiFissiXml, out dtData, out strCodiceFiscale, out strPartitaIva,
-                    out strSerieNumero, out strRagioneSociale, out CodiceFiscalePrestatore, out strError);
+                doc.ValorizzaAttributiFEdaFile("", xmlNoFirmaFileXmlToInvioFE, bValorizzaDatiFissiXml, ref dtData, ref strCodiceFiscale, ref strPartitaIva,
+                    ref strSerieNumero, ref strRagioneSociale, ref CodiceFiscalePrestatore, ref strError);
                 GestoreFiles.ClsGestoreFiles.DeleteFile(xmlNoFirmaFileXmlToInvioFE);
             }
             else
             {
-                doc.ValorizzaAttributiFEdaFile("", doc.PathCompletoFileDowload, bValorizzaDatiFissiXml, out dtData, out strCodiceFiscale, out strPartitaIva,
-                    out strSerieNumero, out strRagioneSociale, out CodiceFiscalePrestatore, out strError);
+                doc.ValorizzaAttributiFEdaFile("", doc.PathCompletoFileDowload, bValorizzaDatiFissiXml, ref dtData, ref strCodiceFiscale, ref strPartitaIva,
+                    ref strSerieNumero, ref strRagioneSociale, ref CodiceFiscalePrestatore, ref strError);
             }
 
 
@@ -571,7 +570,7 @@ namespace GestoreFramework
                         if (par != null)
                         {
                             string progressivo = "";
-                            if (par.GestioneProgressivoInvio(dittaImprontaInf, par, out progressivo, out strError, bRinominafileParametro))
+                            if (par.GestioneProgressivoInvio(dittaImprontaInf, par, ref progressivo, ref strError, bRinominafileParametro))
                             {
                                 string filerinominato = nomeFileDaTalvetor.Substring(0,gg + 1) +progressivo + nomeFileDaTalvetor.Substring(ggEstensione);
 
@@ -1188,7 +1187,7 @@ namespace GestoreFramework
                     DataGenerazioneXML = DateTime.Now,
                     StatoCodice = Stato
                 };
-                BFCom.Prestatore.ValoriCorpoDocumento objCorpoFe = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento c)
+                ValoriCorpoDocumento objCorpoFe = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento c)
                 { return c.CorpoCat.Nome.Equals("NomeFileOriginale"); });
 
                 if (objCorpoFe != null)
@@ -1198,7 +1197,7 @@ namespace GestoreFramework
 
                 if (tipodocFe.NumCampoDocCliente != null && tipodocFe.NumCampoDocCliente > 0)
                 {
-                    BFCom.Prestatore.ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento
+                    ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento
                                                                                     x) { return x.CorpoCat.NumCampo == tipodocFe.NumCampoDocCliente; });
                     if (objValoreCorpo != null)
                     {
@@ -1209,7 +1208,7 @@ namespace GestoreFramework
 
                 if (tipodocFe.NumCampoDocClienteRagioneSociale != null && tipodocFe.NumCampoDocClienteRagioneSociale > 0)
                 {
-                    BFCom.Prestatore.ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento
+                    ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento
                                                                                     x) { return x.CorpoCat.NumCampo == tipodocFe.NumCampoDocClienteRagioneSociale; });
                     if (objValoreCorpo != null)
                     {
@@ -1220,7 +1219,7 @@ namespace GestoreFramework
 
                 if (tipodocFe.NumCampoDocData != null && tipodocFe.NumCampoDocData > 0)
                 {
-                    BFCom.Prestatore.ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento
+                    ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento
                                                                                     x) { return x.CorpoCat.NumCampo == tipodocFe.NumCampoDocData; });
                     if (objValoreCorpo != null)
                     {
@@ -1234,7 +1233,7 @@ namespace GestoreFramework
                 }
                 if (tipodocFe.NumCampoDocNum != null && tipodocFe.NumCampoDocNum > 0)
                 {
-                    BFCom.Prestatore.ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento
+                    ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento
                                                                                     x) { return x.CorpoCat.NumCampo == tipodocFe.NumCampoDocNum; });
                     if (objValoreCorpo != null)
                     {
@@ -1245,7 +1244,7 @@ namespace GestoreFramework
 
                 if (tipodocFe.NumCampoDocSerie != null && tipodocFe.NumCampoDocSerie > 0)
                 {
-                    BFCom.Prestatore.ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento
+                    ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento
                                                                                     x) { return x.CorpoCat.NumCampo == tipodocFe.NumCampoDocSerie; });
                     if (objValoreCorpo != null)
                     {
@@ -1256,7 +1255,7 @@ namespace GestoreFramework
 
                 if (tipodocFe.NumCampoDocTipo != null && tipodocFe.NumCampoDocTipo > 0)
                 {
-                    BFCom.Prestatore.ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (BFCom.Prestatore.ValoriCorpoDocumento
+                    ValoriCorpoDocumento objValoreCorpo = docAgg.ValoriCorpo.Find(delegate (ValoriCorpoDocumento
                                                                                     x) { return x.CorpoCat.NumCampo == tipodocFe.NumCampoDocTipo; });
                     if (objValoreCorpo != null)
                     {

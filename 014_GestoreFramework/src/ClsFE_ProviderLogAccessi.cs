@@ -157,11 +157,11 @@ namespace GestoreFramework
         {
             get
             {
-                return global::BranotorConvert.ToDataString(_DataOperazione);
+                return global::TnetConvert.ToDataString(_DataOperazione);
             }
             set
             {
-                _DataOperazione = global::BranotorConvert.ToDatetimeOrNull(value);
+                _DataOperazione = global::TnetConvert.ToDatetimeOrNull(value);
             }
         }
 

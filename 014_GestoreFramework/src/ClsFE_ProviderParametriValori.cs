@@ -104,7 +104,7 @@ namespace GestoreFramework
         public int Insert()
         {
             const string nomeFunzione = "Insert";
-            string strNomeFunzioneChiamante = DB.Cls_Base.GetChiamante(NomeClasse, nomeFunzione);
+            string strNomeFunzioneChiamante = Cls_Base.GetChiamante(NomeClasse, nomeFunzione);
             try
             {
                 if (!this.Valida())

@@ -3,7 +3,6 @@ using Utility;
 
 using System.Data.SqlClient;
 using GestoreMessaggi;
-using GestoreFile.DB;
 
 /// <summary>
 /// Il campo sender è stato aggiunto per mantenere la funzionalità di passare

@@ -11,7 +11,7 @@ namespace GestoreFramework
 
         public static int InsertLogChiudi(ClsStrutture.enumTipoProvenienzaLog _Origine)
         {
-            ClsStrutture.TipoLog Settaggio = ClsStrutture.TipoLog.Nessun_Log;
+            ClsStrutture.TipoLog Settaggio = ClsStrutture.TipoLog.Nessuno;
             ClsSecurity objSec = new ClsSecurity(null);
             if (objSec.IsModuloPresenteSuLic(ClsStrutture.enumModuli.Modulo_GDPR))
             {
@@ -22,12 +22,12 @@ namespace GestoreFramework
                     {
                         if (objParam.TipologiaLogAccessi.Value == 1)
                         {
-                            Settaggio = ClsStrutture.TipoLog.Log_Amministratori;
+                            Settaggio = ClsStrutture.TipoLog.Amministratori;
                         }
 
                         if (objParam.TipologiaLogAccessi.Value == 2)
                         {
-                            Settaggio = ClsStrutture.TipoLog.Log_Tutti;
+                            Settaggio = ClsStrutture.TipoLog.Tutti;
                         }
                     }
                 }
@@ -37,7 +37,7 @@ namespace GestoreFramework
 
 
 
-            if (Settaggio == ClsStrutture.TipoLog.Log_Tutti || (Settaggio == ClsStrutture.TipoLog.Log_Amministratori && ClsFramework.IsAmministratore))
+            if (Settaggio == ClsStrutture.TipoLog.Tutti || (Settaggio == ClsStrutture.TipoLog.Amministratori && ClsFramework.IsAmministratore))
             {
                 return DB.GDPR_Log.InsertLog(_Origine, ClsFramework.Login, GestoreFramework.ClsFramework.CodiceDitta, ClsStrutture.enumEventoLog.Logout, "");
             }

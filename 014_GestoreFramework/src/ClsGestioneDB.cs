@@ -373,7 +373,7 @@ namespace GestoreFramework
                 ClsFramework.SetParametriConnectionString(tipoDb, nomeServer, nomeDb, utente, pwd, tipoDb);
 
                 string strErr = "";
-                if( ClsSecurityDB.EseguiConversioneCharToNvarCharSuDatabase(nomeDb, ref strErr) )
+                if( ClsSecurityDB.EseguiConversioneCharToNvarCharSuDatabase(nomeDb, out strErr) )
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, "Conversione effettuata." + Environment.NewLine + strErr, enumTipoErrore.avviso);
                 else
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, "Conversione non  effettuata." + Environment.NewLine + strErr, enumTipoErrore.avviso);
@@ -486,7 +486,7 @@ namespace GestoreFramework
                             "Attenzione saranno convertiti i tipi dei campi del database da varchar in nvarchar. " + Environment.NewLine +
                             "L'operazione potrà richiedere alcuni minuti. " , enumTipoErrore.avviso);
 
-                        if( ClsSecurityDB.EseguiConversioneCharToNvarCharSuDatabase(nomeDb, ref strErr) )
+                        if( ClsSecurityDB.EseguiConversioneCharToNvarCharSuDatabase(nomeDb, out strErr) )
                             ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, "Conversione effettuata." + Environment.NewLine + strErr, enumTipoErrore.avviso);
                         else
                             ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, "Conversione non  effettuata." + Environment.NewLine + strErr, enumTipoErrore.avviso);
@@ -727,7 +727,7 @@ namespace GestoreFramework
 
             string message = string.Empty;
 
-            ClsSecurityDB.EseguiScriptSuDatabaseXML(listaQueryDaEseguire, listaCommandAAnsi, bSimulazione, ref message);
+            ClsSecurityDB.EseguiScriptSuDatabaseXML(listaQueryDaEseguire, listaCommandAAnsi, bSimulazione, out message);
 
             bool valoreRitorno = true;
             if (bSimulazione)
@@ -970,7 +970,7 @@ namespace GestoreFramework
                     return false;
                 }
 
-                if (!ClsSecurityDB.EseguiScriptSuDatabase(nomeServer, nomeDb, utente, pwd, tipoDb, fileSql, bMemorizzafileIni, ref mess))
+                if (!ClsSecurityDB.EseguiScriptSuDatabase(nomeServer, nomeDb, utente, pwd, tipoDb, fileSql, bMemorizzafileIni, out mess))
                 {
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, mess, enumTipoErrore.standard);
                     return false;

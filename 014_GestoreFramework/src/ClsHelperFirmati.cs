@@ -22,7 +22,7 @@ namespace GestoreFramework
 
         #region "Funzioni"
 
-        public static bool EstraiFileOriginarioDaFileFirmatoCw(string pathFileFirmato_Assoluto, out string pathFileDaArchiviare_Assoluto, string estensioneFileOriginario, bool bBypassControlliModulo, bool bImpersonator)
+        public static bool EstraiFileOriginarioDaFileFirmatoCw(string pathFileFirmato_Assoluto, out string pathFileDaArchiviare_Assoluto, string estensioneFileOriginario, bool bBypassControlliModulo, bool bImpersonator = false)
         {
             pathFileDaArchiviare_Assoluto = string.Empty;
             string NomeFuzione = "EstraiFileOriginarioDaFileFirmato";
@@ -37,7 +37,7 @@ namespace GestoreFramework
                     ClsGestioneMessaggi.GeneraErrore(senderStatico, Chiamante, "Il file da archiviare non è più presente! Fare il refresh della cartella d'origine");
                     return false;
                 }
-                if (false == GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, ref estensioneAttuale))
+                if (false == GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, out estensioneAttuale))
                     return false;
 
                 if (estensioneAttuale.Equals(".tsd"))
@@ -63,7 +63,7 @@ namespace GestoreFramework
                             return false;
                         }
                         int RiuscitaSalvataggio = 0;
-                        if (ObjDigitalSignCw.EstraiFileOriginarioDaFileMarcato(pathFileFirmato_Assoluto, bImpersonator, ref RiuscitaSalvataggio, Messaggio, ref pathFileOriginario_Assoluto))
+                        if (ObjDigitalSignCw.EstraiFileOriginarioDaFileMarcato(pathFileFirmato_Assoluto, bImpersonator, ref RiuscitaSalvataggio, Messaggio, out pathFileOriginario_Assoluto))
                         {
                             pathFileDaArchiviare_Assoluto = pathFileOriginario_Assoluto;
                             return true;
@@ -84,10 +84,10 @@ namespace GestoreFramework
                         GestoreFiles.ClsGestoreFiles.DeleteFile(NomeFileAttualeCw, false);
                     GestoreFiles.ClsGestoreFiles.CopiaFile(pathFileFirmato_Assoluto, NomeFileAttualeCw, TipoImpersonator.LOCALE);
                     //determino estensione (che non abbiamo aggiungendo .p7m. es: .xml
-                    if (false == GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileOriginario_Assoluto, ref estensioneFileOriginario))
+                    if (false == GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileOriginario_Assoluto, out estensioneFileOriginario))
                         return false;
 
-                    if (false == GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileOriginario_Assoluto, ref estensioneFileOriginario))
+                    if (false == GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileOriginario_Assoluto, out estensioneFileOriginario))
                         return false;
                     pathFileDaArchiviare_Assoluto = GestoreFiles.ClsGestoreFiles.QualifyPath(ClsFramework.PathApplicazione)
                                                     + GestoreFiles.ClsGestoreFiles.QualifyPath("App")

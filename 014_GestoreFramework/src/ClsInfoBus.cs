@@ -249,7 +249,7 @@ namespace GestoreFramework
             if (string.IsNullOrEmpty(infoDB.codditt))
                 infoDB.codditt = ClsFramework.DittaBusiness;
 
-            return infoDB.Salva(ref errore);
+            return infoDB.Salva(out errore);
         }
         public bool delete(int idDocumento, int idcategoria, out string errore)
         {
@@ -291,7 +291,7 @@ namespace GestoreFramework
                 DB_InfoBus infoDB = new DB_InfoBus();
                 infoDB = ClsInfoBus.MergeGestoreToDB(this);
                 List<int> retCodiceFascicolo = new List<int>();
-                if (!infoDB.CheckFascicoloAutomaticoAssociato(ValoriWhere, ListaValoriPrincipaleControllati, bDeletePrimaNota, ref retCodiceFascicolo))
+                if (!infoDB.CheckFascicoloAutomaticoAssociato(ValoriWhere, ListaValoriPrincipaleControllati, bDeletePrimaNota, out retCodiceFascicolo))
                 {
                     return false;
                 }
@@ -317,7 +317,7 @@ namespace GestoreFramework
                 DB_InfoBus infoDB = new DB_InfoBus();
                 infoDB = ClsInfoBus.MergeGestoreToDB(this);
                 List<int> retCodiceFascicolo = new List<int>();
-                if (!infoDB.CheckFascicoloAutomaticoAssociato(ValoriWhere, ListaValoriPrincipaleControllati, false, ref retCodiceFascicolo))
+                if (!infoDB.CheckFascicoloAutomaticoAssociato(ValoriWhere, ListaValoriPrincipaleControllati, false, out retCodiceFascicolo))
                 {
                     return false;
                 }
@@ -354,7 +354,7 @@ namespace GestoreFramework
                 {
                     DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
                     infoDB.CodFascicolo = codiceFascicolo; 
-                    return infoDB.AddKeyBusToFascicolo(ref sError);
+                    return infoDB.AddKeyBusToFascicolo(out sError);
                 }
 
             }
@@ -378,7 +378,7 @@ namespace GestoreFramework
                 {
                     DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
                     infoDB.CodFascicolo = codiceFascicolo;
-                    return infoDB.SalvaFascicolo(bDelete, ref sError);
+                    return infoDB.SalvaFascicolo(bDelete, out sError);
                 }
 
             }
@@ -829,7 +829,7 @@ namespace GestoreFramework
                                         {
                                             ClsFiltroGenerico filtro = new ClsFiltroGenerico();
                                             filtro.NomeFiltro = valore.CorpoCat.Nome;
-                                            filtro.Tipo = Tipo.GetTipoGenericByLettera(valore.CorpoCat.Tipo);
+                                            filtro.Tipo = Utility.Tipo.GetTipoGenericByLettera(valore.CorpoCat.Tipo);
                                             filtro.Operatore = "=";
                                             filtro.Valore = valoreNew.Valore;
                                             listaWhereClause.Add(filtro);

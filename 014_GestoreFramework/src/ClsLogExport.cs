@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using Utility;
 using GestoreMessaggi;
-using TnetSqlStorage_Table;
 
 namespace GestoreFramework
 {
@@ -45,8 +44,8 @@ namespace GestoreFramework
 
         public string DataEstrazione_Str
         {
-            get { return _DataEstrazione.ToDataString(); }
-            set { _DataEstrazione = value.ToDatetimeOrNull(); }
+            get { return TnetConvert.ToDataString(_DataEstrazione); }
+            set { _DataEstrazione = TnetConvert.ToDatetimeOrNull(value); }
         }
 
         public int? NumeroFiles

@@ -9,9 +9,7 @@ using System.Web.UI.WebControls;
 using System.Web.UI.WebControls.WebParts;
 using System.Web.UI.HtmlControls;
 using Utility;
-using Accesso;
 using DB;
-using TNT_Log;
 
 namespace GestoreFramework
 {

@@ -1,4 +1,3 @@
-using GestoreArchSost;
 using GestoreFiles;
 using GestoreMessaggi;
 using System;
@@ -397,7 +396,7 @@ namespace GestoreFramework
             if (_objDigitalSign != null)
             {
                 objRicevuta.DatiGenerali.Firma.CodFiscale = _objDigitalSign.GetCodiceFiscale();
-                objRicevuta.DatiGenerali.Firma.NomeCognome = _objDigitalSign.GetProprietario(ref bIsfiranataDigitalmente);
+                objRicevuta.DatiGenerali.Firma.NomeCognome = _objDigitalSign.GetProprietario(out bIsfiranataDigitalmente);
             }
             objRicevuta.DatiGenerali.ID = lotto.Codice.ToString();
             objRicevuta.DatiGenerali.CodiceDitta = ClsFramework.CodiceDitta;

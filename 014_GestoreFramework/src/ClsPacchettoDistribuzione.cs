@@ -111,7 +111,7 @@ namespace GestoreFramework
                 PdDIndex.DataDistribuzione = DateTime.Now;
                 PdDIndex.SoggettoProduttoreDistribuzione = new PdDSoggettoProduttoreDistribuzione();
                 bool blnErrore = false;
-                PdDIndex.SoggettoProduttoreDistribuzione.NomeCognome = _objDigitalSign.GetProprietario(ref blnErrore);
+                PdDIndex.SoggettoProduttoreDistribuzione.NomeCognome = _objDigitalSign.GetProprietario(out blnErrore);
                 PdDIndex.SoggettoProduttoreDistribuzione.CodiceFiscale = _objDigitalSign.GetCodiceFiscale();
                 PdDIndex.MotivoDistribuzione = Motivazione;
                 List<PdDPdA> LstPDA = new List<PdDPdA>();
@@ -137,7 +137,7 @@ namespace GestoreFramework
                     else
                     {
                         string _Errore = string.Empty;
-                        PdA.CodicePdA = lotto.Codice;
+                        PdA.CodicePdA = lotto.Codice.ToString();
                         string PathLottiFirmati = ClsRALVENIAParametri.getCartellaBaseLottiFirmati(out _Errore);
                         if (_Errore == string.Empty)
                         {

@@ -626,7 +626,7 @@ namespace GestoreFramework
                     string file = "";
                     if (item.Trim().ToLower() != sPathVersamentoIndice.Trim().ToLower())
                     {
-                        GestoreFiles.ClsGestoreFiles.CopiaFile(item, sPathArchiviazione, ref file, TipoImpersonator.SistemaUtentiTest);
+                        GestoreFiles.ClsGestoreFiles.CopiaFile(item, sPathArchiviazione, out file, TipoImpersonator.SistemaUtentiTest);
                     }
                 }
 

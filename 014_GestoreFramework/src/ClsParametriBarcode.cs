@@ -76,7 +76,7 @@ namespace GestoreFramework
 		public static ClsParametriBarcode GetRecordParametri()
 		{
 			string NomeMetodo = "GetRecordParametri";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Barcode_Parametri_Collection tmpColl = DB.Barcode_Parametri.GetAllCollection();
@@ -111,7 +111,7 @@ namespace GestoreFramework
 		public int Update()
 		{
 			string NomeMetodo = "Update";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Barcode_Parametri rec = ValorizzaRecordByDB();
@@ -127,7 +127,7 @@ namespace GestoreFramework
 		private DB.Barcode_Parametri ValorizzaRecordByDB()
 		{
 			string NomeMetodo = "ValorizzaRecordByDB";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				return new DB.Barcode_Parametri()

@@ -1,6 +1,5 @@
 using System.Collections.Generic;
 using GestoreMessaggi;
-using GestoreFramework.DB;
 
 namespace GestoreFramework
 {

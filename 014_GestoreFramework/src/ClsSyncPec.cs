@@ -5,15 +5,11 @@ using System.Data;
 using System.IO;
 using System.Linq;
 using System.Security.Cryptography;
-using GestoreFilesFE;
 using Utility;
 using GestoreMessaggi;
 using ChilkatWrapper;
 using DB;
-using GestoreArchSost;
 using ZalvoLia;
-using GestoreFile;
-using GarbeTro;
 using Newtonsoft.Json.Linq;
 using GestoreFiles;
 
@@ -806,7 +802,7 @@ namespace GestoreFramework
                             email.SaveAttachedFile(i, CARTELLA_LAVORO);
 
                             GestorePEC gesPec = new GestorePEC();
-                            GestorePEC.TipoNotifica tipoNotifica = GestorePEC.TipoNotifica.sconosciuto;
+                            GestorePEC.TipoNotifica tipoNotifica = GestorePEC.TipoNotifica.NESSUNO;
                             DatiNotifiche notifiche = new DatiNotifiche();
                             string fullPathXml = Path.Combine(CARTELLA_LAVORO, improntaInformatica.NomeXMLAllegatoCertificazione);
 
@@ -820,9 +816,9 @@ namespace GestoreFramework
                             }
                             else
                             {
-                                if (tipoNotifica == GestorePEC.TipoNotifica.pec)
+                                if (tipoNotifica == GestorePEC.TipoNotifica.PEC)
                                     notifiche.notifichePec.Add((DatiNotificaPec)oNotifica);
-                                if (tipoNotifica == GestorePEC.TipoNotifica.sdi)
+                                if (tipoNotifica == GestorePEC.TipoNotifica.SDI)
                                     notifiche.notificheSdi.Add((DatiNotificheSdi)oNotifica);
 
                                 if (!ClsFE_Consolle_Notifiche_Passive.AggiornaNotifica(notifiche.notificheSdi[0], ref err))

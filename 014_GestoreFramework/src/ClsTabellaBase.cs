@@ -14,6 +14,8 @@ namespace GestoreFramework
 
         #region Costruttore
 
+        public ClsTabellaBase() { }
+
         public ClsTabellaBase(object senderPerGestore) : base(senderPerGestore) { }
 
         #endregion Costruttore
@@ -539,7 +541,7 @@ namespace GestoreFramework
                         Schedulazione = this._testaTabellaBase.Schedulazione,
                         IdentificativoAssociazioneMultipla = this._testaTabellaBase.IdentificativoAssociazioneMultipla
                     };
-                    success = tabellaDB.AggiornaDaGestionale(sAzBusiness, ClsFramework.CodiceDitta, ValoreFiltroChiave, Filtri, bTestEsistenza, ref sErrore);
+                    success = tabellaDB.AggiornaDaGestionale(sAzBusiness, ClsFramework.CodiceDitta, ValoreFiltroChiave, Filtri, bTestEsistenza, out sErrore);
                 }
 
                 return success;
@@ -1095,7 +1097,7 @@ namespace GestoreFramework
             {
                 string sErrore = string.Empty;
 
-                if (DB.EntityDinamica.CreaNuovaTabellaBase(tabella, listaCampiTabella, listaDirittiGruppi, listaDirittiDitta, ref sErrore)==false)
+                if (DB.EntityDinamica.CreaNuovaTabellaBase(tabella, listaCampiTabella, listaDirittiGruppi, listaDirittiDitta, out sErrore)==false)
                 {
                     if (sErrore.Equals(string.Empty) == false)
                     {
@@ -1186,7 +1188,7 @@ namespace GestoreFramework
                 {
                     string sErrore = string.Empty;
 
-                    if (DB.EntityDinamica.EliminaTabellaBase(bForzaEliminazione, tabella, listaCampiTabella, listaDirittiDitta, listaDirittiGruppi, ref sErrore)==false)
+                    if (DB.EntityDinamica.EliminaTabellaBase(bForzaEliminazione, tabella, listaCampiTabella, listaDirittiDitta, listaDirittiGruppi, out sErrore)==false)
                     {
                         if (sErrore.Equals(string.Empty) == false)
                         {
@@ -1231,7 +1233,7 @@ namespace GestoreFramework
             {
                 string sErrore = string.Empty;
 
-                if (DB.EntityDinamica.ModificaTabellaBase(tabella, listaCampiTabella, listaDirittiGruppi, listaDirittiDitta, ref sErrore)==false)
+                if (DB.EntityDinamica.ModificaTabellaBase(tabella, listaCampiTabella, listaDirittiGruppi, listaDirittiDitta, out sErrore)==false)
                 {
                     if (sErrore.Equals(string.Empty) == false)
                     {
@@ -1367,7 +1369,7 @@ namespace GestoreFramework
                 #endregion
 
 
-                dataTableBase = DB.EntityDinamica.GetTabellaBaseMultifileAssociazione(iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, idCategoria, idDocumento, CampoSelectDistinct, KeyDinanamica, statoDocumento, bCount, bMostraDuplicatiTabMultifile, ref sErrore);
+                dataTableBase = DB.EntityDinamica.GetTabellaBaseMultifileAssociazione(iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, idCategoria, idDocumento, CampoSelectDistinct, KeyDinanamica, statoDocumento, bCount, bMostraDuplicatiTabMultifile, out sErrore);
 
                 if (sErrore.Equals(string.Empty))
                 {
@@ -1386,7 +1388,7 @@ namespace GestoreFramework
             }
         }
 
-        public DataTable GetTabellaBase(bool bIsPaginato, List<ClsFiltroGenerico> lstFiltro, string strFiltroAndOr)
+        public DataTable GetTabellaBase(bool bIsPaginato, List<ClsFiltroGenerico> lstFiltro, string strFiltroAndOr = " AND ")
         {
             return GetTabellaBase(bIsPaginato, lstFiltro, strFiltroAndOr, (int?)null);
         }
@@ -1407,11 +1409,11 @@ namespace GestoreFramework
                 string sErrore = string.Empty;
                 if (itop != null)
                 {
-                    dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, itop.Value, ref sErrore);
+                    dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, itop.Value, out sErrore);
                 }
                 else
                 {
-                    dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, ref sErrore);
+                    dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, ClsFramework.CodiceDitta, out sErrore);
                 }
 
                 if (sErrore.Equals(string.Empty))
@@ -1449,7 +1451,7 @@ namespace GestoreFramework
                 string sErrore = string.Empty;
 
 
-                dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, campiOrdinamento, ref sErrore);
+                dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, Convert.ToInt32(TestataTB.Codice), lstFiltro, strFiltroAndOr, campiOrdinamento, out sErrore);
 
                 if (sErrore.Equals(string.Empty))
                 {
@@ -1484,7 +1486,7 @@ namespace GestoreFramework
                 DataTable dataTableBase = new DataTable();
                 string sErrore = string.Empty;
 
-                dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, " AND ", campiOrdinamento, ref sErrore);
+                dataTableBase = DB.EntityDinamica.GetTabellaBase(bIsPaginato, iTop, Convert.ToInt32(TestataTB.Codice), lstFiltro, " AND ", campiOrdinamento, out sErrore);
 
 
                 if (sErrore.Equals(string.Empty))

@@ -1,7 +1,6 @@
 using System;
 using System.Data.SqlClient;
 
-using Business;
 using Utility;
 
 using GestoreMessaggi;

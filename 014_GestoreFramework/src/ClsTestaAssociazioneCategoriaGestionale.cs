@@ -1,6 +1,5 @@
 using System;
 using System.Collections.Generic;
-using GestoreMessaggi.Localization.italian;
 using System.IO;
 using Utility;
 using System.Linq;
@@ -429,7 +428,7 @@ namespace GestoreFramework
             try
             {
                 DB.BUS_LinkOggettiCategorie tipoDB;
-                tipoDB = DB.BUS_LinkOggettiCategorie.GetTipoOggettoBF(par_AziendaBusiness, par_CodOggetto, par_CodCategoria, IdDocumento, ref idKeyBusDocSalvataggio);
+                tipoDB = DB.BUS_LinkOggettiCategorie.GetTipoOggettoBF(par_AziendaBusiness, par_CodOggetto, par_CodCategoria, IdDocumento, out idKeyBusDocSalvataggio);
                 if (tipoDB != null)
                     return GetLinkCategoriaTabGestionaleGestitiByDB(tipoDB);
                 else
@@ -769,7 +768,7 @@ namespace GestoreFramework
                         Int16 tipoBf;
                         Int16.TryParse(cA.tipo, out tipoBf);
 
-                        if (Utility.ClsUtilityCompareCampi.ConfrontaCampiConTipoDB(cA.descrizione, tipoBf, d.descrizione, tipoGes, ref strEr) == false)
+                        if (Utility.ClsUtilityCompareCampi.ConfrontaCampiConTipoDB(cA.descrizione, tipoBf, d.descrizione, tipoGes, out strEr) == false)
                         {
 
                             string nomeCategoria = ClsCategoria.TrovaNomeCategoria(CodCategoria);
@@ -1138,7 +1137,7 @@ namespace GestoreFramework
             try
             {
                 string messaggio = string.Empty;
-                if (DB.BUS_LinkOggettiCategorie.DuplicaAssociazioneTraAziende(dbBusinessOrigine, dbBusinessDestinazione, ref messaggio))
+                if (DB.BUS_LinkOggettiCategorie.DuplicaAssociazioneTraAziende(dbBusinessOrigine, dbBusinessDestinazione, out messaggio))
                 {
 
                     if (!messaggio.Equals(string.Empty))

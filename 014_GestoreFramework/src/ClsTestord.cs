@@ -1,9 +1,7 @@
 using System;
 using System.Collections.Generic;
 using GestoreFramework;
-using MDI = Base;
 using System.Data;
-using Arca;
 namespace GestoreFramework
 {
     public class ClsTestord : Cls_Base

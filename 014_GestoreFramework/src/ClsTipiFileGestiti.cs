@@ -8,9 +8,7 @@ using System.Web.UI.WebControls;
 using System.Web.UI.WebControls.WebParts;
 using System.Web.UI.HtmlControls;
 using Utility;
-using Accesso;
 using DB;
-using TNT_Log;
 
 namespace GestoreFramework
 {
@@ -122,7 +120,7 @@ namespace GestoreFramework
                 }
 
                 DB.TipiFileGestiti_Collection collDB = DB.TipiFileGestiti.GetByGruppo(codGruppo);
-                BranotorSqlCommandCollection coll = new BranotorSqlCommandCollection();
+                TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
 
                 if (collDB != null)
                 {
@@ -150,7 +148,7 @@ namespace GestoreFramework
                     coll.AddCommand(tipiFileGestitiDB.GetInsertCommand());
                 }
 
-                BranotorSql.ExecuteTransaction(coll);
+                TnetSql.ExecuteTransaction(coll);
             }
             catch (Exception ex)
             {
@@ -176,7 +174,7 @@ namespace GestoreFramework
             try
             {
                 string pagamento = "";
-                if (Gruppi_AssociazioneUtenti.GetGruppiAppartenenzaUtente(ClsFramework.Login, ref pagamento))
+                if (Gruppi_AssociazioneUtenti.GetGruppiAppartenenzaUtente(ClsFramework.Login, out pagamento))
                 {
                     collDB = DB.TipiFileGestiti.GetByGruppi(pagamento);
                 }
@@ -307,12 +305,12 @@ namespace GestoreFramework
         /// <param name="lst">Tipi file da associare al gruppo</param>
         /// <param name="codGruppo">Codice del gruppo</param>
         /// <returns></returns>
-        public BranotorSqlCommandCollection SqlCommandTipiFileGestitiDaGruppo(List<ClsTipiFileGestiti> lst, string codGruppo)
+        public TnetSqlCommandCollection SqlCommandTipiFileGestitiDaGruppo(List<ClsTipiFileGestiti> lst, string codGruppo)
         {
             string NomeMetodo = "SqlCommandTipiFileGestitiDaGruppo";
             string Chiamante = GetChiamante(NomeClasse, NomeMetodo);
 
-            BranotorSqlCommandCollection cmdColl = new BranotorSqlCommandCollection();
+            TnetSqlCommandCollection cmdColl = new TnetSqlCommandCollection();
 
             bool res = true;
             try

@@ -22,6 +22,8 @@ namespace GestoreFramework
 
 		#region Costruttori
 
+		public ClsTipoDocumento() { }
+
 		public ClsTipoDocumento(Object senderPerGestore) : base(senderPerGestore) { }
 
 		#endregion Costruttori

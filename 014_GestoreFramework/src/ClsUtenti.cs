@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Text;
 using GestoreMessaggi;
 using Utility;
-using GestoreArchSost;
 using GestoreFiles;
 
 namespace GestoreFramework

@@ -6,7 +6,6 @@ using System.DirectoryServices;
 using DB;
 using System.IO;
 using Microsoft.Win32;
-using EntityESPJ6;
 using GestoreMessaggi;
 using UtilityInterfaccia;
 using GestoreFiles;
@@ -123,7 +122,7 @@ namespace GestoreFramework
 
                     string ErroreEntity = "";
                     System.Data.DataTable TabXml = null;
-                    if (EntityDinamica.GetDocumentiXmlFirmatiSenzaScadenzaCertificato((object)oCategoria.Descrizione, ref TabXml, ref ErroreEntity))
+                    if (EntityDinamica.GetDocumentiXmlFirmatiSenzaScadenzaCertificato(oCategoria.Descrizione, ref TabXml, ref ErroreEntity))
                     {
                         if (TabXml != null && TabXml.Rows.Count > 0)
                         {
@@ -172,7 +171,7 @@ namespace GestoreFramework
                     }
 
 
-                    if (DB.EntityDinamica.GetDocumentiFirmatiSenzaScadenzaCertificato((object)oCategoria.Descrizione, ref TabXml, ref ErroreEntity))
+                    if (DB.EntityDinamica.GetDocumentiFirmatiSenzaScadenzaCertificato(oCategoria.Descrizione, ref TabXml, ref ErroreEntity))
                     {
                         if (TabXml != null && TabXml.Rows.Count > 0)
                         {
@@ -296,7 +295,7 @@ namespace GestoreFramework
                         if (DittaPrecEseguita.Trim().ToLower() != oTestata.CodiceDitta.Trim().ToLower())
                         {
                             bool OperazioneRiuscita = false;
-                            if (!ClsSecurity.ValidaLoginBusinessFile("admin", "", oTestata.CodiceDitta, ref OperazioneRiuscita, false, false, false, provenienza, ref RichiediCambioPassword))
+                            if (!ClsSecurity.ValidaLoginBusinessFile("admin", "", oTestata.CodiceDitta, out OperazioneRiuscita, false, false, false, provenienza, ref RichiediCambioPassword))
                             {
                                 Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ERR_LOGIN_DITTA_NON_VALIDA, new string[] { oTestata.CodiceDitta });
                                 return false;

@@ -1,4 +1,3 @@
-using VELTADEX_Crypt;
 using System;
 using System.Collections.Generic;
 using System.Data;
@@ -8,9 +7,7 @@ using ChilkatWrapper;
 using Utility;
 using GestoreFiles;
 using System.IO;//Per far gironiolare i file e per la gestione del Path e per la verifica di esistenza del file o directory
-using Accesso;
 using GestoreMessaggi;
-using GestoreArchSost;
 
 namespace GestoreFramework
 {    
@@ -688,7 +685,7 @@ namespace GestoreFramework
                             if (resxaggFiles.Length == 0)       //il file non esiste?
                             {
                                 //lo creo
-                                if (!ClsGestoreFiles.ScriviFile(pathAgg, nomeFileAgg, "0", false, out err))
+                                if (!ClsGestoreFiles.ScriviFile(pathAgg, nomeFileAgg, "0", false, ref err))
                                 {
                                     return false;
                                 }

@@ -77,7 +77,7 @@ namespace GestoreFramework
 
                         string estFile = "";
                         bool blnOK = false;
-                        ClsGestoreFiles.TrovaEstensione(nomeFile, ref estFile);
+                        ClsGestoreFiles.TrovaEstensione(nomeFile, out estFile);
                         if (doc.IsFirmato)
                         {
                             if (!estFile.Equals(".p7m") && !estFile.Equals(".tsd"))
@@ -355,7 +355,7 @@ Codice trasmittente (saranno ritenute valide le sole mail che hanno un allegato 
         {
             ClsVersione.VersioneFatturaElettronica versioneFattura = default(ClsVersione.VersioneFatturaElettronica);
             string strFileXML = string.Empty;
-            if (!ClsVersione.GetVersioneXmlFatturaElettr(pathFileXml, ref versioneFattura))
+            if (!ClsVersione.GetVersioneXmlFatturaElettr(pathFileXml, out versioneFattura))
                 return "";
 
             switch (versioneFattura)
@@ -811,7 +811,7 @@ Path file XML: {2}", nPec.uniqueMessageId_EmailFattura, nPec.pathFileEml, nPec.p
                     strErrori = "Categorie notifiche non associata.";
                     return false;
                 }
-                ClsDocumento objDoc = ClsDocumento.GetDocumentoById(idCategoria, 0,bAddMetadatiDaCategoria:false);
+                ClsDocumento objDoc = ClsDocumento.GetDocumentoById(idCategoria, 0, false);
                 objDoc.LoadStreamFromfile(pathFile, false);
                 objDoc.PathCompletoFile = pathFile;
                 string fileName = ClsGestoreFiles.GetNomeFilesFromPath(pathFile);

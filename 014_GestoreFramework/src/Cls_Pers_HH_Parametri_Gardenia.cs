@@ -1,4 +1,3 @@
-using VELTADEX_Crypt;
 using System;
 
 namespace GestoreFramework

@@ -3,8 +3,6 @@ using System.Collections.Generic;
 using Utility;
 using System.Security.Cryptography;
 using AccessoDB;
-using GestoreArchSost;
-using BNHHNTSP;
 using GestoreMessaggi;
 namespace GestoreFramework
 {

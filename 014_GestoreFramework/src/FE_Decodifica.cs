@@ -8,7 +8,6 @@ using DB;
 
 namespace GestoreFramework
 {
-	public enum FE_TabellaDecodifica { FE_TipoDocumento, FE_RegimeFiscale}
 
 	#region classi di appoggio per GENERICS
 

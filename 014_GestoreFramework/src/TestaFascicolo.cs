@@ -424,7 +424,7 @@ namespace GestoreFramework
             filtro.Valore = idCodiceFascicolo.ToString();
             filtri.Add(filtro);
 
-            GestoreFramework.DB.Fascicoli_Testa_Collection c = GestoreFramework.DB.Fascicoli_Testa.RicercaFiltro(filtri,
+            DB.Fascicoli_Testa_Collection c = DB.Fascicoli_Testa.RicercaFiltro(filtri,
                                                                                                                 "AND",
                                                                                                                 idCodiceFascicolo.ToString(),
                                                                                                                 "",
@@ -433,7 +433,7 @@ namespace GestoreFramework
             BfascicoloBloccato = false;
             if (c != null && c.Count > 0)
             {
-                BfascicoloBloccato = ((GestoreFramework.DB.Fascicoli_Testa)(c[0])).Blocco == "S" ? true : false;
+                BfascicoloBloccato = ((DB.Fascicoli_Testa)(c[0])).Blocco == "S" ? true : false;
                 ClsSecurity security = new ClsSecurity(senderStatico);
                 if (security.IsComputerAbilitatoModulo(ClsStrutture.enumModuli.Fascicoli))
                 {
@@ -451,11 +451,11 @@ namespace GestoreFramework
             string strMetodo = Cls_Base.GetChiamante(strNameclasse, strName);
             try
             {
-                GestoreFramework.DB.Fascicoli_Testa_Collection c = GestoreFramework.DB.Fascicoli_Testa.RicercaFiltro(filtri, "AND", elencoFascicoli, Operatore, ClsFramework.Login, false, ClsFramework.IsAmministratore);
+                DB.Fascicoli_Testa_Collection c = DB.Fascicoli_Testa.RicercaFiltro(filtri, "AND", elencoFascicoli, Operatore, ClsFramework.Login, false, ClsFramework.IsAmministratore);
                 if (c != null)
                 {
                     TestaFascicolo_Collection coll = new TestaFascicolo_Collection();
-                    foreach (GestoreFramework.DB.Fascicoli_Testa d in c)
+                    foreach (DB.Fascicoli_Testa d in c)
                     {
                         coll.Add(GetTestataByDB(d));
                     }
@@ -476,7 +476,7 @@ namespace GestoreFramework
             string strMetodo = Cls_Base.GetChiamante(strNameclasse, strName);
             try
             {
-                GestoreFramework.DB.Fascicoli_Testa_Collection c = GestoreFramework.DB.Fascicoli_Testa.RicercaFiltro(filtri,
+                DB.Fascicoli_Testa_Collection c = DB.Fascicoli_Testa.RicercaFiltro(filtri,
                                                                                                                      "AND",
                                                                                                                      elencoFascicoli,
                                                                                                                      Operatore,
@@ -486,7 +486,7 @@ namespace GestoreFramework
                 if (c != null)
                 {
                     TestaFascicolo_Collection coll = new TestaFascicolo_Collection();
-                    foreach (GestoreFramework.DB.Fascicoli_Testa d in c)
+                    foreach (DB.Fascicoli_Testa d in c)
                     {
                         coll.Add(GetTestataByDB(d));
                     }
@@ -512,11 +512,11 @@ namespace GestoreFramework
             string strMetodo = Cls_Base.GetChiamante(strNameclasse, strName);
             try
             {
-                GestoreFramework.DB.Fascicoli_Testa_Collection c = GestoreFramework.DB.Fascicoli_Testa.GetAllCollection();
+                DB.Fascicoli_Testa_Collection c = DB.Fascicoli_Testa.GetAllCollection();
                 if (c != null)
                 {
                     TestaFascicolo_Collection coll = new TestaFascicolo_Collection();
-                    foreach (GestoreFramework.DB.Fascicoli_Testa d in c)
+                    foreach (DB.Fascicoli_Testa d in c)
                     {
                         coll.Add(GetTestataByDB(d));
                     }

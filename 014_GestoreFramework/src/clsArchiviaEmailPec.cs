@@ -6,10 +6,6 @@ using GestoreMessaggi;
 using ChilkatWrapper;
 using System.IO;
 using System.DirectoryServices;
-using BNHHNTSP.Services;
-using BNHHNTSP.Helpers;
-using GestoreArchSost;
-using ZalvoLia.Helper;
 
 namespace GestoreFramework
 {

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using Utility;
 using GestoreMessaggi;
-using TnetSqlStorage_Table;
 
 namespace GestoreFramework
 {

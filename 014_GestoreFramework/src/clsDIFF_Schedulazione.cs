@@ -4,7 +4,6 @@ using System.Linq;
 using ChilkatWrapper;
 using Utility;
 using GestoreMessaggi;
-using TnetSqlStorage_Table;
 using System.ComponentModel;
 
 namespace GestoreFramework

@@ -73,7 +73,7 @@ namespace GestoreFramework
 		private static clsTabelle GetTabelleGestitiByDB(DB.Tabelle tipoDB)
 		{
 			string NomeMetodo = "GetTabelleGestitiByDB";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				clsTabelle tmp = new clsTabelle();
@@ -97,7 +97,7 @@ namespace GestoreFramework
 		private DB.Tabelle ValorizzaRecordTabelleGestitiByDB()
 		{
 			string NomeMetodo = "ValorizzaRecordTabelleGestitiByDB";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Tabelle tmp = new DB.Tabelle();
@@ -122,7 +122,7 @@ namespace GestoreFramework
 		public clsTabelle GetByPK(object codiceTabella)
 		{
 			string NomeMetodo = "GetByPK";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Tabelle tabellaPk = DB.Tabelle.GetByPk(codiceTabella);
@@ -138,7 +138,7 @@ namespace GestoreFramework
 		public static clsTabelle GetByPKStatic(object codiceTabella)
 		{
 			string NomeMetodo = "GetByPKStatic";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Tabelle tabellaPk = DB.Tabelle.GetByPk(codiceTabella);
@@ -154,7 +154,7 @@ namespace GestoreFramework
 		public clsTabelle_Collection GetAllCollection()
 		{
 			string NomeMetodo = "GetAllCollection";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 
 			try
 			{
@@ -176,7 +176,7 @@ namespace GestoreFramework
 		public static clsTabelle_Collection GetTabelleByCodici(List<object> elencocodiciTabelle)
 		{
 			string NomeMetodo = "GetTabelleByCodici";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 
 			try
 			{
@@ -205,7 +205,7 @@ namespace GestoreFramework
 		public int Insert()
 		{
 			string NomeMetodo = "Insert";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Tabelle tmp = ValorizzaRecordTabelleGestitiByDB();
@@ -220,7 +220,7 @@ namespace GestoreFramework
 		public int Update()
 		{
 			string NomeMetodo = "Update";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Tabelle tmp = ValorizzaRecordTabelleGestitiByDB();
@@ -235,7 +235,7 @@ namespace GestoreFramework
 		public int Delete()
 		{
 			string NomeMetodo = "Delete";
-			string Chiamante = Utility.Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
+			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
 				DB.Tabelle tmp = ValorizzaRecordTabelleGestitiByDB();

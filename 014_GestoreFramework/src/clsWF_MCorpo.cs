@@ -3,7 +3,6 @@ using System.Collections.Generic;
 using System.Linq;
 using System.ComponentModel;
 using GestoreMessaggi;
-using AccessoDB.funzioni.BasiDati;
 using Utility;
 using DB;
 

@@ -363,12 +363,12 @@ namespace GestoreFramework
                 ClsGestioneMessaggi.GeneraErrore(senderStatico, "testPreSalvaRiga", clsErrori.enumTipoErrore.vuotoFascCat, ClsStrutture.enumTipoErrore.Visualizza);
                 return false;
             }
-            BranotorSqlCommandCollection tDB;
+            TnetSqlCommandCollection tDB;
 
             //Salva Attivita 
             try
             {
-                tDB = new BranotorSqlCommandCollection();
+                tDB = new TnetSqlCommandCollection();
 
                 foreach (clsWF_MTesta o in ocol_Testa)
                 {
@@ -487,7 +487,7 @@ namespace GestoreFramework
                     }
                 }
 
-                BranotorSql.ExecuteTransaction(tDB);
+                TnetSql.ExecuteTransaction(tDB);
                 _isNew = false;
                 _isChange = false;
                 _isChangeAttivita = false;
@@ -627,7 +627,7 @@ namespace GestoreFramework
 
         public bool SalvaTask(bool bDelete)
         {
-            BranotorSqlCommandCollection tDB;
+            TnetSqlCommandCollection tDB;
 
             //Salva Attivita 
             try
@@ -647,7 +647,7 @@ namespace GestoreFramework
                     }
                 }
                 //Creo la collection dei Comandi
-                tDB = new BranotorSqlCommandCollection();
+                tDB = new TnetSqlCommandCollection();
 
                 if (_isNew)
                 {
@@ -686,7 +686,7 @@ namespace GestoreFramework
                     }
                 }
                 
-                BranotorSql.ExecuteTransaction(tDB);
+                TnetSql.ExecuteTransaction(tDB);
                 _isNew = false;
                 _isChange = false;
                 _isChangeAttivita = false;

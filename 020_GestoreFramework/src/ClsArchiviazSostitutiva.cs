@@ -68,10 +68,10 @@ namespace GestoreFramework
 				//verifico stato del lotto.
 				codice=0;
 				ditta=string.Empty;
-				if(DB.QueryCustom.IsRecordAssociatoALotto(idCategoria, idDocumento, ref codice, ref ditta)==true)
+				if(DB.QueryCustom.IsRecordAssociatoALotto(idCategoria, idDocumento, out codice, out ditta)==true)
 				{
 					string dittaLotto = string.Empty;
-					if(DB.QueryCustom.GetStatoLotto(codice, ref dittaLotto)!= Utility.ClsStrutture.enumStatoLotto.APERTO)
+					if(DB.QueryCustom.GetStatoLotto(codice, out dittaLotto)!= Utility.ClsStrutture.enumStatoLotto.APERTO)
 					{
 						GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico,nomeMetodo,"Il file appartiene a un lotto chiuso o firmato; pertanto il record non può essere modificato",Utility.ClsStrutture.enumTipoErrore.LOGIC);
 						return true;
@@ -142,7 +142,7 @@ namespace GestoreFramework
 			ditta=string.Empty;
 			try
 			{				
-				if(DB.QueryCustom.IsRecordAssociatoALotto(codCategoria,codRecord,ref codLotto, ref ditta))
+				if(DB.QueryCustom.IsRecordAssociatoALotto(codCategoria,codRecord,out codLotto, out ditta))
 				{
 					return true;
 				}
@@ -168,7 +168,7 @@ namespace GestoreFramework
 			ditta=string.Empty;
 			try
 			{				
-				if(DB.QueryCustom.IsRecordAssociatoALotto(CodDitta, codCategoria, codRecord, ref codLotto))
+				if(DB.QueryCustom.IsRecordAssociatoALotto(CodDitta, codCategoria, codRecord, out codLotto))
 				{
 					return true;
 				}
@@ -240,7 +240,7 @@ namespace GestoreFramework
 
 			try
 			{
-				Utility.ClsStrutture.enumStatoLotto objStato=DB.QueryCustom.GetStatoLotto(CodLotto, ref Ditta);
+				Utility.ClsStrutture.enumStatoLotto objStato=DB.QueryCustom.GetStatoLotto(CodLotto, out Ditta);
 				if(objStato ==  Utility.ClsStrutture.enumStatoLotto.NONVALIDO)
 				{
 					GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico,nomeMetodo, "Lotto non valido, " + Ditta,Utility.ClsStrutture.enumTipoErrore.LOGIC);

@@ -136,7 +136,7 @@ namespace GestoreFramework
                 }
 
                 bool bRet;
-                bRet = GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, ref sEstensione);
+                bRet = GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileFirmato_Assoluto, out sEstensione);
                 if (!bRet)
                 {
                     return false;
@@ -196,7 +196,7 @@ namespace GestoreFramework
                         }
 
 
-                        if (!GestoreFiles.ClsGestoreFiles.TrovaEstensione(strPathOutTemp, ref estensioneFileOriginario))
+                        if (!GestoreFiles.ClsGestoreFiles.TrovaEstensione(strPathOutTemp, out estensioneFileOriginario))
                         {
                             return false;
                         }
@@ -308,7 +308,7 @@ namespace GestoreFramework
             }
 
             string estensione = "";
-            if (!GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_Assoluto_Temp, ref estensione))
+            if (!GestoreFiles.ClsGestoreFiles.TrovaEstensione(pathFileDaArchiviare_Assoluto_Temp, out estensione))
                 return false;
 
             pathFileDaArchiviare_Assoluto_Temp = GestoreFiles.ClsGestoreFiles.QualifyPath(ClsFramework.PathApplicazione) +
@@ -1788,7 +1788,7 @@ namespace GestoreFramework
                     // 1 - non scolleghiamo prima di timbrare
                     // 2 - se la timbrazione non è andata a buon fine non facciamo scollegamenti
                     string pathComputer = "";
-                    if (GestoreFiles.ClsGestoreFiles.TrovaCartellaFileDeassociati(ref pathComputer, Utility.ClsStrutture.enumTipoScollegamento.CANCELLA_FILE))
+                    if (GestoreFiles.ClsGestoreFiles.TrovaCartellaFileDeassociati(out pathComputer, Utility.ClsStrutture.enumTipoScollegamento.CANCELLA_FILE))
                     {
                         // al termine procede cancellando il file temporaneo
                         GestoreFiles.ClsGestoreFiles.ScollegaFile(pathFileFirmato_Assoluto, pathComputer, true, false);
@@ -1869,7 +1869,7 @@ namespace GestoreFramework
         /// Esegue l'effettiva procedura di firma del file.
         /// </summary>
         /// <param name="bimpersonate">Indica la necessità di attivare l'impersonificazione di WelnoRex</param>
-        public bool FirmaFileNonFirmato(int idCertificatoFirma, string pathFileDaFirmare_Assoluto_par, string pathFileFirmato_Assoluto_par, bool bApplicaMarcaTemporale, bool bimpersonate)
+        public bool FirmaFileNonFirmato(int idCertificatoFirma, string pathFileDaFirmare_Assoluto_par, string pathFileFirmato_Assoluto_par, bool bApplicaMarcaTemporale, bool bimpersonate = false)
         {
             String sProcName = GetChiamante(NomeClasse, NomeMetodo);
             bool bimpersonate_Locale;

@@ -352,7 +352,7 @@ namespace GestoreFiles
             set { ClsGestoreFiles.strLogFilePath = value; }
         }
 
-        public static bool CustomLog(string Msg, bool bReset)
+        public static bool CustomLog(string Msg, bool bReset = false)
         {
             // mi prendo il path rel dell'eseguibile 
 
@@ -480,7 +480,7 @@ namespace GestoreFiles
 
 		}
 
-		public static void SerializeStreamWrite(string  pathFile, object objSerializie, XmlSerializer ser, bool bImpersonator)
+		public static void SerializeStreamWrite(string  pathFile, object objSerializie, XmlSerializer ser, bool bImpersonator = false)
 		{
             System.Text.Encoding enc = System.Text.Encoding.GetEncoding("ISO-8859-1");
             if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)
@@ -532,7 +532,7 @@ namespace GestoreFiles
                 imp.Dispose();
             }
 		}
-		public static void FileAppendAllText(string path, string contents, bool bImpersonator)
+		public static void FileAppendAllText(string path, string contents, bool bImpersonator = false)
 		{
 			if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)
             {
@@ -882,7 +882,7 @@ namespace GestoreFiles
 			}
 		}
 
-		public static bool EsistenzaFile(string path, bool bImpersonator)
+		public static bool EsistenzaFile(string path, bool bImpersonator = false)
 		{
 			string NomeFunzione = "EsistenzaFile";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -1163,7 +1163,7 @@ namespace GestoreFiles
 			return true;
 		}
 
-		public static bool CancellaFile(string file, bool bImpersonator)
+		public static bool CancellaFile(string file, bool bImpersonator = false)
 		{
 			string NomeFunzione = "CancellaFile";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -1283,12 +1283,12 @@ namespace GestoreFiles
 			}
 		}
 
-		private static string GetEstensioneFileMarcatoTemporalmente()
+		public static string GetEstensioneFileMarcatoTemporalmente()
 		{
 			return ".tsd";
 		}
 		
-		private static string GetEstensioneFileFirmato()
+		public static string GetEstensioneFileFirmato()
 		{
 			return ".p7m";
 		}
@@ -1379,7 +1379,7 @@ namespace GestoreFiles
 			return PathFile;
 		}
 
-		public static bool CreaCartelle(string filename, bool bImpersonator)
+		public static bool CreaCartelle(string filename, bool bImpersonator = false)
 		{
 			try
 			{
@@ -1814,7 +1814,7 @@ namespace GestoreFiles
 			{ return false; }
 		}
 
-		public static bool EsistenzaCartella(string path, bool bImpersonator)
+		public static bool EsistenzaCartella(string path, bool bImpersonator = false)
 		{
 			string NomeFunzione = "EsistenzaCartella";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -1879,7 +1879,7 @@ namespace GestoreFiles
 			return CreaCartellaSeInesistente(percorsoBase, cartellaDaCreare, bImpersonator);
 		}
 		
-		public static bool CreaCartellaSeInesistente(string percorsoBase, string cartellaDaCreare, bool bImpersonator)
+		public static bool CreaCartellaSeInesistente(string percorsoBase, string cartellaDaCreare, bool bImpersonator = false)
 		{
 			string NomeFunzione = "CreaCartellaSeInesistente";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -2294,7 +2294,7 @@ namespace GestoreFiles
             }
         }
 
-		public static string FileInfoDirectoryFullName(string path, bool bImpersonator)
+		public static string FileInfoDirectoryFullName(string path, bool bImpersonator = false)
 		{
 			string NomeFunzione = "FileInfoExtension";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -2335,7 +2335,7 @@ namespace GestoreFiles
 			return Ext;
 		}
 
-		public static string FileInfoExtension(string path, bool bImpersonator)
+		public static string FileInfoExtension(string path, bool bImpersonator = false)
 		{
 			string NomeFunzione = "FileInfoExtension";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -2453,7 +2453,7 @@ namespace GestoreFiles
 			return Ext;
 		}
 
-		public static string[] GetFilesDirectories(string path, bool bImpersonator)
+		public static string[] GetFilesDirectories(string path, bool bImpersonator = false)
 		{
 			string NomeFunzione = "DeleteFile";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -2627,7 +2627,7 @@ namespace GestoreFiles
 			}
 		}
 
-		public static void DeleteDirectory(string path, bool bImpersonator)
+		public static void DeleteDirectory(string path, bool bImpersonator = false)
 		{
 			string NomeFunzione = "DeleteDirectory";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -2683,7 +2683,7 @@ namespace GestoreFiles
 
          }
 
-		public static bool DeleteFile(string file, bool bImpersonator)
+		public static bool DeleteFile(string file, bool bImpersonator = false)
 		{
 			string NomeFunzione = "DeleteFile";
 			string Chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, NomeFunzione);
@@ -3177,7 +3177,7 @@ namespace GestoreFiles
 		/// <param name="pathFileDestinazione">Path destinazione.</param>
 		/// <param name="_tipoImpersonator">TIpo impersonator da utilizzare.</param>
 		/// <returns>True se l'operazione è avvenuta con successo.</returns>
-		public static bool CopiaFile(string fileDaCopiare, string pathFileDestinazione, TipoImpersonator _tipoImpersonator)
+		public static bool CopiaFile(string fileDaCopiare, string pathFileDestinazione, TipoImpersonator _tipoImpersonator = TipoImpersonator.NativoProgramma)
 		{
 			return CopiaFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator, true);
 		}

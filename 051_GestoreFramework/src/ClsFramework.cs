@@ -850,7 +850,7 @@ namespace GestoreFramework
             try
             {
                 //Se restituisce false vuol dire che è stata scelta la connessione locale a sql express
-                if (!ClsSecurityDB.EseguiLetturaParametriConnessione(ref gTipoDB, ref gNomeServer, ref gNomeDb, ref gUserid, ref gPasswordDb))
+                if (!ClsSecurityDB.EseguiLetturaParametriConnessione(out gTipoDB, out gNomeServer, out gNomeDb, out gUserid, out gPasswordDb))
                 {
                     b = false;
                 }

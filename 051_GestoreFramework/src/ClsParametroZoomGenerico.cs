@@ -1,9 +1,5 @@
 using System.Security.Cryptography;
 
-using GestoreUtility;
-using GestoreCostantiLogin;
-using ZoomMetadatiDiInput;
-using DocsPaWR.fileServices;
 
 
 namespace GestoreFramework

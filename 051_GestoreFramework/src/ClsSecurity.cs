@@ -9,9 +9,7 @@ using System.Windows.Forms;
 using Utility;
 using GestoreMessaggi;
 using Microsoft.Win32;
-using DataLayer;
 using System.Data.SqlClient;
-using VELTADEX_Crypt;
 using System.Linq;
 
 namespace GestoreFramework
@@ -41,7 +39,7 @@ namespace GestoreFramework
         public List<ClsAnagModulo> gAnagModuli = CaricaAnagrafeModuli();
         #endregion
 
-        public ClsSecurity(object senderPerGestore)
+        public ClsSecurity(object senderPerGestore = null)
             : base(senderPerGestore)
         {
         }
@@ -291,13 +289,13 @@ namespace GestoreFramework
                                     DB.GDPR_Parametri par = DB.GDPR_Parametri.GetFirst();
                                     if (par.TipologiaLogAccessi.HasValue)
                                     {
-                                        if (par.TipologiaLogAccessi.Value == 1) tipo = ClsStrutture.TipoLog.LOGIN_BADPASSWORD;
-                                        if (par.TipologiaLogAccessi.Value == 2) tipo = ClsStrutture.TipoLog.LOGIN_BADPASSWORD_LOGIN;
+                                        if (par.TipologiaLogAccessi.Value == 1) tipo = ClsStrutture.TipoLog.Amministratori;
+                                        if (par.TipologiaLogAccessi.Value == 2) tipo = ClsStrutture.TipoLog.Tutti;
                                     }
                                 }
                             }
                             security.Dispose(true);
-                            if (tipo == ClsStrutture.TipoLog.LOGIN_BADPASSWORD_LOGIN || (tipo == ClsStrutture.TipoLog.LOGIN_BADPASSWORD && IsAmministratore))
+                            if (tipo == ClsStrutture.TipoLog.Tutti || (tipo == ClsStrutture.TipoLog.Amministratori && IsAmministratore))
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, utente, ClsFramework.CodiceDitta, ClsStrutture.enumEventoLog.LOGIN, "");
                             }
@@ -379,7 +377,7 @@ namespace GestoreFramework
         public static string GetPathApplicazione()
         {
             string path = Assembly.GetExecutingAssembly().Location;
-            string[] arraySplit = path.Split('\\');
+            string[] arraySplit = path.Split('\\', '/');
             string NomeProgramma = arraySplit[arraySplit.Count() - 1];
             path = path.Substring(0, path.Length - NomeProgramma.Length);
             return path;
@@ -392,7 +390,7 @@ namespace GestoreFramework
             string sChiamante = GetChiamante(NomeClasse, NomeMetodo);
             string errore = string.Empty;
             ObbligoCambioPws = false;
-            ClsStrutture.TipoLog Tipo = ClsStrutture.TipoLog.NONE;
+            ClsStrutture.TipoLog Tipo = ClsStrutture.TipoLog.Nessuno;
 
             try
             {
@@ -404,8 +402,8 @@ namespace GestoreFramework
                         DB.GDPR_Parametri par = DB.GDPR_Parametri.GetFirst();
                         if (par.TipologiaLogAccessi.HasValue)
                         {
-                            if (par.TipologiaLogAccessi.Value == 1) Tipo = ClsStrutture.TipoLog.LOGIN_BADPASSWORD;
-                            if (par.TipologiaLogAccessi.Value == 2) Tipo = ClsStrutture.TipoLog.LOGIN_BADPASSWORD_LOGIN;
+                            if (par.TipologiaLogAccessi.Value == 1) Tipo = ClsStrutture.TipoLog.Amministratori;
+                            if (par.TipologiaLogAccessi.Value == 2) Tipo = ClsStrutture.TipoLog.Tutti;
                         }
                     }
                 }
@@ -418,7 +416,7 @@ namespace GestoreFramework
                         errore = "Attenzione utente non trovato o disabilitato.";
                         ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
                         bLoginValido = false;
-                        if (Tipo != ClsStrutture.TipoLog.NONE)
+                        if (Tipo != ClsStrutture.TipoLog.Nessuno)
                         {
                             DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                         }
@@ -436,7 +434,7 @@ namespace GestoreFramework
 
 
                             ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
-                            if (Tipo != ClsStrutture.TipoLog.NONE)
+                            if (Tipo != ClsStrutture.TipoLog.Nessuno)
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                             }
@@ -450,7 +448,7 @@ namespace GestoreFramework
                             errore = "Combinazione Utente/Password Errata";
 
                             ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
-                            if (Tipo != ClsStrutture.TipoLog.NONE)
+                            if (Tipo != ClsStrutture.TipoLog.Nessuno)
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                             }
@@ -461,7 +459,7 @@ namespace GestoreFramework
                         {
                             bLoginValido = false;
                             ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
-                            if (Tipo != ClsStrutture.TipoLog.NONE)
+                            if (Tipo != ClsStrutture.TipoLog.Nessuno)
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                             }
@@ -472,7 +470,7 @@ namespace GestoreFramework
                         {
                             bLoginValido = false;
                             ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
-                            if (Tipo != ClsStrutture.TipoLog.NONE)
+                            if (Tipo != ClsStrutture.TipoLog.Nessuno)
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                             }
@@ -485,7 +483,7 @@ namespace GestoreFramework
                         {
                             bLoginValido = false;
                             ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
-                            if (Tipo != ClsStrutture.TipoLog.NONE)
+                            if (Tipo != ClsStrutture.TipoLog.Nessuno)
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                             }
@@ -501,7 +499,7 @@ namespace GestoreFramework
                             errore = "Attenzione utente non trovato o disabilitato.";
                             ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
                             bLoginValido = false;
-                            if (Tipo != ClsStrutture.TipoLog.NONE)
+                            if (Tipo != ClsStrutture.TipoLog.Nessuno)
                             {
                                 DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                             }
@@ -520,7 +518,7 @@ namespace GestoreFramework
                     errore = "Attenzione utente non trovato o disabilitato.";
                     ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
                     bLoginValido = false;
-                    if (Tipo != ClsStrutture.TipoLog.NONE)
+                    if (Tipo != ClsStrutture.TipoLog.Nessuno)
                     {
                         DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                     }
@@ -532,7 +530,7 @@ namespace GestoreFramework
                 bLoginValido = false;
                 errore = "Errore. Eccezione: " + (ex.InnerException ?? ex).ToString();
                 ClsGestioneMessaggi.GeneraErrore(senderStatico, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
-                if (Tipo != ClsStrutture.TipoLog.NONE)
+                if (Tipo != ClsStrutture.TipoLog.Nessuno)
                 {
                     DB.GDPR_Log.InsertLog(provenienza, strLogin, string.Empty, ClsStrutture.enumEventoLog.LOGIN_BADLOGIN, errore);
                 }
@@ -1516,7 +1514,7 @@ namespace GestoreFramework
         {
             if (IdModulo != ClsStrutture.enumModuli.VISUALIZZATORE)//escludiamo il webviewer
             {
-                if (ClsFramework.gChkFileTmp == ClsFramework.chkFileTmp.chkControllatoNonEsisteOdisponibileControllo)
+                if (ClsFramework.gChkFileTmp == ClsFramework.chkFileTmp.chkNonControllato)
                     ReadFileTmpChek();
                 if (ClsFramework.gChkFileTmp == ClsFramework.chkFileTmp.chkControllatoAbilitato)
                     return true;
@@ -2233,7 +2231,7 @@ namespace GestoreFramework
             {
                 using (DB.HH_Fix l_fix = new DB.HH_Fix())
                 {
-                    if (!l_fix.AggiornaCampi(ref err))
+                    if (!l_fix.AggiornaCampi(out err))
                     {
                         return false;
                     }

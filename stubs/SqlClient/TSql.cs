@@ -23,6 +23,8 @@ namespace System.Data.SqlClient
             Rule(@"\bISNULL\s*\(", "IFNULL("),
             Rule(@"\bLEN\s*\(", "CHAR_LENGTH("),
             Rule(@"\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "LAST_INSERT_ID()"),
+            // CONVERT(type, x) without a style: CAST(x AS type)
+            Rule(@"\bCONVERT\s*\(\s*(\w+(?:\s*\(\s*\w+\s*\))?)\s*,\s*((?:[^(),]|\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))+?)\s*\)", "CAST($2 AS $1)"),
             Rule(@"\bWITH\s*\(\s*NOLOCK\s*\)", ""),
             Rule(@"\bdbo\s*\.\s*", ""),                 // dbo.Table: MariaDB has no schemas
             Rule(@"(\u0001\d+\u0001)\s*\+", "$1 ||"),   // 'text' + x
@@ -58,10 +60,90 @@ namespace System.Data.SqlClient
                 char mark = m.Value[0] == '\'' ? '\u0001' : '\u0002';
                 return mark + (pieces.Count - 1).ToString() + mark;
             });
+            text = Batch(text);
             text = RewriteTop(text);
             foreach (var rule in Rules)
                 text = rule.Key.Replace(text, rule.Value);
             return Restore.Replace(text, m => pieces[int.Parse(m.Groups[2].Value)]);
+        }
+
+        // A T-SQL batch (DECLARE @v / SET @v / IF ... [BEGIN ... END] [ELSE ...]) runs as a MariaDB block: BEGIN NOT ATOMIC
+        // ... END, IF ... THEN ... [ELSE ...] END IF, a ';' after each statement; @v are session variables, so need no DECLARE.
+        static readonly Regex BatchStart = new Regex(@"^\s*(?:DECLARE\s+@|SET\s+@|IF\b)", Options);
+        static readonly Regex Paren = new Regex(@"\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\)");
+        static readonly Regex Keyword = new Regex(@"(?<![@\w])(?:SELECT|INSERT|UPDATE|DELETE|SET|IF|ELSE|BEGIN|END|EXECUTE)\b", Options);
+        static readonly KeyValuePair<Regex, string>[] BatchRules =
+        {
+            Rule(@"\bDECLARE\s+@\w+\s+(?:AS\s+)?\w+(?:\s*\u0003\d+\u0003)?", ""),
+            Rule(@"(\bSELECT\s+@\w+)\s*=", "$1 :="),                       // SELECT @v = x  ->  SELECT @v := x
+            Rule(@"\bEXEC(?:UTE)?\s*(\u0003\d+\u0003)", "EXECUTE IMMEDIATE $1"), // EXEC(@sql)
+            Rule(@"\bQUOTENAME\s*(\u0003\d+\u0003)", "CONCAT('[', $1, ']')"),
+        };
+
+        static string Batch(string text)
+        {
+            if (!BatchStart.IsMatch(text)) return text;
+            var groups = new List<string>();
+            text = Paren.Replace(text, m => { groups.Add(m.Value); return "\u0003" + (groups.Count - 1) + "\u0003"; });
+            foreach (var rule in BatchRules)
+                text = rule.Key.Replace(text, rule.Value);
+            var words = new List<KeyValuePair<string, string>>(); // keyword, text up to the next keyword
+            MatchCollection found = Keyword.Matches(text);
+            for (int k = 0; k < found.Count; k++)
+            {
+                int from = found[k].Index + found[k].Length, to = k + 1 < found.Count ? found[k + 1].Index : text.Length;
+                words.Add(new KeyValuePair<string, string>(found[k].Value, text.Substring(from, to - from)));
+            }
+            int i = 0;
+            string block = "BEGIN NOT ATOMIC " + Statements(words, ref i) + " END";
+            return Regex.Replace(block, @"\u0003(\d+)\u0003", m => groups[int.Parse(m.Groups[1].Value)]);
+        }
+
+        static string Statements(List<KeyValuePair<string, string>> words, ref int i)
+        {
+            string result = "";
+            while (i < words.Count && Key(words, i) != "END" && Key(words, i) != "ELSE")
+                result += Statement(words, ref i) + "; ";
+            return result;
+        }
+
+        static string Key(List<KeyValuePair<string, string>> words, int i)
+        {
+            return words[i].Key.ToUpperInvariant();
+        }
+
+        static string Statement(List<KeyValuePair<string, string>> words, ref int i)
+        {
+            string key = Key(words, i), statement = words[i].Key, rest = words[i++].Value;
+            if (key == "BEGIN")
+            {
+                string body = Statements(words, ref i);
+                if (i < words.Count) rest = words[i++].Value; // END
+                return body.TrimEnd(' ', ';') + rest;
+            }
+            if (key == "IF")
+            {
+                string result = "IF " + rest.Trim() + " THEN " + Statement(words, ref i) + ";";
+                if (i < words.Count && Key(words, i) == "ELSE" && words[i].Value.Trim().Length == 0)
+                {
+                    i++;
+                    result += " ELSE " + Statement(words, ref i) + ";";
+                }
+                return result + " END IF";
+            }
+            statement += rest;
+            int cases = Regex.Matches(rest, @"\bCASE\b", Options).Count;
+            while (i < words.Count)
+            {
+                string next = Key(words, i);
+                bool goesOn = next == "SET" && key == "UPDATE" || next == "SELECT" && (key == "INSERT" || Regex.IsMatch(statement, @"\b(?:UNION|ALL|EXCEPT|INTERSECT)\s*$", Options))
+                    || (next == "ELSE" || next == "END") && cases > 0;
+                if (!goesOn) break;
+                if (next == "END") cases--;
+                statement += words[i].Key + words[i].Value;
+                cases += Regex.Matches(words[i++].Value, @"\bCASE\b", Options).Count;
+            }
+            return statement.Trim();
         }
 
         static string RewriteTop(string text)

@@ -367,7 +367,37 @@ namespace Telerik.WinControls.UI
     [Flags] public enum StripViewButtons { None = 0, Scroll = 1, Close = 2, ItemList = 4, Auto = 8, All = Scroll | Close | ItemList }
     public class RadPageViewStripElement : RadElement { public StripViewButtons StripButtons { get; set; } }
 
-    public class RadPageViewPage : TabPage { }
+    /// <summary>A page's tab: hiding it takes the page out of its RadPageView, showing it puts the page back where it was.</summary>
+    public class RadPageViewItem : RadItem
+    {
+        readonly RadPageViewPage page;
+        TabControl owner;
+        int index;
+        internal RadPageViewItem(RadPageViewPage page) { this.page = page; }
+        public override ElementVisibility Visibility
+        {
+            get => page.Parent != null ? ElementVisibility.Visible : ElementVisibility.Collapsed;
+            set
+            {
+                if (value == ElementVisibility.Visible)
+                {
+                    if (page.Parent == null && owner != null) owner.TabPages.Insert(Math.Min(index, owner.TabPages.Count), page);
+                }
+                else if (page.Parent is TabControl tabs)
+                {
+                    owner = tabs;
+                    index = tabs.TabPages.IndexOf(page);
+                    tabs.TabPages.Remove(page);
+                }
+            }
+        }
+    }
+
+    public class RadPageViewPage : TabPage
+    {
+        RadPageViewItem item;
+        public RadPageViewItem Item => item ?? (item = new RadPageViewItem(this));
+    }
     public class RadPageViewIndexChangedEventArgs : EventArgs
     {
         public RadPageViewIndexChangedEventArgs(RadPageViewPage page, int oldIndex, int newIndex) { Page = page; OldIndex = oldIndex; NewIndex = newIndex; }

@@ -1,5 +1,5 @@
-namespace ClsGestioneMessaggi
-{
+namespace GestoreMessaggi
+{ public partial class ClsGestioneMessaggi {
     public enum MessageBoxButtonsBF
     {
         /// <summary>
@@ -34,6 +34,8 @@ namespace ClsGestioneMessaggi
         /// <summary>
         /// Scelta con opzione corrente tutte annulla
         /// </summary>
-        OptionCorrenteTutteAnnulla =7
+        OptionCorrenteTutteAnnulla =7,
+        // nomi con cui i chiamanti indicano le stesse scelte
+        Ok = OK, OkCancel = OKCancel, OKCANCEL = OKCancel, SiNo = YesNo, yesNo = YesNo, FixSiNo = YesNo, ImageQuestion_YesNo = YesNo
     }
-}
+} }

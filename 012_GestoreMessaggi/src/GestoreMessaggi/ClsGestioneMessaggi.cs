@@ -6,14 +6,14 @@ using Utility;
 using System.Collections.Generic;
 
 using UtilityInterfaccia;
-using ClsGestioneMessaggi;
+using static GestoreMessaggi.ClsGestioneMessaggi;
 
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 
 namespace GestoreMessaggi
 {
-    public class ClsGestioneMessaggi
+    public partial class ClsGestioneMessaggi
     {
 
         public static bool bThemiInizializzati = false;
@@ -156,7 +156,7 @@ namespace GestoreMessaggi
                 return str;
         }
 
-        public static void GeneraErrore(object senderPerGestore, string chiamante, string messaggio, ClsStrutture.enumTipoErrore tipoErrore)
+        public static void GeneraErrore(object senderPerGestore, string chiamante, string messaggio, ClsStrutture.enumTipoErrore tipoErrore = ClsStrutture.enumTipoErrore.ERRORE)
         {
             GeneraErrore(senderPerGestore, chiamante, messaggio, tipoErrore, false, false);
         }
@@ -199,7 +199,7 @@ namespace GestoreMessaggi
             return "";
         }
 
-        public static void GeneraErrore(object senderPerGestore, string chiamante, clsErrori.enumTipoErrore t, ClsStrutture.enumTipoErrore tipoErrore, params string[] args)
+        public static void GeneraErrore(object senderPerGestore, string chiamante, clsErrori.enumTipoErrore t, ClsStrutture.enumTipoErrore tipoErrore = ClsStrutture.enumTipoErrore.ERRORE, params string[] args)
         {
             string messaggio = clsErrori.GetErrorDescription(t, args);
             if (gTipoMessaggio == ClsStrutture.enumMessaggeType.UILibrary)

@@ -1,4 +1,4 @@
-using ClsGestioneMessaggi;
+using static GestoreMessaggi.ClsGestioneMessaggi;
 using Utility;
 
 namespace UtilityInterfaccia
@@ -44,7 +44,7 @@ namespace UtilityInterfaccia
             return oFrm_Mess.ret;
         }
 
-        public static DialogResultBF show(clsErrori.enumTipoErrore codMessaggio, MessageBoxButtonsBF tipo)
+        public static DialogResultBF show(clsErrori.enumTipoErrore codMessaggio, MessageBoxButtonsBF tipo = MessageBoxButtonsBF.OK)
         {
             string strMessaggio = clsErrori.GetErrorDescription(codMessaggio);
 
