@@ -2217,7 +2217,7 @@ CREATE TABLE [XMLGest_TipiDocumento] (
 )
 GO
 
-INSERT INTO [Parametri] ([id], [Versione], [instid], [IdRicercaEstesa], [TopGriglia], [MaxFileIndicizzatiSuCartella], [CartellaAggiornamenti], [AggiornamentiAutomatici], [VersioneComp]) VALUES (1, 80400, 0, 0, 1000, 1000, '', 'N', 0)
+INSERT INTO [Parametri] ([id], [Versione], [instid], [IdRicercaEstesa], [TopGriglia], [MaxFileIndicizzatiSuCartella], [CartellaAggiornamenti], [AggiornamentiAutomatici], [VersioneComp]) VALUES (0, 80400, 0, 0, 1000, 1000, '', 'N', 0)
 GO
 INSERT INTO [GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [LunghezzaMinimaPassword], [GiorniScadenzaPassword], [NumeroPasswordUsate], [SchedulazioniCriptate], [TipologiaLogAccessi], [GiorniMaxNoLogin]) VALUES (1, 'N', 'N', 0, 0, 0, 'N', 0, 0)
 GO

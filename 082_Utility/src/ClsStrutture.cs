@@ -518,7 +518,7 @@ namespace Utility
         public enum enumProvenienzaFormAssociazioneGruppi { UTENTI, GRUPPI, Utenti = UTENTI, PROVENIENZA_UTENTE = UTENTI, Gruppo = GRUPPI, PROVENIENZA_GRUPPO = GRUPPI };
         public enum enumProvenienzaFormRichiestaPassword { IMPOSTANUOVAPASSWORDLOGIN, VALIDAPASSWORD, CONFERMA_CON_PASSWORD, IMPOSTAPASSWORD, Utenti = IMPOSTAPASSWORD,
             Ditta = CONFERMA_CON_PASSWORD, EliminaUO = CONFERMA_CON_PASSWORD, FormTabelleBase = CONFERMA_CON_PASSWORD, ApriLottoFirmato = CONFERMA_CON_PASSWORD,
-            Comandiere = CONFERMA_CON_PASSWORD, Connessione = CONFERMA_CON_PASSWORD, cancellaTuttiDocumenti = CONFERMA_CON_PASSWORD };
+            Comandiere = CONFERMA_CON_PASSWORD, Connessione = IMPOSTAPASSWORD, cancellaTuttiDocumenti = CONFERMA_CON_PASSWORD };
         public enum enumTipoImpostazionePassword { NUOVA_PASSWORD, CAMBIA_PASSWORD, CONFERMA_PASSWORD };
         public enum enumTipoStringaRes { RES_STR_NOMEPROGRAMMA };
         public enum enumTipoBitmapRes { RES_BMP_SFONDOPROGRAMMA };
