@@ -11,6 +11,8 @@ namespace GestoreFramework
 {
         public class ClsBus_CodificaInternaOggetti : Cls_Base
     {
+        public enum FieldExp { TipologiaOggetto, DescrizioneEstesa }
+
         #region "Variabili locali"
         private const string NomeClasse = "ClsBus_CodificaInternaOggetti";
         private static object senderStatico;

@@ -23,6 +23,9 @@ namespace GestoreFramework
         public static Object senderStatico = null;
        
 
+        public ClsCategoria()
+            : this(null) { }
+
         public ClsCategoria(Object senderPerGestore)
             : base(senderPerGestore)
         {
@@ -3015,7 +3018,7 @@ namespace GestoreFramework
         /// <param name="bscrittura">se effettuare il filtro sui diritti in scrittura, false considera i diritti in lettura</param>
         /// <param name="codCategoria">il codice della categoria</param>
         /// <returns></returns>
-        public static List<TestaCategoria> GetTestateVisibiliOrderBy(string strNomeColonna, bool bscrittura, int? codCategoria)
+        public static List<TestaCategoria> GetTestateVisibiliOrderBy(string strNomeColonna, bool bscrittura = true, int? codCategoria = null)
         {
             string errore = "GetTestateOrderBy";
             string messaggioErrore = Cls_Base.GetChiamante(NomeClasse, errore);

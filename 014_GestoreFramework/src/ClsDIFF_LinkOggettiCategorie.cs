@@ -14,6 +14,8 @@ namespace GestoreFramework
 {
     public class ClsDIFF_LinkOggettiCategorie : Cls_Base
     {
+        public enum FieldExp { AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro }
+
         #region Metodi
         #endregion
         #region Costruttori

@@ -25,7 +25,7 @@ namespace GestoreFramework
         /// </summary>
         /// <param name="PathfileFirmato"></param>
         /// <param name="bImpersonator"></param>
-        public bool AggiornaFirmato(string PathfileFirmato, bool bImpersonator)
+        public bool AggiornaFirmato(string PathfileFirmato, bool bImpersonator = false)
         {
 
             if (!ClsArchiviazSostitutiva.ArchiviazioneSostitutivaFirmaDigitaleConsentita())

@@ -24,7 +24,9 @@ namespace GestoreFramework
     public enum FE_TabellaDecodifica
     {
         FE_TipoDocumento = 0,
-        FE_RegimeFiscale = 1
+        FE_RegimeFiscale = 1,
+        FE_TipiDocumento = FE_TipoDocumento,
+        Regime_Fiscale = FE_RegimeFiscale
     }
 
     public enum RisultatoOperazione
@@ -39,6 +41,8 @@ namespace GestoreFramework
         PacchettoInlavorazione = 0,
         PacchettoVersato = 1,
         PacchettoArchiviato = 2,
+        None = 3,
+        WaitClose = 4,
     }
 
     public enum TipoPacchetto

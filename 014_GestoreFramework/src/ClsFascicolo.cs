@@ -145,7 +145,7 @@ namespace GestoreFramework
         /// </summary>
         /// <param name="codFascicolo"></param>
         /// <returns>Lista di documenti</returns>
-        public List<Documento> GetDocumentiPerFascicolo(int codFascicolo, bool bCopia)
+        public List<Documento> GetDocumentiPerFascicolo(int codFascicolo, bool bCopia = false)
         {
             const string MethodName = "GetDocumentiPerFascicolo";
             string chiamante = GetChiamante(NomeClasse, MethodName);

@@ -13,6 +13,13 @@ namespace GestoreFramework
         public const string TIPO_FILTRO_SISTEMA = "S";
         public const string TIPO_FILTRO_CATEGORIA = "C";
 
+        public static class Tipo_Ricerca
+        {
+            public const string M = TIPO_FILTRO_METADATO;
+            public const string S = TIPO_FILTRO_SISTEMA;
+            public const string C = TIPO_FILTRO_CATEGORIA;
+        }
+
         public static object senderStatico;
         private const string NomeClasse = "ClsRicercaDettaglio";
         #region Costruttori

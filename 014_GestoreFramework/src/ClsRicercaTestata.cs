@@ -11,6 +11,12 @@ namespace GestoreFramework
         public static object senderStatico;
         private const string NomeClasse = "ClsRicercaTestata";
 
+        public static class tipoQuery
+        {
+            public const string AND = "AND";
+            public const string OR = "OR";
+        }
+
         public ClsRicercaDettaglio_Collection collFiltri;
 
         #region COSTRUTTORI

@@ -7,6 +7,8 @@ namespace GestoreFramework
 {
     public class ClsTabcauc : Cls_Base
     {
+        public enum FieldExp { tb_codcauc, tb_descauc }
+
         private const string NomeClasse = "ClsTabcauc";
         private static Object senderStatico;
 

@@ -1339,7 +1339,7 @@ namespace GestoreFramework
         /// <param name="CampoSelectDistinct">il campo da cui si vuole recuperare la distinct</param>
         /// <param name="KeyDinanamica">se gia non presente nel folder, la key della dynamic table in cui ce la stiamo associando</param>
         /// <returns></returns>
-        public DataTable GetTabellaBaseAssociazione(int iTop, List<ClsFiltroGenerico> lstFiltro, string strFiltroAndOr, int idCategoria, int idDocumento, string CampoSelectDistinct, Guid KeyDinanamica, string statoDocumento, bool bCount)
+        public DataTable GetTabellaBaseAssociazione(int iTop, List<ClsFiltroGenerico> lstFiltro, string strFiltroAndOr, int idCategoria, int idDocumento, string CampoSelectDistinct = "", Guid KeyDinanamica = default(Guid), string statoDocumento = "", bool bCount = false)
         {
             string NomeMetodo = "GetTabellaBase";
             string Chiamante = GetChiamante(NomeClasse, NomeMetodo);

@@ -12,6 +12,8 @@ namespace GestoreFramework
     /// </summary>
     public class CorpoCategoria : Cls_Base
     {
+        public enum FieldExp { NumCampo, Descrizione }
+
         # region Costanti
 
         private const string NomeClasse = "CorpoCategoria";

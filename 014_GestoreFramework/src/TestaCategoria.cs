@@ -11,6 +11,8 @@ namespace GestoreFramework
 	///</summary>
 	public class TestaCategoria:Cls_Base
 	{
+        public enum FieldExp { codice, Descrizione }
+
         private const string NomeClasse = "TestaCategoria";
         public static object senderStatico;
         private int? codice;

@@ -7,6 +7,8 @@ namespace GestoreFramework
 {
     public class clsDIFF_Link_CampiOggetto_CampiCategoria : Cls_Base
     {
+        public enum FieldExp { AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro, CodiceCampoBed, NomeCampoBus }
+
         private const string NomeClasse = "clsDIFF_Link_CampiOggetto_CampiCategoria.cs";
         private static Object senderStatico;
         private bool _IsNew;

@@ -4,6 +4,6 @@ namespace Alias.Braviro.WSG.COMProxy
 {
     public interface IProxy
     {
-        WSGSessione InitializeSession(string NomeUtente, string Password, string Dominio);
+        WSGSessione inizializzaSessione(string NomeUtente, string Password, string Dominio);
     }
 }

@@ -6,7 +6,7 @@ namespace Alias.Braviro.WSG.COMProxy
     [Guid("944A3426-E90A-4793-8D89-9A14F7AAE574"),
     ClassInterface(ClassInterfaceType.AutoDual),
     ProgId("DocEasyWSGateway.COMProxy")]
-    public class Proxy
+    public class Proxy : IProxy
     {
         private ServiceHelper _serviceHelper = new ServiceHelper();
 

@@ -1334,7 +1334,7 @@ namespace GestoreFiles
 			return PathFile;
 		}
 
-		public static string GetPathFromFile(string PathFile, bool bImpersonator)
+		public static string GetPathFromFile(string PathFile, bool bImpersonator = false)
 		{
 			string ret = "";
 			if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)

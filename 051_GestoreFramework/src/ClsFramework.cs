@@ -208,6 +208,14 @@ namespace GestoreFramework
             }
         }
 
+        public static string NomeDelModulo
+        {
+            get
+            {
+                return gtitoloProgramma;
+            }
+        }
+
         public static string MSGBOXTITLE
         {
             get

@@ -1128,7 +1128,7 @@ namespace BF_Twain
 
             valParametro = "";
 
-            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.MessaggioSalvataggioDocumenti, ClsFramework.CodiceDitta, ClsFramework.Login, ref valParametro);
+            ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.MessaggioSalvataggioDocumenti, ClsFramework.CodiceDitta, ClsFramework.Login, out valParametro);
 
             bool Messaggio = true;
 
@@ -1161,7 +1161,7 @@ namespace BF_Twain
 
             if (this._images.Count > 0)
             {
-                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SalvataggioAutomaticoScansione, ClsFramework.CodiceDitta, ClsFramework.Login, ref valParametro);
+                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SalvataggioAutomaticoScansione, ClsFramework.CodiceDitta, ClsFramework.Login, out valParametro);
                 if (!string.IsNullOrEmpty(valParametro))
                 {
                     if (valParametro.ToString().ToUpper() == "S")

@@ -56,7 +56,15 @@ namespace Utility
 
         public static bool checkOperatingSystemServer()
         {
-            return IsOS(OS_ANYSERVER);
+            try
+            {
+                return IsOS(OS_ANYSERVER);
+            }
+            catch (DllNotFoundException)
+            {
+                // shlwapi.dll c'è solo su Windows: altrove il sistema non è un Windows Server
+                return false;
+            }
         }
 
         public static bool checkOperatingSystemServer_old()

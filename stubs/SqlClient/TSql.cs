@@ -27,6 +27,13 @@ namespace System.Data.SqlClient
             Rule(@"\bCONVERT\s*\(\s*(\w+(?:\s*\(\s*\w+\s*\))?)\s*,\s*((?:[^(),]|\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))+?)\s*\)", "CAST($2 AS $1)"),
             Rule(@"\bWITH\s*\(\s*NOLOCK\s*\)", ""),
             Rule(@"\bdbo\s*\.\s*", ""),                 // dbo.Table: MariaDB has no schemas
+            // INFORMATION_SCHEMA of SQL Server shows the current database only; MariaDB's shows every database.
+            Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+(?:AS\s+)?)(?!WHERE\b)(\w+)(\s+WHERE\s+)", "$1$2$3$4$3.TABLE_SCHEMA = DATABASE() AND "),
+            Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+WHERE\s+)", "$1$2$1.TABLE_SCHEMA = DATABASE() AND "),
+            Rule(@"\bDELETE\s+(?!FROM\b)(?=(?:\w+|\u0002\d+\u0002)(?:\s*$|\s+(?!FROM\b)\w))", "DELETE FROM "), // DELETE Table WHERE ...
+            Rule(@"^\s*;+", ""),                         // ;WITH ...: no empty statement before
+            Rule(@"\bROW_NUMBER\b(?!\s*\()", "[row_number]"), // row_number as a name
+            Rule(@"(?<![\w.])(\d+)(?=(?:AND|OR)\b)", "$1 "),  // 10AND x: a number ends where the word begins
             Rule(@"(\u0001\d+\u0001)\s*\+", "$1 ||"),   // 'text' + x
             Rule(@"\+(\s*N?\u0001\d+\u0001)", "||$1"),  // x + 'text'
             // DDL: column types and table options

@@ -548,6 +548,17 @@ namespace Telerik.WinControls.UI
         public GradientStyles GradientStyle { get; set; }
     }
     public class GridCellElement : GridDataCellElement { internal GridCellElement(GridViewRowInfo r, GridViewDataColumn c, object v) : base(r, c, v) { } }
+    /// <summary>The row being drawn, as RowFormatting handlers see it; its colours and font go to the row's cells.</summary>
+    public class GridRowElement
+    {
+        internal GridRowElement(GridViewRowInfo row) { RowInfo = row; }
+        public GridViewRowInfo RowInfo { get; }
+        public Color BackColor { get; set; }
+        public Color ForeColor { get; set; }
+        public Font Font { get; set; }
+        public bool DrawFill { get; set; }
+        public GradientStyles GradientStyle { get; set; }
+    }
 
     // ---------------- Event arguments ----------------
 
@@ -620,6 +631,11 @@ namespace Telerik.WinControls.UI
         public GridDataCellElement CurrentCell { get; }
         public GridDataCellElement NewCell { get; }
     }
+    public class RowFormattingEventArgs : EventArgs
+    {
+        public RowFormattingEventArgs(GridRowElement row) { RowElement = row; }
+        public GridRowElement RowElement { get; }
+    }
     public class CellFormattingEventArgs : EventArgs
     {
         public CellFormattingEventArgs(GridDataCellElement cell) { CellElement = cell; }
@@ -653,6 +669,7 @@ namespace Telerik.WinControls.UI
     public delegate void CurrentRowChangingEventHandler(object sender, CurrentRowChangingEventArgs e);
     public delegate void CurrentCellChangedEventHandler(object sender, CurrentCellChangedEventArgs e);
     public delegate void CellFormattingEventHandler(object sender, CellFormattingEventArgs e);
+    public delegate void RowFormattingEventHandler(object sender, RowFormattingEventArgs e);
     public delegate void ValueChangingEventHandler(object sender, ValueChangingEventArgs e);
     public delegate void ContextMenuOpeningEventHandler(object sender, ContextMenuOpeningEventArgs e);
     public delegate void CommandCellClickEventHandler(object sender, EventArgs e);
@@ -849,6 +866,14 @@ namespace Telerik.WinControls.UI
             var rows = ChildRows;
             if (rows.Count > 0) CurrentRow = rows[Math.Min(current, rows.Count - 1)];
             CheckCurrentRow();
+            if (selectionMissed) { selectionMissed = false; base.OnSelectionChanged(EventArgs.Empty); }
+        }
+        /// <summary>Telerik tells of a new selection once the rows are bound, not while DataGridView adds them one by one (cells still empty).</summary>
+        bool selectionMissed;
+        protected override void OnSelectionChanged(EventArgs e)
+        {
+            if (syncing) selectionMissed = true;
+            else base.OnSelectionChanged(e);
         }
         object Read(object item, DataGridViewColumn c) => string.IsNullOrEmpty(c.DataPropertyName) ? null : props?.Find(c.DataPropertyName, true)?.GetValue(item);
         void OnListChanged(object sender, ListChangedEventArgs e)
@@ -1036,6 +1061,7 @@ namespace Telerik.WinControls.UI
         public new event RowValidatedEventHandler RowValidated;
         public new event GridViewRowEventHandler DefaultValuesNeeded;
         public new event CellFormattingEventHandler CellFormatting;
+        public event RowFormattingEventHandler RowFormatting;
         public new event CurrentCellChangedEventHandler CurrentCellChanged;
         public event GridViewRowCancelEventHandler UserAddingRow;
         public event CurrentRowChangedEventHandler CurrentRowChanged;
@@ -1160,6 +1186,14 @@ namespace Telerik.WinControls.UI
             if (e.RowIndex < 0 || e.ColumnIndex < 0) return;
             if (ColAt(e.ColumnIndex) is GridViewCommandColumn cc && cc.UseDefaultText) e.Value = cc.DefaultText;
             if (ColAt(e.ColumnIndex) is GridViewComboBoxColumn cbc && cbc.TryGetText(e.Value, out var shown)) { e.Value = shown; e.FormattingApplied = true; }
+            if (RowFormatting != null)
+            {
+                var row = new GridRowElement(RowAt(e.RowIndex));
+                Raise(() => RowFormatting(this, new RowFormattingEventArgs(row)));
+                if (!row.BackColor.IsEmpty && (row.DrawFill || row.BackColor != Color.Transparent)) e.CellStyle.BackColor = row.BackColor;
+                if (!row.ForeColor.IsEmpty) e.CellStyle.ForeColor = row.ForeColor;
+                if (row.Font != null) e.CellStyle.Font = row.Font;
+            }
             if (CellFormatting == null) return;
             var el = new GridDataCellElement(RowAt(e.RowIndex), ColAt(e.ColumnIndex) as GridViewDataColumn, e.Value);
             Raise(() => CellFormatting(this, new CellFormattingEventArgs(el)));

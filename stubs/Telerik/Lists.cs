@@ -224,6 +224,7 @@ namespace Telerik.WinControls.UI
         void ISupportInitialize.EndInit() { }
         public new ListViewDataItemCollection Items { get; }
         public new IEnumerable<ListViewDataItem> SelectedItems => SelectedIndices.Cast<int>().Select(i => Items[i]).ToList();
+        public bool MultiSelect { get => SelectionMode != SelectionMode.One; set => SelectionMode = value ? SelectionMode.MultiExtended : SelectionMode.One; }
         // Look of Telerik's list view: kept, not applied.
         public ScrollState HorizontalScrollState { get; set; }
         public Size GroupItemSize { get; set; }

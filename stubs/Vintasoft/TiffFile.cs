@@ -1,4 +1,4 @@
-// Stand-in for Vintasoft.Imaging.Codecs.ImageFiles.Tiff (TiffFile and its pages): System.Drawing writes the TIFF.
+// Stand-in for Vintasoft.Imaging.Codecs.ImageFiles.Tiff (TiffFile and its pages, TiffFileException): LibTiff.NET writes the TIFF.
 using System;
 using System.Collections.Generic;
 using System.Drawing;
@@ -39,19 +39,18 @@ namespace Vintasoft.Imaging.Codecs.ImageFiles.Tiff
 
         public void SaveChanges(Stream stream)
         {
-            if (Pages.Immagini.Count != 1)
-            {
-                // System.Drawing under Mono writes no multi-page TIFF (SaveAdd is not implemented)
-                throw new NotSupportedException("Il sostituto di TiffFile scrive file di una sola pagina.");
-            }
-            ImageCodecInfo codec = ImageCodecInfo.GetImageEncoders().First(c => c.FormatID == ImageFormat.Tiff.Guid);
-            // la sola compressione che il sostituto offre: pagine non compresse
-            EncoderParameters parametri = new EncoderParameters(1);
-            parametri.Param[0] = new EncoderParameter(Encoder.Compression, (long)EncoderValue.CompressionNone);
-            Pages.Immagini[0].Bitmap.Save(stream, codec, parametri);
+            // System.Drawing sotto Mono non scrive TIFF di più pagine: li scrive LibTiff.NET (pagine RGB, la sola compressione offerta è nessuna)
+            Utils.Formati.ScriviTiff(Pages.Immagini.Select(i => i.Bitmap).ToList(), stream, Pages.EncoderSettings.Compression != TiffCompression.Uncompressed);
         }
 
         public void Dispose()
+        {
+        }
+    }
+
+    public class TiffFileException : Exception
+    {
+        public TiffFileException(string message) : base(message)
         {
         }
     }

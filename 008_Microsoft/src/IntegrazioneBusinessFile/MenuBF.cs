@@ -143,7 +143,7 @@ namespace IntegrazioneBusinessFile
 
                     mailItem.SaveAs(comparefile, Outlook.OlSaveAsType.olHTML);
 
-                    retBool = UtilityOutlook.ClsUtility.GeneraPdFromHtml(comparefile, pathEmailPdf, ref err);
+                    retBool = UtilityOutlook.ClsUtility.GeneraPdFromHtml(comparefile, pathEmailPdf, out err);
 
                     try
                     {
@@ -335,7 +335,7 @@ namespace IntegrazioneBusinessFile
 
                 #region lancio del programma di InteropDB
 
-                string appNameWithoutEx = BFAddIn.PathDllIntegrazione + "\\" + "elrozo.exe";
+                string appNameWithoutEx = BFAddIn.PathDllIntegrazione + "\\" + "ElroZo.exe";
                 if (!File.Exists(appNameWithoutEx))
                 {
                     bw_ElaboraCompleted(this, new System.ComponentModel.RunWorkerCompletedEventArgs(null, null, false));

@@ -199,7 +199,12 @@ namespace GestoreMessaggi
             return "";
         }
 
-        public static void GeneraErrore(object senderPerGestore, string chiamante, clsErrori.enumTipoErrore t, ClsStrutture.enumTipoErrore tipoErrore = ClsStrutture.enumTipoErrore.ERRORE, params string[] args)
+        public static void GeneraErrore(object senderPerGestore, string chiamante, clsErrori.enumTipoErrore t, params string[] args)
+        {
+            GeneraErrore(senderPerGestore, chiamante, t, ClsStrutture.enumTipoErrore.ERRORE, args);
+        }
+
+        public static void GeneraErrore(object senderPerGestore, string chiamante, clsErrori.enumTipoErrore t, ClsStrutture.enumTipoErrore tipoErrore, params string[] args)
         {
             string messaggio = clsErrori.GetErrorDescription(t, args);
             if (gTipoMessaggio == ClsStrutture.enumMessaggeType.UILibrary)
