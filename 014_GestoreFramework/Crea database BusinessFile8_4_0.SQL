@@ -1915,7 +1915,7 @@ CREATE TABLE [RecentLayout] (
     [Utente] NVARCHAR(50) NOT NULL,
     [Ditta] NVARCHAR(15) NOT NULL,
     [Identificatico] NVARCHAR(255) NOT NULL,
-    [LayoutStr] NVARCHAR(255) NULL,
+    [LayoutStr] NVARCHAR(MAX) NULL,
     CONSTRAINT [PK_RecentLayout] PRIMARY KEY ([Utente], [Ditta], [Identificatico])
 )
 GO
@@ -2220,6 +2220,8 @@ GO
 INSERT INTO [Parametri] ([id], [Versione], [instid], [IdRicercaEstesa], [TopGriglia], [MaxFileIndicizzatiSuCartella], [CartellaAggiornamenti], [AggiornamentiAutomatici], [VersioneComp]) VALUES (0, 80400, 0, 0, 1000, 1000, '', 'N', 0)
 GO
 INSERT INTO [GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [LunghezzaMinimaPassword], [GiorniScadenzaPassword], [NumeroPasswordUsate], [SchedulazioniCriptate], [TipologiaLogAccessi], [GiorniMaxNoLogin]) VALUES (1, 'N', 'N', 0, 0, 0, 'N', 0, 0)
+GO
+INSERT INTO [RALVENIA_Parametri] ([id]) VALUES (1)
 GO
 INSERT INTO [Ditte] ([Codice], [Descrizione]) VALUES ('DEFAULT', 'DEFAULT')
 GO

@@ -7,6 +7,7 @@ using GestoreFramework;
 using System.Linq;
 using Telerik.WinControls.UI;
 using GestoreMessaggi;
+using TelerikWinFormGriglie;
 
 using static GestoreMessaggi.ClsGestioneMessaggi;
 
@@ -391,7 +392,7 @@ namespace Login
                                                           true,
                                                           bByPassControlliTuttiModuli,
                                                           ClsStrutture.enumTipoProvenienzaLog.BF,
-                                                          out isCambiaPassword
+                                                          ref isCambiaPassword
                                                         ))
                 {
 
@@ -425,7 +426,7 @@ namespace Login
                                                      true,
                                                      bByPassControlliTuttiModuli,
                                                      ClsStrutture.enumTipoProvenienzaLog.BF,
-                                                     out isCambiaPassword) == true)
+                                                     ref isCambiaPassword) == true)
                     {
                         ClsSecurity.InizializzaDatiAvvio(username,
                                                          password,
@@ -433,7 +434,7 @@ namespace Login
                                                          utenteDaAD,
                                                          bByPassControlliTuttiModuli,
                                                          ClsStrutture.enumTipoProvenienzaLog.BF,
-                                                         out isCambiaPassword);
+                                                         ref isCambiaPassword);
 
                         datiIniziali.Login = username;
                         datiIniziali.CodiceDitta = cmbCodiceDitta.SelectedValue.ToString();

@@ -123,7 +123,7 @@ namespace WelreNia
                     string FilePathFirmato = "";
                     string nomeFileOriginario = itemFileFirmato.NomeFileOriginario;
                     string fileEstensione = "";
-                    ClsGestoreFiles.TrovaEstensione(nomeFileOriginario, ref fileEstensione);
+                    ClsGestoreFiles.TrovaEstensione(nomeFileOriginario, out fileEstensione);
 
                     if (docFeOriginale.DowloadFileAs(nomeFileOriginario, ref FilePathFirmato))
                     {

@@ -157,7 +157,7 @@ namespace TelerikWinFormGriglie
                 foreach (ClsAS_VisibilitaVerificatore i in visibiltaVeri)
                 {
                     string strErrore = "";
-                    if (!i.Delete(ref strErrore))
+                    if (!i.Delete(out strErrore))
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, strChiamante, strErrore, ClsStrutture.enumTipoErrore.Fatal);
                     }
@@ -178,7 +178,7 @@ namespace TelerikWinFormGriglie
 
             ClsAS_VisibilitaVerificatore ass = (ClsAS_VisibilitaVerificatore)this.grGrid.CurrentRow.DataBoundItem;
             string strErrore = "";
-            if (!ass.Delete(ref strErrore))
+            if (!ass.Delete(out strErrore))
             {
                 ClsGestioneMessaggi.GeneraErrore(this, "", strErrore);
                 return;

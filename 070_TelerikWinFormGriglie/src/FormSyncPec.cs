@@ -5,7 +5,7 @@ using System.Collections.Generic;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using ClsGestioneMessaggi;
+using static GestoreMessaggi.ClsGestioneMessaggi;
 using GestoreFramework;
 using GestoreMessaggi;
 using Telerik.WinControls.UI;
@@ -428,7 +428,7 @@ namespace TelerikWinFormGriglie
             {
                 using (ClsSyncPec impInf = new ClsSyncPec(null))
                 {
-                    if (!impInf.LeggiParametriDitteImpInf(this._CodiceDitta, ref listaFE_Parametri, ref err))
+                    if (!impInf.LeggiParametriDitteImpInf(this._CodiceDitta, out listaFE_Parametri, out err))
                     {
                         return false;
                     }
@@ -459,7 +459,7 @@ namespace TelerikWinFormGriglie
                                     Password = fE_Parametri.passwordPec.Trim()
                                 };
 
-                                if (!impInf.VerificaCollegamentoImap(impInfFatture, ref err))
+                                if (!impInf.VerificaCollegamentoImap(impInfFatture, out err))
                                 {
                                     return false;
                                 }
@@ -488,7 +488,7 @@ namespace TelerikWinFormGriglie
                                     Password = fE_Parametri.Passive_PasswordPec.Trim()
                                 };
 
-                                if (!impInf.VerificaCollegamentoImap(impInfFatture, ref err))
+                                if (!impInf.VerificaCollegamentoImap(impInfFatture, out err))
                                 {
                                     return false;
 
@@ -534,7 +534,7 @@ namespace TelerikWinFormGriglie
             {
                 using (ClsSyncPec impInf = new ClsSyncPec(null))
                 {
-                    if (impInf.LeggiParametriDitteImpInf(codiceDitta, ref listaFE_Parametri, ref err))
+                    if (impInf.LeggiParametriDitteImpInf(codiceDitta, out listaFE_Parametri, out err))
                     {
                         // Scorre tutti i parametri trovati
                         foreach (ClsFE_Parametri fE_Parametri in listaFE_Parametri)

@@ -118,7 +118,7 @@ namespace TelerikWinFormGriglie
                         nuova.TipoEmail = "INGRESSO";
                     }
                     string Errore = "";
-                    if (!nuova.Insert(ref Errore))
+                    if (!nuova.Insert(out Errore))
                     {
                         ClsGestioneMessaggi.GeneraErrore(this,
 
@@ -147,7 +147,7 @@ namespace TelerikWinFormGriglie
             ClsOutlook_Mappatura_Testata deleting = (ClsOutlook_Mappatura_Testata)grGrid.CurrentRow.DataBoundItem;
             
             string Errore = "";
-            if (!deleting.Delete(ref Errore))
+            if (!deleting.Delete(out Errore))
             {
                 ClsGestioneMessaggi.GeneraErrore(this,
 

@@ -36,7 +36,7 @@ namespace TelerikWinFormGriglie
             bLoadGriglia = false;
 
             List<GestoreFramework.ClsUtenti> elenco_utenti = new List<GestoreFramework.ClsUtenti>();
-            GestoreFramework.ClsUtenti.GetUtenti(ref elenco_utenti);
+            GestoreFramework.ClsUtenti.GetUtenti(out elenco_utenti);
             BindingList<GestoreFramework.ClsUtenti> clsStrutturaBinding = new BindingList<GestoreFramework.ClsUtenti>(elenco_utenti);
             GestoreFramework.ClsUtenti riga_vuota = new GestoreFramework.ClsUtenti();
             riga_vuota.Login = "*";
@@ -51,7 +51,7 @@ namespace TelerikWinFormGriglie
 
 
             List<GestoreFramework.ClsDitte> elenco_ditte = new List<GestoreFramework.ClsDitte>();
-            new GestoreFramework.ClsDitte().GetDitte(ref elenco_ditte);
+            new GestoreFramework.ClsDitte().GetDitte(out elenco_ditte);
 
             GestoreFramework.ClsDitte riga_vuota_ditte = new GestoreFramework.ClsDitte();
             riga_vuota_ditte.Codice = "*";
@@ -211,7 +211,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        bool bValida = r_API_ATN.Valida(ref strErrore);
+                        bool bValida = r_API_ATN.Valida(out strErrore);
                         if (!bValida)
                         {
                             return false;
@@ -303,7 +303,7 @@ namespace TelerikWinFormGriglie
         {
             GridViewComboBoxColumn cmbUtente = (GridViewComboBoxColumn)this.grd.Columns["ddlUtente"];
             List<GestoreFramework.ClsUtenti> elenco_utenti = new List<GestoreFramework.ClsUtenti>();
-            GestoreFramework.ClsUtenti.GetUtenti(ref elenco_utenti);
+            GestoreFramework.ClsUtenti.GetUtenti(out elenco_utenti);
             BindingList<GestoreFramework.ClsUtenti> clsStrutturaBinding = new BindingList<GestoreFramework.ClsUtenti>(elenco_utenti);
             GestoreFramework.ClsUtenti riga_vuota = new GestoreFramework.ClsUtenti();
             riga_vuota.Login = "*";
@@ -313,7 +313,7 @@ namespace TelerikWinFormGriglie
             GridViewComboBoxColumn cmbDitta = (GridViewComboBoxColumn)this.grd.Columns["ddlDitta"];
 
             List<GestoreFramework.ClsDitte> elenco_ditte_oggetto = new List<GestoreFramework.ClsDitte>();
-            new GestoreFramework.ClsDitte().GetDitte(ref elenco_ditte_oggetto);
+            new GestoreFramework.ClsDitte().GetDitte(out elenco_ditte_oggetto);
 
             GestoreFramework.ClsDitte riga_vuota_ditte = new GestoreFramework.ClsDitte();
             riga_vuota_ditte.Codice = "*";

@@ -96,7 +96,7 @@ namespace TelerikWinFormGriglie
                     return;
 
                 string messaggio = "";
-                if (ClsFascicolo.ImportFascicolo(lstCategorieDImportare, idFascicoloDaImportare, IdFascicolo, chDuplicaFile.Checked, false, ref messaggio))
+                if (ClsFascicolo.ImportFascicolo(lstCategorieDImportare, idFascicoloDaImportare, IdFascicolo, chDuplicaFile.Checked, false, out messaggio))
                 {
                     bImportEffettuato = true;
                     if (!string.IsNullOrEmpty(messaggio))

@@ -203,7 +203,7 @@ namespace TelerikWinFormGriglie
             bool PasswordMarcata = false;
             bool Mail_bloccatoNumeroTentativiErrati = false;
             bool Mail_passwordScaduta = false;
-            if(ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, ref bPasswordCorretta, true, 
+            if(ClsSecurity.ValidaLogin(ClsFramework.Login, txtPassword.Text, out bPasswordCorretta, true, 
                 Utility.ClsStrutture.enumTipoProvenienzaLog.LOG_FROM_GUI_SERVER, ref PasswordMarcata,ref Mail_bloccatoNumeroTentativiErrati,ref Mail_passwordScaduta))
             {
 

@@ -40,7 +40,7 @@ namespace TelerikWinFormGriglie
 
             this.cmdCambiaGruppo.Visibility = Telerik.WinControls.ElementVisibility.Visible;
             string messaggio = "";
-            if (GestoreFramework.ClsUtenti.IsSuperUtenteWorkFlow(ref bSuperUserWF, ref messaggio) == false)
+            if (GestoreFramework.ClsUtenti.IsSuperUtenteWorkFlow(out bSuperUserWF, out messaggio) == false)
             {
                 ClsGestioneMessaggi.GeneraErrore(this, "", messaggio, ClsStrutture.enumTipoErrore.Bloccante);
             }
@@ -194,7 +194,7 @@ namespace TelerikWinFormGriglie
                 frm.StartPosition = FormStartPosition.CenterParent;
                 frm.ShowDialog();
                 if (!frm.GetProcedi()) return;
-                if (ClsWF_Attivita_Funzionalita.CambiaGruppo(curr, frm.GetGruppoSelezionato(), ref msg))
+                if (ClsWF_Attivita_Funzionalita.CambiaGruppo(curr, frm.GetGruppoSelezionato(), out msg))
                 {
                     LoadGriglia();
                 }
@@ -246,7 +246,7 @@ namespace TelerikWinFormGriglie
                     else
                     {
                         string gruppoAperte = "";
-                        ClsWF_Attivita_Funzionalita.CheckEsistenzaAttivitaSuccessivePerGruppo(curr.wmt_Codice.Value, curr.codiceFascicolo.Value, curr.wmc_CodicePadre.Value, ref gruppoAperte);
+                        ClsWF_Attivita_Funzionalita.CheckEsistenzaAttivitaSuccessivePerGruppo(curr.wmt_Codice.Value, curr.codiceFascicolo.Value, curr.wmc_CodicePadre.Value, out gruppoAperte);
                         messaggioNonFiltrati += clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ChiusuraCustomMessageAttivita, m.descrAtt, curr.DescrizioneFascicolo, gruppoAperte);
                         bLibere = true;
                     }
@@ -271,7 +271,7 @@ namespace TelerikWinFormGriglie
                     {
                         clsWF_MCorpo m = clsWF_MCorpo.GetByPk_cod(curr.wmc_codice.Value);
                         String messaggioOk = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ChiusuraCustomMessageAttivita, m.descrAtt, curr.DescrizioneFascicolo);
-                        if (!ClsWF_Attivita_Funzionalita.ChiudiAttivita(curr, frm.GetNote(), frm.GetResetGruppi(), frm.GetForzaChiusura(), ref msgKo, ref msgNo))
+                        if (!ClsWF_Attivita_Funzionalita.ChiudiAttivita(curr, frm.GetNote(), frm.GetResetGruppi(), frm.GetForzaChiusura(), out msgKo, out msgNo))
                         {
                             messaggioOk += clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ChiusuraAttivitaMsgErrore, msgKo);
                         }
@@ -460,7 +460,7 @@ namespace TelerikWinFormGriglie
                 {
                     String messaggioOk = "";
                     String messaggioKo = "";
-                    if (ClsWF_Attivita_Funzionalita.ChiudiAttivitaApriLibera((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current, libera.id_Attivita_Libera.Value, libera.noteInserite, libera.bForzaChiusura, ref messaggioKo, ref messaggioOk))
+                    if (ClsWF_Attivita_Funzionalita.ChiudiAttivitaApriLibera((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current, libera.id_Attivita_Libera.Value, libera.noteInserite, libera.bForzaChiusura, out messaggioKo, out messaggioOk))
                     {
                         if (messaggioOk != string.Empty)
                         {
@@ -507,7 +507,7 @@ namespace TelerikWinFormGriglie
                 frm.ShowDialog();
                 if (!frm.GetProcedi()) return;
                 String messaggioOk = "";
-                if (ClsWF_Attivita_Funzionalita.RinviaAttivita(curr, frm.GetNote(), frm.GetAnnullaFratelliAperti(), ref msg, ref messaggioOk))
+                if (ClsWF_Attivita_Funzionalita.RinviaAttivita(curr, frm.GetNote(), frm.GetAnnullaFratelliAperti(), out msg, out messaggioOk))
                 {
                     if (messaggioOk != string.Empty)
                     {
@@ -655,8 +655,8 @@ namespace TelerikWinFormGriglie
                         libera.CodiceFlusso,libera.CodiceAttivita, 
                         libera.bForzaChiusura,
                         libera.sNote,
-                        ref messaggioOk,
-                        ref messaggioKo))
+                        out messaggioOk,
+                        out messaggioKo))
                     {
                         if (messaggioOk != string.Empty)
                         {

@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
                 string LastError = "";
                 if (!clsCorrente.Update(ref LastError))
                 {
-                    ClsGestioneMessaggi.GeneraErrore(this, null, clsErrori.enumErroriBF.UPDATE_ELEMENT_ERROR, enumTipoErrore.enumTipoErroreGenerico, new string[] { LastError });
+                    ClsGestioneMessaggi.GeneraErrore(this, null, clsErrori.enumTipoErrore.UPDATE_ELEMENT_ERROR, enumTipoErrore.enumTipoErroreGenerico, new string[] { LastError });
                     LastError = "";
                     return;
                 }

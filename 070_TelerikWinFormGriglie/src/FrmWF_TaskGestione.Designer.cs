@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie
             this.pnMain = new Telerik.WinControls.UI.RadPanel();
             this.cbTask = new Telerik.WinControls.UI.RadDropDownList();
             this.groupDettaglio = new Telerik.WinControls.UI.RadGroupBox();
-            this.radSplitContainer1 = new Telerik.WinControls.RadSplitContainer();
+            this.radSplitContainer1 = new System.Windows.Forms.SplitContainer();
             this.radMenuCategorieCampo = new Telerik.WinControls.UI.RadMenu();
             this.radMenuCatCampoElimina = new Telerik.WinControls.UI.RadMenuItem();
             this.radMenuCatCampoDesel = new Telerik.WinControls.UI.RadMenuItem();
@@ -670,7 +670,7 @@ namespace TelerikWinFormGriglie
         private Telerik.WinControls.UI.RadLabel lbTipoMail;
         private Telerik.WinControls.UI.RadDropDownList cbTipoMail;
         private Telerik.WinControls.UI.RadCheckBox ckDisabilita;
-        private Telerik.WinControls.RadSplitContainer radSplitContainer1;
+        private System.Windows.Forms.SplitContainer radSplitContainer1;
         private Telerik.WinControls.UI.RadMenu radMenuCategorieCampo;
         private Telerik.WinControls.UI.RadMenuItem radMenuCatCampoElimina;
         private Telerik.WinControls.UI.RadMenuItem radMenuCatCampoDesel;

@@ -1,4 +1,4 @@
-using ClsGestioneMessaggi;
+using static GestoreMessaggi.ClsGestioneMessaggi;
 using GestoreFramework;
 using GestoreMessaggi;
 using System;

@@ -85,7 +85,7 @@ namespace TelerikWinFormGriglie
                 txt.Text = codDitta;
                 ClsImprontaInfDitteBFDitteImpronta objAssociazione = new ClsImprontaInfDitteBFDitteImpronta();
 
-                if (objAssociazione.GetAssociazione(codDitta, ref this.lstAssociazione))
+                if (objAssociazione.GetAssociazione(codDitta, out this.lstAssociazione))
                 {
                     ReloadGrid();
                 }

@@ -102,7 +102,7 @@ namespace TelerikWinFormGriglie
 
                 if (provenienza == ClsStrutture.enumProvenienzaFormAssociazioneGruppi.PROVENIENZA_GRUPPO)
                 {
-                    if (GestoreFramework.ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(codGruppo, ref lstAssociazione))
+                    if (GestoreFramework.ClsAssociazioneGruppiUtenti.GetAssociazioneGruppi(codGruppo, out lstAssociazione))
                     {
                         ReloadGrid(this.grd, lstAssociazione);
                     }
@@ -110,7 +110,7 @@ namespace TelerikWinFormGriglie
 
                 if (provenienza == ClsStrutture.enumProvenienzaFormAssociazioneGruppi.PROVENIENZA_UTENTE)
                 {
-                    if (GestoreFramework.ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(utente, ref lstAssociazione))
+                    if (GestoreFramework.ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(utente, out lstAssociazione))
                     {
                         ReloadGrid(this.grd, lstAssociazione);
                     }

@@ -395,7 +395,7 @@ namespace TelerikWinFormGriglie
                 if (!string.IsNullOrEmpty(u))
                 {
                     ClsUtenti utenteDaCopiare = new ClsUtenti();
-                    if (utenteDaCopiare.GetUtente(u, ref utenteDaCopiare))
+                    if (utenteDaCopiare.GetUtente(u, out utenteDaCopiare))
                     {
                         ImpostaForm(utenteDaCopiare);
                     }

@@ -210,7 +210,7 @@ namespace TelerikWinFormGriglie
                         if (corpoAppValidazione != null)
                         {
                             corpoAppValidazione.senderPerGestore = this;
-                            if (!corpoAppValidazione.ValidaRigaCorpoCategoria(ref messaggio))
+                            if (!corpoAppValidazione.ValidaRigaCorpoCategoria(out messaggio))
                             {
                                 e.Cancel = true;
                                 bAnnullaModifiche = true;
@@ -1720,7 +1720,7 @@ namespace TelerikWinFormGriglie
             grid.Columns["CampoAggiuntivo"].HeaderText = "Campo Personalizzato";
             grid.Columns["TabellaBaseProvenienza"].HeaderText = "Tabella Base Provenienza";
 
-            _ = ClsUtilityTelerik.ImpostaLarghezza(grdCategoria);
+            ClsUtilityTelerik.ImpostaLarghezza(grdCategoria);
             grid.Columns["TabellaBaseProvenienza"].Width = 100;
             grid.Columns["CampoAggiuntivo"].Width = 100;
 

@@ -829,7 +829,7 @@ namespace TelerikWinFormGriglie
                     grid.SelectedRows[0], isArcProc);
 
                 bool bconnessioneEffettivaDb = false;
-                bool bretValue = ObjBus.TestConnessione(ref bconnessioneEffettivaDb);
+                bool bretValue = ObjBus.TestConnessione(out bconnessioneEffettivaDb);
                 if (bretValue)
                     ClsGestioneMessaggi.GeneraErrore(this, Errore, clsErrori.enumTipoErrore.Messaggio230, ClsStrutture.enumTipoErrore.Errore);
                 else

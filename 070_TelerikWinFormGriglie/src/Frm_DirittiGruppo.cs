@@ -11,7 +11,6 @@ using Telerik.WinControls.Data;
 using GestoreFramework;
 using GestoreMessaggi;
 using UtilityInterfaccia;
-using Framework;
 using Utility;
 
 
@@ -478,7 +477,7 @@ namespace TelerikWinFormGriglie
                 {
                     this.listaDirittiDitta = this.GetListaDitteByGrid(this.grd);
                     ClsDirittiDitta.senderStatico = (object)this;
-                    if (!ClsDirittiDitta.SetDirittiDittaDaOggetto(this.listaDirittiDitta, this.identificatoreTipologia, this.iCodiceTabellaBase, ref msgToShow))
+                    if (!ClsDirittiDitta.SetDirittiDittaDaOggetto(this.listaDirittiDitta, this.identificatoreTipologia, this.iCodiceTabellaBase, out msgToShow))
                         ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.GestAccessoRestrizioniTabella)
@@ -492,7 +491,7 @@ namespace TelerikWinFormGriglie
                 {
                     this.listaDirittiDitta = this.GetListaDitteByGrid(this.grd);
                     ClsDirittiDitta.senderStatico = (object)this;
-                    if (!ClsDirittiDitta.SetDirittiDittaDaDitta(this.listaDirittiDitta, this.identificatoreTipologia, this.codDitta, ref msgToShow))
+                    if (!ClsDirittiDitta.SetDirittiDittaDaDitta(this.listaDirittiDitta, this.identificatoreTipologia, this.codDitta, out msgToShow))
                         ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 return;

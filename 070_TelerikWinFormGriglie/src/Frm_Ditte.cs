@@ -65,7 +65,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 List<ClsDitte> localDitte = new List<ClsDitte>();
-                if (new ClsDitte().GetDitte(ref localDitte))
+                if (new ClsDitte().GetDitte(out localDitte))
                 {
                     lstDitte = localDitte;
                     ReloadGrid(grd);
@@ -186,7 +186,7 @@ namespace TelerikWinFormGriglie
             {
                 Frm_AssocDitteAnagImprInf frm1 = new Frm_AssocDitteAnagImprInf();
                 String Errore = String.Empty;
-                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "Codice", ref codiceDittaCorrente))
+                if (ClsUtilityTelerik.ValidaCampoCorrente(grd, "Codice", out codiceDittaCorrente))
                 {
                     if (Errore == String.Empty)
                     {
@@ -267,7 +267,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 List<ClsDitte> localDitte = new List<ClsDitte>();
-                if (new ClsDitte().GetDitte(ref localDitte))
+                if (new ClsDitte().GetDitte(out localDitte))
                 {
                     lstDitte = localDitte;
                     grd.DataSource = lstDitte;

@@ -212,7 +212,7 @@ namespace TelerikWinFormGriglie
                 string msgErrore = string.Empty;
                 radMenuMetadato.Focus();
 
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -250,7 +250,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -290,7 +290,7 @@ namespace TelerikWinFormGriglie
             {
                 UtilityInterfaccia.ClsUtilityTelerik.senderStatico = this;
 
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -325,7 +325,7 @@ namespace TelerikWinFormGriglie
             string msgErrore = string.Empty;
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -363,7 +363,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -401,7 +401,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                     ImpostaDirittiGruppoLotti(ClsStrutture.enumProvenienzaChiamataDirittiLotti.Gruppi);
@@ -431,7 +431,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -468,7 +468,7 @@ namespace TelerikWinFormGriglie
             string msgErrore = string.Empty;
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
 
@@ -597,7 +597,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", ref codGruppoCorrente))
+                if (UtilityInterfaccia.ClsUtilityTelerik.ValidaCampoCorrente(grd, "CodGruppo", out codGruppoCorrente))
                 {
                     gruppoCorrente = ClsGruppi.GetByPk(codGruppoCorrente);
                 }               

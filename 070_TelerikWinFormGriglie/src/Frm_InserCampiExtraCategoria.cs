@@ -199,7 +199,7 @@ namespace TelerikWinFormGriglie
                         _l.senderPerGestore = this;
                         string error = string.Empty;
 
-                        if (!_l.ValidaRigaCorpoCategoria(ref error))
+                        if (!_l.ValidaRigaCorpoCategoria(out error))
                         {
                             e.Cancel = true;
                             bAnnullaModifiche = true;

@@ -2,7 +2,6 @@ using System;
 using System.Collections.Generic;
 using System.ComponentModel;
 using System.Windows.Forms;
-using GestoreBF;
 using GestoreFramework;
 using GestoreMessaggi;
 using Telerik.WinControls.UI;

@@ -111,9 +111,9 @@ namespace TelerikWinFormGriglie
                
 
                 bool ConnessioneValida = false;
-                if (!TestConnessione.TestConnessione(ref ConnessioneValida))
+                if (!TestConnessione.TestConnessione(out ConnessioneValida))
                 {
-                    if (clsMessaggioCustom.show(clsErrori.enumTipoErrore.CONNECTION_STRING, MessageBoxButtonsBF.YesNo) != DialogResultBF.Yes)
+                    if (clsMessaggioCustom.show(clsErrori.enumTipoErrore.CONNECTION_STRING, ClsGestioneMessaggi.MessageBoxButtonsBF.YesNo) != ClsGestioneMessaggi.DialogResultBF.Yes)
                     {
                         return;
                     }
@@ -156,7 +156,7 @@ namespace TelerikWinFormGriglie
                 }
 
                 bool ConnessioneValida = false;
-                if (TestConnessione.TestConnessione(ref ConnessioneValida))
+                if (TestConnessione.TestConnessione(out ConnessioneValida))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.TEST_CONNECTION, ClsStrutture.enumTipoErrore.information);
                 }

@@ -139,7 +139,7 @@ namespace TelerikWinFormGriglie
                 if (ImpostaClsParametriByForm())
                 {
                     string NomeCampo = string.Empty;
-                    if (param.ValidaDati(Utility.ClsStrutture.enumOperazione.aggiorna, ref NomeCampo))
+                    if (param.ValidaDati(Utility.ClsStrutture.enumOperazione.aggiorna, out NomeCampo))
                     {
                         param.Update();
                     }

@@ -38,7 +38,7 @@ namespace TelerikWinFormGriglie
                 LoadComboTabellaBase();
                
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
  
         public  void        SetTabellaBase(ClsTabellaBase tabBase) { clsTabBase = tabBase; }
@@ -54,7 +54,7 @@ namespace TelerikWinFormGriglie
                 ValorizzaDataSource(grid);
                 ImpostazioniGrigliaTabelleBase(grid);
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         public void ValorizzaDataSource(RadGridView grid)
@@ -101,7 +101,7 @@ namespace TelerikWinFormGriglie
                 }
                
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         public void ImpostazioniGrigliaTabelleBase(RadGridView grid)
@@ -145,7 +145,7 @@ namespace TelerikWinFormGriglie
                 grid.Columns.Move(grid.Columns["chkChiavePrimaria"].Index, 3);
                 grid.Columns.Move(grid.Columns["chkSelezionato"].Index, 4);
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         private void cmbTabellaBase_SelectedIndexChanged(object sender, Telerik.WinControls.UI.Data.PositionChangedEventArgs e)
@@ -169,7 +169,7 @@ namespace TelerikWinFormGriglie
                         }
                         else
                         {
-                            if (UtilityInterfaccia.clsMessaggioCustom.showOptionSiNo(enumTipoErrore.SICUROSOSTITUIRE_NO_CATEGORIA, cmbTabellaBase.SelectedText.ToString()) == ClsGestioneMessaggi.DialogResultBF.SI)
+                            if (UtilityInterfaccia.clsMessaggioCustom.showOptionSiNo(clsErrori.enumTipoErrore.SICUROSOSTITUIRE_NO_CATEGORIA, cmbTabellaBase.SelectedText.ToString()) == ClsGestioneMessaggi.DialogResultBF.SI)
                             {
                                 ReloadGrid(grd);
                                 cmbGruppo.SelectedValue = null;
@@ -200,7 +200,7 @@ namespace TelerikWinFormGriglie
                     txtTabellaBase.Text = cmbTabellaBase.Text;
                 }
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         public int? GetGruppo()
@@ -239,7 +239,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore(this, chiamante, ex.ToString(), enumTipoErrore.ERRORE);
+                ClsGestioneMessaggi.GeneraErrore(this, chiamante, ex.ToString(), ClsStrutture.enumTipoErrore.ERRORE);
 
                 return null;
             }
@@ -270,7 +270,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore(this, chiamante, ex.ToString(), enumTipoErrore.ERRORE);
+                ClsGestioneMessaggi.GeneraErrore(this, chiamante, ex.ToString(), ClsStrutture.enumTipoErrore.ERRORE);
 
                 lstCampiVisibili = null;
                 lstCampiNotVisibili = null;
@@ -308,7 +308,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore(this, chiamante, ex.ToString(), enumTipoErrore.ERRORE);
+                ClsGestioneMessaggi.GeneraErrore(this, chiamante, ex.ToString(), ClsStrutture.enumTipoErrore.ERRORE);
 
                 return null;
             }
@@ -323,7 +323,7 @@ namespace TelerikWinFormGriglie
             {
                 rec.SetRecent(ClsFramework.Login, "FORM_SCELTA_CAMPI_TABELLABASE", this.Width, this.Height);
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         private void Frm_SceltaCampiPerCategoria_Load(object sender, EventArgs e)
@@ -346,7 +346,7 @@ namespace TelerikWinFormGriglie
                     this.CenterToScreen();
                 }
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         private void rdmRipristina_Click(object sender, EventArgs e)
@@ -393,12 +393,12 @@ namespace TelerikWinFormGriglie
                 {
                     if (bAltreChiaviSelezionate)
                     {
-                        ClsGestioneMessaggi.GeneraErrore(this, chiamante, enumTipoErrore.CHIAVE_RESPONSABILE_NON_SELEZIONATA);
+                        ClsGestioneMessaggi.GeneraErrore(this, chiamante, clsErrori.enumTipoErrore.CHIAVE_RESPONSABILE_NON_SELEZIONATA);
                         return;
                     }
                 }
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, "Errore in inserimento nuova riga" + Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, "Errore in inserimento nuova riga" + Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
 
             this.Close();
         }
@@ -428,7 +428,7 @@ namespace TelerikWinFormGriglie
                 this.cmbTabellaBase.SelectedIndex = -1;
 
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
         
   
@@ -446,7 +446,7 @@ namespace TelerikWinFormGriglie
                 
 
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         private void ImpostazioniGriglia()
@@ -464,7 +464,7 @@ namespace TelerikWinFormGriglie
 
                 this.Text = "Tabella Base:";
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         public void FlagSeleziona(bool bSeleziona)
@@ -480,7 +480,7 @@ namespace TelerikWinFormGriglie
                 }
 
             }
-            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), enumTipoErrore.ERRORE); }
+            catch (Exception ex) { ClsGestioneMessaggi.GeneraErrore(this, chiamante, Convert.ToString(ex), ClsStrutture.enumTipoErrore.ERRORE); }
         }
 
         private void grd_CellEndEdit(object sender, GridViewCellEventArgs e)
@@ -497,7 +497,7 @@ namespace TelerikWinFormGriglie
 
             if (beffettuateModifiche)
             {
-                if (UtilityInterfaccia.clsMessaggioCustom.showOptionSiNo(enumTipoErrore.APPLICAMODIFICHEASTAMPA) == ClsGestioneMessaggi.DialogResultBF.SI)
+                if (UtilityInterfaccia.clsMessaggioCustom.showOptionSiNo(clsErrori.enumTipoErrore.APPLICAMODIFICHEASTAMPA) == ClsGestioneMessaggi.DialogResultBF.SI)
                 {
                     beffettuateModifiche = false;
                 }

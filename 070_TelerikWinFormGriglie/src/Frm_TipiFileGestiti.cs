@@ -69,7 +69,7 @@ namespace TelerikWinFormGriglie
             string NomeFile = GetChiamante(NomeClasse, NomeMetodo) ;
             try
             {
-                if (ClsTipiFileGestiti.GetTipiFile(this.codGruppo, ref lstTipiFileGestiti))
+                if (ClsTipiFileGestiti.GetTipiFile(this.codGruppo, out lstTipiFileGestiti))
                 {
                     ReloadGrid(grd, lstTipiFileGestiti);
                 }

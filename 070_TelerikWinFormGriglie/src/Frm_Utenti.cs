@@ -9,7 +9,6 @@ using Telerik.WinControls.Primitives;
 using Telerik.WinControls.UI;
 using UtilityInterfaccia;
 using Utility;
-using WinFormsQuickStart;
 using GestoreFramework;
 using TelerikWinFormGriglie.Properties;
 using static Utility.ClsStrutture;
@@ -79,7 +78,7 @@ namespace TelerikWinFormGriglie
                 int width, height = 0;
 
                 // leggo i dati
-                if (ClsUtenti.GetUtenti(ref lstUtenti))
+                if (ClsUtenti.GetUtenti(out lstUtenti))
                     ReloadGrid(this.grd, true);
 
                 if (rec.GetRecent(ClsFramework.Login, "FORM_UTENTI", out width, out height))
@@ -219,7 +218,7 @@ namespace TelerikWinFormGriglie
 
                 // ricarico la griglia
                 List<ClsUtenti> lst = new List<ClsUtenti>();
-                if (ClsUtenti.GetUtenti(ref lst))
+                if (ClsUtenti.GetUtenti(out lst))
                 {
                     lstUtenti = lst;
                     ReloadGrid(this.grd, false);
@@ -333,7 +332,7 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(grd.CurrentRow.Cells["Login"].Value.ToString(), ref lstAssociazioneGruppiUtenti))
+                if (ClsAssociazioneGruppiUtenti.GetAssociazioneUtenti(grd.CurrentRow.Cells["Login"].Value.ToString(), out lstAssociazioneGruppiUtenti))
                 {
                     Frm_AssociazioneGruppoUtenti frm = new Frm_AssociazioneGruppoUtenti();
                     frm.SetProvenienza(enumProvenienzaFormAssociazioneGruppi.Utenti);
@@ -413,7 +412,7 @@ namespace TelerikWinFormGriglie
                 // preparo lista delle ditte per la colonna combobox
                 List<ClsDitte> lstDitte = new List<ClsDitte>();
                 ClsDitte ditte = new ClsDitte();
-                ditte.GetDitte(ref lstDitte);
+                ditte.GetDitte(out lstDitte);
                 lstDitte.Insert(0, new ClsDitte { Codice = "", Descrizione = "" });
 
                 // preparo colonna di tipo dropdown per ditte
@@ -564,7 +563,7 @@ namespace TelerikWinFormGriglie
                         if (e.Row.Cells["Login"].Value != null && e.Row.Index != -1)
                         {
                             ClsUtenti uteDL = new ClsUtenti();
-                            uteDL.GetUtente(e.Row.Cells["Login"].Value.ToString(), ref uteDL);
+                            uteDL.GetUtente(e.Row.Cells["Login"].Value.ToString(), out uteDL);
                             if (uteDL.Login != null)
                             {
                                 // se sono nella riga dell'amministratore non permetto

@@ -155,10 +155,10 @@ namespace TelerikWinFormGriglie {
 
         private void btnSalvaEsci_Click(object sender, EventArgs e) {
              Boolean bLoginCorretto = false;
-            bool bprimaVolta;
-            bool bModificaPassword;
-            int iTentativi;
-            if (ClsSecurity.ValidaLogin(ClsFramework.Login, this.txtPassword.Text, out bLoginCorretto, true, ClsStrutture.enumTipoProvenienzaLog.Framework, out bprimaVolta, out bModificaPassword, out iTentativi)) {
+            bool bprimaVolta = false;
+            bool bModificaPassword = false;
+            bool iTentativi = false;
+            if (ClsSecurity.ValidaLogin(ClsFramework.Login, this.txtPassword.Text, out bLoginCorretto, true, ClsStrutture.enumTipoProvenienzaLog.Framework, ref bprimaVolta, ref bModificaPassword, ref iTentativi)) {
 
                 if (this.BSTestaWF.Current != null) {
                     this.CodiceFlusso = ((clsWF_MTesta)BSTestaWF.Current).Codice;

@@ -1,10 +1,5 @@
 using System;
-using Vintasoft.Imaging.Scanning;
-using Vintasoft.Imaging.RescanRequestProcessing;
 using Vintasoft.Imaging;
-using QuickStart;
-using QuickStart.Utilities;
-using Vintasoft.Imaging.Twain;
 
 namespace TelerikWinFormGriglie
 {

@@ -205,7 +205,7 @@ namespace TelerikWinFormGriglie
             int? oldWf = fascicoloCorrente.idWorkFlow;
 			ReadFascicolo();
 			string errore = "";
-			if (this.fascicoloCorrente.ValidaDati(ref errore))
+			if (this.fascicoloCorrente.ValidaDati(out errore))
 			{
 				try
 				{
@@ -216,7 +216,7 @@ namespace TelerikWinFormGriglie
                         if (fascicoloCorrente.idWorkFlow != null && oldWf == null) 
                         {
                             //genera prima attività
-                            if (!ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita(fascicoloCorrente.idWorkFlow.Value, fascicoloCorrente.Codice.Value, ref errore)) 
+                            if (!ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita(fascicoloCorrente.idWorkFlow.Value, fascicoloCorrente.Codice.Value, out errore)) 
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, "", errore, ClsStrutture.enumTipoErrore.Bloccante);
                             }
@@ -363,7 +363,7 @@ namespace TelerikWinFormGriglie
 			this.fascicoloCorrente = new TestaFascicolo(this);
 			string sValore = string.Empty;
 			//applico le regole relative all'applicativo
-			ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DATA_APERTURA_FASCICOLO_INIZIALE_UGUALE_GIORNOLAVOROSUPC, ClsFramework.CodiceDitta, ClsFramework.Login, ref sValore);
+			ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DATA_APERTURA_FASCICOLO_INIZIALE_UGUALE_GIORNOLAVOROSUPC, ClsFramework.CodiceDitta, ClsFramework.Login, out sValore);
             this.fascicoloCorrente.DataApertura = Convert.ToDateTime("01/01/1900") ;
 			if (!string.IsNullOrEmpty(sValore) && sValore.ToString().ToUpper() == "S")
 				this.fascicoloCorrente.DataApertura = DateTime.Today;
@@ -638,7 +638,7 @@ namespace TelerikWinFormGriglie
                     string appPathZip = "";
                     string pathDocumentiZip = "";
                     string fileNameZip = "";
-                    if (ClsZip.ControlliPreliminariZip(fascicoloCorrente.Descrizione, ref directoryZip, ref path, ref fileNameZip, ref pathDocumentiZip, ref appPathZip, ref errore))
+                    if (ClsZip.ControlliPreliminariZip(fascicoloCorrente.Descrizione, out directoryZip, out path, out fileNameZip, out pathDocumentiZip, out appPathZip, out errore))
                     {
                         frm_ParametriZip frmZip = new frm_ParametriZip(directoryZip, path, fileNameZip, pathDocumentiZip, appPathZip, lstDocumenti);
                         frmZip.ShowDialog();

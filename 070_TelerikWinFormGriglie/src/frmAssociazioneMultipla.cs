@@ -955,7 +955,7 @@ namespace TelerikWinFormGriglie
 
                 if (item.Cancella)
                 {
-                    if (!item.Delete(ref err))
+                    if (!item.Delete(out err))
                     {
                         OK = false;
                         errori += "Disassociazione valore: '" + item.ValoreKeyTabBase + "' " + err + Environment.NewLine;
@@ -963,7 +963,7 @@ namespace TelerikWinFormGriglie
                 }
                 else if (item.IdAssociazione == -1)
                 {
-                    if (!item.Insert(ref err))
+                    if (!item.Insert(out err))
                     {
                         OK = false;
                         errori += "Associazione valore: '" + item.ValoreKeyTabBase + "' " + err + Environment.NewLine;
@@ -1077,5 +1077,9 @@ namespace TelerikWinFormGriglie
 
         #endregion
         
+        /// <summary>Agganciato dal designer: il valore della cella cambia nell'editor</summary>
+        private void grd_ValueChanged(object sender, EventArgs e)
+        {
+        }
     }
 }

@@ -6,8 +6,6 @@ using System.Windows.Forms;
 using System.Net.Mail;
 using GestoreMessaggi;
 using Utility;
-using Utility.workers;
-using NTSNameSpace;
 using UtilityInterfaccia;
 using GestoreFramework;
 using System.Net.Security;
@@ -20,7 +18,6 @@ using Microsoft.Office.Interop;
 
 using Microsoft.Win32;
 using System.Security.Cryptography;
-using GestoreBF;
 using GestoreFiles;
 
 
@@ -91,7 +88,7 @@ namespace TelerikWinFormGriglie
 
                 string Valore = "";
 
-                if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TIPO_PRESENTAZIONE_MULTIPLA, ClsFramework.CodiceDitta, ClsFramework.Login, ref Valore))
+                if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TIPO_PRESENTAZIONE_MULTIPLA, ClsFramework.CodiceDitta, ClsFramework.Login, out Valore))
                 {
                     if(Valore.ToUpper().Trim() == "S")
                     {
@@ -166,7 +163,7 @@ namespace TelerikWinFormGriglie
         {
             string Valore = "";
 
-            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.ESPANSO_AUTOMATICO, ClsFramework.CodiceDitta, ClsFramework.Login, ref Valore))
+            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.ESPANSO_AUTOMATICO, ClsFramework.CodiceDitta, ClsFramework.Login, out Valore))
             {
                 if (Valore.ToUpper().Trim() == "N")
                 {
@@ -323,7 +320,7 @@ namespace TelerikWinFormGriglie
                     if (docCorrente.IdDocumento != null && docCorrente.IdCategoria != null
                         && docCorrente.IdDocumento > 0 && docCorrente.IdCategoria > 0)
                     {
-                        docCorrente.BusSalvataggio.salva(docCorrente.IdDocumento.Value, docCorrente.IdCategoria.Value, ref Errore);
+                        docCorrente.BusSalvataggio.salva(docCorrente.IdDocumento.Value, docCorrente.IdCategoria.Value, out Errore);
                     }
                     #endregion
                 }
@@ -344,7 +341,7 @@ namespace TelerikWinFormGriglie
                 if (obj.Cancella)
                 {
                     // Cancello il record
-                    if (!obj.Delete(ref TmpError))
+                    if (!obj.Delete(out TmpError))
                     {
                         Ok = false;
                         Error += "Disassociazione valore: '" + obj.ValoreKeyTabBase + "' " + TmpError + Environment.NewLine;
@@ -353,7 +350,7 @@ namespace TelerikWinFormGriglie
                 else if (obj.IdAssociazione == -1)
                 {
                     // Inserisco il record
-                    if (!obj.Insert(ref TmpError))
+                    if (!obj.Insert(out TmpError))
                     {
                         Ok = false;
                         Error += "Associazione valore: '" + obj.ValoreKeyTabBase + "' " + TmpError + Environment.NewLine;

@@ -1,6 +1,5 @@
 using System;
 using Telerik.WinControls;
-using GestoreArchSost;
 using Telerik.WinControls.UI.Data;
 using Utility;
 using GestoreFramework;

@@ -673,7 +673,7 @@ namespace TelerikWinFormGriglie
                             {
                                 wfh.LoadFile(objDoc, true);
                                 ClsUtenti clsUtente = new ClsUtenti();
-                                if (clsUtente.GetUtente(ClsFramework.Login, ref clsUtente) &&
+                                if (clsUtente.GetUtente(ClsFramework.Login, out clsUtente) &&
                                 ClsParametri.getControlloCheckInOut()
                                 )
                                 {

@@ -7,11 +7,8 @@ using Telerik.WinControls.UI;
 using GestoreFramework;
 using Utility;
 using System.IO;
-using Utility.Generali;
 using UtilityInterfaccia;
 using GestoreMessaggi;
-using Utility.Applicazione;
-using Utility.IO.Quote;
 
 namespace TelerikWinFormGriglie
 {
@@ -906,7 +903,7 @@ namespace TelerikWinFormGriglie
                 }
 
                 string Errore = "";
-                if (BusConnessioni.TestIstanzaConnessione(ref Errore))
+                if (BusConnessioni.TestIstanzaConnessione(out Errore))
                 {
 
                     ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.Err_302, ClsStrutture.enumTipoErrore.RICHIESTA);
@@ -936,7 +933,7 @@ namespace TelerikWinFormGriglie
 
                 string tipoAutenticazione = cmbConnessioniTipoAutenticazione.SelectedValue != null ? cmbConnessioniTipoAutenticazione.SelectedValue.ToString() : "SQLSERVER";
 
-                if (ClsBackUpNavigazione.SettaConnessioneBackUp(txtConnessioniServer.Text, txtConnessioniDATABASE.Text, txtConnessioniUTENTE.Text, txtConnessioniPASSWORD.Text, tipoAutenticazione, txtBackUpCartellaIndicizzati.Text, ref errore))
+                if (ClsBackUpNavigazione.SettaConnessioneBackUp(txtConnessioniServer.Text, txtConnessioniDATABASE.Text, txtConnessioniUTENTE.Text, txtConnessioniPASSWORD.Text, tipoAutenticazione, txtBackUpCartellaIndicizzati.Text, out errore))
                 {
                     // controllo sia indicato anche il path dove sono contenuti
                     

@@ -577,7 +577,7 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
             int Top = 0;
             int.TryParse(txtTop.Text, out Top);
 
-            if (!ClsPacchettoDistribuzione.GetMetadatiFiltrati(TipologiaDocumento, lstFiltri, Top, out tabMetadatiIndici, out message))
+            if (!ClsPacchettoDistribuzione.GetMetadatiFiltrati(TipologiaDocumento, lstFiltri, Top, ref tabMetadatiIndici, ref message))
             {
                 ClsGestioneMessaggi.GeneraErrore(this, null, message);
                 return;
@@ -687,7 +687,7 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
                 }
             }
             if (!ClsPacchettoDistribuzione.CreaPacchettoDistribuzione(lstDocumentiSelezionati, objClsDigitalSign,
-                idCertificatoFirmaDigitalSign, frmDigitSign.bApplicaMarcheTemporali, PathFileZip, Motivazione, out message))
+                idCertificatoFirmaDigitalSign, frmDigitSign.bApplicaMarcheTemporali, PathFileZip, Motivazione, ref message))
             {
                 ClsGestioneMessaggi.GeneraErrore(this, "", message);
             }
@@ -856,7 +856,7 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
         {
             try
             {
-                Dictionary<int, List<int>> lst = ClsAS_IndiciPacchetti.GetAllDocByTipo(ClsAS_IndiciPacchetti.TipoDoc.PDD.ToString());
+                Dictionary<int, List<int>> lst = ClsAS_IndiciPacchetti.GetAllDocByTipo(ClsAS_IndiciPacchetti.TipoDoc.IPdD.ToString());
                 if (lst.Count > 0)
                 {
                     frm_Visualizzatore form = new frm_Visualizzatore(lst, true);

@@ -6,11 +6,9 @@ using System.Windows.Forms;
 using System.Data;
 using System.ComponentModel;
 using GestoreFramework;
-using Sistema;
 using GestoreMessaggi;
 using UtilityInterfaccia;
 using Utility;
-using ClsFattElPec;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using System.Drawing;
@@ -163,7 +161,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 string descrizioneErrore = "";
-                bool isUtenteAbilitato = ClsRicercaTestata.IsUtenteAbilitatoEditRicerche(ref descrizioneErrore);
+                bool isUtenteAbilitato = ClsRicercaTestata.IsUtenteAbilitatoEditRicerche(out descrizioneErrore);
                 btnSalvaRicerca.Enabled = isUtenteAbilitato;
                 btnEliminaRicerca.Enabled = isUtenteAbilitato;
                 ClsSecurity sec = new ClsSecurity(this);
@@ -1425,7 +1423,7 @@ namespace TelerikWinFormGriglie
                 string CodificaNascondiCopertina = "";
                 string CodificanominefilePdf = "";
                 string CodificaGrandezzaMassimaZip = "";
-                if (ClsZip.ControlliPreliminariZip("Export", ref tempdir, ref zipdir, ref Codificapercorso, ref CodificanominefilePdf, ref CodificaNascondiCopertina, ref CodificaGrandezzaMassimaZip) == false)
+                if (ClsZip.ControlliPreliminariZip("Export", out tempdir, out zipdir, out Codificapercorso, out CodificanominefilePdf, out CodificaNascondiCopertina, out CodificaGrandezzaMassimaZip) == false)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, "", Codificapercorso, ClsStrutture.enumTipoErrore.BLOCCANTE);
                     return;
@@ -1486,7 +1484,7 @@ namespace TelerikWinFormGriglie
                 string CodificaNascondiCopertina = "";
                 string CodificanominefilePdf = "";
                 string CodificaGrandezzaMassimaZip = "";
-                if (ClsZip.ControlliPreliminariZip("Export", ref tempdir, ref zipdir, ref Codificapercorso, ref CodificanominefilePdf, ref CodificaNascondiCopertina, ref CodificaGrandezzaMassimaZip) == false)
+                if (ClsZip.ControlliPreliminariZip("Export", out tempdir, out zipdir, out Codificapercorso, out CodificanominefilePdf, out CodificaNascondiCopertina, out CodificaGrandezzaMassimaZip) == false)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, "", Codificapercorso, ClsStrutture.enumTipoErrore.BLOCCANTE);
                     return;

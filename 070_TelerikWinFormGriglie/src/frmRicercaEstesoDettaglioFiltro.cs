@@ -63,7 +63,7 @@ namespace TelerikWinFormGriglie
                             _ctr.LoadFile(_documentoCorrente,true);
 
                             GestoreFramework.ClsUtenti _utenteOperatore = new ClsUtenti();
-                            if (_utenteOperatore.GetUtente(GestoreFramework.ClsFramework.Login, ref _utenteOperatore) && GestoreFramework.ClsParametri.getControlloCheckInOut())
+                            if (_utenteOperatore.GetUtente(GestoreFramework.ClsFramework.Login, out _utenteOperatore) && GestoreFramework.ClsParametri.getControlloCheckInOut())
                             {
                                 bool AbilitaAnteprima = true;
                                 try

@@ -6,7 +6,6 @@ using System.Linq;
 using System.Windows.Forms;
 using GestoreFramework;
 using GestoreMessaggi;
-using QuickStart;
 using Telerik.WinControls;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI;
@@ -1939,6 +1938,11 @@ namespace TelerikWinFormGriglie
             ((System.ComponentModel.ISupportInitialize)(this)).EndInit();
             this.ResumeLayout(false);
 
+        }
+
+        /// <summary>Agganciato dal designer: il valore della cella cambia nell'editor</summary>
+        private void grdRisultati_ValueChanged(object sender, EventArgs e)
+        {
         }
     }
 }

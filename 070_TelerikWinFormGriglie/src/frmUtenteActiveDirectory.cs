@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
             string sUtente = string.Empty;
             
             List<ClsUtenti> utentisistema = new List<ClsUtenti>();
-            if (new ClsUtenti().GetUtentiTranneCorrente(sUtente, ref utentisistema))
+            if (new ClsUtenti().GetUtentiTranneCorrente(sUtente, out utentisistema))
             {
                 cmb.Width = 200;
                 cmb.DisplayMember = "Login";
@@ -93,7 +93,7 @@ namespace TelerikWinFormGriglie
 
             ClsGruppi g = new ClsGruppi();
             List<ClsGruppi> listGruppi = new List<ClsGruppi>();
-            g.GetGruppi(ref listGruppi);
+            g.GetGruppi(out listGruppi);
             listGruppi.Add(new ClsGruppi());
             
             cmbGruppoBusinessFile.SelectedValue = "";
@@ -195,7 +195,7 @@ namespace TelerikWinFormGriglie
                     sGruppoDestinazione = cmbGruppoBusinessFile.SelectedValue.ToString();
                 }
 
-                if (ClsUtenti.ImportUtentiDaActiveDirectory(utenti,cmb.SelectedValue.ToString(),sGruppoDestinazione, ref sErr))
+                if (ClsUtenti.ImportUtentiDaActiveDirectory(utenti,cmb.SelectedValue.ToString(),sGruppoDestinazione, out sErr))
                 {
                     ClsGestioneMessaggi.GeneraErrore(
                         this, chiamante, Utility.clsErrori.enumTipoErrore.UTENTI_IMPORTATI, ClsStrutture.enumTipoErrore.CONFERMA);

@@ -4,17 +4,14 @@ using System.ComponentModel;
 using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
-using GestoreBF;
 using GestoreFramework;
 using GestoreMessaggi;
 using UtilityInterfaccia;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using Utility;
-using static Utility.ClsDocumentoStrutture;
 using Telerik.WinControls.UI.Data;
 using Telerik.WinControls.Localization;
-using QuickStart;
 using Telerik.WinControls.Primitives;
 
 namespace TelerikWinFormGriglie
@@ -192,7 +189,7 @@ namespace TelerikWinFormGriglie
                             clsDocumento.BusSalvataggio.CodiceOggetto = cmbOggetto.SelectedValue.ToString();
 
                             int IDIstanza = -1;
-                            var TipoOggetto = GestoreFramework.ClsTestaAssociazioneCategoriaGestionale.GetTipoOggettoBF(clsDocumento.BusSalvataggio.AziendaBus, clsDocumento.BusSalvataggio.CodiceOggetto,d.idCategoria,d.idDocumento,ref IDIstanza);
+                            var TipoOggetto = GestoreFramework.ClsTestaAssociazioneCategoriaGestionale.GetTipoOggettoBF(clsDocumento.BusSalvataggio.AziendaBus, clsDocumento.BusSalvataggio.CodiceOggetto,d.idCategoria,d.idDocumento,out IDIstanza);
                             if (TipoOggetto != null)
                             {
                                 clsDocumento.BusSalvataggio.TipoOggetto = TipoOggetto.TipologiaOggetto;
@@ -275,7 +272,7 @@ namespace TelerikWinFormGriglie
 
                                 if(Istanziata == true)
                                 {
-                                    bEsitoAB = clsDocumento.AggiornaAtributiDaMappatura(ref DescrizionePartecolare);
+                                    bEsitoAB = clsDocumento.AggiornaAtributiDaMappatura(out DescrizionePartecolare);
                                 }
                                 else
                                 {
@@ -292,7 +289,7 @@ namespace TelerikWinFormGriglie
                                 {
                                     NumElaborazioniConAnomALieAssociazione++;
                                     string Descrizione = "";
-                                    if (clsDocumento.AggiornaAtributiDaTabelleBase(ref Descrizione))
+                                    if (clsDocumento.AggiornaAtributiDaTabelleBase(out Descrizione))
                                     {
                                         DescrizionePartecolare += Environment.NewLine + "Aggiornate tabelle di base.";
                                     }
@@ -309,7 +306,7 @@ namespace TelerikWinFormGriglie
                         }
                         else 
                         {
-                            bEsitoAB = clsDocumento.AggiornaAtributiDaTabelleBase(ref DescrizionePartecolare);
+                            bEsitoAB = clsDocumento.AggiornaAtributiDaTabelleBase(out DescrizionePartecolare);
                             if (bEsitoAB)
                             {
                                 NumElaborazioniOkSoloATB++;

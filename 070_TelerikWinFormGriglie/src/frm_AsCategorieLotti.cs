@@ -5,7 +5,6 @@ using UtilityInterfaccia;
 using Utility;
 using GestoreMessaggi;
 using GestoreFramework;
-using GestoreArchSost;
 using Telerik.WinControls.UI;
 using Telerik.WinControls.UI.Data;
 using TelerikWinFormGriglie;

@@ -1,4 +1,4 @@
-using ClsGestioneMessaggi;
+using static GestoreMessaggi.ClsGestioneMessaggi;
 using GestoreFiles;
 using GestoreFramework;
 using GestoreMessaggi;
@@ -606,7 +606,7 @@ namespace TelerikWinFormGriglie
                         if (corrRec.ValidaDati())
                         {
                             int intProgressivo = -1;
-                            if (ClsTestaAssociazioneCategoriaGestionale.TrovaNextProgressivo(corrRec.AziendaBusiness, corrRec.CodOggetto, ref intProgressivo))
+                            if (ClsTestaAssociazioneCategoriaGestionale.TrovaNextProgressivo(corrRec.AziendaBusiness, corrRec.CodOggetto, out intProgressivo))
                             {
                                 corrRec.ProgressivoTipo = intProgressivo;
                             }

@@ -15,8 +15,8 @@ namespace TelerikWinFormGriglie
     using BUS_LinkTabBaseTabGestionale_Collection = GestoreFramework.ClsBUSLinkTabBaseTabGestionale.BUS_LinkTabBaseTabGestionale_Collection;
     using BUS_LinkCampiTabBaseCampiGestionale = GestoreFramework.ClsBUSLinkCampiTabBaseCampiGestionale;
     using BUS_LinkCampiTabBaseCampiGestionale_Collection = GestoreFramework.ClsBUSLinkCampiTabBaseCampiGestionale.BUS_LinkCampiTabBaseCampiGestionale_Collection;
-    using DialogResultBF = ClsGestioneMessaggi.DialogResultBF;
-    using MessageBoxButtonsBF = ClsGestioneMessaggi.MessageBoxButtonsBF;
+    using DialogResultBF = GestoreMessaggi.ClsGestioneMessaggi.DialogResultBF;
+    using MessageBoxButtonsBF = GestoreMessaggi.ClsGestioneMessaggi.MessageBoxButtonsBF;
 
     public partial class frm_AssociaTabelleBase : UtilityInterfaccia.TelerikBase
     {
@@ -123,23 +123,23 @@ namespace TelerikWinFormGriglie
                 //import combo Tabella Base
                 clsTabelle tabBase = new clsTabelle();
                 grdTabBaseTabGestionale.Columns.Add(
-                Utility.ClsUtilityGridView.GetComboBoxColumn("Tabella di base business File", "DescrTabBaseCmb", "Descrizione", tabBase.GetAllCollection(), "codice"));
+                UtilityInterfaccia.ClsUtilityGridView.GetComboBoxColumn("Tabella di base business File", "DescrTabBaseCmb", "Descrizione", tabBase.GetAllCollection(), "codice"));
                 grdTabBaseTabGestionale.Columns["DescrTabBaseCmb"].AutoEllipsis = true;
-                Utility.ClsUtilityGridView.CopiaColonnaValue(grdTabBaseTabGestionale, "CodTabBase", "DescrTabBaseCmb");
+                UtilityInterfaccia.ClsUtilityGridView.CopiaColonnaValue(grdTabBaseTabGestionale, "CodTabBase", "DescrTabBaseCmb");
                 grdTabBaseTabGestionale.Columns.Move(grdTabBaseTabGestionale.Columns["DescrTabBaseCmb"], grdTabBaseTabGestionale.Columns["DescrTabBase"], Telerik.WinControls.UI.InsertPosition.BeforeColumn);
 
                 //import combo Tabella Gestionale
                 ClsFiltro filtr = new ClsFiltro();
                 grdTabBaseTabGestionale.Columns.Add(
-                Utility.ClsUtilityGridView.GetComboBoxColumn("Tabella del gestionale", "TabellaGestionaleCmb", "Codice", filtr.GetAllTables(AziendaBusiness)));
-                Utility.ClsUtilityGridView.CopiaColonnaValue(grdTabBaseTabGestionale, "TabellaGestionale", "TabellaGestionaleCmb");
+                UtilityInterfaccia.ClsUtilityGridView.GetComboBoxColumn("Tabella del gestionale", "TabellaGestionaleCmb", "Codice", filtr.GetAllTables(AziendaBusiness)));
+                UtilityInterfaccia.ClsUtilityGridView.CopiaColonnaValue(grdTabBaseTabGestionale, "TabellaGestionale", "TabellaGestionaleCmb");
                 grdTabBaseTabGestionale.Columns.Move(grdTabBaseTabGestionale.Columns["TabellaGestionaleCmb"], grdTabBaseTabGestionale.Columns["TabellaGestionale"], Telerik.WinControls.UI.InsertPosition.BeforeColumn);
 
                 //import combo Campo Codice ditta
                 var collColonne = filtr.GetAllCololumns(AziendaBusiness,null);
                 grdTabBaseTabGestionale.Columns.Add(
-                Utility.ClsUtilityGridView.GetComboBoxColumn("Campo Codice ditta tabella", "CampoCodiceDittaGestionaleCmb", "Codice", collColonne));
-                Utility.ClsUtilityGridView.CopiaColonnaValue(grdTabBaseTabGestionale, "CampoCodiceDittaGestionale", "CampoCodiceDittaGestionaleCmb");
+                UtilityInterfaccia.ClsUtilityGridView.GetComboBoxColumn("Campo Codice ditta tabella", "CampoCodiceDittaGestionaleCmb", "Codice", collColonne));
+                UtilityInterfaccia.ClsUtilityGridView.CopiaColonnaValue(grdTabBaseTabGestionale, "CampoCodiceDittaGestionale", "CampoCodiceDittaGestionaleCmb");
                 grdTabBaseTabGestionale.Columns.Move(grdTabBaseTabGestionale.Columns["CampoCodiceDittaGestionaleCmb"], grdTabBaseTabGestionale.Columns["CampoCodiceDittaGestionale"], Telerik.WinControls.UI.InsertPosition.BeforeColumn);
                 UtilityInterfaccia.ClsUtilityTelerik.ImpostaLarghezza(grdTabBaseTabGestionale);
                 RefreshGrigliaCampi();
@@ -312,8 +312,8 @@ namespace TelerikWinFormGriglie
                     }
                     ClsFiltro filtr = new ClsFiltro();
                     grdCampi.Columns.Add(
-                    Utility.ClsUtilityGridView.GetComboBoxColumn("Campo tabella del gestionale", "CampoTabellaGestionaleCmb", "Codice", filtr.GetAllCololumns(AziendaBusiness, tabellaCampi)));
-                    Utility.ClsUtilityGridView.CopiaColonnaValue(grdCampi, "CampoTabellaGestionale", "CampoTabellaGestionaleCmb");
+                    UtilityInterfaccia.ClsUtilityGridView.GetComboBoxColumn("Campo tabella del gestionale", "CampoTabellaGestionaleCmb", "Codice", filtr.GetAllCololumns(AziendaBusiness, tabellaCampi)));
+                    UtilityInterfaccia.ClsUtilityGridView.CopiaColonnaValue(grdCampi, "CampoTabellaGestionale", "CampoTabellaGestionaleCmb");
                     grdCampi.Columns.Move(grdCampi.Columns["CampoTabellaGestionaleCmb"], grdCampi.Columns["CampoTabellaGestionale"], Telerik.WinControls.UI.InsertPosition.BeforeColumn);
 
 
@@ -322,8 +322,8 @@ namespace TelerikWinFormGriglie
                     ClsTabellaBase tabellaBase = new ClsTabellaBase((int)CodTabella);
                     coll = tabellaBase.GetListaCampiVisibiliTabellaByCodice((object)CodTabella);
                     grdCampi.Columns.Add(
-                    Utility.ClsUtilityGridView.GetComboBoxColumn("Campo tabella di base", "DescrCampoTabBaseCmb", "Nome", coll, "CodCampo"));
-                    Utility.ClsUtilityGridView.CopiaColonnaValue(grdCampi, "CodCampoTabBase", "DescrCampoTabBaseCmb");
+                    UtilityInterfaccia.ClsUtilityGridView.GetComboBoxColumn("Campo tabella di base", "DescrCampoTabBaseCmb", "Nome", coll, "CodCampo"));
+                    UtilityInterfaccia.ClsUtilityGridView.CopiaColonnaValue(grdCampi, "CodCampoTabBase", "DescrCampoTabBaseCmb");
                     grdCampi.Columns.Move(grdCampi.Columns["DescrCampoTabBaseCmb"], grdCampi.Columns["DescrCampoTabBase"], Telerik.WinControls.UI.InsertPosition.BeforeColumn);
 
                     UtilityInterfaccia.ClsUtilityTelerik.ImpostaLarghezza(grdCampi);

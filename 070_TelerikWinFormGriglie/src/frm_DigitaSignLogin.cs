@@ -337,7 +337,7 @@ namespace TelerikWinFormGriglie
                         {
                             // apri lotto
                             string ErrMess = "";
-                            if (!lotto.ApriLotto(ref ErrMess))
+                            if (!lotto.ApriLotto(out ErrMess))
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, "", "Non è stato possibile aprire il lotto. Err: " + ErrMess + Environment.NewLine, ClsStrutture.enumTipoErrore.Bloccante);
                                 PreparaFirmaOk = false;
@@ -355,7 +355,7 @@ namespace TelerikWinFormGriglie
                                     }
 
                                 if (lotto.Stato != "C")   // non chiuso
-                                    if (!lotto.ChiudiLotto(ref lDocsFirmare, ref numeroProtocollo, ref ErrMess))
+                                    if (!lotto.ChiudiLotto(out lDocsFirmare, ref numeroProtocollo, out ErrMess))
                                     {
                                         ClsGestioneMessaggi.GeneraErrore(this, "", "Non è stato possibile chiudere il lotto. Err:  " + ErrMess + Environment.NewLine, ClsStrutture.enumTipoErrore.Bloccante);
                                         PreparaFirmaOk = false;
@@ -366,7 +366,7 @@ namespace TelerikWinFormGriglie
                         if (PreparaFirmaOk)
                         {
                             // prepara lotto
-                            if (!lotto.PreparaFirmaLotto(ref pathCompletoLotto, ref nomeFile, ref sMsgErrore))
+                            if (!lotto.PreparaFirmaLotto(out pathCompletoLotto, out nomeFile, out sMsgErrore))
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, "", sMsgErrore, ClsStrutture.enumTipoErrore.Bloccante);
                             }
@@ -404,7 +404,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 int certificatecontext = 0;
-                if (!objDigitalSign.GetSmartCardCertificate(ref idCertificatoFirma, ref certificatecontext))
+                if (!objDigitalSign.GetSmartCardCertificate(out idCertificatoFirma, out certificatecontext))
                 {
                     return false;
                 }
@@ -417,7 +417,7 @@ namespace TelerikWinFormGriglie
                         return false;
 
                     string ret = "";
-                    if (!objDigitalSign.x509GetInfo(true, filehandle, ref ret))
+                    if (!objDigitalSign.x509GetInfo(true, filehandle, out ret))
                     {
                         return false;
                     }
@@ -429,7 +429,7 @@ namespace TelerikWinFormGriglie
                         return false;
                     }
 
-                    if (!objDigitalSign.x509GetInfo(false, filehandle, ref ret))
+                    if (!objDigitalSign.x509GetInfo(false, filehandle, out ret))
                     {
                         return false;
                     }
@@ -566,7 +566,7 @@ namespace TelerikWinFormGriglie
                     this.Close();
                 }
                 bool isError = false;
-                txtProprietario.Text = objDigitalSign.GetProprietario(ref isError);
+                txtProprietario.Text = objDigitalSign.GetProprietario(out isError);
                 if (isError)
                 {
                     bFirmaEffettuata = false;

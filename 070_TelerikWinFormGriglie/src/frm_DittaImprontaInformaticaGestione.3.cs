@@ -111,7 +111,7 @@ namespace TelerikWinFormGriglie
                         if (DittaFE.IsNew)
                             DittaFE.DittaImprontaInf = Ditta.Codice;
 
-                        if (!DittaFE.Valida(ref Errori, ref bCriticandoElettronica))
+                        if (!DittaFE.Valida(out Errori, out bCriticandoElettronica))
                         {
                             Errori = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ditta_controlli_FE_errori, Errori);
 
@@ -306,7 +306,7 @@ namespace TelerikWinFormGriglie
             }
         }
 
-        private static void ImposteEditFE(RadCheckBox ch)
+        private void ImposteEditFE(RadCheckBox ch)
         {
             try
             {

@@ -66,7 +66,7 @@ namespace TelerikWinFormGriglie
                 {
                     CodiceFinale = ((ClsASImprontaInfAnagrafiDitte)grd.Rows[i].DataBoundItem).Codice;
                     string MsgErr = "";
-                    if (ClsASImprontaInfAnagrafiDitte.DuplicaDatiPec(CodiceOrigine, CodiceFinale, ref MsgErr) == false)
+                    if (ClsASImprontaInfAnagrafiDitte.DuplicaDatiPec(CodiceOrigine, CodiceFinale, out MsgErr) == false)
                     {
                         Esito = " Duplicazione Origine: '" + CodiceOrigine + "' in Destinazione: '" + CodiceFinale + "' Err:" + MsgErr;
                         Errore = true;

@@ -71,7 +71,7 @@ namespace TelerikWinFormGriglie
                 Boolean PossoEliminare = true;
 
                 int IdLotto = 0;
-                if (Documento.IsInLotto(ref IdLotto))
+                if (Documento.IsInLotto(out IdLotto))
                 {
                     if (ClsArchiviazSostitutiva.GetStatoLotto(IdLotto) != ClsStrutture.enumStatoLotto.Aperto)
                     {
@@ -104,7 +104,7 @@ namespace TelerikWinFormGriglie
         {
             List<ClsImprontaInfDitteBFDitteImpronta> Lst = new List<ClsImprontaInfDitteBFDitteImpronta>();
             ClsImprontaInfDitteBFDitteImpronta C = new ClsImprontaInfDitteBFDitteImpronta();
-            C.GetAssociazione(ClsFramework.CodiceDitta, ref Lst);
+            C.GetAssociazione(ClsFramework.CodiceDitta, out Lst);
 
             ddlDitta.ValueMember = "CodiceAnagrafeDittaImprInf";
             ddlDitta.DisplayMember = "CodiceAnagrafeDittaImprInf";

@@ -952,7 +952,7 @@ namespace TelerikWinFormGriglie
 
                 string sAbilitaRipetitivitaFE = "";
                 if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.AbilitaRipetitivitaImportFattureFE,
-                    ClsFramework.CodiceDitta, ClsFramework.Login, ref sAbilitaRipetitivitaFE) && sAbilitaRipetitivitaFE.Trim().ToLower() == "S".ToLower())
+                    ClsFramework.CodiceDitta, ClsFramework.Login, out sAbilitaRipetitivitaFE) && sAbilitaRipetitivitaFE.Trim().ToLower() == "S".ToLower())
                 {
                     //allora posso abilitare la modifica della fatture esistente con l'import manuale
                     ClsFE_Consolle itemFENew=null;

@@ -7,17 +7,12 @@ using Telerik.WinControls;
 using Telerik.WinControls.Data;
 
 using GestoreFramework;
-using DataLayer;
 using Utility;
-using BNHHNTSP;
 
 
-using GestoreFile;
 using GestoreMessaggi;
 using System.Drawing.Imaging;
-using SelmeNix;
 using ZalvoLia;
-using BNHHNTSP.GestioneFattureElettroniche;
 using UtilityInterfaccia;
 
 namespace TelerikWinFormGriglie

@@ -307,7 +307,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        if (fe.Valida(TipoCorrente,false,ref strErrore))
+                        if (fe.Valida(TipoCorrente,false,out strErrore))
                         {
                             GestoreFramework.ClsFE_Entity feSearch = new ClsFE_Entity(this);
                             foreach (GridViewRowInfo r in grd.MasterView.Rows)

@@ -312,7 +312,7 @@ namespace TelerikWinFormGriglie
                 }
                 if (docs.Count > 0)
                 {
-                    if (clsMessaggioCustom.showOptionSiNo(clsErrori.enumTipoErrore.Message2, new string[] { docs.Count.ToString() }) != DialogResult.Yes)
+                    if (clsMessaggioCustom.showOptionSiNo(clsErrori.enumTipoErrore.Message2, new string[] { docs.Count.ToString() }) != ClsGestioneMessaggi.DialogResultBF.Yes)
                         return;
 
                     string msg = "";

@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (e.Row.Cells[0].Value != null)
                         {
-                            if (e.Row.Cells[0].Value.ToString() == GestoreFramework.TipoSoggettoEmittente.C.ToString() && e.Value != null && e.Value.ToString().Trim() != "")
+                            if (e.Row.Cells[0].Value.ToString() == GestoreFramework.TipoSoggettoEmittente.CP.ToString() && e.Value != null && e.Value.ToString().Trim() != "")
                             {
                                 strErrore = "La Partita iva non deve essere valorizzata per il soggetto cedente\\prestatore!";
                                 bCancel = true;
@@ -113,7 +113,7 @@ namespace TelerikWinFormGriglie
                         }
                         if (e.Row.Cells[0].Value != null)
                         {
-                            if (e.Row.Cells[0].Value.ToString() == GestoreFramework.TipoSoggettoEmittente.T.ToString() && (e.Value == null || e.Value.ToString().Trim() == ""))
+                            if (e.Row.Cells[0].Value.ToString() == GestoreFramework.TipoSoggettoEmittente.TS.ToString() && (e.Value == null || e.Value.ToString().Trim() == ""))
                             {
                                 strErrore = "La Partita iva è obbligatoria in caso di Terzo soggetto!";
                                 bCancel = true;
@@ -124,7 +124,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (e.Value != null)
                         {
-                            if (e.Value.ToString() == GestoreFramework.TipoSoggettoEmittente.C.ToString() && (e.Row.Cells[1].Value != null && e.Row.Cells[1].Value.ToString().Trim() != ""))
+                            if (e.Value.ToString() == GestoreFramework.TipoSoggettoEmittente.CP.ToString() && (e.Row.Cells[1].Value != null && e.Row.Cells[1].Value.ToString().Trim() != ""))
                             {
                                 e.Row.Cells[1].Value = "";
                             }
@@ -210,12 +210,12 @@ namespace TelerikWinFormGriglie
                     strErrore = "Il soggetto è obbligatorio!";
                     bCancel = true;
                 }
-                else if (SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.C.ToString() && !string.IsNullOrEmpty(PartitaIva))
+                else if (SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.CP.ToString() && !string.IsNullOrEmpty(PartitaIva))
                 {
                     strErrore = "La Partita iva non deve essere valorizzata per il soggetto cedente\\prestatore!";
                     bCancel = true;
                 }
-                else if (SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.T.ToString() && string.IsNullOrEmpty(PartitaIva))
+                else if (SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.TS.ToString() && string.IsNullOrEmpty(PartitaIva))
                 {
                     strErrore = "La Partita iva è obbligatoria in caso di Terzo soggetto!";
                     bCancel = true;
@@ -330,8 +330,8 @@ namespace TelerikWinFormGriglie
             DataTable dSoggettoEmittente = new DataTable();
             dSoggettoEmittente.Columns.Add("Descrizione", typeof(string));
             dSoggettoEmittente.Columns.Add("Codice", typeof(string));
-            dSoggettoEmittente.Rows.Add("Cedente/Prestatore", GestoreFramework.TipoSoggettoEmittente.C.ToString());
-            dSoggettoEmittente.Rows.Add("Terzo soggetto", GestoreFramework.TipoSoggettoEmittente.T.ToString());
+            dSoggettoEmittente.Rows.Add("Cedente/Prestatore", GestoreFramework.TipoSoggettoEmittente.CP.ToString());
+            dSoggettoEmittente.Rows.Add("Terzo soggetto", GestoreFramework.TipoSoggettoEmittente.TS.ToString());
 
             ((GridViewComboBoxColumn)grd.Columns["ddlSoggettoEmittente"]).DataSource = dSoggettoEmittente;
             GridViewComboBoxColumn gvColumn = (GridViewComboBoxColumn)grd.Columns["ddlCodiceCampo"];
@@ -400,7 +400,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        if (ogg.Valida(false, ref strErrore))
+                        if (ogg.Valida(false, out strErrore))
                         {
                             GestoreFramework.Cls_FE_SoggettiEmittenti ctrl = new GestoreFramework.Cls_FE_SoggettiEmittenti();
                             foreach (GridViewRowInfo rig in grd.MasterView.Rows)
@@ -413,9 +413,9 @@ namespace TelerikWinFormGriglie
                                         strErrore = Utility.clsErrori.GetErrorDescription(Utility.clsErrori.enumTipoErrore.ERRFESOGGEMIRIP);
                                         return false;
                                     }
-                                    if (ogg.SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.C.ToString())
+                                    if (ogg.SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.CP.ToString())
                                     {
-                                        if (ctrl.SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.C.ToString())
+                                        if (ctrl.SoggettoEmittente == GestoreFramework.TipoSoggettoEmittente.CP.ToString())
                                         {
                                             strErrore = Utility.clsErrori.GetErrorDescription(Utility.clsErrori.enumTipoErrore.ERRFESOGGEMIRIP2);
                                             return false;

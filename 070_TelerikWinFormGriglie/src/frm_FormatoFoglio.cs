@@ -8,12 +8,9 @@ using Telerik.WinControls.UI;
 using System.ComponentModel.Design;
 using Utility;
 using GestoreMessaggi;
-using GestoreFunzioni;
-using QuickStart;
 using UtilityInterfaccia;
 using static Utility.clsErrori;
 using GestoreFramework;
-using static GestoreFramework.ClsParametriCalcoloCommissioni;
 
 #endregion
 

@@ -195,7 +195,7 @@ namespace TelerikWinFormGriglie
 					string errori = "";
 					foreach (ClsMail_Parametri testata in mitttentiColl)
 					{
-						testata.Delete(ref errori);
+						testata.Delete(out errori);
 					}
 				}
 				else

@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
         {
             ClsGruppi gruppo = new ClsGruppi();
             List<ClsGruppi> lstGruppo = new List<ClsGruppi>();
-            gruppo.GetGruppi(ref lstGruppo);
+            gruppo.GetGruppi(out lstGruppo);
             lstGruppo.Add(new ClsGruppi());
 
             cmbGruppi.SelectedValue = "";

@@ -5,7 +5,6 @@ using System.Windows.Forms;
 using GestoreMessaggi;
 using UtilityInterfaccia;
 using Telerik.WinControls;
-using GestoreBF;
 using Telerik.WinControls.UI;
 using System.Resources;
 using System.Drawing.Imaging;
@@ -285,7 +284,7 @@ namespace TelerikWinFormGriglie
         private void frm_ParametriArchiiviazioneSostitutiva_Load(object sender, EventArgs e)
         {
             List<ClsGruppi> oListGruppi = new List<ClsGruppi>();
-            new ClsGruppi().GetGruppi(ref oListGruppi);
+            new ClsGruppi().GetGruppi(out oListGruppi);
 
             cmbGruppo.ValueMember = "CodGruppo";
             cmbGruppo.DisplayMember = "DescrizioneEstesa";
@@ -293,7 +292,7 @@ namespace TelerikWinFormGriglie
             cmbGruppo.Items.Add(new Telerik.WinControls.UI.RadListDataItem("", ""));
 
             List<ClsGruppi> oListGruppiNonAmministratori = new List<ClsGruppi>();
-            new ClsGruppi().GetGruppiNonAmministratori(ref oListGruppiNonAmministratori);
+            new ClsGruppi().GetGruppiNonAmministratori(out oListGruppiNonAmministratori);
 
             cmbVerificatore.ValueMember = "CodGruppo";
             cmbVerificatore.DisplayMember = "DescrizioneEstesa";

@@ -301,7 +301,7 @@ namespace TelerikWinFormGriglie
                     DocSelezioniti.Add(doc);
 
 
-            if (ClsZip.ComprimiCartella(DocSelezioniti, path, chkConservaSeparazioneCategorie.Checked, chkPassword.Checked, this.txtPassword.Text, chkCommento.Checked, this.txtCommento.Text, Firmato, ref PathOutputZip, ref msgOutPut))
+            if (ClsZip.ComprimiCartella(DocSelezioniti, path, chkConservaSeparazioneCategorie.Checked, chkPassword.Checked, this.txtPassword.Text, chkCommento.Checked, this.txtCommento.Text, Firmato, out PathOutputZip, out msgOutPut))
             {
                 if (!string.IsNullOrEmpty(msgOutPut))
                 {

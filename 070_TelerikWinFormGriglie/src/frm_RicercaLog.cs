@@ -83,7 +83,7 @@ namespace TelerikWinFormGriglie
             cmbCategorie.DataSource = testeCategorie;
 
             listaUtenti = new List<ClsUtenti>();
-            ClsUtenti.GetUtenti(ref listaUtenti);
+            ClsUtenti.GetUtenti(out listaUtenti);
             ClsUtenti user = new ClsUtenti();
             user.Login = "*";
             listaUtenti.Add(user);
@@ -94,7 +94,7 @@ namespace TelerikWinFormGriglie
 
             Ditte = new List<ClsDitte>();
             ClsDitte d = new ClsDitte();
-            d.GetDitte(ref Ditte);
+            d.GetDitte(out Ditte);
             ClsDitte elemento = new ClsDitte();
             elemento.Codice = "*";
             elemento.Descrizione = "*";

@@ -423,7 +423,7 @@ namespace TelerikWinFormGriglie
                         {
                             corpoAppValidazione.senderPerGestore = this;
 
-                            if (!corpoAppValidazione.ValidaRigaCorpoTabellaBase(ref sMsgErroreValidazione))
+                            if (!corpoAppValidazione.ValidaRigaCorpoTabellaBase(out sMsgErroreValidazione))
                             {
                                 eventArgs.Cancel = true;
                                 bAnnullaModifiche = true;
@@ -1664,7 +1664,7 @@ namespace TelerikWinFormGriglie
                                     string nomeCampo = "";
                                     if (this.grdTabellaBase.Rows[valori[ciclo]].Cells["Nome"].Value != null)
                                     {
-                                        if (clsTabBase.IsCampoCancellabile(this.grdTabellaBase.Rows[valori[ciclo]].Cells["CodCampo"].Value.ToString(), ref nomeCampo))
+                                        if (clsTabBase.IsCampoCancellabile(this.grdTabellaBase.Rows[valori[ciclo]].Cells["CodCampo"].Value.ToString(), out nomeCampo))
                                         {
                                             this.grdTabellaBase.Rows[valori[ciclo]].Delete();
                                         }
@@ -1750,7 +1750,7 @@ namespace TelerikWinFormGriglie
 
                             int codice = 0;
 
-                            if (clsTabBase.ValidaEliminazione(ref codice))
+                            if (clsTabBase.ValidaEliminazione(out codice))
                             {
                                 if (codice > 1)
                                 {

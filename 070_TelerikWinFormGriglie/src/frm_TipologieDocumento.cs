@@ -724,7 +724,7 @@ namespace TelerikWinFormGriglie
                     corpoTipoDocumento.senderPerGestore = this;
 
                     string err2 = string.Empty;
-                    if (!corpoTipoDocumento.ValidaRigaCorpoTipoDocumento(ref err2))
+                    if (!corpoTipoDocumento.ValidaRigaCorpoTipoDocumento(out err2))
                     {
                         return false;
                     }

@@ -233,7 +233,7 @@ namespace TelerikWinFormGriglie
                     if (!clsSec.IsComputerAbilitatoModuloB(Utility.ClsStrutture.enumModuli.B_SOSP))
                     {
                         //fattura elettronica passiva ammessa
-                        GestoreFramework.ClsFE_Entity_Collection coll = GestoreFramework.ClsFE_Entity.GetAllCollection(GestoreFramework.FE_TabellaDecodifica.Documento_PA);
+                        GestoreFramework.ClsFE_Entity_Collection coll = GestoreFramework.ClsFE_Entity.GetAllCollection(GestoreFramework.FE_TabellaDecodifica.FE_TipoDocumento);
                         List<int> codCatFe = new List<int>();
                         if (coll != null)
                         {
@@ -562,7 +562,7 @@ namespace TelerikWinFormGriglie
 
             String chkMantieniFile = String.Empty;
 
-            GestoreFramework.ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.MantieniFile, GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, ref chkMantieniFile);
+            GestoreFramework.ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.MantieniFile, GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out chkMantieniFile);
 
             if (!String.IsNullOrEmpty(chkMantieniFile) && chkMantieniFile.ToString().ToUpper() == "S")
             {
@@ -812,7 +812,7 @@ namespace TelerikWinFormGriglie
             {
                 if (!docSDK.BusSalvataggio.FromXml)
                 {
-                    listaCategorieBoolean = docSDK.BusSalvataggio.GetCategorieArchiviazione(ref categorieStringaInsert, ref categorieStringaView, false, false, false);
+                    listaCategorieBoolean = docSDK.BusSalvataggio.GetCategorieArchiviazione(out categorieStringaInsert, out categorieStringaView, false, false, false);
 
                     if (CategoriaOutlook > 0)
                     {

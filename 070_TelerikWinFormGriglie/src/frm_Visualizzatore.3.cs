@@ -11,8 +11,6 @@ using Telerik.WinControls;
 using Vintasoft.Imaging;
 using Telerik.WinControls.UI.Data;
 using Vintasoft.Imaging.UI;
-using GestoreArchSost;
-using QuickStart;
 using Telerik.WinControls.Data;
 using Telerik.WinControls.UI.Docking;
 using Telerik.WinControls.Styles;
@@ -172,7 +170,7 @@ namespace TelerikWinFormGriglie
                         {
                             string CaricaUltimoDocParam = "";
                             if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CARICAPRIMODOCUMENTO,
-                                ClsFramework.CodiceDitta, ClsFramework.Login, ref CaricaUltimoDocParam))
+                                ClsFramework.CodiceDitta, ClsFramework.Login, out CaricaUltimoDocParam))
                             {
                                 if (CaricaUltimoDocParam.Trim().ToUpper() == "S")
                                 {
@@ -181,7 +179,7 @@ namespace TelerikWinFormGriglie
                             }
                             CaricaUltimoDocParam = "";
                             if (!bRicercaMultipla && ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FILTRACATEGORIAAPRIMAVOLTA,
-                                ClsFramework.CodiceDitta, ClsFramework.Login, ref CaricaUltimoDocParam))
+                                ClsFramework.CodiceDitta, ClsFramework.Login, out CaricaUltimoDocParam))
                             {
                                 if (CaricaUltimoDocParam.Trim().ToUpper() == "S")
                                 {
@@ -410,7 +408,7 @@ namespace TelerikWinFormGriglie
                 ucAttributiDocumento.VisualizzaDati(docCorrente.ValoriCorpo, bInModifica, docCorrente.IdCategoria.Value, flgConsentiCambioPratocollo);
 
                 ClsUtenti clsUtenti = new ClsUtenti();
-                if (clsUtenti.GetUtente(ClsFramework.Login, ref clsUtenti))
+                if (clsUtenti.GetUtente(ClsFramework.Login, out clsUtenti))
                 {
                     txtRicerca.Text = clsUtenti.CartellaSorgente;
                 }
@@ -567,7 +565,7 @@ namespace TelerikWinFormGriglie
                         bool fSalvaSchedaLavorazione = true;
                         string FlgSalvaSchedaLavorazione = "";
                         //Personalizzazione per nascondere il salvataggio della scheda di lavorazione
-                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CONSERVASCHEDALAVORAZIONEINDUPLICA, ClsFramework.CodiceDitta, ClsFramework.Login, ref FlgSalvaSchedaLavorazione))
+                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CONSERVASCHEDALAVORAZIONEINDUPLICA, ClsFramework.CodiceDitta, ClsFramework.Login, out FlgSalvaSchedaLavorazione))
                         {
                             if (FlgSalvaSchedaLavorazione.Trim().ToLower() == "S".ToLower())
                             {

@@ -193,7 +193,7 @@ namespace TelerikWinFormGriglie
             string chiamante = GetChiamante(NomeClasse, NomeMetodo);
             if (docCorrente != null)
             {
-                if (docCorrente.PermessoDoc != enumPermessi.Completo)
+                if (docCorrente.PermessoDoc != ClsStrutture.enumPermessi.Completo)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.ErroreEliminazioneIlPermessoCheNonTiConsenteQuestaOperazioneVienegeneratodabkonstaffaruluoliutenteoda,
                         ClsStrutture.enumTipoErrore.Warning);
@@ -213,7 +213,7 @@ namespace TelerikWinFormGriglie
                     string esitoControlli = "";
                     bool chiediStampaDichiarazioneDistruzioneDocumentiSeSostitutivi = false;
 
-                    bool controlliSuccedutti = this.docCorrente.ControlliNonBloccantiCancellazione(ref esitoControlli, ref chiediStampaDichiarazioneDistruzioneDocumentiSeSostitutivi);
+                    bool controlliSuccedutti = this.docCorrente.ControlliNonBloccantiCancellazione(out esitoControlli, out chiediStampaDichiarazioneDistruzioneDocumentiSeSostitutivi);
                     if (!controlliSuccedutti)
                     {
                         // caso in cui ci sono errori sui controlli
@@ -508,10 +508,10 @@ namespace TelerikWinFormGriglie
                     && docCorrente.IdDocumento>0)
                 {
                     string estensioneOriginalFile = "";
-                    ClsGestoreFiles.TrovaEstensione(docCorrente.PathCompletoFile, ref estensioneOriginalFile, false);
+                    ClsGestoreFiles.TrovaEstensione(docCorrente.PathCompletoFile, out estensioneOriginalFile, false);
                     string estensioneNewFile = "";
 
-                    ClsGestoreFiles.TrovaEstensione(nomeFileATemp, ref estensioneNewFile, false);
+                    ClsGestoreFiles.TrovaEstensione(nomeFileATemp, out estensioneNewFile, false);
 
                     if (!string.IsNullOrEmpty(estensioneOriginalFile)
                         && !string.IsNullOrEmpty(estensioneNewFile)
@@ -524,7 +524,7 @@ namespace TelerikWinFormGriglie
 
                 List<ClsTipiFileGestiti> ltFileGestiti = null;
 
-                ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(ref ltFileGestiti);
+                ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(out ltFileGestiti);
 
                 string estensioneTemp = Path.GetExtension(nomeFileATemp);
 
@@ -676,7 +676,7 @@ namespace TelerikWinFormGriglie
 
             List<ClsTipiFileGestiti> ltFileGestiti = null;
 
-            ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(ref ltFileGestiti);
+            ClsTipiFileGestiti.GetTipiFileByUtenteCorrente(out ltFileGestiti);
 
             if (ElencoFilesCartellaTemp == null) //solo la prima volta
                 ElencoFilesCartellaTemp = ClsGestoreFiles.GetFilesFromPath(path);

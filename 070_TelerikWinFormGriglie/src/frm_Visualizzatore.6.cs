@@ -53,7 +53,7 @@ namespace TelerikWinFormGriglie
                     }
 
                     int idLotto = 0;
-                    if (docCorrente.IsInLotto(ref idLotto))
+                    if (docCorrente.IsInLotto(out idLotto))
                     {
                         string descLotto = idLotto.ToString();
                         btnInLotto.Visible = true;
@@ -249,7 +249,7 @@ namespace TelerikWinFormGriglie
                 string chiave = ClsFramework.Login.ToString();
                 ClsUtenti Utente = new ClsUtenti();
 
-                if (Utente.GetUtente(chiave, ref Utente))
+                if (Utente.GetUtente(chiave, out Utente))
                 {
                     if (SelectedFolder == "" || SelectedFolder == null)
                     {
@@ -428,11 +428,11 @@ namespace TelerikWinFormGriglie
                         docCorrente.BusSalvataggio.Registro = OGGETTO_BUSINESS_PROVENIENZA_REGISTRO;
                         docCorrente.BusSalvataggio.DittaBUS = OGGETTO_BUSINESS_PROVENIENZA_BUS_DITTA;
                         docCorrente.BusSalvataggio.UtenteBUS = OGGETTO_BUSINESS_PROVENIENZA_BUS_UTENTE;
-                        docCorrente.AggiornaAtributiDaMappatura(ref err);
+                        docCorrente.AggiornaAtributiDaMappatura(out err);
                     }
                     else
                     {
-                        docCorrente.AggiornaAtributiDaMappatura(ref err);
+                        docCorrente.AggiornaAtributiDaMappatura(out err);
                     }
 
                 
@@ -451,7 +451,7 @@ namespace TelerikWinFormGriglie
                 if (ElencoValoriCampiOutlook != null && ElencoValoriCampiOutlook.Count > 0)
                 {
                     string msgErrOut = "";
-                    docCorrente.AggironaAttributiFissi(ElencoValoriCampiOutlook, ref msgErrOut);
+                    docCorrente.AggironaAttributiFissi(ElencoValoriCampiOutlook, out msgErrOut);
                 }
 
 
@@ -498,7 +498,7 @@ namespace TelerikWinFormGriglie
 
           
             string path = string.Empty;
-            if (Utente.GetUtente(chiave, ref Utente))
+            if (Utente.GetUtente(chiave, out Utente))
             {
                 path = Utente.CartellaSorgente;
             }
@@ -762,7 +762,7 @@ namespace TelerikWinFormGriglie
                         msg += Environment.NewLine;
                        msg+= "Documento -  id:" + doc.IdDocumento + Environment.NewLine;
 
-                        if (!doc.InsertIntoLotto(ref err))
+                        if (!doc.InsertIntoLotto(out err))
                         {
                             msg += err + Environment.NewLine;
                         }
@@ -808,7 +808,7 @@ namespace TelerikWinFormGriglie
 		            return;
                 }
 
-                if (!docCorrente.DeleteFromLotto(ref err))
+                if (!docCorrente.DeleteFromLotto(out err))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, nomeMetodoChiamato,err, ClsStrutture.enumTipoErrore.ERRORE);
 		            return;
@@ -846,7 +846,7 @@ namespace TelerikWinFormGriglie
                 }
 
 
-                if (!docCorrente.InsertIntoLotto(ref err))
+                if (!docCorrente.InsertIntoLotto(out err))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, nomeMetodoChiamato, err, ClsStrutture.enumTipoErrore.ERRORE);
 		            return;

@@ -14,11 +14,9 @@ using System.Security.Cryptography;
 using System.Xml.Serialization;
 using System.Drawing.Drawing2D;
 using UtilityInterfaccia;
-using ClsFirma = Utility.ClsFirma;
 using Telerik.WinControls.Layouts;
 using System.Data.SqlClient;
 using Utility;
-using ClsStruttureCondivise = Utility.ClsStruttureCondivise;
 using GestoreFramework;
 using ClsElencoParametriValori = GestoreFramework.ClsElencoParametriValori;
 using GestoreFiles;
@@ -402,7 +400,7 @@ namespace TelerikWinFormGriglie
             this.ucVisualizzatore.PathCartellaLocaleUtente = pathCartellaLocaleUtente;
             //carico abilitazione check in/ckeck out da parametri
             GestoreFramework.ClsUtenti utente = new GestoreFramework.ClsUtenti();
-            if (utente.GetUtente(GestoreFramework.ClsFramework.Login, ref utente))
+            if (utente.GetUtente(GestoreFramework.ClsFramework.Login, out utente))
             {
                 if (GestoreFramework.ClsParametri.getControlloCheckInOut())
                 {
@@ -446,10 +444,10 @@ namespace TelerikWinFormGriglie
                     string valore = string.Empty;
 
                     //Verifica parametro x apertura documento in modifica dopo avere genereato l'estatto
-                    ClsElencoParametriValori.GetValore((int)Utility.ClsParametriPersonalizzazioni.Paramtri.VisualizzaDocModificaDopoEstratto,
+                    ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.VisualizzaDocModificaDopoEstratto,
                                 GestoreFramework.ClsFramework.CodiceDitta,
                                 GestoreFramework.ClsFramework.Login,
-                                ref valore);
+                                out valore);
 
 
                     if (!string.IsNullOrEmpty(valore) && valore.ToString().ToUpper() == "N")
@@ -510,10 +508,10 @@ namespace TelerikWinFormGriglie
         {
             string valore = string.Empty;
             //verifica se è abilitata la possibilità di salvare intera cartella
-            ClsElencoParametriValori.GetValore((int)Utility.ClsParametriPersonalizzazioni.Paramtri.SalvaInteraCartellaAbilitata,
+            ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.SalvaInteraCartellaAbilitata,
                                 GestoreFramework.ClsFramework.CodiceDitta,
                                 GestoreFramework.ClsFramework.Login,
-                                ref valore);
+                                out valore);
             chkSalvaCartellaIntera.Visible = false;
             if (!string.IsNullOrEmpty(valore) && valore.ToString().ToUpper() == "S" && chkMantieniFile.Visible)
             {
@@ -545,10 +543,10 @@ namespace TelerikWinFormGriglie
                         else
                         {
                             string valore = "";
-                            GestoreFramework.ClsElencoParametriValori.GetValore((int)Utility.ClsParametriPersonalizzazioni.Paramtri.AssegnaNumeroProtocolloIn_Inserimento,
+                            GestoreFramework.ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.AssegnaNumeroProtocolloIn_Inserimento,
                                             GestoreFramework.ClsFramework.CodiceDitta,
                                             GestoreFramework.ClsFramework.Login,
-                                            ref valore);
+                                            out valore);
                             if (valore == "S")
                             {
                                 if (docCorrente.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("Numero Protocollo")).Valore.Trim() == "0")

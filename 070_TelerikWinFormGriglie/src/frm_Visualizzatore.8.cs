@@ -362,7 +362,7 @@ namespace TelerikWinFormGriglie
                 //cerco di ricavare le informazioni sulla busta. Se riesco, allora estraggo il file originario dalla busta
                 //Nel caso in cui non riesca a ricavarne le informazioni, tratto il file come un file senza busta
                 if (ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(fileXmlImportSerializzabile,
-                    ref fileXmlImportSerializzabile, estensione, true, false))
+                    out fileXmlImportSerializzabile, estensione, true, false))
                 {
                     if (string.IsNullOrEmpty(fileXmlImportSerializzabile))
                     {
@@ -411,7 +411,7 @@ namespace TelerikWinFormGriglie
                 }
                 ClsVersione.VersioneFatturaElettronica versione = new ClsVersione.VersioneFatturaElettronica();
 
-                if (!ClsVersione.GetVersioneXmlFatturaElettr(fileXmlImportSerializzabile, ref versione))
+                if (!ClsVersione.GetVersioneXmlFatturaElettr(fileXmlImportSerializzabile, out versione))
                 {
                     ClsGestioneMessaggi.GeneraErrore(
                         this, null, clsErrori.enumTipoErrore.VERSIONE_FATTURAELETTRONICA_NON_DEFINITA,

@@ -8,8 +8,6 @@ using Telerik.WinControls;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie.ArchiviazioneSostitutiva;
 
-using TipiTabelle = Utility.ClsStrutture.TipiTabelle;
-using TelerikWinFormGriglie.Documenti.Visualizzatore;
 using GestoreMessaggi;
 using GestoreFramework;
 
@@ -441,7 +439,7 @@ namespace TelerikWinFormGriglie
                 string monitorPath = "", fileName = "";
                 string serie = "", annoRegistro = "", registro = "";
                 string strErrore = "";
-                if (!ClsZip.ControlliPreliminariZip("exportFile", ref monitorPath, ref fileName, ref serie, ref annoRegistro, ref registro, ref strErrore))
+                if (!ClsZip.ControlliPreliminariZip("exportFile", out monitorPath, out fileName, out serie, out annoRegistro, out registro, out strErrore))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, "", strErrore, ClsStrutture.enumTipoErrore.WARNING);
                     return;

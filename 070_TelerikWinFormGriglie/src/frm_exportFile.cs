@@ -14,12 +14,10 @@ using Vintasoft.Imaging.Codecs.Encoders;
 using Vintasoft.Imaging.ImageProcessing;
 using Vintasoft.Imaging.Utils;
 using Vintasoft.Imaging.Metadata;
-using UtilityWF;
 using GestoreMessaggi;
 using GestoreFramework;
 using Utility;
 
-using DataBaseManager;
 using UtilityInterfaccia;
 using GestoreFiles;
 
@@ -333,10 +331,10 @@ namespace TelerikWinFormGriglie
             #region .: AZIONE SALVA SU DISCO :.
 
             string estensione2 = "";
-            ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(PathSalvataggio), ref estensione2, false);
+            ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(PathSalvataggio), out estensione2, false);
             if (string.IsNullOrEmpty(estensione2))
             {   // metto l'estensione del file correntemente edito
-                ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(this.docCorrente.PathCompletoFile), ref estensione2, false);
+                ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(this.docCorrente.PathCompletoFile), out estensione2, false);
                 PathSalvataggio += estensione2;
             }
             docCorrente.LoadStreamFromfile(docCorrente.PathCompletoFile, true);
@@ -355,7 +353,7 @@ namespace TelerikWinFormGriglie
             if ((docCorrente.IsFirmato) && (this.chkFirmato.Visible) && (this.chkFirmato.Checked))
             {
                 PercorsoFileSource = System.IO.Path.Combine(System.IO.Path.Combine(ClsFramework.PathApplicazione, "App"), this.txtNomeAllegato.Text);
-                ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(this.docCorrente.PathCompletoFileFirmato), ref estensione2, false);
+                ClsGestoreFiles.TrovaEstensione(ClsGestoreFiles.GetNomeFilesFromPath(this.docCorrente.PathCompletoFileFirmato), out estensione2, false);
                 PercorsoFileSource += estensione2;
                 if (!ClsGestoreFiles.CopiaFileDeleteDest(docCorrente.PathCompletoFileFirmato, PercorsoFileSource, TipoImpersonator.SimpleUser))
                 {

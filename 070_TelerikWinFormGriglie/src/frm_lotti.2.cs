@@ -75,7 +75,7 @@ namespace TelerikWinFormGriglie
                 //
                 if (lotto.Stato == "C")
                 {
-                    if (lotto.PDA_Stato == Enum.GetName(typeof(GestoreFramework.StatoPacchettoVersato), Convert.ToInt32(GestoreFramework.StatoPacchettoVersato.VersamentoInCorso)))
+                    if (lotto.PDA_Stato == Enum.GetName(typeof(GestoreFramework.StatoPacchettoVersato), Convert.ToInt32(GestoreFramework.StatoPacchettoVersato.PacchettoInlavorazione)))
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.MessaggioErroreLottoBloccato, ClsStrutture.enumTipoErrore.MessaggioInfo, lotto.CodDescrittivo);
                         return;
@@ -90,7 +90,7 @@ namespace TelerikWinFormGriglie
                 List<Documento> lstDocumenti = new List<Documento>();
                 lotto.ElaborazioneLotto += new EventHandler(objUtility_ElaborazioneStato);
                 prBarElaborazione.Visible = true;
-                if (!lotto.ChiudiLotto(ref lstDocumenti, ref logFile, ref errore))
+                if (!lotto.ChiudiLotto(out lstDocumenti, ref logFile, out errore))
                 {
                     ClsSecurity objSecurity = new ClsSecurity(this);
                     if (lstDocumenti.Count > 0 && objSecurity.IsComputerAbilitatoModulo(ClsStrutture.enumModuli.Firmatario))
@@ -99,7 +99,7 @@ namespace TelerikWinFormGriglie
                         {
                             frm_DigitaSignLogin frm = new frm_DigitaSignLogin(lstDocumenti, false);
                             frm.ShowDialog();
-                            if (lotto.ChiudiLotto(ref lstDocumenti, ref logFile, ref errore))
+                            if (lotto.ChiudiLotto(out lstDocumenti, ref logFile, out errore))
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, chiamante, clsErrori.enumTipoErrore.MessaggioInfoSalvataggio, ClsStrutture.enumTipoErrore.MessaggioInfo);
                                 FiltroCodLotti = null;
@@ -307,7 +307,7 @@ namespace TelerikWinFormGriglie
                 //
                 if (lotto.Stato == "C")
                 {
-                    if (lotto.PDA_Stato == Enum.GetName(typeof(GestoreFramework.StatoPacchettoVersato), Convert.ToInt32(GestoreFramework.StatoPacchettoVersato.VersamentoInCorso)))
+                    if (lotto.PDA_Stato == Enum.GetName(typeof(GestoreFramework.StatoPacchettoVersato), Convert.ToInt32(GestoreFramework.StatoPacchettoVersato.PacchettoInlavorazione)))
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.MessaggioErroreLottoBloccato, ClsStrutture.enumTipoErrore.MessaggioInfo, lotto.CodDescrittivo);
                         return;
@@ -351,7 +351,7 @@ namespace TelerikWinFormGriglie
                     }
                 }
 
-                if (!lotto.ApriLotto(ref errore))
+                if (!lotto.ApriLotto(out errore))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, chiamante, errore, ClsStrutture.enumTipoErrore.MessaggioErrore);
                     return;
@@ -568,7 +568,7 @@ namespace TelerikWinFormGriglie
                 //
                 if (lotto.Stato == "C")
                 {
-                    if (lotto.PDA_Stato == Enum.GetName(typeof(GestoreFramework.StatoPacchettoVersato), Convert.ToInt32(GestoreFramework.StatoPacchettoVersato.VersamentoInCorso)))
+                    if (lotto.PDA_Stato == Enum.GetName(typeof(GestoreFramework.StatoPacchettoVersato), Convert.ToInt32(GestoreFramework.StatoPacchettoVersato.PacchettoInlavorazione)))
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.MessaggioErroreLottoBloccato, default(ClsStrutture.enumTipoErrore), lotto.CodDescrittivo);
                         return;

@@ -64,11 +64,11 @@ namespace TelerikWinFormGriglie
 
                 Dictionary<string,string> StatoC = new Dictionary<string,string>();
                 StatoC.Add("", "");
-                StatoC.Add(StatoPacchettoVersato.Conservato.ToString(), StatoPacchettoVersato.Conservato.ToString());
+                StatoC.Add(StatoPacchettoVersato.PacchettoArchiviato.ToString(), StatoPacchettoVersato.PacchettoArchiviato.ToString());
                 ddlStatoConservazione.DataSource = StatoC;
                 ddlStatoConservazione.DisplayMember = "Value";
                 ddlStatoConservazione.ValueMember = "Key";
-                ddlStatoConservazione.SelectedValue = StatoPacchettoVersato.Conservato.ToString();
+                ddlStatoConservazione.SelectedValue = StatoPacchettoVersato.PacchettoArchiviato.ToString();
                 Operatori = ClsOperatoreFiltro.Operatori("S");
                 ddlOperatoreStatoConservazione.DataSource = Operatori;
                 ddlOperatoreStatoConservazione.DisplayMember = "Value";
@@ -397,7 +397,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                Dictionary<int, List<int>> ListaIDIPdV = GestoreFramework.ClsAS_IndiciPacchetti.GetAllDocByCodicelottoTipo(Lotto.Codice.Value, ClsAS_IndiciPacchetti.TipoDoc.IPdA.ToString());
+                Dictionary<int, List<int>> ListaIDIPdV = GestoreFramework.ClsAS_IndiciPacchetti.GetAllDocByCodicelottoTipo(Lotto.Codice.Value, ClsAS_IndiciPacchetti.TipoDoc.IPdV.ToString());
                 if (ListaIDIPdV.Count > 0)
                 {
                     frm_Visualizzatore Visualizza = new frm_Visualizzatore(ListaIDIPdV, true);
@@ -475,7 +475,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                Dictionary<int, List<int>> ListaIDRDV = GestoreFramework.ClsAS_IndiciPacchetti.GetAllDocByCodicelottoTipo(Lotto.Codice.Value, ClsAS_IndiciPacchetti.TipoDoc.RDC.ToString());
+                Dictionary<int, List<int>> ListaIDRDV = GestoreFramework.ClsAS_IndiciPacchetti.GetAllDocByCodicelottoTipo(Lotto.Codice.Value, ClsAS_IndiciPacchetti.TipoDoc.IPdCHECK.ToString());
                 if (ListaIDRDV.Count > 0)
                 {
                     frm_Visualizzatore Visualizza = new frm_Visualizzatore(ListaIDRDV, true);
@@ -582,7 +582,7 @@ namespace TelerikWinFormGriglie
                         ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.e105, ClsStrutture.enumTipoErrore.Warning);
                         return;
                     }
-                    if (Lotto.PDA_Stato == StatoPacchettoVersato.Conservato.ToString())
+                    if (Lotto.PDA_Stato == StatoPacchettoVersato.PacchettoArchiviato.ToString())
                     {
                         if (Firma == null)
                         {
@@ -594,7 +594,7 @@ namespace TelerikWinFormGriglie
                         {
                             percentuale = objParametri.PercentualeControlloIntegrita.Value;
                         }
-                        if (ClsPachettoArchiviazione.ControllaIntegritaDocumento(Lotto.Codice.Value, Firma, idCertificato, pwd.bApplicaMarcheTemporali, true, percentuale, ref Errore))
+                        if (ClsPachettoArchiviazione.ControllaIntegrita(Lotto.Codice.Value, Firma, idCertificato, pwd.bApplicaMarcheTemporali, percentuale, ref Errore))
                         {
                             Errore += "Lotto: '" + Lotto.CodDescrittivo + "' Controllo effettuato. " + Environment.NewLine;
                         }

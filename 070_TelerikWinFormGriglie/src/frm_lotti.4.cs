@@ -163,7 +163,7 @@ namespace TelerikWinFormGriglie
 
                     Cursor.Current = Cursors.WaitCursor;
                     // invio singolo
-                    Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(listaDocumenti, tipoDoc, bCreaSIP, strPathSalvataggio, oLottoCorrente.CodiceAnagraficaDittaImprontaInf, oLottoCorrente.CodDescrittivo, ref codLottoFenberia, ref sErrori, ref iCodiceVersamento);
+                    Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(listaDocumenti, tipoDoc, bCreaSIP, strPathSalvataggio, oLottoCorrente.CodiceAnagraficaDittaImprontaInf, oLottoCorrente.CodDescrittivo, out codLottoFenberia, out sErrori, out iCodiceVersamento);
 
                     // Verifico se vi sono errori.
                     if (String.IsNullOrEmpty(sErrori))
@@ -378,7 +378,7 @@ namespace TelerikWinFormGriglie
                         ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.TimeoutStatoFenberia,
                             ClsFramework.CodiceDitta,
                             ClsFramework.Login,
-                             ref timeout);
+                             out timeout);
                         if (!string.IsNullOrEmpty(timeout))
                         {
                             int.TryParse(timeout, out totsecs);
@@ -592,7 +592,7 @@ namespace TelerikWinFormGriglie
                 Cursor.Current = Cursors.WaitCursor;
                 // invio singolo
                 berroriPreInvio = false;
-                Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(listaDocumenti, tipodocumento, currLotto.CodiceAnagraficaDittaImprontaInf, currLotto.CodDescrittivo, ref codLottoFenberia, ref sErrori, ref iCodLottoFenberia);
+                Cls_Pers_HH_Parametri_Fenberia.Fenberia_InvioDocumenti(listaDocumenti, tipodocumento, currLotto.CodiceAnagraficaDittaImprontaInf, currLotto.CodDescrittivo, out codLottoFenberia, out sErrori, out iCodLottoFenberia);
 
                 // Verifico se vi sono errori.
                 if (String.IsNullOrEmpty(sErrori))

@@ -1,11 +1,9 @@
 using Telerik.WinControls.UI;
 using UtilityInterfaccia;
 using GestoreFiles;
-using SelmeNix;
 using Telerik.WinControls.Data;
 using GestoreMessaggi;
 using Telerik.WinControls;
-using GestoreBF;
 
 namespace TelerikWinFormGriglie
 {

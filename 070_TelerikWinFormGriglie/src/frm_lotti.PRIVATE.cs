@@ -132,7 +132,7 @@ namespace TelerikWinFormGriglie
                 string strPathDest = folderBrowserDialog1.SelectedPath;
                 string pathBaseLottiFirmati = "";
                 string strErrore = "";
-                pathBaseLottiFirmati = ClsRALVENIAParametri.getCartellaBaseLottiFirmati(ref strErrore);
+                pathBaseLottiFirmati = ClsRALVENIAParametri.getCartellaBaseLottiFirmati(out strErrore);
 
                 if (strErrore != String.Empty)
                 {
@@ -371,7 +371,7 @@ namespace TelerikWinFormGriglie
                     Convert.ToBoolean(item.Cells["Seleziona"].Value))
                 {
                     ClsASLottiTestata objASLottotestata = (ClsASLottiTestata)item.DataBoundItem;
-                    if (objASLottotestata.PDA_Stato == StatoPacchettoVersato.TRASFERITO.ToString())
+                    if (objASLottotestata.PDA_Stato == StatoPacchettoVersato.PacchettoArchiviato.ToString())
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.INVIO_LOTTI_GIA_TRASFERITO, ClsStrutture.enumTipoErrore.INFORMATIVO, objASLottotestata.CodDescrittivo);
                         return;
@@ -412,7 +412,7 @@ namespace TelerikWinFormGriglie
                         }
 
                         // l'invio in conservazione va fatto solo se il lotto non è già in stato TRASFERITO
-                        if (objASLottotestata.PDA_Stato == StatoPacchettoVersato.TRASFERITO.ToString())
+                        if (objASLottotestata.PDA_Stato == StatoPacchettoVersato.PacchettoArchiviato.ToString())
                         {
                             ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.INVIO_LOTTI_GIA_TRASFERITO, ClsStrutture.enumTipoErrore.INFORMATIVO, objASLottotestata.CodDescrittivo);
                             return;
@@ -477,7 +477,7 @@ namespace TelerikWinFormGriglie
                 objASLottotestata.senderPerGestore = this;
                 if (objASLottotestata.Stato == "C")
                 {
-                    if (objASLottotestata.PDA_Stato == StatoPacchettoVersato.TRASFERITO.ToString())
+                    if (objASLottotestata.PDA_Stato == StatoPacchettoVersato.PacchettoArchiviato.ToString())
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, nomeProcedura, clsErrori.enumTipoErrore.INVIO_LOTTI_GIA_TRASFERITO, default(ClsStrutture.enumTipoErrore), objASLottotestata.CodDescrittivo);
                         return;

@@ -414,7 +414,7 @@ namespace TelerikWinFormGriglie
                     {
                         //preimposto il filtro in base alle preferenze utente
                         string valore = "";
-                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FILTROTABELLEBASEDASSOCIARE, ClsFramework.CodiceDitta, ClsFramework.Login, ref valore))
+                        if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FILTROTABELLEBASEDASSOCIARE, ClsFramework.CodiceDitta, ClsFramework.Login, out valore))
                             if (valore.ToUpper().Trim() == "N")
                                 cmb.SelectedValue = "false";
                             else if (valore.ToUpper().Trim() == "T")
@@ -1238,5 +1238,9 @@ namespace TelerikWinFormGriglie
         }
 
         #endregion
+        /// <summary>Agganciato dal designer: il valore della cella cambia nell'editor</summary>
+        private void grd_ValueChanged(object sender, EventArgs e)
+        {
+        }
     }
 }

@@ -327,7 +327,7 @@ namespace Utility
             TabellaBase = TABELLEBASE, FILTROTABELLABASE = TABELLEBASE, Master = TABELLEBASE, ASSOCIAZIONE_VALORE_MULTIPLO = TABELLEBASE,
             Categoria = CATEGORIE, FILTROCAT = CATEGORIE, Visualizzatore = CATEGORIE,
             Fascicolo = FASCICOLI,
-            ZoomPagina, qQinternoDelleicone
+            ZoomPagina, qQinternoDelleicone = ZoomPagina
         }
         public enum enumTipoVisualizzazione
         {

@@ -115,6 +115,7 @@ namespace SytaVan
             if (oPar == null) oPar = new CLE__CLDP();
             if (!string.IsNullOrEmpty(strParam)) oPar.strParam = strParam;
             var frm = (Form)Activator.CreateInstance(t);
+            if (frm is FRM__CHIL chil) chil.strNomeFile = strDest ?? "";
             var ok = Conversions.ToBoolean(NewLateBinding.LateGet(frm, null, "Init", new object[] { this, oPar, strDitta ?? "" }, null, null, null));
             if (!ok) { frm.Dispose(); return false; }
             if (!string.IsNullOrEmpty(strTitolo)) frm.Text = strTitolo;

@@ -23,6 +23,8 @@ namespace SytaVan
         public INT__SCRIPT oScript;
         public string DittaCorrente = "";
         public string GctlTipoDoc = "";
+        /// <summary>The program (BNxxxxxx) the menu opened the form as.</summary>
+        public string strNomeFile = "";
         public bool bRemoting;
         public string strRemoteServer = "";
         public string strRemotePort = "";

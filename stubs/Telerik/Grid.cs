@@ -182,10 +182,20 @@ namespace Telerik.WinControls.UI
         DataGridViewColumnCollection Base => grid.BaseColumns;
         public int Count => Base.Count;
         public GridViewDataColumn this[int index] => (GridViewDataColumn)Base[index];
-        public GridViewDataColumn this[string name] => Base.Contains(name) ? (GridViewDataColumn)Base[name] : null;
-        public void Add(GridViewDataColumn column) => Base.Add(column);
+        /// <summary>The column of that name, the case not counting (as in Telerik and .NET's DataGridView).</summary>
+        public GridViewDataColumn this[string name] => Base.Contains(name) ? (GridViewDataColumn)Base[name]
+            : this.FirstOrDefault(c => string.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase));
+        public void Add(GridViewDataColumn column) { Name(column); Base.Add(column); }
         public void AddRange(params GridViewDataColumn[] columns) { foreach (var c in columns) Add(c); }
-        public void Insert(int index, GridViewDataColumn column) => Base.Insert(index, column);
+        public void Insert(int index, GridViewDataColumn column) { Name(column); Base.Insert(index, column); }
+        /// <summary>A column added without a name takes its field's, made unique with a number (FieldName1, FieldName2...).</summary>
+        void Name(GridViewDataColumn column)
+        {
+            if (!string.IsNullOrEmpty(column.Name) || string.IsNullOrEmpty(column.FieldName)) return;
+            string name = column.FieldName;
+            for (int n = 1; Base.Contains(name); n++) name = column.FieldName + n;
+            column.Name = name;
+        }
         public bool Remove(GridViewDataColumn column) { if (!Base.Contains(column)) return false; Base.Remove(column); return true; }
         public bool Remove(string name) { if (!Base.Contains(name)) return false; Base.Remove(name); return true; }
         public void RemoveAt(int index) => Base.RemoveAt(index);
@@ -194,8 +204,8 @@ namespace Telerik.WinControls.UI
         public bool Contains(GridViewDataColumn column) => Base.Contains(column);
         public int IndexOf(string name) => Base.Contains(name) ? Base[name].Index : -1;
         public int IndexOf(GridViewDataColumn column) => column.DataGridView == grid ? column.Index : -1;
-        /// <summary>Moves a column in the shown order.</summary>
-        public void Move(int oldIndex, int newIndex) => this[oldIndex].DisplayIndex = Math.Min(newIndex, Count - 1);
+        /// <summary>Moves a column to another place of the collection: its index changes, as the shown order does.</summary>
+        public void Move(int oldIndex, int newIndex) => grid.MoveColumn(this[oldIndex], newIndex);
         public void Move(GridViewDataColumn column, GridViewDataColumn target, InsertPosition position)
         {
             int to = target.DisplayIndex + (position == InsertPosition.AfterTarget || position == InsertPosition.AfterColumn ? 1 : 0);
@@ -475,7 +485,12 @@ namespace Telerik.WinControls.UI
         int Here => Rows.IndexOf(g.CurrentRow);
         public bool SelectFirstRow() => Go(0);
         public bool SelectLastRow() => Go(g.ChildRows.Count - 1);
-        public bool SelectNextRow(int step) => Go(Here + step);
+        /// <summary>Down from the row for new records commits the typed record, as in Telerik; from a record, the next row.</summary>
+        public bool SelectNextRow(int step)
+        {
+            if (g.CurrentRow is GridViewNewRowInfo nuova) { nuova.EndAddNewRow(); return true; }
+            return Go(Here + step);
+        }
         public bool SelectNextRow(int step, bool shift, bool control) => SelectNextRow(step);
         public bool SelectPreviousRow(int step) => Go(Here - step);
         public bool SelectPreviousRow(int step, bool shift, bool control) => SelectPreviousRow(step);
@@ -952,6 +967,23 @@ namespace Telerik.WinControls.UI
             try { foreach (var r in Rows) if (r.Item != null) r.Row.Cells[e.Column.Index].Value = Read(r.Item, e.Column); }
             finally { syncing = false; }
         }
+        /// <summary>Takes the column out and puts it back at the new index with its cells' values; the shown order follows the indexes.</summary>
+        internal void MoveColumn(GridViewDataColumn c, int to)
+        {
+            to = Math.Max(0, Math.Min(to, base.Columns.Count - 1));
+            int from = c.Index;
+            if (from == to) return;
+            var values = base.Rows.Cast<DataGridViewRow>().Select(r => r.Cells[from].Value).ToList();
+            syncing = true;
+            try
+            {
+                base.Columns.RemoveAt(from);
+                base.Columns.Insert(to, c);
+                for (int i = 0; i < values.Count; i++) base.Rows[i].Cells[to].Value = values[i];
+                foreach (DataGridViewColumn col in base.Columns.Cast<DataGridViewColumn>().OrderBy(k => k.Index).ToList()) col.DisplayIndex = col.Index;
+            }
+            finally { syncing = false; }
+        }
         GridViewDataColumn FindColumn(string field) => Columns.FirstOrDefault(c => string.Equals(c.FieldName, field, StringComparison.OrdinalIgnoreCase));
         static GridViewDataColumn MakeColumn(PropertyDescriptor pd)
         {
@@ -1093,6 +1125,9 @@ namespace Telerik.WinControls.UI
             Raise(() => CellBeginEdit?.Invoke(this, a));
             e.Cancel = a.Cancel;
         }
+        /// <summary>The grid binds its rows itself (DataSource above), DataGridView's own binding is not used: a binding context made
+        /// for the form later (the first time a drop-down asks for one, while its cell begins editing) must not end the edit and move the current cell.</summary>
+        protected override void OnBindingContextChanged(EventArgs e) { if (base.DataSource != null) base.OnBindingContextChanged(e); }
         readonly HashSet<Control> hooked = new HashSet<Control>();
         protected override void OnEditingControlShowing(DataGridViewEditingControlShowingEventArgs e)
         {
@@ -1156,7 +1191,10 @@ namespace Telerik.WinControls.UI
             base.OnCellValidating(e);
             if (CellValidating == null || e.RowIndex < 0 || e.RowIndex >= base.Rows.Count) return;
             var cell = base.Rows[e.RowIndex].Cells[e.ColumnIndex];
-            var a = new CellValidatingEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), IsCurrentCellInEditMode ? e.FormattedValue : cell.Value, cell.Value, ActiveEditor);
+            object value = IsCurrentCellInEditMode ? e.FormattedValue : cell.Value;
+            // a drop-down's editor gives the chosen item's value, not its text
+            if (IsCurrentCellInEditMode && ColAt(e.ColumnIndex) is GridViewComboBoxColumn combo && combo.TryGetValueOf(e.FormattedValue as string, out var chosen)) value = chosen;
+            var a = new CellValidatingEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), value, cell.Value, ActiveEditor);
             Raise(() => CellValidating(this, a));
             e.Cancel = a.Cancel;
         }

@@ -370,7 +370,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
         private void ChekTxtMultifile(object sender)
         {
             string val = "";
-            if (!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.PAR_ABILITA_ASSCOCIAZIONI_MULTIPLE_AGGIUNTIVE, ClsFramework.CodiceDitta, ClsFramework.Login, ref val))
+            if (!ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.PAR_ABILITA_ASSCOCIAZIONI_MULTIPLE_AGGIUNTIVE, ClsFramework.CodiceDitta, ClsFramework.Login, out val))
                 return;
             if (val.Trim().ToUpper() != "S")
                 return;
