@@ -1257,6 +1257,15 @@ CREATE TABLE [FE_FEPA_Lotti] (
 )
 GO
 
+-- FE_FileFirmati: columns guessed from its only reader (038 ClsXml: the signed files of a document, by category and document).
+CREATE TABLE [FE_FileFirmati] (
+    [IdCategoria] INT NOT NULL,
+    [IdDocumento] INT NOT NULL,
+    [NomeFile] NVARCHAR(260) NOT NULL,
+    CONSTRAINT [PK_FE_FileFirmati] PRIMARY KEY ([IdCategoria], [IdDocumento], [NomeFile])
+)
+GO
+
 CREATE TABLE [FE_Mappatura_Testata] (
     [FE_Mappatura_Testata_Id] INT NOT NULL,
     [CodiceCategoria] INT NOT NULL,

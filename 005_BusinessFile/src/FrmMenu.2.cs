@@ -103,7 +103,7 @@ namespace BusinessFile
                 {
                     // verifica se visualizzare le funzionalità presso il consolle
                     string val = "";
-                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_VisualizzaMenuConsolle, ClsFramework.CodiceDitta, ClsFramework.Login, ref val))
+                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.FE_VisualizzaMenuConsolle, ClsFramework.CodiceDitta, ClsFramework.Login, out val))
                     {
                         if (val.Trim().ToLower() == "n".ToLower())
                         {
@@ -204,7 +204,7 @@ namespace BusinessFile
                     rbnTabInfo.Visibility = Telerik.WinControls.ElementVisibility.Visible;
                 }
 
-                if (ClsASLottiTestata.IsUtenteVerificatore(ref strMessaggio))
+                if (ClsASLottiTestata.IsUtenteVerificatore(out strMessaggio))
                 {
                     VisibilitaVerificatore();
                     rbnTabArchSostitutivaFirmaDigitale.Visibility = Telerik.WinControls.ElementVisibility.Visible;

@@ -4,7 +4,7 @@ using System.Windows.Forms;
 using InfoProdottoBF;
 using Telerik.WinControls;
 using Telerik.WinControls.UI;
-using Utility.ClsEccezioni;
+using GestoreMessaggi;
 
 
 namespace BusinessFile
@@ -108,7 +108,7 @@ namespace BusinessFile
         private void btnLotti_Click(object sender, EventArgs e)
         {
             string erroreOut = "";
-            if (!GestoreFramework.ClsASLottiTestata.IsUtenteAbilitatoLotti(ref erroreOut))
+            if (!GestoreFramework.ClsASLottiTestata.IsUtenteAbilitatoLotti(out erroreOut))
             {
                 GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this, "MDI", " Attenzione non è possibile ulizzare la gestione dei lotti. " + erroreOut, Utility.ClsStrutture.enumTipoErrore.information);
                 return;
@@ -367,7 +367,7 @@ namespace BusinessFile
         private void btnPdD_Click_1(object sender, EventArgs e)
         {
             string erroreOut = "";
-            if ((!GestoreFramework.ClsASLottiTestata.IsUtenteConservatore()) && (!GestoreFramework.ClsASLottiTestata.IsUtenteVerificatore(ref erroreOut)))
+            if ((!GestoreFramework.ClsASLottiTestata.IsUtenteConservatore()) && (!GestoreFramework.ClsASLottiTestata.IsUtenteVerificatore(out erroreOut)))
             {
                 GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this, "MDI", " Attenzione non è possibile ulizzare la visualizzazione pacchetti di distribuzione. ", Utility.ClsStrutture.enumTipoErrore.information);
                 return;

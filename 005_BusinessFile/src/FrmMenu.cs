@@ -4,7 +4,6 @@ using System.ComponentModel;
 using System.Diagnostics;
 using System.Drawing;
 using System.Windows.Forms;
-using GestoreBF;
 using GestoreFiles;
 using GestoreFramework;
 using GestoreMessaggi;
@@ -36,7 +35,6 @@ namespace BusinessFile
         public ClsSecurity objSecurity;
         bool bPrimaVoltaActivate = false;
 
-        private System.ComponentModel.IContainer components;
         private RibbonTab rbnTabStrumenti;
         private RadRibbonBarGroup radRibbonBarGroup1;
         private RadButtonElement radButtonElement1;

@@ -260,7 +260,7 @@ namespace DraraNex
         private string GetPathApplicazione()
         {
             String path = Assembly.GetExecutingAssembly().Location;
-            String[] sArrayRighe = path.Split('\\');
+            String[] sArrayRighe = path.Split('\\', Path.DirectorySeparatorChar);
             String fileExe = sArrayRighe[sArrayRighe.Count() - 1];
             path = path.Substring(0, path.Length - fileExe.Length);
             return path;
@@ -512,8 +512,8 @@ namespace DraraNex
             pathOut = "";
             String sDestFile = "";
             String sCartellaDaCapo = "";
-            String[] currentAggioranmentoPath = pathAggiornamento.FullName.Split('\\');
-            String[] currentFilePath = pathDaCuiCopiare.FullName.Split('\\');
+            String[] currentAggioranmentoPath = pathAggiornamento.FullName.Split('\\', Path.DirectorySeparatorChar);
+            String[] currentFilePath = pathDaCuiCopiare.FullName.Split('\\', Path.DirectorySeparatorChar);
             String sCartellaDestination = "";
             if (currentAggioranmentoPath[currentAggioranmentoPath.Length - 1].ToLower() != currentFilePath[currentFilePath.Length - 1].ToLower()) sCartellaDaCapo = currentFilePath[currentFilePath.Length - 1];
             sCartellaDestination = Path.Combine(pathInstallazione, sCartellaDaCapo);

@@ -714,6 +714,7 @@ namespace GestoreFramework
         }
 
         public Utility.ClsOutlook objOutlook { get; set; }
+        public ClsFE_FileFirmati ListaXmlFirmati { get; set; }
         
         #region Abbattimento
 

@@ -299,7 +299,7 @@ namespace GestoreFramework
                 }
                 string password = "";
                 if (!DecryptData(utente.Password, ref password, ref errore)) return false;
-                esito = string.Equals(Sha256Hex(password), (passwordSha2 ?? "").Trim(), StringComparison.OrdinalIgnoreCase);
+                esito = string.Equals(ClsSecurity.ComputeHashSHA2(password), (passwordSha2 ?? "").Trim(), StringComparison.OrdinalIgnoreCase);
                 return true;
             }
             catch (Exception ex)
@@ -359,14 +359,6 @@ namespace GestoreFramework
                         return null;
                     }
                 }
-            }
-        }
-
-        private static string Sha256Hex(string testo)
-        {
-            using (SHA256 sha = SHA256.Create())
-            {
-                return string.Concat(sha.ComputeHash(Encoding.UTF8.GetBytes(testo)).Select(b => b.ToString("x2")));
             }
         }
 

@@ -2,10 +2,9 @@ using System;
 using System.Windows.Forms;
 using System.Data.SqlClient;
 using Utility;
-using ClsGestioneMessaggi;
+using ClsGestioneMessaggi = GestoreMessaggi.ClsGestioneMessaggi;
 using clsErrori = Utility.clsErrori;
 using UtilityInterfaccia;
-using UtilityInterfaccia.ControlBftelerik;
 using GestoreFramework;
 
 
@@ -66,7 +65,7 @@ namespace AggiornaDataBaseBF
             }
             try
             {
-                ClsFramework.TrovaVersioneDatabase(ref Ver);
+                ClsFramework.TrovaVersioneDatabase(out Ver);
             }
             catch (Exception)
             {
@@ -332,14 +331,14 @@ namespace AggiornaDataBaseBF
                                             this.txtUTENTE.Text, 
                                             this.txtPASSWORD.Text,
                                             this.cmbTipoDB.SelectedValue.ToString(),
-                                            ref ver1,
-                                            ref ver2,
+                                            out ver1,
+                                            out ver2,
                                             ClsStrutture.enumTipoProvenienzaLog.AggiornaDb,
                                             ref errore) == false)
             {
                 if (InstallazionePersonalizzata && !bSimulazione)
                 {
-                    ClsFramework.TrovaVersioneDatabase(ref Versione);
+                    ClsFramework.TrovaVersioneDatabase(out Versione);
                     if ((Versione > ClsFramework.Versione_Double()) || (Versione == ClsFramework.Versione_Double()))
                     {
                         Application.Exit();

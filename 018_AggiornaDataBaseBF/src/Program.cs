@@ -56,8 +56,8 @@ namespace AggiornaDataBaseBF
                         , ""
                         , ""
                         , ""
-                        , ref nProgressivoMDLocale
-                        , ref nProgressivoMD
+                        , out nProgressivoMDLocale
+                        , out nProgressivoMD
                         , ClsStrutture.enumTipoProvenienzaLog.Framework 
                         , ref eseguitaConversione ))
 
@@ -76,7 +76,7 @@ namespace AggiornaDataBaseBF
                         if (_err != null)
                         { 
                             double nVersioneDatabase = 0;
-                            ClsFramework.TrovaVersioneDatabase(ref nVersioneDatabase);
+                            ClsFramework.TrovaVersioneDatabase(out nVersioneDatabase);
 
                             if (f.exitCode == -1) // se ritorna -1 allora e' errore
                                 if (nVersioneDatabase > ClsFramework.Versione_Double() || nVersioneDatabase == ClsFramework.Versione_Double())//se ritorna 0 allora e' gia' aggiornato

@@ -4,12 +4,10 @@ using System.Windows.Forms;
 using Utility;
 using Login;
 using GestoreFramework;
-using GestoreLoginBu;
 using GestoreFiles;
 using GestoreMessaggi;
 using System.Xml.Serialization;
 using System.IO;
-using Framework;
 using AlneNex;
 using TelerikWinFormGriglie;
 
@@ -48,7 +46,7 @@ namespace AlneNex
                         return;
                     }
 
-                    Application.Run(new frm_ImpostazionePecMail(false));                    
+                    Application.Run(new frm_ImpostazionePecMail());                    
                     
 
                 }
@@ -103,7 +101,7 @@ namespace AlneNex
 
                     bool bEsitoLogin = false;
 
-                    bool bAccessoOk = ClsSecurity.ValidaLoginBusinessFile(paramAvvio.utente, "", paramAvvio.cod_ditta, out bPasswordScaduta, false, false, ClsStrutture.enumTipoProvenienzaLog.schedulatore, out bEsitoLogin);
+                    bool bAccessoOk = ClsSecurity.ValidaLoginBusinessFile(paramAvvio.utente, "", paramAvvio.cod_ditta, out bPasswordScaduta, false, false, ClsStrutture.enumTipoProvenienzaLog.schedulatore, ref bEsitoLogin);
 
                     if (!bAccessoOk)
                     {
@@ -115,11 +113,11 @@ namespace AlneNex
                     }
 
                     //se nn ci sono problemi carico i valori dell'utente in framework
-                    ClsSecurity.ImpostaDatiLogin(paramAvvio.utente, "", paramAvvio.cod_ditta, false, ClsStrutture.enumTipoProvenienzaLog.schedulatore, out bEsitoLogin);
+                    ClsSecurity.ImpostaDatiLogin(paramAvvio.utente, "", paramAvvio.cod_ditta, false, ClsStrutture.enumTipoProvenienzaLog.schedulatore, ref bEsitoLogin);
 
                     //quando arrivo qua eseguo l'operazione
                     if (GestoreFramework.clsArchiviaEmailPec.ReadMailPec(paramAvvio.cartella_appoggio, paramAvvio.mail_esistente, paramAvvio.data_inizio_recupero, paramAvvio.data_fine_recupero,
-                        paramAvvio.giornirecupero, null, out descrUtente, out strMessaggio))
+                        paramAvvio.giornirecupero, null, ref descrUtente, ref strMessaggio))
                     {
                         logErrori = "LOG ELABORAZIONE BATCH " + Environment.NewLine + GetData() + Environment.NewLine + descrUtente;
                         ScriviLogErroriStartBatch(paramAvvio.cartella_log, logErrori);
@@ -172,7 +170,7 @@ namespace AlneNex
             strData = strData.Replace("/", "_").Replace(":", "");
 
             string nomeFile = "ErroriStartBatch_" + strData + ".txt";
-            ClsGestoreFiles.ScriviFile(pathLog, nomeFile, logErrori, false, out strErrore);
+            ClsGestoreFiles.ScriviFile(pathLog, nomeFile, logErrori, false, ref strErrore);
 
         }
         private static bool IstanziaFormLogin()

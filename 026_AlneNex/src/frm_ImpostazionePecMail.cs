@@ -9,6 +9,7 @@ using UtilityInterfaccia;
 using GestoreMessaggi;
 using GestoreFramework;
 using GestoreFiles;
+using TelerikWinFormGriglie;
 
 namespace AlneNex
 {
@@ -42,7 +43,7 @@ namespace AlneNex
             {
                 LoadGriglia();
 
-                if (rec.GetRecent(ClsFramework.Login, "FORM_IMPOSTAZIONI_PEC_MAIL", ref W, ref H))
+                if (rec.GetRecent(ClsFramework.Login, "FORM_IMPOSTAZIONI_PEC_MAIL", out W, out H))
                 {
                     this.Width = W;
                     this.Height = H;
@@ -153,7 +154,7 @@ namespace AlneNex
                         string risultato = "";
                         foreach (ClsMail_Parametri c in selectColl)
                         {
-                            c.Delete(ref risultato);
+                            c.Delete(out risultato);
                         }
                         LoadGriglia();
                     }

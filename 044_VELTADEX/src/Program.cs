@@ -42,7 +42,7 @@ namespace VELTADEX
                         MessageBoxIcon.Information);
                 else
                 {
-                    Helper.AttachConsole(-1);
+                    if (Environment.OSVersion.Platform == PlatformID.Win32NT) Helper.AttachConsole(-1);
                     ElaboraParametriInput(args);
                 }
             }
@@ -107,7 +107,7 @@ namespace VELTADEX
                                 oClsSyncPec.IsSpostaEmail = false;
                             }
 
-                            if (!oClsSyncPec.ElaboraNotificheAttive(ref strErrore))
+                            if (!oClsSyncPec.ElaboraNotificheAttive(out strErrore))
                                 oClsSyncPec.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotificheAttive() errore: " + strErrore);
 
                             // log
@@ -139,7 +139,7 @@ namespace VELTADEX
                                 oClsSyncPec.IsSpostaEmail = false;
                             }
 
-                            if (!oClsSyncPec.ElaboraNotifichePassive(ref strErrore))
+                            if (!oClsSyncPec.ElaboraNotifichePassive(out strErrore))
                                 oClsSyncPec.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraNotifichePassive() errore: " + strErrore);
 
                             // log
@@ -163,7 +163,7 @@ namespace VELTADEX
                             oClsSyncPec.IsSpostaEmail = false;
                             oClsSyncPec.IsEliminaEmail = false;
 
-                            if (!oClsSyncPec.ElaboraArchiviazioneFePassive(ref blnNorows, ref strErrore))
+                            if (!oClsSyncPec.ElaboraArchiviazioneFePassive(out blnNorows, out strErrore))
                                 oClsSyncPec.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione ElaboraArchiviazioneFePassive() errore: " + strErrore);
                             else if (blnNorows)
                                 oClsSyncPec.ScriviLog("(" + DateTime.Now.ToString("HH:mm:ss") + ") Nessun record trovato da elaborare!");

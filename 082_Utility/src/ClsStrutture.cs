@@ -489,9 +489,9 @@ namespace Utility
         public enum enumTipoCaricamentoFiles { CARICA_FILES_DA_INSERIMENTO, CARICA_FILES_DA_MODIFICA, CARICA_FILES_DA_SALVATAGGIO, CARICA_FILES_DA_CAMBIO_CARTELLA };
         public enum enumTipoScollegamento { CANCELLAZIONE, MODIFICA, CANCELLA_FILE = CANCELLAZIONE, ScollegaFileFisicamente = CANCELLAZIONE };
         public enum enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie { DA_GRUPPI, DA_DITTE, DA_OGGETTO_VERSO_GRUPPI, DA_OGGETTO_VERSO_DITTE,
-            Gruppo = DA_GRUPPI, AnagGruppoGestDirittiGruppi = DA_GRUPPI, DITTA = DA_DITTE, AnagGruppiUtentiDitteGruppi = DA_DITTE,
-            Categorie = DA_OGGETTO_VERSO_GRUPPI, FormTabelleBase = DA_OGGETTO_VERSO_GRUPPI, GestAccessoRestrizioniTabella = DA_OGGETTO_VERSO_GRUPPI,
-            CategorieDitta = DA_OGGETTO_VERSO_DITTE, FormTabelleBaseDirittiDitta = DA_OGGETTO_VERSO_DITTE, UtenteDiritti = DA_OGGETTO_VERSO_DITTE };
+            Gruppo = DA_GRUPPI, GestAccessoRestrizioniTabella = DA_GRUPPI, DITTA = DA_DITTE, UtenteDiritti = DA_DITTE,
+            Categorie = DA_OGGETTO_VERSO_GRUPPI, FormTabelleBase = DA_OGGETTO_VERSO_GRUPPI, AnagGruppoGestDirittiGruppi = DA_OGGETTO_VERSO_GRUPPI,
+            CategorieDitta = DA_OGGETTO_VERSO_DITTE, FormTabelleBaseDirittiDitta = DA_OGGETTO_VERSO_DITTE, AnagGruppiUtentiDitteGruppi = DA_OGGETTO_VERSO_DITTE };
         public enum enumProvenienzaChiamataMascheraDirittiGruppiDitte { DA_GESTIONE_GRUPPI, DA_GESTIONE_DITTE, GRUPPO = DA_GESTIONE_GRUPPI, Gruppo = DA_GESTIONE_GRUPPI, DITTA = DA_GESTIONE_DITTE, DITTE = DA_GESTIONE_DITTE };
         public enum enumDirezioneFunzione { ENTRATA, uscita };
         public enum FormChiamante { Nessuna, Fascicoli, SDK, Ricerca, Indicizzazione, Lotti, RicercaEstesa, ConsolleWorkFlow,

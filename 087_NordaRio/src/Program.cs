@@ -37,7 +37,7 @@ namespace NordaRio
                 string dbnome = args[0];
                 string ditta = args[1];
                 bool sqlCommandClose = false;
-                if (ClsSecurity.ValidaLoginBusinessFile(dbnome, "", ditta, ref multiLogin, false, false, enumTipoProvenienzaLog.PJ_FE_ControllaNotifiche, ref sqlCommandClose))
+                if (ClsSecurity.ValidaLoginBusinessFile(dbnome, "", ditta, out multiLogin, false, false, enumTipoProvenienzaLog.PJ_FE_ControllaNotifiche, ref sqlCommandClose))
                 {
                     enumPermessi Permessi;
                     Permessi = ClsSecurity.GetPermessoUtenteVersoDitta(dbnome, ditta);

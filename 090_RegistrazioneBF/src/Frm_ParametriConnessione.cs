@@ -4,7 +4,6 @@ using Telerik.WinControls;
 using UtilityInterfaccia;
 using GestoreMessaggi;
 using Utility;
-using GestoreBF;
 using GestoreFramework;
 using GestoreFiles;
 using InfoProdottoBF;

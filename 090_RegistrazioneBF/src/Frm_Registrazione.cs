@@ -9,7 +9,6 @@ using Utility;
 using GestoreFramework;
 using GestoreFiles;
 using GestoreMessaggi;
-using BusinessFramework;
 
 using InfoProdottoBF;
 
@@ -84,7 +83,7 @@ namespace RegistrazioneBF
             double dVersioneDaLettura = 0;
             try
             {
-                ClsFramework.TrovaVersioneDatabase(ref dVersioneDaLettura);
+                ClsFramework.TrovaVersioneDatabase(out dVersioneDaLettura);
             }
             catch (Exception)
             {

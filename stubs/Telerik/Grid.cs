@@ -906,6 +906,9 @@ namespace Telerik.WinControls.UI
                     return;
                 }
             }
+            // a list given a new source (a BindingSource set to its records) may change the fields of its records
+            if (e.ListChangedType == ListChangedType.Reset || e.ListChangedType == ListChangedType.PropertyDescriptorChanged)
+                props = items is ITypedList tl ? tl.GetItemProperties(null) : TypeDescriptor.GetProperties(ElementType(items));
             if (inEvent > 0 && IsHandleCreated) { if (!bindQueued) { bindQueued = true; BeginInvoke((Action)(() => { bindQueued = false; Reload(); })); } }
             else Reload();
         }

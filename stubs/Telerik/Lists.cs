@@ -132,6 +132,12 @@ namespace Telerik.WinControls.UI
         void ISupportInitialize.EndInit() { }
         public new RadListDataItemCollection Items { get; }
         public RadDropDownListElement DropDownListElement { get; }
+        /// <summary>Telerik binds any enumerable (a dictionary too); ComboBox takes only a list: such items are copied into one.</summary>
+        public new object DataSource
+        {
+            get => base.DataSource;
+            set => base.DataSource = value is IEnumerable e && !(value is IList) && !(value is IListSource) && !(value is string) ? e.Cast<object>().ToList() : value;
+        }
         public new RadDropDownStyle DropDownStyle
         {
             get => base.DropDownStyle == ComboBoxStyle.DropDownList ? RadDropDownStyle.DropDownList : RadDropDownStyle.DropDown;

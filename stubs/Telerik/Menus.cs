@@ -262,6 +262,13 @@ namespace Telerik.WinControls.UI
                 Added = i => { if (i is RibbonTab t) { t.Bar = this; if (t.Visibility == ElementVisibility.Visible) TabPages.Add(t.Page); } },
                 Removed = i => { if (i is RibbonTab t) TabPages.Remove(t.Page); }
             };
+            // A click on a tab's header is a click on its RibbonTab (Info, Esci, ...).
+            MouseClick += (s, e) =>
+            {
+                for (int i = 0; i < TabCount; i++)
+                    if (GetTabRect(i).Contains(e.Location))
+                        CommandTabs.OfType<RibbonTab>().FirstOrDefault(t => t.Page == TabPages[i])?.PerformClick();
+            };
         }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
@@ -292,7 +299,8 @@ namespace Telerik.WinControls.UI
         bool visible = true;
         public RibbonTab() { Page.Controls.Add(strip); Items = new RadItemOwnerCollection(() => strip.Items); }
         public RadItemOwnerCollection Items { get; }
-        public override string Text { get => Page.Text; set { Page.Text = value; base.Text = value; } }
+        /// <summary>A tab shown by its image alone shows its accessible name while the image is missing.</summary>
+        public override string Text { get => base.Text; set { Page.Text = string.IsNullOrEmpty(value) ? AccessibleName : value; base.Text = value; } }
         public override ElementVisibility Visibility
         {
             get => visible ? ElementVisibility.Visible : ElementVisibility.Collapsed;

@@ -72,8 +72,10 @@ namespace Tests.Outlook
             inspector.Close(OlInspectorClose.olDiscard);
             addIn.OnShutdown();
 
-            // ElroZo è stato avviato con l'XML
-            string xml = File.ReadAllText(Path.Combine(cartellaBF, "argomento.txt")).Replace('\\', '/');
+            // ElroZo è stato avviato con l'XML (l'add-in non ne attende la fine)
+            string argomento = Path.Combine(cartellaBF, "argomento.txt");
+            for (int i = 0; i < 100 && !File.Exists(argomento); i++) System.Threading.Thread.Sleep(100);
+            string xml = File.ReadAllText(argomento).Replace('\\', '/');
             Assert.True(File.Exists(xml));
 
             OutlookIntegrazione letto = (OutlookIntegrazione)ClsUtilityXml.DeSerializeFromFile(xml, typeof(OutlookIntegrazione));

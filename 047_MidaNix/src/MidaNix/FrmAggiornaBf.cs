@@ -632,7 +632,7 @@ namespace MidaNix
         Application.DoEvents();
         processError = DecodificaErrore(processHandle.StandardOutput.ReadToEnd());
         processHandle.WaitForExit();
-        exitCode = (EnumExitCode)(processHandle.ExitCode);
+        exitCode = (EnumExitCode)(sbyte)(processHandle.ExitCode); // Unix passes the exit code on as one byte (-1 as 255)
         esito = EndProcess(posizione, operazione, processError, exitCode);
       }
 
