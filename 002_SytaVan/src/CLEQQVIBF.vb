@@ -184,7 +184,7 @@ Public Class CLEQQVIBF
         End Try
     End Sub
 
-    Public Overridable Sub CaricaDocumenti(ByVal lstFiltri As List(Of Utility.ClsFiltroGenerico), ByVal indexDoc As Integer?)
+    Public Overridable Sub CaricaDocumenti(ByVal lstFiltri As List(Of Utility.ClsFiltroGenerico), Optional ByVal indexDoc As Integer? = Nothing)
         Try
             If (indexDoc.HasValue) Then
                 Dim indexSel As Integer = indexDoc.Value
@@ -224,7 +224,7 @@ Public Class CLEQQVIBF
         End Try
     End Sub
 
-    Public Overridable Sub CaricaDocumento(ByVal iIDCategoria As Integer, ByVal iIDDocumento As Integer, ByVal iIndex As Integer)
+    Public Overridable Sub CaricaDocumento(ByVal iIDCategoria As Integer, ByVal iIDDocumento As Integer, Optional ByVal iIndex As Integer = 0)
         Try
 
             'Provo a rilasciare eventuali documenti già caricati
@@ -711,7 +711,7 @@ Public Class CLEQQVIBF
                 Dim lstCatSecondaria As New List(Of Integer)
                 oParametri = Nothing
 
-                lstCategorieVis = GestoreFramework.ClsFE_Entity.GetAllCollection(GestoreFramework.FE_TabellaDecodifica._0002_Categorie)
+                lstCategorieVis = GestoreFramework.ClsFE_Entity.GetAllCollection(GestoreFramework.FE_TabellaDecodifica.FE_TipoDocumento)
                 If Not lstCategorieVis Is Nothing AndAlso lstCategorieVis.Count > 0 Then
                     For Each oCatVis As GestoreFramework.ClsFE_Entity In lstCategorieVis
                         lstCatSecondaria.Add(oCatVis.CodCategoria)

@@ -8,7 +8,6 @@ using System.Reflection;
 
 using GestoreFramework;
 using Utility;
-using Utility.Extensions;
 using GestoreMessaggi;
 
 using GestoreFiles;
@@ -142,7 +141,7 @@ namespace VELTADEX.Dll
 
             try
             {
-                if (oSdk.SDK_BFLive_GetElencoDitte(ref settaggi, ref err))
+                if (oSdk.SDK_BFLive_GetElencoDitte(out settaggi, out err))
                 {
                     ScriviLog("Handshake avvenuto con successo");
                     if (settaggi != null && settaggi.Count > 0)
@@ -819,7 +818,7 @@ namespace VELTADEX.Dll
             err = null;
             try
             {
-                return ClsParametri.SetVersioneComp(versione, ref err);
+                return ClsParametri.SetVersioneComp(versione, out err);
             }
             catch (System.Exception ex)
             {
@@ -840,7 +839,7 @@ namespace VELTADEX.Dll
             try
             {
                 //leggi se le impostazioni aggiornamenti automatici BF sono attive
-                if (ClsFramework.AggiornamentiAutomaticiPermessi(ref isAbilitato)) if (!isAbilitato) return true;
+                if (ClsFramework.AggiornamentiAutomaticiPermessi(out isAbilitato)) if (!isAbilitato) return true;
 
                 //leggi path aggiornamenti registro --dentro aggiornamenti ci sono le directory dei componenti dove da scaricare
                 string pathFolderDestinazione;
@@ -1353,8 +1352,8 @@ namespace VELTADEX.Dll
                             oLic.DataScadenza, oLic.Codice);
                     }
                 }
-                ClsFramework.TrovaVersioneDatabase(ref build);
-                ClsFramework.TrovaVersioneComponenti(ref build_comp);
+                ClsFramework.TrovaVersioneDatabase(out build);
+                ClsFramework.TrovaVersioneComponenti(out build_comp);
                 GetBfRelease = Convert.ToInt32(build);
                 GetBfComponentiRelease = Convert.ToInt32(build_comp);
                 GetBfLicenza = licenza;

@@ -260,7 +260,7 @@ namespace SytaVan
 
 				if (strScriptSQLAzienda.Count > 0)
 				{
-					if (! oCldAgdb.AggiornaBloccoScript(strScriptSQLAzienda, EnumTipoConnDb.tcdbConnection, ref strError))
+					if (! oCldAgdb.AggiornaBloccoScript(strScriptSQLAzienda, EnumTipoConnDb.AZIENDA, ref strError))
 					{
 						oCleBfut.GestMessaggi("", string.Format("Errore in aggiornamento del database di Business (Azienda) : {0}", strError));
 						return false;
@@ -269,7 +269,7 @@ namespace SytaVan
 
 				if (strScriptSQLArcProc.Count > 0)
 				{
-					if (! oCldAgdb.AggiornaBloccoScript(strScriptSQLArcProc, EnumTipoConnDb.tcdbArcProc, ref strError))
+					if (! oCldAgdb.AggiornaBloccoScript(strScriptSQLArcProc, EnumTipoConnDb.ARCPROC, ref strError))
 					{
 						oCleBfut.GestMessaggi("", string.Format("Errore in aggiornamento del database di Business (ArcProc) : {0}", strError));
 						return false;
@@ -278,7 +278,7 @@ namespace SytaVan
 
                 if (strScriptSQLProgrammi.Count > 0)
                 {
-                    if (! oCldAgdb.AggiornaBloccoScript(strScriptSQLProgrammi, EnumTipoConnDb.tcdbConnection, ref strError))
+                    if (! oCldAgdb.AggiornaBloccoScript(strScriptSQLProgrammi, EnumTipoConnDb.AZIENDA, ref strError))
                     {
                         oCleBfut.GestMessaggi("", string.Format("Errore in aggiornamento del database di Business (Azienda) tabella HHNTSPJ_FE_ReleaseProgrammi : {0}", strError));
                         return false;

@@ -73,7 +73,7 @@ namespace ElreVan
                             if (args.Count() > 1 && args[1].ToLower() == "/c")
                                 fegw.SaltaControlloStatoDocEasy = true;
 
-                            if (!fegw.SDK_ElaboraFattureEmesse(ref msgErrorFE))
+                            if (!fegw.SDK_ElaboraFattureEmesse(out msgErrorFE))
                                 Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_ElaboraFattureEmesse() errore: " + msgErrorFE);
 
                             Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_ElaboraFattureEmesse() terminata");
@@ -92,7 +92,7 @@ namespace ElreVan
                             if (args.Count() > 1 && args[1].ToLower() == "/m")
                                 fegw.ElaboraFepaMancantiDoceasy = true;
 
-                            if (!fegw.SDK_ElaboraFattureRicevute(ref msgErrorFE))
+                            if (!fegw.SDK_ElaboraFattureRicevute(out msgErrorFE))
                                 Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_ElaboraFattureRicevute() errore: " + msgErrorFE);
 
                             Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_ElaboraFattureRicevute() terminata");
@@ -110,7 +110,7 @@ namespace ElreVan
                             if (args.Count() > 1 && args[1].ToLower() == "/a")
                                 fegw.ElaboraTuttiStatiFeemDoceasy = true;
 
-                            if (!fegw.SDK_ElaboraNotificheFattureEmesse(ref msgErrorFE))
+                            if (!fegw.SDK_ElaboraNotificheFattureEmesse(out msgErrorFE))
                                 Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_ElaboraNotificheFattureEmesse() errore: " + msgErrorFE);
 
                             Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_ElaboraNotificheFattureEmesse() terminata");
@@ -129,7 +129,7 @@ namespace ElreVan
                             if (args.Count() > 1 && !string.IsNullOrEmpty(args[1]))
                                 FatturaRicevutaDaEliminare = args[1].ToString();
 
-                            if (!fegw.SDK_EliminaFatturaRicevuta(FatturaRicevutaDaEliminare, ref msgErrorFE))
+                            if (!fegw.SDK_EliminaFatturaRicevuta(FatturaRicevutaDaEliminare, out msgErrorFE))
                                 Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_EliminaFatturaRicevuta() errore: " + msgErrorFE);
 
                             Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + ") Esecuzione SDK_EliminaFatturaRicevuta() terminata");

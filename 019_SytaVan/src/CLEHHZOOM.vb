@@ -39,11 +39,11 @@ Public Class CLEHHZOOM
         Catch ex As Exception
             'Rilancio
             If CLN__STD.GestErrorCallThrow Then
-                Throw New SOLNONEXException(CLN__STD.GestError(ex, Me, , oApp.InfoError))
+                Throw New NTSException(CLN__STD.GestError(ex, Me, , oApp.InfoError))
             Else
                 ' After the error is raised as an event, execution continues and the function
                 ' returns False.
-                ThrowRemoteEvent(New SOLNONEXEventArgs("", CLN__STD.GestError(ex, Me, , oApp.InfoError)))
+                ThrowRemoteEvent(New NTSEventArgs("", CLN__STD.GestError(ex, Me, , oApp.InfoError)))
             End If
         End Try
         Return False

@@ -29,7 +29,7 @@ Partial Public Class CLEHHBUSF
     ''' <param name="barcodeGenerico"></param>
     ''' <param name="bBarcordeMantieniFile"></param>
     ''' <remarks>NON e' un override ma un"creation" (in ogni caso necessaria x il super)</remarks>
-    Public Overridable Overloads Sub PrimaNota_Salvataggio(ByVal strBarcodeGenerico As String, ByVal bBarcordeMantieniFile As Boolean, ByVal nomeFattElettrPass As String, ByVal idSdi As String)
+    Public Overridable Sub PrimaNota_Salvataggio(ByVal strBarcodeGenerico As String, ByVal bBarcordeMantieniFile As Boolean, ByVal nomeFattElettrPass As String, ByVal idSdi As String)
         Dim ClsSalvataggioFatt As Utility.ClsBusSalvataggio = Nothing
         Dim ClsSalvataggioFattXIntest As Utility.ClsBusSalvataggio = Nothing
         Dim ClsSalvataggioScaden As Utility.ClsBusSalvataggio = Nothing

@@ -14,9 +14,7 @@ Imports Utility
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    Public ocldHhBusF As CLDHHBUSF
 
-    Public objSdk As IntegrazioneSdk.ClsIntegrazioneSdk
 
 #Region "Primanota"
 

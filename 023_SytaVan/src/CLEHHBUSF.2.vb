@@ -3,44 +3,25 @@ Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
     'Messaggio di avviso per file non accodato a causa dell'assenza di mappatura archivio
-    Public bVisMsgBusFileNoMappatura As Boolean
 
-    Public bVisMsgBusFileArchAutoGiaFirmata As Boolean
-    Public bVisMsgBusFileArchAutoAssociataALotti As Boolean
-    Public bStampaBarcodeDirettamenteSuCarta As Boolean
 
-    Public bCollegaTestateConRighe As Boolean
-    Public bVisualizzaDocTutteVersioniOfferteCRM As Boolean
 
-    Public bArchEmailSalvataggioAutomatico As Boolean
-    Public bArchEmailNascondiFormArchiviazione As Boolean
     Public bDisabilitaArchMailInviate As Boolean
 
     Public bCollegaRigheOffertaImpegno As Boolean
     Public bCollegaTestaOffertaImpegno As Boolean
 
-    ''' <summary>
-    ''' Declared without As, so it is an Object. LeggiChiaviRegistroBusiness stores the raw
-    ''' TNET_AggiornaRigheBF string here.
-    ''' </summary>
-    Public sAggiornaRigheOfferte
 
-    Public bVisualizzaTastoBarcodeSpecifici As Boolean
     Public bVisualizzaTastoBarcodeGenerici As Boolean
     Public bVisualizzaTastoZoomFattElettrPass As Boolean
 
     Public nDescrRegPNAuto As Integer
 
-    Public bBusinessFileAttivoAll As Boolean
 
     Public objSdk As IntegrazioneSdk.ClsIntegrazioneSdk
 
 #Region "Gestione variabili pubbliche costanti"
 
-    ''' <summary>
-    ''' Used as the root handle for RegOpenKeyEx in GetValoreStringaRegistroLocalMachine_x86Forced.
-    ''' </summary>
-    Public Shared HKEY_LOCAL_MACHINE As IntPtr
 
 #End Region
 

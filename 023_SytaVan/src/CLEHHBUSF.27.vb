@@ -14,7 +14,6 @@ Partial Public Class CLEHHBUSF
 
     Public dtLottiAllPreElab As DataTable
 
-    Public WithEvents FormChiamante As FRM__CHIL
 
 #Region "LOTTI ARTICOLI"
 

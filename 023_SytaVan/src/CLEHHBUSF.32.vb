@@ -2,13 +2,7 @@ Imports System.IO
 Partial Public Class CLEHHBUSF
     Inherits CLE__BASN
 
-    Public bIstanzaSingolaBF As Boolean
 
-    ''' <summary>
-    ''' This is shared by all instances. It holds the folder of the Outlook interface executable and
-    ''' its LOG_EMAIL folder.
-    ''' </summary>
-    Public Shared pathBF As String
 
 
     ''' <summary>
@@ -39,7 +33,7 @@ Partial Public Class CLEHHBUSF
         End Try
     End Function
 
-    Public Overridable Function StampaBarcode(ByVal bGenerico As Boolean, ByVal stringaBarcode As String, ByVal tipoDoc As String, ByVal stringaInfoBarcode As String) As Boolean
+    Public Overridable Function StampaBarcode(ByVal bGenerico As Boolean, ByVal stringaBarcode As String, Optional ByVal tipoDoc As String = "", Optional ByVal stringaInfoBarcode As String = "") As Boolean
         Dim txtCodAzi As String = ""
         Dim stRepVELTADEXBarcode As String = ""
         Dim strSelForm As String = ""

@@ -462,12 +462,12 @@ Partial Public Class CLEHHBUSF
                 ' other value keeps isExist True.
                 If Not String.IsNullOrEmpty(VELTADEX_DisabilitaBlocco) And VELTADEX_DisabilitaBlocco.Trim().ToUpper() = "S" Then
 
-                    MyBase.GestMessaggi("MSG_INFO", True, "Il documento è presente nella Consolle di Fatturazione elettronica attiva. " & vbCrLf &
+                    Me.GestMessaggi("MSG_INFO", True, "Il documento è presente nella Consolle di Fatturazione elettronica attiva. " & vbCrLf &
                                      "Per l'integrità del sistema occorre procedere con l'eliminazione del documento anche nella Consolle di Fatturazione eletronica attiva!")
 
                     isExist = False
                 Else
-                    MyBase.GestMessaggi("MSG_INFO", True, "Il documento è presente nella Consolle di Fatturazione elettronica attiva. " & vbCrLf &
+                    Me.GestMessaggi("MSG_INFO", True, "Il documento è presente nella Consolle di Fatturazione elettronica attiva. " & vbCrLf &
                                      "Prima di procedere con l'eliminazione è necessario eseguire la ""Cancellazione documento"" nella Consolle!")
                 End If
 

@@ -589,6 +589,12 @@ Partial Public Class CLEHHBUSF
         FROM_PN = 1
         FROM_DOCMAG = 2
         FROM_FATDIFFINT = 3
+        cleA_Contabilizzazione = 4
+        cleA_ZoomFePassive = 5
+        cleA_FePassive_ScollegaDocumento = 6
+        PassAFiltrati = 7
+        Condominio = 8
+        TrovaModello = 9
     End Enum
 
     Public Enum enumOggettoConsoleCRM As Integer

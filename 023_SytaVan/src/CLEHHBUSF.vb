@@ -21,7 +21,6 @@ Partial Public Class CLEHHBUSF
     ''' Mask covering both WOW64 view flags.
     ''' </summary>
     Public Const KEY_WOW64_RES As Integer = &H300
-    Public ocldHhBusF As CLDHHBUSF
     Public Const CRC As String = "<SDK_CRC_KEY>"
 
     ''' <summary>
@@ -40,25 +39,16 @@ Partial Public Class CLEHHBUSF
     Public bIstanzaSingolaBF As Boolean = False
     Public bArchEmailSalvataggioAutomatico As Boolean = True
     Public bArchEmailNascondiFormArchiviazione As Boolean = True
-    Public bDisabilitaArchMailInviate As Boolean = False
-    Public bCollegaRigheOffertaImpegno As Boolean = False
-    Public bCollegaTestaOffertaImpegno As Boolean = False
     Public sAggiornaRigheOfferte = ""
     Public bVisualizzaTastoBarcodeSpecifici As Boolean = False   'barcode specifici: solo per ogni classe di trasmissione
-    Public bVisualizzaTastoBarcodeGenerici As Boolean = False
-    Public bVisualizzaTastoZoomFattElettrPass As Boolean = False
-    Public nDescrRegPNAuto As Integer = 0
     Public _idArchRighePerDocNuovi As Integer = 0
     Public _numPreSalvataggioOffertaCRM As Integer = 0
     Public _revPreSalvataggioOffertaCRM As Integer = 0
-    Public bPrimaNotaAperturaBFDopoSalvataggio As Boolean = False
-    Public sApriVefe As String = ""
     ''' <summary>
     ''' When False, Test_BusinessFile reports not active even if the key is "S".
     ''' </summary>
     Public bBusinessFileAttivoAll As Boolean = True
 
-    Public dtLottiAllPreElab As DataTable = Nothing
 
 
     Public Declare Auto Function RegOpenKeyEx Lib "advapi32.dll" ( _
@@ -90,10 +80,6 @@ Partial Public Class CLEHHBUSF
     Public Shared HKEY_LOCAL_MACHINE As New IntPtr(&H80000002)
     Public Shared HKEY_CURRENT_USER As New IntPtr(&H80000001)
 
-    ''' <summary>
-    ''' When empty, all integration check logging is skipped.
-    ''' </summary>
-    Public Shared pathLogCheckIntegrazione As String = ""
     Public Shared bResolveEventHandlerTestato As Boolean = False
     Public Shared htAssemblyReferences As New Hashtable
 
@@ -206,7 +192,6 @@ Partial Public Class CLEHHBUSF
     ''' Set by the resolver to the SDK install folder once it has been found.
     ''' </summary>
     Public Shared pathBF As String = ""
-    Public Shared _NomeKeyNTS_PROJECT As String = ""
 
 #End Region ' "Dichiarazioni"
 
@@ -312,7 +297,6 @@ Partial Public Class CLEHHBUSF
 
 #Region "variabili"
     'ENTITY
-    Public objSdk As ClsIntegrazioneSdk = Nothing
     Public oSecurity As New GestoreFramework.ClsSecurity(Nothing)
 
     ''' <summary>
@@ -340,7 +324,7 @@ Partial Public Class CLEHHBUSF
     ''' line. Example: "A" with errors "x" and "y" gives "A", "x", "y" on three lines. If the joined
     ''' text is empty nothing is shown, the SDK list is kept and Nothing is returned.
     ''' </summary>
-    Public Overridable Function GestMessaggi(tipo As String, IsCheckMessaggiBF As Boolean, messaggio As String) As NTSEventArgs
+    Public Overridable Function GestMessaggi(Optional tipo As String = "", Optional IsCheckMessaggiBF As Boolean = False, Optional messaggio As String = "") As NTSEventArgs
         Dim noAuthUI As NTSEventArgs = Nothing
         Dim msg As String = String.Empty
         Try
@@ -691,7 +675,6 @@ Partial Public Class CLEHHBUSF
 
 
 #Region "Codice Specifico"
-    Public stringToFind As String = String.Empty
     ''' <summary>
     ''' Status codes for archived and signed documents.
     ''' </summary>

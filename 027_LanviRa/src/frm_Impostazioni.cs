@@ -54,7 +54,7 @@ namespace LanviRa
                 int altezza = 0;
                 int larghezza = 0;
 
-                    if (rec.GetRecent(ClsFramework.Login, "FORM_ARCHIVIAZIONE_MASSIMA_IMPOSTAZIONI", ref larghezza, ref altezza))
+                    if (rec.GetRecent(ClsFramework.Login, "FORM_ARCHIVIAZIONE_MASSIMA_IMPOSTAZIONI", out larghezza, out altezza))
                 {
                     this.Width = larghezza;
                     this.Height = altezza;
@@ -140,7 +140,7 @@ namespace LanviRa
                 {
                     string log = "";
                     Cursor.Current = Cursors.WaitCursor;
-                    ClsArchiviazioneMassiva.ArchiviazioneMassiva(txtPathSorgenti.Text, txtPathFileMappatura.Text, categoria, optScartaSeNomeFileEsistente.Checked, optAggiorna.Checked, chkMantieniFile.Checked, ref log);
+                    ClsArchiviazioneMassiva.ArchiviazioneMassiva(txtPathSorgenti.Text, txtPathFileMappatura.Text, categoria, optScartaSeNomeFileEsistente.Checked, optAggiorna.Checked, chkMantieniFile.Checked, out log);
                     Cursor.Current = Cursors.Default;                  
                     if(log!="")
                     {

@@ -155,17 +155,17 @@ namespace TorleLio
                             pathProcessamentoInterno = pathBaseLavoro;
 
 
-                        opzioniArchSeFilePresente nOpzArchivazionePresente = opzioniArchSeFilePresente.SALTA;
+                        opzioniArchSeFilePresente nOpzArchivazionePresente = opzioniArchSeFilePresente.NON_ARCHIVIARE;
                         switch (Convert.ToInt32(args[8]))
                         {
                             case 0:
-                                nOpzArchivazionePresente = opzioniArchSeFilePresente.SALTA;
+                                nOpzArchivazionePresente = opzioniArchSeFilePresente.NON_ARCHIVIARE;
                                 break;
                             case 1:
-                                nOpzArchivazionePresente = opzioniArchSeFilePresente.SOSTITUISCI;
+                                nOpzArchivazionePresente = opzioniArchSeFilePresente.SOSTITUISCI_SE_PRESENTE;
                                 break;
                             case 2:
-                                nOpzArchivazionePresente = opzioniArchSeFilePresente.DUPLICA_CREANDO_NOME;
+                                nOpzArchivazionePresente = opzioniArchSeFilePresente.AGGIUNGI_FILE;
                                 break;
                         }
 

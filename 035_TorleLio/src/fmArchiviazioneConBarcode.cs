@@ -4,13 +4,10 @@ using System.Windows.Forms;
 using IntegrazioneSdk;
 using Login;
 using VelneNex;
-using PRIRITORPageSplitter.PRIRITORPageSplitter;
 using GestoreMessaggi;
 using InfoProdottoBF;
 using Utility;
 using UtilityInterfaccia;
-using IntegrazioneSdkInterface;
-using SOLNONEXCore;
 
 namespace TorleLio
 {
@@ -329,14 +326,14 @@ namespace TorleLio
                 // ARCHIVIAZIONE ADESSO MULTIPLA 
                 // ------------------------------------------------------
 
-                opzioniArchSeFilePresente modalitaOpzArch = opzioniArchSeFilePresente.none;
+                opzioniArchSeFilePresente modalitaOpzArch = opzioniArchSeFilePresente.NON_ARCHIVIARE;
 
                 if (this.optNessunaArchviazione.Checked)
-                    modalitaOpzArch = opzioniArchSeFilePresente.none;
+                    modalitaOpzArch = opzioniArchSeFilePresente.NON_ARCHIVIARE;
                 else if (this.optSostituisciFile.Checked)
-                    modalitaOpzArch = opzioniArchSeFilePresente.sostituisci;
+                    modalitaOpzArch = opzioniArchSeFilePresente.SOSTITUISCI_SE_PRESENTE;
                 else if (this.optAppendFile.Checked)
-                    modalitaOpzArch = opzioniArchSeFilePresente.append;
+                    modalitaOpzArch = opzioniArchSeFilePresente.AGGIUNGI_FILE;
 
                 // ------------------------------------------------------
                 // SEGUE I CONTROLLI EFFETTUATI PER LA CORRETTA ELABORAZIONE POST SPEZZAMENTO

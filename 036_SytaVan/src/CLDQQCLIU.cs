@@ -1,5 +1,3 @@
-using CLN_BST;
-using SytaVan.BastLIB;
 using System;
 using System.Linq;
 using System.Data;

@@ -1,4 +1,3 @@
-using GestoreBF;
 using GestoreFramework;
 using GestoreFiles;
 using GestoreMessaggi;
@@ -315,7 +314,7 @@ namespace PelvoVia
 
                 string strMsgErrore_2 = "";
                 ClsVersione.VersioneFatturaElettronica VerioneFileAcquisito = new ClsVersione.VersioneFatturaElettronica();
-                if (!ClsVersione.GetVersioneXmlFatturaElettr(pathFileDaArchiviare, ref VerioneFileAcquisito))
+                if (!ClsVersione.GetVersioneXmlFatturaElettr(pathFileDaArchiviare, out VerioneFileAcquisito))
                     return false;
 
                 string TipoDocumento = "";
@@ -379,7 +378,7 @@ namespace PelvoVia
 
                 if (ClsFE_TipoDocumento.IsPresenteSerieNoAsterisco(TipoDocumento))
                 {
-                    if (!ClsFE_TipoDocumento.EstraiSerie(pathFileDaArchiviare, true, ref SerieNodoDoc, ref strMsgErrore_2))
+                    if (!ClsFE_TipoDocumento.EstraiSerie(pathFileDaArchiviare, true, out SerieNodoDoc, out strMsgErrore_2))
                     {
                         strMsgErrore = "Errore durante l'estrazione della serie. " + System.Environment.NewLine + strMsgErrore_2;
                         return false;
@@ -425,7 +424,7 @@ namespace PelvoVia
                 ClsInfoBus busSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 doc.BusSalvataggio = busSalvataggio;
                 string strMsgErr = "";
-                if (doc.ControllaMappatura(doc.BusSalvataggio, false, ref strMsgErr))
+                if (doc.ControllaMappatura(doc.BusSalvataggio, false, out strMsgErr))
                 {
                     doc.BusSalvataggio = busSalvataggio;
                     Dictionary<int, List<int>> RisultatoRicercaOggettoInArchiviazioneAutomatica = doc.BusSalvataggio.GetRicercaDocumenti(false);
@@ -466,7 +465,7 @@ namespace PelvoVia
                             document.SetNomeFile(percorsoFile);
                             document.MantieniFileOriginale = !bCancellaFileDaArchiviare;
                             string strErr = string.Empty;
-                            if (!document.AggiornaAtributiDaMappatura(ref strErr))
+                            if (!document.AggiornaAtributiDaMappatura(out strErr))
                                 return false;
 
                             if (!document.SalvaDocumento())
@@ -529,7 +528,7 @@ namespace PelvoVia
                                 else
                                 {
                                     int idLotto = 0;
-                                    if (document.IsInLotto(ref idLotto))
+                                    if (document.IsInLotto(out idLotto))
                                     {
                                         strMsgErrore = "Impossibile effettuare l'archiviazione automatica per l'oggetto in esame." + Environment.NewLine + "Il file già archiviato in modo automatico risulta essere associato a lotti aperti, chiusi o firmati";
                                         return false;
@@ -551,7 +550,7 @@ namespace PelvoVia
                                     {
                                         document.ListaXmlFirmati = files;
                                     }
-                                    if (!document.AggiornaAtributiDaMappatura(ref strMsgErr))
+                                    if (!document.AggiornaAtributiDaMappatura(out strMsgErr))
                                     {
                                         strMsgErrore = "Aggiornamento non effettuato, errore nella mappatura degli attributi." + strMsgErr;
                                         return false;
@@ -677,7 +676,7 @@ namespace PelvoVia
                     documentTmp.SetNomeFile(percorsoFile);
                     documentTmp.MantieniFileOriginale = !bCancellaFileDaArchiviare;
                     string strErr = string.Empty;
-                    if (!documentTmp.AggiornaAtributiDaMappatura(ref strErr))
+                    if (!documentTmp.AggiornaAtributiDaMappatura(out strErr))
                         return false;
 
                     documentTmp.BusSalvataggio = null;
@@ -773,7 +772,7 @@ namespace PelvoVia
                 ClsInfoBus busSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 document.BusSalvataggio = busSalvataggio;
                 string strMsgErr = "";
-                if (document.ControllaMappatura(document.BusSalvataggio, false, ref strMsgErr))
+                if (document.ControllaMappatura(document.BusSalvataggio, false, out strMsgErr))
                 {
                     document.BusSalvataggio = busSalvataggio;
                     Dictionary<int, List<int>> RisultatoRicercaOggettoInArchiviazioneAutomatica = document.BusSalvataggio.GetRicercaDocumenti(false);
@@ -801,7 +800,7 @@ namespace PelvoVia
                             documentTmp.SetNomeFile(percorsoFile);
                             documentTmp.MantieniFileOriginale = !bCancellaFileDaArchiviare;
                             string strErr = string.Empty;
-                            if (!documentTmp.AggiornaAtributiDaMappatura(ref strErr))
+                            if (!documentTmp.AggiornaAtributiDaMappatura(out strErr))
                                 return false;
 
                             if (!documentTmp.SalvaDocumento())
@@ -851,7 +850,7 @@ namespace PelvoVia
                                 else
                                 {
                                     int idLotto = 0;
-                                    if (documentTmp.IsInLotto(ref idLotto))
+                                    if (documentTmp.IsInLotto(out idLotto))
                                     {
                                         strMsgErrore = "Impossibile effettuare l'archiviazione automatica per l'oggetto in esame." + System.Environment.NewLine + "Il file già archiviato in modo automatico risulta essere associato a lotti aperti, chiusi o firmati";
                                         return false;
@@ -865,7 +864,7 @@ namespace PelvoVia
                                     documentTmp.SetNomeFile(percorsoFile);
                                     documentTmp.MantieniFileOriginale = !bCancellaFileDaArchiviare;
                                     documentTmp.PathCompletoFile = pathFileDaArchiviare;
-                                    if (!documentTmp.AggiornaAtributiDaMappatura(ref strMsgErr))
+                                    if (!documentTmp.AggiornaAtributiDaMappatura(out strMsgErr))
                                     {
                                         strMsgErrore = "Aggiornamento non effettuato, errore nella mappatura degli attributi." + strMsgErr;
                                         return false;
@@ -1111,7 +1110,7 @@ namespace PelvoVia
                 }
 
                 string strValore = "";
-                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.RiportaErroriLotti_XML, ClsFramework.CodiceDitta, ClsFramework.Login, ref strValore);
+                ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.RiportaErroriLotti_XML, ClsFramework.CodiceDitta, ClsFramework.Login, out strValore);
 
                 Boolean bRiportaErroriInLog = false;
                 if (!string.IsNullOrEmpty(strValore))
@@ -1154,7 +1153,7 @@ namespace PelvoVia
                         {
                             if (esistente.Stato == "C")
                             {
-                                if (!esistente.ApriLotto(ref strMsgErrore))
+                                if (!esistente.ApriLotto(out strMsgErrore))
                                 {
                                     strMsgErrore = "Non è stasto possibile riaprire il  il lotto chiuso. " + strMsgErrore + System.Environment.NewLine;
                                     ClsGestoreFiles.CustomLog(strMsgErrore + System.Environment.NewLine, false);
@@ -1207,7 +1206,7 @@ namespace PelvoVia
                                     Boolean berrore = false;
                                     string strMsgErrore_b = "";
                                     strMsgErrore = strMsgErrore + System.Environment.NewLine + "Documento -  id:" + doc.IdDocumento + System.Environment.NewLine;
-                                    if (!doc.InsertIntoLotto(ref strMsgErrore_b))
+                                    if (!doc.InsertIntoLotto(out strMsgErrore_b))
                                     {
                                         strMsgErrore = strMsgErrore + strMsgErrore_b + System.Environment.NewLine;
                                         berrore = true;
@@ -1223,7 +1222,7 @@ namespace PelvoVia
                             esistente = ClsASLottiTestata.GetByPk(esistente.Codice);
                             List<Documento> doclog = new List<Documento>();
                             string errorelocale = "";
-                            if (!esistente.ChiudiLotto(ref doclog, ref errorelocale, ref strMsgErrore))
+                            if (!esistente.ChiudiLotto(out doclog, ref errorelocale, out strMsgErrore))
                             {
                                 ClsGestoreFiles.CustomLog(strMsgErrore + System.Environment.NewLine, false);
                             }
@@ -1259,7 +1258,7 @@ namespace PelvoVia
                 {
                     List<ClsFiltroGenerico> fl = new List<ClsFiltroGenerico>();
                     
-                    ClsCategoria classeCat = new ClsCategoria();
+                    ClsCategoria classeCat = new ClsCategoria(null);
 
                     if (!classeCat.ValorizzaClasseCategoriaByCodice(infocategoria.codCategoria))
                     {

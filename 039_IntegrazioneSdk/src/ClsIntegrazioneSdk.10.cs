@@ -46,7 +46,7 @@ namespace IntegrazioneSdk
                 #region codice aggiunto
                 doc.BusSalvataggio = bus;
                 bret = doc.ControllaMappatura(doc.BusSalvataggio, true,
-                        bVisualizzaMsgMappaturaNonPresente, bArchiviazioneMassiva, ref MsgError);
+                        bVisualizzaMsgMappaturaNonPresente, bArchiviazioneMassiva, out MsgError);
                 
                 if (bret || bBypassaControlliMappature)
                 {
@@ -314,7 +314,7 @@ namespace IntegrazioneSdk
             bool bMidetia = false;
 
             IntegrazioneSdk.ClsIntegrazioneSdk.TipoMessaggio = ClsStrutture.enumMessaggeType.ToGestore;
-            bool bValidaLogin = ClsSecurity.ValidaLoginBusinessFile(nomeUtente, password, nomeDitta, ref bTalc, bMidetia, bControlloPwd, ClsStrutture.enumTipoProvenienzaLog.DaIntegrazioneSDK, ref b1);
+            bool bValidaLogin = ClsSecurity.ValidaLoginBusinessFile(nomeUtente, password, nomeDitta, out bTalc, bMidetia, bControlloPwd, ClsStrutture.enumTipoProvenienzaLog.DaIntegrazioneSDK, ref b1);
             IntegrazioneSdk.ClsIntegrazioneSdk.TipoMessaggio = tipoMessaggio;
 
             if (!bValidaLogin)
@@ -329,7 +329,7 @@ namespace IntegrazioneSdk
             #region ABILITA ALL'AVVIO
             if (ByModuli)
             {
-                if (ClsSecurity.bChiaveNTSProjectValida)
+                if (ClsSecurity.bChiaveLanveRenValida)
                 {
                     if (!cs.IsComputerAbilitatoModulo(ClsStrutture.enumModuli.integrazionewebex))
                     {
@@ -462,7 +462,7 @@ namespace IntegrazioneSdk
                         }
                         else
                         {
-                            if (cancellabileDoc && !doc.BusSalvataggio.delete(doc.IdDocumento.Value, doc.IdCategoria.Value, ref MsgError))
+                            if (cancellabileDoc && !doc.BusSalvataggio.delete(doc.IdDocumento.Value, doc.IdCategoria.Value, out MsgError))
                             {
                                 return false;
                             }
@@ -618,7 +618,7 @@ namespace IntegrazioneSdk
                 ClsInfoBus bus = ClsIntegrazioneSdk.SetBusSalvataggio(busSalvataggioSDK);
                 
                 doc.BusSalvataggio = bus;
-                bret = doc.ControllaMappatura(doc.BusSalvataggio, false, ref MsgError);
+                bret = doc.ControllaMappatura(doc.BusSalvataggio, false, out MsgError);
                 if (bret)
                 {
                     bus.Serie = doc.BusSalvataggio.Serie;

@@ -49,7 +49,7 @@ namespace IntegrazioneSdk
                         bTipoProvenienzaAnaFornitori = true;
                     }
 
-                    List<int> listaCategorieArchiviazione = clsDocumento.BusSalvataggio.GetCategorieArchiviazione(ref strDittaSalvataggio, ref serieSalvataggio
+                    List<int> listaCategorieArchiviazione = clsDocumento.BusSalvataggio.GetCategorieArchiviazione(out strDittaSalvataggio, out serieSalvataggio
                         , bTipoProvenienzaPrimaNota, bTipoProvenienzaAnaFornitori, false, null, bArchiviazioneMassiva,
                         bArchiviazioneBarcodeMultiCategoria);
                     if (listaCategorieArchiviazione.Count > 0)
@@ -74,7 +74,7 @@ namespace IntegrazioneSdk
                             }
                         }
                         clsRetDocumento.BusSalvataggio = clsDocumento.BusSalvataggio;
-                        if (!clsRetDocumento.AggiornaAtributiDaMappatura(ref strMsgError))
+                        if (!clsRetDocumento.AggiornaAtributiDaMappatura(out strMsgError))
                         {
                             return false;
                         }
@@ -132,7 +132,7 @@ namespace IntegrazioneSdk
                             string descrizioneFascicoloAutomatico = "";
                             string fascicolazioneParziale = "";
 
-                            if (clsInfoBusClone.CheckFascicoloAutomaticoAssociato(ref idFascicoloAutomatico, ref descrizioneFascicoloAutomatico, ref bFascicoloAutomatico, ref fascicolazioneParziale))
+                            if (clsInfoBusClone.CheckFascicoloAutomaticoAssociato(out idFascicoloAutomatico, out descrizioneFascicoloAutomatico, out bFascicoloAutomatico, out fascicolazioneParziale))
                             {
                                 //Campi associati all'esterno nel BusSalvataggio
                                 Dictionary<string, string> campiEsterni = null;
@@ -156,7 +156,7 @@ namespace IntegrazioneSdk
 
                                 if (ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(busSalvataggioSDK.AziendaBus, busSalvataggioSDK.CodiceOggetto,
                                     busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro, campiEsterni,
-                                    ref wmt_CodiceRound, ref outAnno, ref outNumero, ref bNoFascicolazioneAutomatica))
+                                    out wmt_CodiceRound, out outAnno, out outNumero, out bNoFascicolazioneAutomatica))
                                 {
                                     if (!bFascicoloAutomatico)
                                     {
@@ -230,7 +230,7 @@ namespace IntegrazioneSdk
             {
                 GestoreFramework.ClsInfoBus clsInfoBus = SetBusSalvataggio(busSalvataggioSDK);
                 clsDocumento.BusSalvataggio = clsInfoBus;
-                bRet = clsDocumento.ControllaMappatura(clsDocumento.BusSalvataggio, false, ref MsgError);
+                bRet = clsDocumento.ControllaMappatura(clsDocumento.BusSalvataggio, false, out MsgError);
                 if (bRet)
                 {
                     clsInfoBus.Serie = clsDocumento.BusSalvataggio.Serie;
@@ -238,7 +238,7 @@ namespace IntegrazioneSdk
                     clsDocumento.BusSalvataggio = clsInfoBus;
 
                     //Ricerca codiceCategoria passato
-                    Dictionary<int, List<int>> categorieRisult = clsDocumento.BusSalvataggio.GetRicercaDocumenti();
+                    Dictionary<int, List<int>> categorieRisult = clsDocumento.BusSalvataggio.GetRicercaDocumenti(false);
                     Dictionary<int, List<int>> categorieRisultEspanso = new Dictionary<int, List<int>>();
                     foreach (KeyValuePair<int, List<int>> _categoria in categorieRisult)
                     {
@@ -293,12 +293,12 @@ namespace IntegrazioneSdk
                     clsFiltriGenerici.Add(clsFiltroGenericoCodCat);
                     if (bFileZip)
                     {
-                        bRet = ClsDocumento.GetFileByCategoria(ClsFramework.Login, NomeDitta, busSalvataggioSDK.AziendaBus, CodCategoria, clsFiltriGenerici, PathFile, bTutti, bPrimo, ref ElencoFile, ref MsgError);
+                        bRet = ClsDocumento.GetFileByCategoria(ClsFramework.Login, NomeDitta, busSalvataggioSDK.AziendaBus, CodCategoria, clsFiltriGenerici, PathFile, bTutti, bPrimo, out ElencoFile, ref MsgError);
                     }
                     else
                     {
                         //PATH
-                        bRet = ClsDocumento.GetFileByCategoriaInPath(ClsFramework.Login, NomeDitta, busSalvataggioSDK.AziendaBus, CodCategoria, clsFiltriGenerici, PathFile, bTutti, bPrimo, ref ElencoFile, ref MsgError);
+                        bRet = ClsDocumento.GetFileByCategoriaInPath(ClsFramework.Login, NomeDitta, busSalvataggioSDK.AziendaBus, CodCategoria, clsFiltriGenerici, PathFile, bTutti, bPrimo, out ElencoFile, ref MsgError);
                     }
                 }
                 else
@@ -374,7 +374,7 @@ namespace IntegrazioneSdk
 
                 if (Login(Bus_Utente, BUS_Azienda, BUS_Ditta))
                 {
-                    return ClsFiltro.GetListaDocumentiByCommessa(BUS_Ditta,BUS_Azienda,codCommessa,idcategoria,ref Errore);
+                    return ClsFiltro.GetListaDocumentiByCommessa(BUS_Ditta,BUS_Azienda,codCommessa,idcategoria,out Errore);
                 }
                 else
                 {
@@ -590,7 +590,7 @@ namespace IntegrazioneSdk
             string EM_PARVAL = "";
 
             if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.SUDDIVIDI_QUERY_PER_BARCODE_BF, ditta, utente,
-                ref EM_PARVAL))
+                out EM_PARVAL))
             {
                 if (EM_PARVAL.Trim().ToUpper() == "S" || EM_PARVAL.Trim().ToUpper() == "SI")
                 {
@@ -617,7 +617,7 @@ namespace IntegrazioneSdk
             EM_PARVAL = "";
 
             if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.PATH_BARCODE_CARTELLA_INPUT_SPEZZAMENTO_BF, ditta, utente,
-                ref EM_PARVAL))
+                out EM_PARVAL))
             {
                 cartellaSpezzamento = EM_PARVAL;
                 bCartellaSpezzamentoDaRegistroBF = true;
@@ -627,7 +627,7 @@ namespace IntegrazioneSdk
 
             EM_PARVAL = "";
             if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.PATH_BARCODE_CARTELLA_INPUT_BF, ditta, utente,
-                ref EM_PARVAL))
+                out EM_PARVAL))
             {
                 cartellaBase = EM_PARVAL;
                 bCartellaBaseDaRegistroBF = true;
@@ -635,7 +635,7 @@ namespace IntegrazioneSdk
             }
 
             ClsUtenti clsUtenti = new ClsUtenti();
-            if (!clsUtenti.GetUtente(utente, ref clsUtenti))
+            if (!clsUtenti.GetUtente(utente, out clsUtenti))
             {
                 return bRetU;
             }
@@ -659,7 +659,7 @@ namespace IntegrazioneSdk
             string EM_PARVAL = "";
 
                 if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.PARAMETRO_BARCODE_DESTINATARI_EMAIL_PROBLEMI, ditta, utente,
-                ref EM_PARVAL))
+                out EM_PARVAL))
             {
                 destinatari = EM_PARVAL;
                 return true;
@@ -783,7 +783,7 @@ namespace IntegrazioneSdk
         public bool SDK_BAR_DocMag_RiferimentiPN(string codditt, string tipork, int anno, string serie, int numero, ref int numeroReg, ref DateTime dataReg, ref string msgErrore)
         {
             ClsTestmag clsTestmag = new ClsTestmag();
-            return clsTestmag.DocMag_RiferimentiPN(codditt, tipork, anno, serie, numero, ref numeroReg, ref dataReg, ref msgErrore);
+            return clsTestmag.DocMag_RiferimentiPN(codditt, tipork, anno, serie, numero, out numeroReg, out dataReg, out msgErrore);
         }
 
         public bool SDK_BAR_DocMag_DistinctArticoli(bool IsFatturaDifferita, string codditt, string tipork, int anno, string serie, int numero, out DataTable dtArticoli, ref string msgErrore)
@@ -793,12 +793,12 @@ namespace IntegrazioneSdk
             if(IsFatturaDifferita)
             {
                 ClsMovmag clsMovMag = new ClsMovmag();
-                return clsMovMag.DocMag_DistinctArticoli(codditt, tipork, anno, serie, numero, ref dtArticoli, ref msgErrore);
+                return clsMovMag.DocMag_DistinctArticoli(codditt, tipork, anno, serie, numero, out dtArticoli, out msgErrore);
             }
             else
             {
                 ClsTestmag clsTestmag = new ClsTestmag();
-                return clsTestmag.DocMag_DistinctArticoli(codditt, tipork, anno, serie, numero, ref dtArticoli, ref msgErrore);
+                return clsTestmag.DocMag_DistinctArticoli(codditt, tipork, anno, serie, numero, out dtArticoli, out msgErrore);
             }
         }
 

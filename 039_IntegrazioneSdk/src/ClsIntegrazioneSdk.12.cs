@@ -17,12 +17,12 @@ namespace IntegrazioneSdk
             if (IsFatturaDifferita)
             {
                 ClsMovmag objMovMag = new ClsMovmag();
-                return objMovMag.DocMag_DistinctCommesse(codditt, tipork, anno, serie, numero, ref dtCommesse, ref msgErrore);
+                return objMovMag.DocMag_DistinctCommesse(codditt, tipork, anno, serie, numero, out dtCommesse, out msgErrore);
             }
             else
             {
                 ClsTestmag objTestMag = new ClsTestmag();
-                return objTestMag.DocMag_DistinctCommesse(codditt, tipork, anno, serie, numero, ref dtCommesse, ref msgErrore);
+                return objTestMag.DocMag_DistinctCommesse(codditt, tipork, anno, serie, numero, out dtCommesse, out msgErrore);
             }
 
         }
@@ -35,12 +35,12 @@ namespace IntegrazioneSdk
             if (IsFatturaDifferita)
             {
                 ClsMovmag objMovMag = new ClsMovmag();
-                return objMovMag.DocMag_DistinctCentri(codditt, tipork, anno, serie, numero, ref dtCentri, ref msgErrore);
+                return objMovMag.DocMag_DistinctCentri(codditt, tipork, anno, serie, numero, out dtCentri, out msgErrore);
             }
             else
             {
                 ClsTestmag objTestMag = new ClsTestmag();
-                return objTestMag.DocMag_DistinctCentri(codditt, tipork, anno, serie, numero, ref dtCentri, ref msgErrore);
+                return objTestMag.DocMag_DistinctCentri(codditt, tipork, anno, serie, numero, out dtCentri, out msgErrore);
             }
 
         }
@@ -66,7 +66,7 @@ namespace IntegrazioneSdk
         public bool SDK_BAR_Ordini_DistinctArticoli(string codditt, string tipork, int anno, string serie, int numero, ref DataTable dtArticoli, ref string msgErrore)
         {
             ClsMovord objMovOrd = new ClsMovord();
-            return objMovOrd.Ordini_DistinctArticoli(codditt, tipork, anno, serie, numero, ref dtArticoli, ref msgErrore);
+            return objMovOrd.Ordini_DistinctArticoli(codditt, tipork, anno, serie, numero, out dtArticoli, out msgErrore);
         }
 
         public bool SDK_BAR_CS_Contratti_DistinctArticoli(string codditt, int numero, ref DataTable dtArticoli, ref string msgErrore)
@@ -78,13 +78,13 @@ namespace IntegrazioneSdk
         public bool SDK_BAR_Ordini_DistinctCommesse(string codditt, string tipork, int anno, string serie, int numero, ref DataTable dtCommesse, ref string msgErrore)
         {
             ClsMovord objMovOrd = new ClsMovord();
-            return objMovOrd.Ordini_DistinctCommesse(codditt, tipork, anno, serie, numero, ref dtCommesse, ref msgErrore);
+            return objMovOrd.Ordini_DistinctCommesse(codditt, tipork, anno, serie, numero, out dtCommesse, out msgErrore);
         }
 
         public bool SDK_BAR_Ordini_DistinctCentri(string codditt, string tipork, int anno, string serie, int numero, ref DataTable dtCentri, ref string msgErrore)
         {
             ClsMovord objMovOrd = new ClsMovord();
-            return objMovOrd.Ordini_DistinctCentri(codditt, tipork, anno, serie, numero, ref dtCentri, ref msgErrore);
+            return objMovOrd.Ordini_DistinctCentri(codditt, tipork, anno, serie, numero, out dtCentri, out msgErrore);
         }
 
         public bool SDK_BAR_PrimaNota_GetClientiFornitori(string codditt, DateTime dataReg, int numReg, ref DataTable dtClientiFornitori, ref string msgErrore)
@@ -141,7 +141,7 @@ namespace IntegrazioneSdk
         public bool SDK_BAR_CRM_Offerte_DistinctArticoli(string codditt, string tipork, int anno, string serie, int numero, int versione, ref DataTable dtArticoli, ref string msgErrore)
         {
             ClsMovoff objMovord = new ClsMovoff();
-            return objMovord.Offerte_DistinctArticoli(codditt, tipork, anno, serie, numero, versione, out dtArticoli, ref msgErrore);
+            return objMovord.Offerte_DistinctArticoli(codditt, tipork, anno, serie, numero, versione, out dtArticoli, out msgErrore);
         }
 
         public bool SDK_BAR_CRM_Opportunita_Lead(string codditt, int opportunita, out int lead, ref string msgErrore)
@@ -338,7 +338,7 @@ namespace IntegrazioneSdk
                 objDocumento.PathCompletoFileDowload = PathFile;
                 string NameFile = GestoreFiles.ClsGestoreFiles.GetNomeFilesFromPath(PathFile);
                 objDocumento.SetNomeFile(NameFile);
-                objDocumento.AggiornaAtributiDaTabelleBase(ref MsgError);
+                objDocumento.AggiornaAtributiDaTabelleBase(out MsgError);
 
 
 
@@ -380,8 +380,8 @@ namespace IntegrazioneSdk
             return objBarTranscodifiche.StringaSostitutivaInBarcode(bDecodifica,
                                                                     tipoTranscodifica,
                                                                     partialStringBarcode_Input,
-                                                                    out bSostituzioniEffettuate,
-                                                                    out partialStringBarcode_Output);
+                                                                    ref bSostituzioniEffettuate,
+                                                                    ref partialStringBarcode_Output);
         }
 
         #endregion
@@ -657,7 +657,7 @@ namespace IntegrazioneSdk
             bool result = false;
             try
             {
-                result = new ClsInfoBus().SetRevisioneCRM_Offerta(codDitta, codAzBusiness, td_anno, td_numord, td_serie, td_tipork, IsSposta, codCagtOrig, codCagtDest, out errore);
+                result = new ClsInfoBus().SetRevisioneCRM_Offerta(codDitta, codAzBusiness, td_anno, td_numord, td_serie, td_tipork, IsSposta, codCagtOrig, codCagtDest, ref errore);
             }
             catch (Exception ex)
             {
@@ -697,7 +697,7 @@ namespace IntegrazioneSdk
                     {
                         //Carico le info sull'utente
                         ClsUtenti objUtente = new ClsUtenti();
-                        if (objUtente.GetUtente(ClsFramework.Login, ref objUtente))
+                        if (objUtente.GetUtente(ClsFramework.Login, out objUtente))
                         {
                             //Se percorsoFileEstrazione non è settato prendo dalll'utente il percrso di estrazione.
                             //Se non è settato nell'utente prendo la cartella locale dell'utente.
@@ -864,7 +864,7 @@ namespace IntegrazioneSdk
                 if (Login(strUtenteBUS, busSalvataggioSDK.AziendaBus, strDittaBUS))
                 {
 
-                    ClsInfoBus objBusSave = this.SetBusSalvataggio(busSalvataggioSDK);
+                    ClsInfoBus objBusSave = SetBusSalvataggio(busSalvataggioSDK);
                     objDocumento.BusSalvataggio = objBusSave;
                     result = objDocumento.ControllaMappatura(objDocumento.BusSalvataggio, false, out error);
                     if (result)

@@ -41,7 +41,7 @@ namespace IntegrazioneSdk
                 {
                     ClsInfoBus info = SetBusSalvataggio(busSalvataggioSDK);
                     objDoc.BusSalvataggio = info;
-                    bEsito = objDoc.ControllaMappatura(objDoc.BusSalvataggio, false, ref MsgError);
+                    bEsito = objDoc.ControllaMappatura(objDoc.BusSalvataggio, false, out MsgError);
 
                     //Riprendo le info sule quali andare in ricerca
                     if (bEsito)
@@ -151,7 +151,7 @@ namespace IntegrazioneSdk
             {
                 if (Utility.utilityVisualizzatore.RegistrazioneVintaSoft(ref errore))
                 {
-                    ClsGestoreFiles.GeneraThumbnail(streamIn, ref streamOut, estensioneFile, numPagePdf, maxWidth, maxHeight, ref pages);
+                    ClsGestoreFiles.GeneraThumbnail(streamIn, out streamOut, estensioneFile, numPagePdf, maxWidth, maxHeight, out pages);
                 }
             }
             catch (Exception ex)
@@ -189,7 +189,7 @@ namespace IntegrazioneSdk
                     //Setto BusOggetti e controllo La mappatura che mi aggiunger entrambi i BUsOggetti.
                     objDoc.BusSalvataggio = SetBusSalvataggio(informazioniSalvataggio);
 
-                    if (objDoc.ControllaMappatura(objDoc.BusSalvataggio, false, ref error))
+                    if (objDoc.ControllaMappatura(objDoc.BusSalvataggio, false, out error))
                     {
                         ((ClsBusSalvataggio)infoBusSalvataggio).Serie = ((ClsBusSalvataggio)objDoc.BusSalvataggio).Serie;
                         ((ClsBusSalvataggio)infoBusSalvataggio).Registro = ((ClsBusSalvataggio)objDoc.BusSalvataggio).Registro;
@@ -252,7 +252,7 @@ namespace IntegrazioneSdk
                     //Setto BusOggetti e controllo La mappatura che mi aggiunger entrambi i BUsOggetti.
                     objDoc.BusSalvataggio = SetBusSalvataggio(informazioniSalvataggio);
 
-                    if (objDoc.ControllaMappatura(objDoc.BusSalvataggio, false, ref error))
+                    if (objDoc.ControllaMappatura(objDoc.BusSalvataggio, false, out error))
                     {
                         ((ClsBusSalvataggio)infoBusSalvataggio).Serie = ((ClsBusSalvataggio)objDoc.BusSalvataggio).Serie;
                         ((ClsBusSalvataggio)infoBusSalvataggio).Registro = ((ClsBusSalvataggio)objDoc.BusSalvataggio).Registro;
@@ -284,7 +284,7 @@ namespace IntegrazioneSdk
                                     objDocAggiornare.SetNomeFile(ClsGestoreFiles.GetNomeFilesFromPath(pathFileDaArchiviare));
                                     objDocAggiornare.PathCompletoFileDowload = pathFileDaArchiviare;
 
-                                    if (!objDocAggiornare.AggiornaAtributiDaMappatura(((ClsBusSalvataggio)infoBusSalvataggio).CodiceOggetto, ref error))
+                                    if (!objDocAggiornare.AggiornaAtributiDaMappatura(((ClsBusSalvataggio)infoBusSalvataggio).CodiceOggetto, out error))
                                     {
                                         error = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.CopiaAttributiDocumento, new string[] { error });
                                         bEsito = false;
@@ -333,7 +333,7 @@ namespace IntegrazioneSdk
             streamOut = null;
             try
             {
-                ClsUtilityInterfaccia.GeneraThumbDocNonVisualizzabile(ref streamOut, estensioneFile, maxWidth, maxHeight);
+                ClsUtilityInterfaccia.GeneraThumbDocNonVisualizzabile(out streamOut, estensioneFile, maxWidth, maxHeight);
             }
             catch (Exception ex)
             {
@@ -658,7 +658,7 @@ namespace IntegrazioneSdk
                     return false;
                 }
 
-                if (!objDocumento.AggironaAttributiFissi(ElencoCampiCategoria, ref msgErrore))
+                if (!objDocumento.AggironaAttributiFissi(ElencoCampiCategoria, out msgErrore))
                     return false;
 
                 ClsStrutture.enumMessaggeType TipoMessaggioAttuale = ClsGestioneMessaggi.TipoMessaggio;
@@ -709,7 +709,7 @@ namespace IntegrazioneSdk
 
 
                 ClsDocumento objDocumento = ClsDocumento.GetDocumentoById(idCategoria, 0, false);
-                if (!objDocumento.AggironaAttributiFissi(ElencoCampiCategoria, ref msgErrore))
+                if (!objDocumento.AggironaAttributiFissi(ElencoCampiCategoria, out msgErrore))
                     return false;
 
                 string NomeFileOriginale = objDocumento.ValoriCorpo.Find(x => x.CorpoCat.Nome.Equals("NomeFileOriginale")).Valore.Trim();
@@ -843,7 +843,7 @@ namespace IntegrazioneSdk
                         msgErrore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.MessaggioPermessiInsufficienti, new string[0]);
                         return false;
                     }
-                    return objDocumento.CancellaDocumento(true, false, false, ref msgErrore);
+                    return objDocumento.CancellaDocumento(true, false, false, out msgErrore);
                 }
                 else
                 {

@@ -108,7 +108,7 @@ namespace IntegrazioneSdk
                     return false;
                 }
                 List<GestoreFramework.ClsUtenti> lstUtenti = new List<ClsUtenti>();
-                if (!ClsUtenti.GetUtenti(ref lstUtenti))
+                if (!ClsUtenti.GetUtenti(out lstUtenti))
                 {
                     Errore = "Attenzione non è stato possibile restituire l'elenco degli utenti.";
                     return false;
@@ -217,7 +217,7 @@ namespace IntegrazioneSdk
             bool bTrovato = false;
             CodFascicolo = -1;
             string strError = string.Empty;
-            if (!infoBus.CheckFascicoloAutomaticoAssociato(ref CodFascicolo, ref strError, ref bTrovato, ref Errore))
+            if (!infoBus.CheckFascicoloAutomaticoAssociato(out CodFascicolo, out strError, out bTrovato, out Errore))
             {
                 Errore += Environment.NewLine + " Nessun fascicolo trovato.";
                 return false;
@@ -411,7 +411,7 @@ namespace IntegrazioneSdk
                     }
                 }
                 string tmpDeletePath = "";
-                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, ref tmpDeletePath, ref Errore);
+                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, out tmpDeletePath, out Errore);
                 ClsGestoreFiles.DeletePath(tmpDeletePath, false);
                 if (bReturnStream)
                 {
@@ -519,7 +519,7 @@ namespace IntegrazioneSdk
                     lstDoc = ClsFiltro.GetListaDocumentiByCodArticolo(BUS_Azienda, BUS_Ditta, CodArticolo, bDocEstesi);
                 }
                 string tmpDeletePath = "";
-                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, ref tmpDeletePath, ref Errore);
+                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, out tmpDeletePath, out Errore);
                 ClsGestoreFiles.DeletePath(tmpDeletePath, false);
                 if (bReturnStream)
                 {
@@ -571,7 +571,7 @@ namespace IntegrazioneSdk
             try
             {
                 string Errore = "",tmpDeletePath = "";
-                ClsZip.ComprimiCartella((List<Documento>)null, "", false, false, "", false, "", false, ref tmpDeletePath, ref Errore);
+                ClsZip.ComprimiCartella((List<Documento>)null, "", false, false, "", false, "", false, out tmpDeletePath, out Errore);
                 return Errore;
             }
             catch (Exception e)
@@ -634,7 +634,7 @@ namespace IntegrazioneSdk
                 
                 string tmpDeletePath = "";
               
-                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, ref tmpDeletePath, ref Errore);
+                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, out tmpDeletePath, out Errore);
 
 
                 messaggioLoggato += "PathTmpDelete " + tmpDeletePath + " Errore:" + Errore;
@@ -709,7 +709,7 @@ namespace IntegrazioneSdk
 
                 string tmpDeletePath = "";
 
-                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, ref tmpDeletePath, ref Errore);
+                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, out tmpDeletePath, out Errore);
 
 
                 messaggioLoggato += "PathTmpDelete " + tmpDeletePath + " Errore:" + Errore;
@@ -791,7 +791,7 @@ namespace IntegrazioneSdk
                 messaggioLoggato += "PathTmp " + PathTmp + " NomeZip:" + NomeZip + " Doc " + lstDoc.Count;
                 string tmpDeletePath = "";
                 
-                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, ref tmpDeletePath, ref Errore);
+                bool bRes = ClsDocumento.GetZipFile(PathTmp, GestoreFramework.ClsFramework.Login, NomeZip, lstDoc, out tmpDeletePath, out Errore);
                 
                 
                 messaggioLoggato += "PathTmpDelete " + tmpDeletePath + " Errore:" + Errore;

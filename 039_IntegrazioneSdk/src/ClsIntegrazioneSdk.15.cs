@@ -9,10 +9,8 @@ using System.Linq;
 using Utility;
 using PelvoVia;
 using GestoreFramework;
-using Utility.stampe;
 using GestoreMessaggi;
 using GestoreFiles;
-using PJ_ProviderWrapper;
 
 namespace IntegrazioneSdk
 {
@@ -56,7 +54,7 @@ namespace IntegrazioneSdk
                 // Fascicolazione RIGHE ORDINE
                 ClsMovord ord = new ClsMovord();
                 DataTable righeOrdine = null;
-                bool bEsito = ord.Ordini_Righe(DittaBUS, tipoOggetto, anno, serie, numeroOrdine, ref righeOrdine, ref Errore);
+                bool bEsito = ord.Ordini_Righe(DittaBUS, tipoOggetto, anno, serie, numeroOrdine, out righeOrdine, out Errore);
                 if (bEsito && righeOrdine != null)
                 {
                     foreach (DataRow rigaOrdine in righeOrdine.Rows)
@@ -128,7 +126,7 @@ namespace IntegrazioneSdk
                 //fascicola cliente
                 int contoCliForn = 0;
                 string Errore = "";
-                if (new ClsTestord().Ordini_ClienteFornitore(codditt, tipork,anno, serie, numero, ref contoCliForn, ref Errore))
+                if (new ClsTestord().Ordini_ClienteFornitore(codditt, tipork,anno, serie, numero, out contoCliForn, ref Errore))
                 {
                     info = new ClsInfoSalvataggio();
                     info.bPrincipale = false;
@@ -147,7 +145,7 @@ namespace IntegrazioneSdk
                 ClsFramework.AziendaBusiness = codAzienda;
                 DataTable dtArticoli = null;
                 ClsMovord righeOrdine = new ClsMovord();
-                if (righeOrdine.Ordini_DistinctArticoli(codditt, tipork, anno, serie, numero, ref dtArticoli, ref Errore))
+                if (righeOrdine.Ordini_DistinctArticoli(codditt, tipork, anno, serie, numero, out dtArticoli, out Errore))
                 {
                     if (dtArticoli != null)
                     {
@@ -171,7 +169,7 @@ namespace IntegrazioneSdk
 
                 //fascicola Commesse
                 DataTable dtCommesse = null;
-                if (righeOrdine.Ordini_DistinctCommesse(codditt, tipork,anno, serie, numero, ref dtCommesse, ref Errore))
+                if (righeOrdine.Ordini_DistinctCommesse(codditt, tipork,anno, serie, numero, out dtCommesse, out Errore))
                 {
                     if (dtCommesse != null)
                     {
@@ -251,7 +249,7 @@ namespace IntegrazioneSdk
                 //fascicola cliente
                 int contoCliForn = 0;
                 string Errore = "";
-                if (new ClsTestord().Ordini_ClienteFornitore(codditt, tipork,anno, serie, numero, ref contoCliForn, ref Errore))
+                if (new ClsTestord().Ordini_ClienteFornitore(codditt, tipork,anno, serie, numero, out contoCliForn, ref Errore))
                 {
                     info = new ClsInfoSalvataggio();
                     info.bPrincipale = false;
@@ -270,7 +268,7 @@ namespace IntegrazioneSdk
                 ClsFramework.AziendaBusiness = codAzienda;
                 DataTable dtArticoli = null;
                 ClsMovord righeOrdine = new ClsMovord();
-                if (righeOrdine.Ordini_DistinctArticoli(codditt, tipork,anno, serie, numero, ref dtArticoli, ref Errore))
+                if (righeOrdine.Ordini_DistinctArticoli(codditt, tipork,anno, serie, numero, out dtArticoli, out Errore))
                 {
                     if (dtArticoli != null)
                     {
@@ -293,7 +291,7 @@ namespace IntegrazioneSdk
 
                 //fascicola Commesse
                 DataTable dtCommesse = null;
-                if (righeOrdine.Ordini_DistinctCommesse(codditt, tipork,anno, serie, numero, ref dtCommesse, ref Errore))
+                if (righeOrdine.Ordini_DistinctCommesse(codditt, tipork,anno, serie, numero, out dtCommesse, out Errore))
                 {
                     if (dtCommesse != null)
                     {
@@ -355,7 +353,7 @@ namespace IntegrazioneSdk
                 //fascicola cliente
                 int contoCliForn = 0;
                 string Errore = "";
-                if (new ClsTestord().Ordini_ClienteFornitore(codditt, tipork,anno, serie, numero, ref contoCliForn, ref Errore))
+                if (new ClsTestord().Ordini_ClienteFornitore(codditt, tipork,anno, serie, numero, out contoCliForn, ref Errore))
                 {
                     info = new ClsInfoSalvataggio();
                     info.bPrincipale = false;
@@ -508,7 +506,7 @@ namespace IntegrazioneSdk
                 // Fascicolazione RIGHE OFFERTA CRM
                 ClsMovoff ord = new ClsMovoff();
                 DataTable righeOrdine = null;
-                bool bEsito =ord.Offerta_Righe(DittaBUS, tipoOggetto, anno, serie, numeroOrdine, versione, ref righeOrdine, ref Errore);
+                bool bEsito =ord.Offerta_Righe(DittaBUS, tipoOggetto, anno, serie, numeroOrdine, versione, out righeOrdine, out Errore);
                 if (bEsito && righeOrdine != null)
                 {
                     foreach (DataRow rigaOrdine in righeOrdine.Rows)
@@ -611,7 +609,7 @@ namespace IntegrazioneSdk
                     string Errore = "";
                     DataTable dtArticoli = null;
                     ClsMovoff righeOrdine = new ClsMovoff();
-                    if (righeOrdine.Offerte_DistinctArticoli(codditt, tipork, anno, serie, numero,versione, ref dtArticoli, ref Errore))
+                    if (righeOrdine.Offerte_DistinctArticoli(codditt, tipork, anno, serie, numero,versione, out dtArticoli, out Errore))
                     {
                         if (dtArticoli != null)
                         {
@@ -740,7 +738,7 @@ namespace IntegrazioneSdk
                     errore = "Modulo: " + security.GetNomeModuloFromId(ClsStrutture.enumModuli.BFile) + " non abilitato su questo computer.";
                     return false;
                 }
-                else if (!security.ValidaLoginBySHA2(username, password, ref errore))
+                else if (!security.ValidaLoginBySHA2(username, password, out errore))
                 {
                     return false;
                 }

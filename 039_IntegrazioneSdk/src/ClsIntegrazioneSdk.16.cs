@@ -8,7 +8,6 @@ using Utility;
 using GestoreFramework;
 using GestoreFiles;
 using GestoreMessaggi;
-using GestoreArchSost;
 
 namespace IntegrazioneSdk {
   public partial class ClsIntegrazioneSdk : IDisposable {
@@ -111,7 +110,7 @@ namespace IntegrazioneSdk {
         }
         ricercaTestata.collFiltri = filtro;
         if (ricercaTestata.Valida(true)) {
-          lsRisultati = ricercaTestata.EseguiRicerca(true);
+          lsRisultati = ricercaTestata.EseguiRicerca(true, null);
         } else {
           errore = "I Metadati per filtrare le categorie non sono stati validati!";
           return false;
@@ -232,7 +231,7 @@ namespace IntegrazioneSdk {
       try {
         string valoreCollezione = string.Empty;
         if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CATEGORIA_DEFAULT_BFILE_UPLOAD,
-          ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreCollezione)) {
+          ClsFramework.CodiceDitta, ClsFramework.Login, out valoreCollezione)) {
           ClsCategoria categoriaSdk = new ClsCategoria(this);
           categoriaSdk.ValorizzaClasseCategoriaByCodice(Convert.ToInt32(valoreCollezione));
           categoria = categoriaSdk;
@@ -267,7 +266,7 @@ namespace IntegrazioneSdk {
       try {
         string valoreCategoria = string.Empty;
         if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CATEGORIA_DEFAULT_BFILE_UPLOAD,
-          ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreCategoria)) {
+          ClsFramework.CodiceDitta, ClsFramework.Login, out valoreCategoria)) {
           int codCategoria = 0;
           int.TryParse(valoreCategoria, out codCategoria);
           if (codCategoria != 0) {
@@ -346,8 +345,8 @@ namespace IntegrazioneSdk {
             incidenza = Math.Round(100 * totaleMegabyteScaricati / pacchettoMegabytes, 6);
             //Encrypt codice di controllo
             if (EncryptTotMega(totaleMegabyteScaricati, out valoreCryptSdk, out errore) &&
-              ClsRALVENIAParametri.SetCodiceControllo(valoreCryptSdk, ref errore)) {
-              ClsParametri.SetCodiceControllo(valoreCryptSdk, ref errore);
+              ClsRALVENIAParametri.SetCodiceControllo(valoreCryptSdk, out errore)) {
+              ClsParametri.SetCodiceControllo(valoreCryptSdk, out errore);
               return true;
             }
           }
@@ -396,7 +395,7 @@ namespace IntegrazioneSdk {
         string nomeFileDecript = string.Empty;
         if (!string.IsNullOrEmpty(pathFile) && pathFile.Trim().Length > 0) {
           if (string.IsNullOrEmpty(nomefile) || nomefile.Trim().Length == 0) {
-            ClsGestoreFiles.TrovaNomeFileInPath(pathFile, ref nomeFileDecript);
+            ClsGestoreFiles.TrovaNomeFileInPath(pathFile, out nomeFileDecript);
           } else {
             nomeFileDecript = nomefile;
           }
@@ -423,14 +422,14 @@ namespace IntegrazioneSdk {
       md5checksum = string.Empty;
       dimensioneByte = 0;
       try {
-        ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(ref baseFileIndicizzati);
+        ClsGestoreFiles.TrovaCartellaBaseFileIndicizzati(out baseFileIndicizzati);
         string pathCompleto = baseFileIndicizzati + "\\" + pathFile;
         string cartellaBaseCompleta = Path.GetFullPath(baseFileIndicizzati + "\\");
         if (!Path.GetFullPath(pathCompleto).StartsWith(cartellaBaseCompleta, StringComparison.OrdinalIgnoreCase)) {
           errore = "Errore SDK_BFile_GetMD5Checksum(): il percorso del file non è valido";
           return false;
         }
-        return ClsGestoreFiles.GetMD5Checksum(pathCompleto, isCryptFile, ref md5checksum, ref dimensioneByte, ref errore);
+        return ClsGestoreFiles.GetMD5Checksum(pathCompleto, isCryptFile, out md5checksum, out dimensioneByte, out errore);
 
       } catch (Exception ex) {
         errore = "Errore SDK_BFile_GetMD5Checksum(): " + ex.Message;
@@ -612,7 +611,7 @@ namespace IntegrazioneSdk {
       ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
       ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.Errore;
       errore = string.Empty;
-      if (!new ClsSecurity(this).ValidaLoginBySHA2(username, password, ref errore)) {
+      if (!new ClsSecurity(this).ValidaLoginBySHA2(username, password, out errore)) {
         return false;
       }
       return InitFunzioniGestione(username, password, ditta, false, out errore);

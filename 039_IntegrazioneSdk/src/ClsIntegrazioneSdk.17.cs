@@ -1,4 +1,3 @@
-using BNHHNTSP;
 using GestoreFramework;
 using GestoreMessaggi;
 using SelmeNix;
@@ -185,7 +184,7 @@ namespace IntegrazioneSdk
             {
                 if (InitFunzioniGestione(utenteBf, password: null, dittaBf, false, out err))
                 {
-                    if (!ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(dittaBf, isPubbAmm, elaboraTuttiStati, ref fE_Consolle, ref err))
+                    if (!ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(dittaBf, isPubbAmm, elaboraTuttiStati, out fE_Consolle, out err))
                     {
                         err = "SDK_FEGateway_LeggiFattElettEmesseAggiornareConsolle(). Errore lettura fatture elettroniche emesse consolle: " + err;
                         return false;
@@ -215,7 +214,7 @@ namespace IntegrazioneSdk
             ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
             ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.SDK;
             errore = string.Empty;
-            if (!new ClsSecurity(this).ValidaLoginBySHA2(username, password, ref errore))
+            if (!new ClsSecurity(this).ValidaLoginBySHA2(username, password, out errore))
                 return false;
             return InitFunzioniGestione(username, password, ditta, false, out errore);
         }

@@ -1,5 +1,4 @@
 using FattElettr_1_2;
-using Framework;
 using GestoreFramework;
 using GestoreMessaggi;
 using WelreNia;

@@ -9,22 +9,14 @@ using TelerikWinFormGriglie;
 using System.Windows.Forms;
 
 using GestoreMessaggi;
-using GestoreDocumentale;
 using WelreNia;
 
 using System.Globalization;
 using PelvoVia;
 using GestoreFramework;
 using Utility;
-using GestoreBF;
-using NTSBNHHFatturaElettronica;
-using static WelreNia.CoreNativeMethods;
 using ZalvoLia;
-using BNHHNTSP;
-using Utility.Misc;
 using GestoreFiles;
-using GestoreArchSostitutiva;
-using NTS.XadesNetClass;
 using SelmeNix;
 using System.Data.SqlClient;
 
@@ -508,8 +500,8 @@ namespace IntegrazioneSdk
                 string msgErr = "";
                 bool bRet = false;
                 List<object> listaOut = new List<object>();
-                if (!ClsXml.ArchiviazioneFatturazioneElettronicaTramiteXml(pathCartella, bCancellaFileDaArchiviare,
-                                    nomeFileAssolutoLog, CodiceDittaImpInf, ref msgErr, ref listaOut, bSovrascrivi, PathFileFattureElettroniche))
+                if (!PelvoVia.ClsXml.ArchiviazioneFatturazioneElettronicaTramiteXml(pathCartella, bCancellaFileDaArchiviare,
+                                    nomeFileAssolutoLog, CodiceDittaImpInf, out msgErr, ref listaOut, bSovrascrivi, PathFileFattureElettroniche))
                 {
                     ClsGestioneMessaggi.GeneraErrore(null, "", msgErr, ClsStrutture.enumTipoErrore.ERR_BLOCCANTE);
                     bRet = false;
@@ -577,7 +569,7 @@ namespace IntegrazioneSdk
 
                     doc.BusSalvataggio = bus;
 
-                    if (doc.ControllaMappatura(doc.BusSalvataggio, false, ref MsgError))
+                    if (doc.ControllaMappatura(doc.BusSalvataggio, false, out MsgError))
                     {
                         bus.Serie = doc.BusSalvataggio.Serie;
                         bus.Registro = doc.BusSalvataggio.Registro;
@@ -602,7 +594,7 @@ namespace IntegrazioneSdk
                                 {
                                     string nomeFileLocale = "";
 
-                                    documento.DowloadFileInPath(PathDoc, ref nomeFileLocale, false);
+                                    documento.DowloadFileInPath(PathDoc, out nomeFileLocale, false);
                                     if (File.Exists(nomeFileLocale))
                                         ListaNomeFile.Add(nomeFileLocale);
                                     else
@@ -637,14 +629,14 @@ namespace IntegrazioneSdk
             try
             {
                 string estensioneScartata = "";
-                ClsGestoreFiles.TrovaEstensione(pathFileFirmatoAbs, ref estensioneScartata);
+                ClsGestoreFiles.TrovaEstensione(pathFileFirmatoAbs, out estensioneScartata);
                 estensioneScartata = estensioneScartata.ToLower();
                 if (estensioneScartata.Equals(".p7m", StringComparison.CurrentCultureIgnoreCase) ||
                     estensioneScartata.Equals(".tsd", StringComparison.CurrentCultureIgnoreCase))
                         {
                     // se è un file firmato, devo archiviare il file originario
                     if (!ClsHelperFirmati.EstraiFileOriginarioDaFileFirmatoCw(pathFileFirmatoAbs,
-                        ref pathFileDaArchiviareAbs,
+                        out pathFileDaArchiviareAbs,
                         estensioneScartata, true, false))
                         {
                         errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ARCHIVIAZIONE_NONRIUSCITA_FILE_FIRMATO, new string[] { });
@@ -679,7 +671,7 @@ namespace IntegrazioneSdk
         {
             string parFattElettr = string.Empty;
             ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.TipiDocPerFattElettrSemplificata,
-                                       ClsFramework.CodiceDitta, ClsFramework.Login, ref parFattElettr);
+                                       ClsFramework.CodiceDitta, ClsFramework.Login, out parFattElettr);
 
             return parFattElettr;
         }
@@ -832,7 +824,7 @@ namespace IntegrazioneSdk
                 }
 
                 bool bAnnlullato = false;
-                Proprietario = fd.GetProprietario(false, ref strErrori, ref bAnnlullato);
+                Proprietario = fd.GetProprietario(false, ref strErrori, out bAnnlullato);
                 if (bAnnlullato)
                 {
                     sec = null;

@@ -70,7 +70,7 @@ namespace IntegrazioneSdk
                 if (LDocuments.Count > 0)
                 {
                     var objDocumento = new ClsDocumento();
-                    if (!objDocumento.FirmaElencoFile(false, false, true, true, ref LDocuments, ref LDocFirmati, ref objDigitalSign, ref strErrori, ref contaFirmati, ref contaErrori))
+                    if (!objDocumento.FirmaElencoFile(false, false, true, true, ref LDocuments, ref LDocFirmati, ref objDigitalSign, out strErrori, out contaFirmati, out contaErrori))
                     {
                         result = false;
                     }

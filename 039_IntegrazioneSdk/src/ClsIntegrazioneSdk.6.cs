@@ -145,7 +145,7 @@ namespace IntegrazioneSdk
             string tipodocGestionale = "";
             string seriedocumentoGestionale = "";
             string codicedocumentoGestionale = "";
-            string iddocumentoGestionale = "";
+            string iddocumentoGestionale = ""; string codiceFiscalePrestatore = "";
 
 
             return ClsFE_Consolle.GetDocFatturaElettronicaImportManuale(
@@ -162,7 +162,7 @@ namespace IntegrazioneSdk
                  ref seriedocumentoGestionale,
                  ref codicedocumentoGestionale,
                  ref iddocumentoGestionale,
-                 ref oggettoFile,
+                 ref oggettoFile, ref codiceFiscalePrestatore,
                 ref objFatturaElettronica,
                 ref versione,
                 bRinominafileParametro);
@@ -795,8 +795,8 @@ namespace IntegrazioneSdk
 
                 if (this.Login(setUserBusiness, busSalvataggioSDK.AziendaBus, sDittaBusiness))
                 {
-                    ClsBusSalvataggio clone = SetBusSalvataggioClone(busSalvataggioSDK);
-                  return  clone.AggiornamentoVersioneFascicolazioneAutomatica(newVersion, ref MsgError);
+                    ClsInfoBus clone = SetBusSalvataggioClone(busSalvataggioSDK);
+                  return  clone.AggiornamentoVersioneFascicolazioneAutomatica(newVersion, out MsgError);
                 }
                 else
                 {

@@ -42,7 +42,7 @@ namespace IntegrazioneSdk
                     //Se dovesse risultare che esiste già un fascicolo temporaneo per quell'oggetto lo elimino
 
                     bool BFascicoloTemporaneo = false;
-                    if (busSalvataggioSdkFascicolazioneAutomatica.CheckFascicoloAutomaticoAssociato(ref iCodFascicolo, ref sDescFascicolo, ref BFascicoloTemporaneo, ref MsgError))
+                    if (busSalvataggioSdkFascicolazioneAutomatica.CheckFascicoloAutomaticoAssociato(out iCodFascicolo, out sDescFascicolo, out BFascicoloTemporaneo, out MsgError))
                     {
                         if (BFascicoloTemporaneo)
                         {
@@ -71,10 +71,10 @@ namespace IntegrazioneSdk
 
 
                     bool BFascicolazioneMailPecCategoria = false;
-                    ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(busSalvataggioSDK.AziendaBus, busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro, valoriChiave, ref CodWorkflow, ref sCampoSerie, ref sCampoRegistro, ref bRicercaPersonalizzata);
+                    ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(busSalvataggioSDK.AziendaBus, busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro, valoriChiave, out CodWorkflow, out sCampoSerie, out sCampoRegistro, out bRicercaPersonalizzata);
                     if (iCodFascicolo == -1 && (bRicercaPersonalizzata || bForzaCheckFascicoloPrimaNota) && busSalvataggioSDK.CodiceOggetto.Trim().ToUpper() == "PRIMA_NOTA"  && busSalvataggioSDKRicercaSecondaria != null)
                     {
-                        if (SetBusSalvataggioClone(busSalvataggioSDKRicercaSecondaria).CheckFascicoloAutomaticoAssociato(ref iCodFascicolo, ref sDescFascicolo, ref BFascicoloTemporaneo, ref MsgError))
+                        if (SetBusSalvataggioClone(busSalvataggioSDKRicercaSecondaria).CheckFascicoloAutomaticoAssociato(out iCodFascicolo, out sDescFascicolo, out BFascicoloTemporaneo, out MsgError))
                         {
                             if (BFascicoloTemporaneo)
                             {
@@ -114,7 +114,7 @@ namespace IntegrazioneSdk
                             htbCampoValore.Add("codditt", sCodDitta);
                         }
                         string sDescrizioneDefault = "";
-                        if (!TestaFascicolo.getDescrizioneDefaultSDK(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, htbCampoValore, ref MsgError, ref sDescrizioneDefault))
+                        if (!TestaFascicolo.getDescrizioneDefaultSDK(busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, htbCampoValore, out MsgError, out sDescrizioneDefault))
                         {
                             return false;
                         }
@@ -155,14 +155,14 @@ namespace IntegrazioneSdk
 
                     if (BFascicolazioneMailPecCategoria == false)
                     {
-                        if (!busSalvataggioSdkFascicolazioneAutomatica.AssociaFascicoloAutomaticoAOggetto(iCodFascicolo, BSalvaStatoSede, ref MsgError))
+                        if (!busSalvataggioSdkFascicolazioneAutomatica.AssociaFascicoloAutomaticoAOggetto(iCodFascicolo, BSalvaStatoSede, out MsgError))
                         {
                             return false;
                         }
                     }
                     else
                     {
-                        bool bChiaveAggiunta = busSalvataggioSdkFascicolazioneAutomatica.AddKeyBusToFascicolo(iCodFascicolo, ref MsgError);
+                        bool bChiaveAggiunta = busSalvataggioSdkFascicolazioneAutomatica.AddKeyBusToFascicolo(iCodFascicolo, out MsgError);
 
                         if (bForzaCheckFascicoloPrimaNota)
                         {
@@ -246,7 +246,7 @@ namespace IntegrazioneSdk
                         busInfoSalvataggio = SetBusSalvataggio(busSalvataggioSDKRicerca);
                     }
                     busDocumentoSalvataggio.BusSalvataggio = busInfoSalvataggio;
-                    ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, false, ref MsgError);
+                    ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, false, out MsgError);
                     //se il controllo mappatura ha determinato che l'oggetto non è archiviabile---ritorno false
                     if (!ret)
                     {
@@ -409,7 +409,7 @@ namespace IntegrazioneSdk
                 {
                     ClsInfoBus busSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                     bool BFascicoloTemporaneo = false;
-                    if (!busSalvataggio.CheckFascicoloAutomaticoAssociato(ref CodFascicolo, ref DescFascicolo, ref BFascicoloTemporaneo, ref MsgError))
+                    if (!busSalvataggio.CheckFascicoloAutomaticoAssociato(out CodFascicolo, out DescFascicolo, out BFascicoloTemporaneo, out MsgError))
                     {
                         MsgError = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.BusinessFrameworkErroreFascicolazioneAutomatica, new String[] { busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro });
                         return false;
@@ -442,7 +442,7 @@ namespace IntegrazioneSdk
             {
                 var busInfoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 busDocumentoSalvataggio.BusSalvataggio = busInfoSalvataggio;
-                ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, false, ref MsgError);
+                ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, false, out MsgError);
                 //se il controllo mappatura ha determinato che l'oggetto non è archiviabile---ritorno false
                 if (ret)
                 {
@@ -477,7 +477,7 @@ namespace IntegrazioneSdk
                                     }
                                 }
 
-                                if (!businfoSalvataggioAutomatico.salva(busDocumentoSalvataggioAutomatico.IdDocumento.Value, busDocumentoSalvataggioAutomatico.IdCategoria.Value, ref MsgError))
+                                if (!businfoSalvataggioAutomatico.salva(busDocumentoSalvataggioAutomatico.IdDocumento.Value, busDocumentoSalvataggioAutomatico.IdCategoria.Value, out MsgError))
                                 {
                                     return false;
                                 }
@@ -532,7 +532,7 @@ namespace IntegrazioneSdk
             if (conn != null)
             {
                 
-                if (conn.TestConnessione(ref BTestata))
+                if (conn.TestConnessione(out BTestata))
                 {
                     return true;
                 }
@@ -588,7 +588,7 @@ namespace IntegrazioneSdk
             {
                 var busInfoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 busDocumentoSalvataggio.BusSalvataggio = busInfoSalvataggio;
-                ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, true, false, ref MsgError);
+                ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, true, false, out MsgError);
                 //se il controllo mappatura ha determinato che l'oggetto non è archiviabile---ritorno false
                 if (ret)
                 {
@@ -607,7 +607,7 @@ namespace IntegrazioneSdk
                             newBus.BusSalvataggio = busDocumentoSalvataggio.BusSalvataggio;
                             if (newBus.VersioneAttiva)
                             {
-                                if (!newBus.AggiornaAtributiDaMappatura(ref MsgError))
+                                if (!newBus.AggiornaAtributiDaMappatura(out MsgError))
                                 {
                                     return false;
                                 }
@@ -686,7 +686,7 @@ namespace IntegrazioneSdk
                         }
                     }
 
-                    if (!ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(busSalvataggioSDK.AziendaBus, busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro, valoriChiave, ref CodWorkflow, ref sCampoSerie, ref sCampoRegistro, ref bRicercaPersonalizzata))
+                    if (!ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(busSalvataggioSDK.AziendaBus, busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro, valoriChiave, out CodWorkflow, out sCampoSerie, out sCampoRegistro, out bRicercaPersonalizzata))
                     {
                         MsgError = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.BusinessFrameworkErroreFascicolazioneAutomaticaNonPossibile, new String[] { busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie, busSalvataggioSDK.Registro });
                         return false;
@@ -709,7 +709,7 @@ namespace IntegrazioneSdk
                         if (valoriChiaveFiltro != null)
                         {
                             string OutMsg = "";
-                            if (!ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibileVerificaWhere(busSalvataggioSDK.AziendaBus, valoriChiaveFiltro, sCampoSerie, sCampoRegistro, ref OutMsg))
+                            if (!ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibileVerificaWhere(busSalvataggioSDK.AziendaBus, valoriChiaveFiltro, sCampoSerie, sCampoRegistro, out OutMsg))
                             {
                                 MsgError = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.BusinessFrameworkErroreFascicolazioneAutomaticaWhere, new String[] { sCampoRegistro, OutMsg });
                                 return false;
@@ -750,7 +750,7 @@ namespace IntegrazioneSdk
                 {
                     var busInfoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                     busDocumentoSalvataggio.BusSalvataggio = busInfoSalvataggio;
-                    ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, false, ref MsgError);
+                    ret = busDocumentoSalvataggio.ControllaMappatura(busDocumentoSalvataggio.BusSalvataggio, false, out MsgError);
                     //Controllo se è archiviabile
                     if (ret && IdDocumentiFiles.Count > 1)
                     {
@@ -797,13 +797,13 @@ namespace IntegrazioneSdk
                                 string sNomeFile = ClsGestoreFiles.GetNomeFilesFromPath(idDoc.Value.ToString());
                                 busDocumentoSalvataggioAutomatico.SetNomeFile(sNomeFile);
                                 busDocumentoSalvataggioAutomatico.PathCompletoFileDowload = idDoc.Value.ToString();
-                                if (!busDocumentoSalvataggioAutomatico.AggiornaAtributiDaMappatura(ref MsgError) )
+                                if (!busDocumentoSalvataggioAutomatico.AggiornaAtributiDaMappatura(out MsgError) )
                                 {
                                     MsgError = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.BusinessFrameworkAggiornaPrecedenteArchiviazioneAutomaticaFalliti, new String[] { MsgError });
                                     return false;
                                 }
                                 
-                                if (!busDocumentoSalvataggioAutomatico.SalvaDocumento(ref MsgError))
+                                if (!busDocumentoSalvataggioAutomatico.SalvaDocumento(out MsgError))
                                 {
                                     MsgError = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.BusinessFrameworkAggiornaPrecedenteArchiviazioneAutomaticaSalvataggioFallito, new String[] { MsgError });
                                     return false;

@@ -8,11 +8,7 @@ using Telerik.WinControls.UI;
 using Utility;
 using WelreNia;
 using UtilityInterfaccia;
-using NtGenerale = WelreNia.Generale;
-using UtilitySDK;
 using System.Xml.Linq;
-using GestoreNotifiche;
-using NodoRestSdk;
 using IntegrazioneSdk;
 
 namespace IntegrazioneSdk
@@ -50,7 +46,7 @@ namespace IntegrazioneSdk
                     GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                     cDocumento.BusSalvataggio = infoSalvataggio;
                     //Controllo mappatura
-                    bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, ref sError);
+                    bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, out sError);
 
                     //Se la mappatura è corretta
                     if (bRetVal)
@@ -122,7 +118,7 @@ namespace IntegrazioneSdk
                         string sFileGenericoBarcodeFinder = docRicerca.PathCompletoFile;
                         //copio il file in CartBase
                         string outCopia = string.Empty;
-                        GestoreFiles.ClsGestoreFiles.CopiaFile(sFileGenericoBarcodeFinder, sNomeFileDestinazione, ref outCopia, GestoreFramework.TipoImpersonator.NTS_UTENZA_SISTEMA);
+                        GestoreFiles.ClsGestoreFiles.CopiaFile(sFileGenericoBarcodeFinder, sNomeFileDestinazione, out outCopia, GestoreFramework.TipoImpersonator.NTS_UTENZA_SISTEMA);
                         string sError2 = string.Empty;
 
                         //recupero il file e lo carico a memoria
@@ -131,7 +127,7 @@ namespace IntegrazioneSdk
                         //config il business di salvataggio sul doc
                         gDoc.BusSalvataggio = cDocumento.BusSalvataggio;
                         //carico i valori di default nell'oggetto
-                        if (!gDoc.AggiornaAtributiDaMappatura(ref sError2))
+                        if (!gDoc.AggiornaAtributiDaMappatura(out sError2))
                         {
                             return false;
                         }
@@ -203,7 +199,7 @@ namespace IntegrazioneSdk
                     GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                     cDocumento.BusSalvataggio = infoSalvataggio;
                     //Controllo mappatura
-                    bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, ref MsgError);
+                    bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, out MsgError);
 
                     if (bRetVal)
                     {
@@ -364,7 +360,7 @@ namespace IntegrazioneSdk
                         bFascicolo = true;
                     }
 
-                    categorie = cDocumento.BusSalvataggio.GetCategorieArchiviazione(ref outError, ref outCatError, bConservazionePrimaNota, bFascicolo, primaNota, bArchiviazioneMassiva, b_BypassSerieRegistroPrimaNota);
+                    categorie = cDocumento.BusSalvataggio.GetCategorieArchiviazione(out outError, out outCatError, bConservazionePrimaNota, bFascicolo, primaNota, bArchiviazioneMassiva, b_BypassSerieRegistroPrimaNota);
                 }
                 else
                 {
@@ -403,7 +399,7 @@ namespace IntegrazioneSdk
                 GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 cDocumento.BusSalvataggio = infoSalvataggio;
                 //Controllo mappatura
-                bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, ref MsgError);
+                bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, out MsgError);
 
                 //Se la mappatura è corretta
                 if (bRetVal)
@@ -464,7 +460,7 @@ namespace IntegrazioneSdk
 
                             }
                             //salvo sul db
-                            if (!doc.BusSalvataggio.salva(doc.IdDocumento.Value, doc.IdCategoria.Value, ref outError))
+                            if (!doc.BusSalvataggio.salva(doc.IdDocumento.Value, doc.IdCategoria.Value, out outError))
                             {
                                 return false;
                             }
@@ -509,7 +505,7 @@ namespace IntegrazioneSdk
                 GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 cDocumento.BusSalvataggio = infoSalvataggio;
                 //Controllo mappatura
-                bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, false, ref MsgError);
+                bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, false, out MsgError);
 
                 //Se la mappatura è corretta
                 if (bRetVal)
@@ -557,7 +553,7 @@ namespace IntegrazioneSdk
                                 foreach (int idDel in listaIds)
                                 {
                                     //se la cancellazione ritorna falso segnalo un anomalia nella cancellazione
-                                    if (!cDocumento.BusSalvataggio.delete(docTotali, dInfoTotali.Key, idDel, ref outError))
+                                    if (!cDocumento.BusSalvataggio.delete(docTotali, dInfoTotali.Key, idDel, out outError))
                                     {
                                         bAnomalia = true;
                                         MsgError += "\n" + outError;
@@ -645,7 +641,7 @@ namespace IntegrazioneSdk
             GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
             cDocumento.BusSalvataggio = infoSalvataggio;
             //Controllo mappatura
-            bret = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, ref MsgError);
+            bret = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, out MsgError);
             if (bret)
             {
                 //azzero serie e registro
@@ -692,7 +688,7 @@ namespace IntegrazioneSdk
                                 }
                                 if (cancellareBus)
                                 {
-                                    if (!cDocumentoBusLocal.BusSalvataggio.delete(dInfo.Value[i], dInfo.Key, id, ref outError))
+                                    if (!cDocumentoBusLocal.BusSalvataggio.delete(dInfo.Value[i], dInfo.Key, id, out outError))
                                     {
                                         bAnomalia = true;
                                         MsgError += "\n" + outError;
@@ -749,7 +745,7 @@ namespace IntegrazioneSdk
                                 foreach (int idDel in listaIds)
                                 {
                                     //se la cancellazione ritorna falso segnalo un anomalia nella cancellazione
-                                    if (!cDocumentoBusLocal.BusSalvataggio.delete(docTotali, dInfoTotali.Key, idDel, ref outError))
+                                    if (!cDocumentoBusLocal.BusSalvataggio.delete(docTotali, dInfoTotali.Key, idDel, out outError))
                                     {
                                         bAnomalia = true;
                                         MsgError += "\n" + outError;
@@ -766,7 +762,7 @@ namespace IntegrazioneSdk
                     List<int> listaFascicoli = new List<int>();
                     bool bConservazionePrimaNota = false;
                     if (cDocumento.BusSalvataggio.CodiceOggetto == "PRIMA_NOTA") { bConservazionePrimaNota = true; }
-                    if (cDocumento.BusSalvataggio.GetFascicoli(ref listaFascicoli, bConservazionePrimaNota))
+                    if (cDocumento.BusSalvataggio.GetFascicoli(out listaFascicoli, bConservazionePrimaNota))
                     {
                         foreach (int id in listaFascicoli)
                         {
@@ -805,7 +801,7 @@ namespace IntegrazioneSdk
                 GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                 cDocumento.BusSalvataggio = infoSalvataggio;
                 //Controllo mappatura
-                bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, true, ref MsgError);
+                bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, true, out MsgError);
             }
             else
             {
@@ -838,7 +834,7 @@ namespace IntegrazioneSdk
                     GestoreFramework.ClsInfoBus infoSalvataggio = SetBusSalvataggio(busSalvataggioSDK);
                     cDocumento.BusSalvataggio = infoSalvataggio;
                     //Controllo mappatura
-                    bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, ref MsgError);
+                    bRetVal = cDocumento.ControllaMappatura(cDocumento.BusSalvataggio, false, out MsgError);
                     if (bRetVal)
                     {
                         //azzero serie e registro

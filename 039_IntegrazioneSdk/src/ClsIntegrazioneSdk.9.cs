@@ -28,12 +28,12 @@ namespace IntegrazioneSdk
 
             if (this.Login(nomeUtenteApplicativo, busSalvataggioSDK.AziendaBus, nomeDittaApplicativa))
             {
-                ClsInfoBus busSalvataggioAgg = this.SetBusSalvataggio(busSalvataggioSDK);
+                ClsInfoBus busSalvataggioAgg = SetBusSalvataggio(busSalvataggioSDK);
 
                 ClsInfoBus copiaBusSalvataggio = busSalvataggioAgg;
 
                 doc.BusSalvataggio = busSalvataggioAgg;
-                ret = doc.ControllaMappatura(doc.BusSalvataggio, false, false, ref MsgError);
+                ret = doc.ControllaMappatura(doc.BusSalvataggio, false, false, out MsgError);
 
                 if (ret)
                 {
@@ -60,7 +60,7 @@ namespace IntegrazioneSdk
                                 docToModify.BusSalvataggio.Serie = busSalvataggioSDK.Serie;
                                 docToModify.BusSalvataggio.Registro = busSalvataggioSDK.Registro;
 
-                                docToModify.AggiornaAtributiDaMappatura(ref MsgError);
+                                docToModify.AggiornaAtributiDaMappatura(out MsgError);
 
                                 if (!docToModify.SalvaDocumento())
                                 {
@@ -70,7 +70,7 @@ namespace IntegrazioneSdk
                             }
                             else
                             {
-                                if (!docToModify.BusSalvataggio.salva(docToModify.IdDocumento.Value, docToModify.IdCategoria.Value, ref MsgError))
+                                if (!docToModify.BusSalvataggio.salva(docToModify.IdDocumento.Value, docToModify.IdCategoria.Value, out MsgError))
                                 {
                                     ResetMessaggio(TipoMessaggioOld);
                                     return false;
@@ -179,7 +179,7 @@ namespace IntegrazioneSdk
                     docToModify.BusSalvataggio = doc.BusSalvataggio;
                 }
 
-                if (!docToModify.AggiornaAtributiDaMappatura(ref strErrori))
+                if (!docToModify.AggiornaAtributiDaMappatura(out strErrori))
                 {
                     return false;
                 }
@@ -239,7 +239,7 @@ namespace IntegrazioneSdk
                         bConservazioneExtDocs = true;
                     }
 
-                    List<int> codiciCategoriegestite = doc.BusSalvataggio.GetCategorieArchiviazione(ref nessunaCategoriaTrovata, ref nessunaCategoriaDaMappare, bFatturazioneElettronicaAttiva, bConservazioneExtDocs, false, bArchiviazioneMassiva);
+                    List<int> codiciCategoriegestite = doc.BusSalvataggio.GetCategorieArchiviazione(out nessunaCategoriaTrovata, out nessunaCategoriaDaMappare, bFatturazioneElettronicaAttiva, bConservazioneExtDocs, false, bArchiviazioneMassiva);
 
                     if (codiciCategoriegestite.Count > 0)
                     {
@@ -269,7 +269,7 @@ namespace IntegrazioneSdk
 
                         doc2add.BusSalvataggio = doc.BusSalvataggio;
 
-                        if (!doc2add.AggiornaAtributiDaMappatura(ref MsgErr))
+                        if (!doc2add.AggiornaAtributiDaMappatura(out MsgErr))
                         {
                             return false;
                         }
@@ -308,13 +308,13 @@ namespace IntegrazioneSdk
 
                         if (codiceCategoria == 0)
                         {
-                            ClsInfoBus copiaBusSalvataggio = this.SetBusSalvataggioClone(busSalvataggioSDK);
+                            ClsInfoBus copiaBusSalvataggio = SetBusSalvataggioClone(busSalvataggioSDK);
                                 bool bFascicoloAssociatoManutperm = false;
                                 int idFascTesta = -1;
                                 string sTipoProtocollo = "";
                                 string sCodiceArchivista = "";
 
-                                if (copiaBusSalvataggio.CheckFascicoloAutomaticoAssociato(ref idFascTesta, ref sTipoProtocollo, ref bFascicoloAssociatoManutperm, ref sCodiceArchivista))
+                                if (copiaBusSalvataggio.CheckFascicoloAutomaticoAssociato(out idFascTesta, out sTipoProtocollo, out bFascicoloAssociatoManutperm, out sCodiceArchivista))
                                 {
                                     Dictionary<string, string> listaCampiValore = null;
                                     if (busSalvataggioSDK.ListaInfoSalvataggio != null)
@@ -334,7 +334,7 @@ namespace IntegrazioneSdk
                                     bool bBloccoFasc = false;
                                     if (ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(busSalvataggioSDK.AziendaBus,
                                         busSalvataggioSDK.CodiceOggetto, busSalvataggioSDK.TipoOggetto, busSalvataggioSDK.Serie,
-                                        busSalvataggioSDK.Registro, listaCampiValore, ref codFascMapp, ref Note, ref codArchivistaMapp, ref bBloccoFasc) && !bFascicoloAssociatoManutperm)
+                                        busSalvataggioSDK.Registro, listaCampiValore, out codFascMapp, out Note, out codArchivistaMapp, out bBloccoFasc) && !bFascicoloAssociatoManutperm)
                                     {
                                         List<int> listaArchiviaFasc = new List<int>();
                                         if (codFascMapp > 0) {
@@ -352,7 +352,7 @@ namespace IntegrazioneSdk
                                         lstIddoc.Add(doc2add.IdDocumento.Value);
                                         dictCatDoc.Add(doc2add.IdCategoria.Value, lstIddoc);
 
-                                        this.InsertIntoCorpoFascicolo(idFascTesta, dictCatDoc, listaArchiviaFasc);
+                                        InsertIntoCorpoFascicolo(idFascTesta, dictCatDoc, listaArchiviaFasc);
                                     }
                                 }
 
@@ -384,10 +384,10 @@ namespace IntegrazioneSdk
             ClsDocumento doc = new ClsDocumento(this);
             if (this.Login(nomeUtenteApplicativo, busSalvataggioSDK.AziendaBus, nomeDittaApplicativa))
             {
-                ClsInfoBus busSalvataggioAgg = this.SetBusSalvataggio(busSalvataggioSDK);
+                ClsInfoBus busSalvataggioAgg = SetBusSalvataggio(busSalvataggioSDK);
                 ClsInfoBus copiaBusSalvataggio = busSalvataggioAgg;
                 doc.BusSalvataggio = busSalvataggioAgg;
-                if (doc.ControllaMappatura(doc.BusSalvataggio, true, ref MsgError))
+                if (doc.ControllaMappatura(doc.BusSalvataggio, true, out MsgError))
                 {
                     busSalvataggioAgg.Serie = doc.BusSalvataggio.Serie;
                     busSalvataggioAgg.Registro = doc.BusSalvataggio.Registro;
@@ -404,7 +404,7 @@ namespace IntegrazioneSdk
                             ClsDocumento docToModify = ClsDocumento.GetDocumentoById(item.Key, iddoc, false);
                             docToModify.BusSalvataggio = copiaBusSalvataggio2;
 
-                            if (!docToModify.AggiornaAtributiDaMappatura(ref MsgError))
+                            if (!docToModify.AggiornaAtributiDaMappatura(out MsgError))
                             {
                                 return false;
                             }
@@ -490,10 +490,10 @@ namespace IntegrazioneSdk
                     return false;
                 }
 
-                ClsInfoBus busSalvataggioAgg = this.SetBusSalvataggio(busSalvataggioSDK);
+                ClsInfoBus busSalvataggioAgg = SetBusSalvataggio(busSalvataggioSDK);
                 doc.BusSalvataggio = busSalvataggioAgg;
 
-                if (!doc.ControllaMappatura(doc.BusSalvataggio, true, ref strErrori))
+                if (!doc.ControllaMappatura(doc.BusSalvataggio, true, out strErrori))
                 {
                     strErrori += "Errore nel controllo della mappatura" + strErrori;
                     return false;
@@ -533,7 +533,7 @@ namespace IntegrazioneSdk
                 docShadow.SetNomeFile(nomeFile);
                 docShadow.MantieniFileOriginale = !bDeleteOriginale;
                 string MsgErr = string.Empty;
-                if (!docShadow.AggiornaAtributiDaMappatura(ref MsgErr))
+                if (!docShadow.AggiornaAtributiDaMappatura(out MsgErr))
                 {
                     return false;
                 }

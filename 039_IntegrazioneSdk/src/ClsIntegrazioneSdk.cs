@@ -8,18 +8,14 @@ using System.Xml.Schema;
 using System.Xml;
 using Microsoft.Win32;
 using System.Xml.Serialization;
-using GestoreXml;
 using GestoreMessaggi;
 using Utility;
 using GestoreFiles;
 using System.Xml.XPath;
 using System.Xml.Xsl;
 using GestoreFramework;
-using GestoreCache;
 using TelerikWinFormGriglie;
-using GestoreArchSost;
 
-using FattElettrScambio = WelreNia.FatturaElettronica_1_2_2;
 
 namespace IntegrazioneSdk
 {
@@ -731,7 +727,7 @@ namespace IntegrazioneSdk
                 string categorie = "";
                 if (bFromXML)
                 {
-                    if (!cls.ControllaMappatura(cls.BusSalvataggio, false,ref categorie))
+                    if (!cls.ControllaMappatura(cls.BusSalvataggio, false,out categorie))
                     {
                         strErrori += clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.configurazioni_BF_ASSOCIAZIONE_xml_fattura_elettronica, categorie);
                         return false;
@@ -742,7 +738,7 @@ namespace IntegrazioneSdk
                 }
                 else
                 {
-                    if (!cls.ControllaMappatura(cls.BusSalvataggio, true, ref categorie))
+                    if (!cls.ControllaMappatura(cls.BusSalvataggio, true, out categorie))
                     {
                         strErrori += clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.configurazioni_BF_ASSOCIAZIONE_xml_fattura_elettronica, categorie);
                         return false;
@@ -805,7 +801,7 @@ namespace IntegrazioneSdk
 
                 //ORA LO ARCHVIA
                 string errori = string.Empty;
-                if (!conDocOrig.AggiornaAtributiDaMappatura(ref errori)) { return false; }
+                if (!conDocOrig.AggiornaAtributiDaMappatura(out errori)) { return false; }
 
                 var OldMessaggeTipe = ClsGestioneMessaggi.TipoMessaggio;
                 ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.LogErrori;

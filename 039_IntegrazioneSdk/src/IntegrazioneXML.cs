@@ -150,7 +150,7 @@ namespace IntegrazioneSdk
                 BusConnessione.Password = strPassword;
                 BusConnessione.TipoDatabase = "SQLSERVER";
                 bool ret = false;
-                if (!BusConnessione.TestConnessione(ref ret))
+                if (!BusConnessione.TestConnessione(out ret))
                 {
                     return false;
                 }
@@ -217,7 +217,7 @@ namespace IntegrazioneSdk
                 {
                     if (clsLottoCorrente.Stato == "C" & bRiapriLotto)
                     {
-                        if (!clsLottoCorrente.ApriLotto(ref strMsgErrore))
+                        if (!clsLottoCorrente.ApriLotto(out strMsgErrore))
                         {
                             strMsgErrore = "Non è stasto possibile riaprire il  il lotto chiuso. " + strMsgErrore + Environment.NewLine;
                             ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine, false);
@@ -231,7 +231,7 @@ namespace IntegrazioneSdk
                     clsLottoCorrente.senderPerGestore = null;
                     List<Documento> lstDocumenti = new List<Documento>();
                     string strErrore = "";
-                    if (!clsLottoCorrente.ChiudiLotto(ref lstDocumenti, ref strErrore, ref strMsgErrore))
+                    if (!clsLottoCorrente.ChiudiLotto(out lstDocumenti, ref strErrore, out strMsgErrore))
                     {
                         ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine, false);
                     }
@@ -417,7 +417,7 @@ namespace IntegrazioneSdk
                 if (clsLottoCorrente != null)
                 {
                     clsLottoCorrente.senderPerGestore = null;
-                    clsLottoCorrente.ApriLotto(ref strMsgErrore);
+                    clsLottoCorrente.ApriLotto(out strMsgErrore);
                     return true;
                 }
                 else
@@ -447,7 +447,7 @@ namespace IntegrazioneSdk
             {
                 if (!ChekDittaLogin()) { return; }
                 ClsSecurity Securit = new ClsSecurity((Int32?)null);
-                if (ClsSecurity.bChiaveNTSProjectValida && !Securit.IsComputerAbilitatoModulo(enumModuli.GEST_LOTTI))
+                if (ClsSecurity.bChiaveLanveRenValida && !Securit.IsComputerAbilitatoModulo(enumModuli.GEST_LOTTI))
                 {
                     System.Windows.Forms.MessageBox.Show("Modulo: " + Securit.GetNomeModuloFromId(enumModuli.GEST_LOTTI) + " non abilitato su questo computer.");
                     return;
@@ -655,7 +655,7 @@ namespace IntegrazioneSdk
                                 }
                                 if ((bRetLotto))
                                 {
-                                    if (clsLottoCorrente.PDA_Stato == StatoPacchettoVersato.VERSATO.ToString())
+                                    if (clsLottoCorrente.PDA_Stato == StatoPacchettoVersato.PacchettoArchiviato.ToString())
                                     {
                                         ClsGestoreFiles.CustomLog(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ELOTTOGIAVERSATO, clsLottoCorrente.CodDescrittivo), false);
                                         bContinuaOperazioni = false;
@@ -759,7 +759,7 @@ namespace IntegrazioneSdk
 
             if (lstDocumenti.Count > 0)
             {
-                if (!(clsLottoCorrente.ApriLotto(ref sErroreLotto)))
+                if (!(clsLottoCorrente.ApriLotto(out sErroreLotto)))
                 {
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", "Non è stato possibile aprire il lotto. Err: " + sErroreLotto + Environment.NewLine, enumTipoErrore.ERROR);
                     bret = false;
@@ -781,7 +781,7 @@ namespace IntegrazioneSdk
             if (clsLottoCorrente.Stato != "C")
             {
                 string sParam = "";
-                if (!clsLottoCorrente.ChiudiLotto(ref lstDocumenti, ref sParam, ref sErroreLotto))
+                if (!clsLottoCorrente.ChiudiLotto(out lstDocumenti, ref sParam, out sErroreLotto))
                 {//errore
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", "Non è stato possibile chiudere il lotto. Err:  " + sErroreLotto + Environment.NewLine, enumTipoErrore.ERROR);
                     bret = false;
@@ -836,7 +836,7 @@ namespace IntegrazioneSdk
                     ClsDocumento temp = new ClsDocumento(null);
                     temp.BusSalvataggio = busSalvataggioInfoBus;
                     string err = "";
-                    if (temp.ControllaMappatura(temp.BusSalvataggio, false, ref err))
+                    if (temp.ControllaMappatura(temp.BusSalvataggio, false, out err))
                     {
                         temp.BusSalvataggio = busSalvataggioInfoBus;
                         Dictionary<int, List<int>> documentiTrovati = temp.BusSalvataggio.GetRicercaDocumenti(false);
@@ -909,7 +909,7 @@ namespace IntegrazioneSdk
                 string strMessaggiErr = "";
                 bool bElaborazioneConclusa = false;
                 List<object> lstInfoFileArchiviati = new List<object>();
-                if (!PelvoVia.ClsXml.ArchiviazioneAutomaticaMassiva(pathCartella, bCancellaFileDaArchiviare,nomeFileAssolutoLog, ref strMessaggiErr, ref lstInfoFileArchiviati))
+                if (!PelvoVia.ClsXml.ArchiviazioneAutomaticaMassiva(pathCartella, bCancellaFileDaArchiviare,nomeFileAssolutoLog, out strMessaggiErr, ref lstInfoFileArchiviati))
                 {
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", strMessaggiErr, enumTipoErrore.ERROR);
                     bElaborazioneConclusa = false;
@@ -1018,7 +1018,7 @@ namespace IntegrazioneSdk
                     ClsDocumento temp = new ClsDocumento(null);
                     temp.BusSalvataggio = busSalvataggioInfoBus;
                     string err = "";
-                    if (!temp.ControllaMappatura(temp.BusSalvataggio, false, ref err))
+                    if (!temp.ControllaMappatura(temp.BusSalvataggio, false, out err))
                     {
                         GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", err, enumTipoErrore.ERROR);
                         return true;
@@ -1084,7 +1084,7 @@ namespace IntegrazioneSdk
                 string strMessaggiErr = "";
                 bool bElaborazioneConclusa = false;
                 //elaborazione della parola chiave ".DATAREFERENCE"
-                if (!PelvoVia.ClsXml.PreparaziooneArchiviazioneAutomaticaMassivaTramiteSpezzamentoPdf(pathXml, pathPdf, pathCartellaDiLavoro, ref strMessaggiErr))
+                if (!PelvoVia.ClsXml.PreparaziooneArchiviazioneAutomaticaMassivaTramiteSpezzamentoPdf(pathXml, pathPdf, pathCartellaDiLavoro, out strMessaggiErr))
                 {
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", strMessaggiErr, enumTipoErrore.ERROR);
                     bElaborazioneConclusa = false;
@@ -1142,7 +1142,7 @@ namespace IntegrazioneSdk
                 if (!ChekDittaLogin()) { return false; }
                 bool bElaborazioneConclusa = false;
 
-                if (PelvoVia.ClsXml.AggiungiFileALottiTramiteXml(pathXml, nomeFileAssolutoLog, ref strMsgErrore))
+                if (PelvoVia.ClsXml.AggiungiFileALottiTramiteXml(pathXml, nomeFileAssolutoLog, out strMsgErrore))
                 {
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", strMsgErrore, enumTipoErrore.ERROR);
                     bElaborazioneConclusa = true;

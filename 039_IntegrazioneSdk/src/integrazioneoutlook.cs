@@ -7,7 +7,6 @@ using System.IO;
 using GestoreFramework;
 using GestoreMessaggi;
 using GestoreFiles;
-using BNHHNTSP;
 
 namespace IntegrazioneSdk
 {
@@ -172,7 +171,7 @@ namespace IntegrazioneSdk
                 for (int i = 0; i < files.Length; i++)
                 {
                     string fileName = Path.Combine(PathBaseDir, files[i]);
-                    ClsDocumento ObjDoc = ClsDocumento.GetDocumentoById(codcateg, 0, ClsFramework.CodiceDitta, true, objOutlook);
+                    ClsDocumento ObjDoc = ClsDocumento.GetDocumentoById(codcateg, 0, ClsFramework.CodiceDitta, true, objOutlook, false);
                     ObjDoc.LoadStreamFromfile(fileName);
                     ObjDoc.PathCompletoFile = fileName;
                     ObjDoc.PathCompletoFileDowload = fileName;
@@ -182,7 +181,7 @@ namespace IntegrazioneSdk
                     string Err = "";
                     if (ObjDoc.IdCategoria.Value == codiceCategoria)
                     {
-                        ObjDoc.AggironaAttributiFissi(ElencoValoriCampi, ref Err);
+                        ObjDoc.AggironaAttributiFissi(ElencoValoriCampi, out Err);
                     }
                     if (ObjDoc.SalvaDocumento())
                     {
@@ -249,7 +248,7 @@ namespace IntegrazioneSdk
                     }
                     // Leggo categoria in base ai parametri se presente
                     string valoreCategoriaOrd = "";
-                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CategoriaOrdiniOutlook, ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreCategoriaOrd))
+                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CategoriaOrdiniOutlook, ClsFramework.CodiceDitta, ClsFramework.Login, out valoreCategoriaOrd))
                     {
                         int.TryParse(valoreCategoriaOrd, out Categoria);
                     }
@@ -262,7 +261,7 @@ namespace IntegrazioneSdk
                         return false;
                     }
                     string valoreCategoriaCot = "";
-                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CategoriaOfferteOutlook, ClsFramework.CodiceDitta, ClsFramework.Login, ref valoreCategoriaCot))
+                    if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.CategoriaOfferteOutlook, ClsFramework.CodiceDitta, ClsFramework.Login, out valoreCategoriaCot))
                     {
                         int.TryParse(valoreCategoriaCot, out Categoria);
                     }
@@ -349,14 +348,14 @@ namespace IntegrazioneSdk
                 for (int i = 0; i < files.Length; i++)
                 {
                     string fileName = Path.Combine(PathBase, files[i]);
-                    ClsDocumento ObjDoc = ClsDocumento.GetDocumentoById(Categoria, 0, ClsFramework.CodiceDitta, true, objOutlook);
+                    ClsDocumento ObjDoc = ClsDocumento.GetDocumentoById(Categoria, 0, ClsFramework.CodiceDitta, true, objOutlook, false);
                     ObjDoc.BusSalvataggio = objDocIntegraDocumento.BusSalvataggio;
                     // non uso pret perchè il metodo è sempre mappato 
                     string err = "";
-                    ObjDoc.AggiornaAtributiDaMappatura(ref err);
+                    ObjDoc.AggiornaAtributiDaMappatura(out err);
                     if (ObjDoc.IdCategoria.Value == codiceCategoria)
                     {
-                        ObjDoc.AggironaAttributiFissi(ElencoValoriCampi, ref err);
+                        ObjDoc.AggironaAttributiFissi(ElencoValoriCampi, out err);
                     }
 
                     ObjDoc.LoadStreamFromfile(fileName);

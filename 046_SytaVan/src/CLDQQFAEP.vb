@@ -981,7 +981,7 @@ Public Class CLDQQFAEP
                 End If
 
                 ' se trovo una notifica di accettazione errori o mancata consegna allora annullo eventuale esito positivo inviato precedentemente
-                If nPec.tipo = DatiNotificaPec.TipoAvviso.TipoErroreInvio_Fattura Or nPec.tipo = DatiNotificaPec.TipoAvviso.TipoNotificaNonConsegna Then
+                If nPec.tipo = DatiNotificaPec.TipoAvviso.NON_ACCETTAZIONE Or nPec.tipo = DatiNotificaPec.TipoAvviso.NON_CONSEGNA Then
                     ' Clearing the sent outcome puts the invoice back into the
                     ' GetFatturePerInviareEsito list, unless SdI has already accepted it.
                     If Not AnnullaEsitoInviato(dbConn, nomeFattura, idSdi, msgErrore) Then
@@ -1012,7 +1012,7 @@ Public Class CLDQQFAEP
                     Next
                 End If
 
-                If nSdi.tipo = DatiNotificheSdi.TipoNotifica.NotificaDecorrenzaTermini Then
+                If nSdi.tipo = DatiNotificheSdi.TipoNotifica.DECORRENZA_TERMINI Then
                     ' trattamento decorrenza termini
                     ' recupero i dati della fattura per il lotto
                     nomeFattura = IO.Path.GetFileNameWithoutExtension(nSdi.nomeFileFattura)
@@ -1164,7 +1164,7 @@ Public Class CLDQQFAEP
                         ChiudiTrans()
                     End If
 
-                ElseIf nSdi.tipo = DatiNotificheSdi.TipoNotifica.NotificaScartoEsito Then
+                ElseIf nSdi.tipo = DatiNotificheSdi.TipoNotifica.SCARTO_ESITO_COMMITTENTE Then
                     ' trattamento scarto esito: cerco la fattura tramite l'id messaggio del committente
                     Sql = "SELECT ie_nome_fattura AS Nome, ie_id_sdi AS IdSdi FROM HHNTSPJ_FEPA_Fatture WHERE ie_msgIdComm=" & _
                            CStrSQL(nSdi.messageIdCommittente)

@@ -266,7 +266,7 @@ Public Class CLEQQFAEP
 	''' <summary>
 	''' The MODFORN table is kept in dttModelliFornitore only when the read succeeds.
 	''' </summary>
-	Public Overridable Function GetModelliDati(codditt As String, ByRef ds As DataSet, ByRef strErrore As String, ByRef codconto As Integer, pTipoDocumentoBus As String) As Boolean
+	Public Overridable Function GetModelliDati(codditt As String, ByRef ds As DataSet, ByRef strErrore As String, ByRef codconto As Integer, Optional pTipoDocumentoBus As String = "") As Boolean
 		If ds Is Nothing Then ds = New DataSet
 
 		If oCldFaep.GetModelliDati(codditt, ds, strErrore, codconto, pTipoDocumentoBus) Then
@@ -366,7 +366,7 @@ Public Class CLEQQFAEP
 			If sSeiTCP = 0 Then
 				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.smtpNoSecure
 			Else
-				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.smtpUseSSL
+				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.SSL
 			End If
 			Return True
 
@@ -640,7 +640,7 @@ Public Class CLEQQFAEP
 					' types go into notificheSdiNonScartate, which is the list later recorded by
 					' TrattaNotificheSdiPec.
 					For Each notifica In notifiche.notificheSdi
-						If notifica.tipo = ZalvoLia.DatiNotificheSdi.TipoNotifica.ScartoEsito Then
+						If notifica.tipo = ZalvoLia.DatiNotificheSdi.TipoNotifica.SCARTO_ESITO_COMMITTENTE Then
 							arrNotificheScartate.Add(notifica)
 						Else
 							notificheSdiNonScartate.Add(notifica)
@@ -1399,9 +1399,9 @@ Public Class CLEQQFAEP
 			Select Case tipoDoc
 				' Only these two enum values are told apart. Every other document type is treated
 				' as "F".
-				Case FattElettr_1_2.TipoDocumentoType.Item0
+				Case FattElettr_1_2.TipoDocumentoType.TD01
 					tipoDocBus = "F"
-				Case FattElettr_1_2.TipoDocumentoType.Item3
+				Case FattElettr_1_2.TipoDocumentoType.TD04
 					tipoDocBus = "N"
 				Case Else
 					tipoDocBus = "F"
@@ -2147,9 +2147,9 @@ Public Class CLEQQFAEP
 			' settaggi di input per generare l'xml
 			' -----------------
 			If bAccettata Then
-				tipoEsito = ZalvoLia.GestorePEC.TipoEsitoFatturaPassiva.Accetta
+				tipoEsito = ZalvoLia.GestorePEC.TipoEsitoFatturaPassiva.ACCETTATA
 			Else
-				tipoEsito = ZalvoLia.GestorePEC.TipoEsitoFatturaPassiva.Rifiuta
+				tipoEsito = ZalvoLia.GestorePEC.TipoEsitoFatturaPassiva.RIFIUTATA
 			End If
 
 
@@ -2933,7 +2933,7 @@ Public Class CLEQQFAEP
 			If sSeiTCP = 0 Then
 				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.smtpNoSecure
 			Else
-				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.smtpUseSSL
+				smtpProtocol = ZalvoLia.GestorePEC.enumProtServerSmtp.SSL
 			End If
 			Return True
 

@@ -12,10 +12,16 @@ Partial Public Class FRMQQFAEP
         IMPORT_DA_PEC = 0
         IMPORT_DA_CARTELLA = 1
         IMPORT_DA_PROVIDER = 2
+        EXPORT_CONTAB = 3
+        FE_PASSIVE_PROVIDER = 4
     End Enum
 
 
     Public dcFaep As New BindingSource
+    ''' <summary>
+    ''' Width of the document preview as a fraction of its panel, kept while the preview is hidden.
+    ''' </summary>
+    Public sngperSplitWb As Single = 0.5
     Public bEscludiDocumentiCollegati As Boolean = False
     Private bIsSetByZoom As Boolean = False
 

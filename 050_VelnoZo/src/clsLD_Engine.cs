@@ -143,7 +143,7 @@ namespace VelnoZo
                                 tipoDoc = rw[oOggetti.CampoTipoDoc].ToString();
                             }
                             List<int> lstIdCategorie = null;
-                            bool fixCatFilter = AccessoDB.LinkDiff.clsLD_Engine.get_LinkOggettiCategorie(oCfgDtt.AziendaBusiness,oOggetti.Codice, tipoDoc, serieDocBus, ref lstIdCategorie);
+                            bool fixCatFilter = AccessoDB.LinkDiff.clsLD_Engine.get_LinkOggettiCategorie(oCfgDtt.AziendaBusiness,oOggetti.Codice, tipoDoc, serieDocBus, out lstIdCategorie);
 
                             cntDocElaborati++;
 
@@ -169,7 +169,7 @@ namespace VelnoZo
                                     continue;
                                 }
                                 //Get fields from archive
-                                else if (!AccessoDB.LinkDiff.clsLD_Engine.get_LinkCampiOggetto_CampiCategorie(oCfgDtt.AziendaBusiness, oOggetti.Codice, tipoDoc, serieDocBus, idCatFound, ref strCampoOggetto, ref strCampiCategoria, ref strTipiCampi))
+                                else if (!AccessoDB.LinkDiff.clsLD_Engine.get_LinkCampiOggetto_CampiCategorie(oCfgDtt.AziendaBusiness, oOggetti.Codice, tipoDoc, serieDocBus, idCatFound, out strCampoOggetto, out strCampiCategoria, out strTipiCampi))
                                 {
                                     oclsGestDiffLog.appendE("E21", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione,
                                         (new string[] { oCfgDtt.DittaBusiness, oOggetti.Codice, "'" + (serieDocBus == string.Empty ? "" : serieDocBus).ToString() + "'" }));
@@ -184,7 +184,7 @@ namespace VelnoZo
                                 string errDB = "";
 
                                 // Estraggo i campi che mi servono per la query interrogazione/commit del doc BF                              
-                                if (!AccessoDB.LinkDiff.clsLD_Engine.Get_TabellaDocBF(oCfgDtt.DittaBusiness, idCatFound, ref tipoDB, ref tabDoc, ref errDB))
+                                if (!AccessoDB.LinkDiff.clsLD_Engine.Get_TabellaDocBF(oCfgDtt.DittaBusiness, idCatFound, out tipoDB, out tabDoc, out errDB))
                                 {
                                     /// Verifico l'errore
                                     if (errDB.Equals("23"))
@@ -350,21 +350,21 @@ namespace VelnoZo
                                                 strTipoOgg = rw["tm_tipork"].ToString();
                                                 ClsMovmag owkClsMovmag = new ClsMovmag();
                                                 //Ricerco articoli
-                                                if (!owkClsMovmag.DocMag_DistinctArticoli_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], ref dtDocBus, ref strErrore))
+                                                if (!owkClsMovmag.DocMag_DistinctArticoli_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtDocBus, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E35", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco commesse
-                                                if (!owkClsMovmag.DocMag_DistinctCommesse_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], ref dtCommesse, ref strErrore))
+                                                if (!owkClsMovmag.DocMag_DistinctCommesse_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtCommesse, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco centri di costo
-                                                if (!owkClsMovmag.DocMag_DistinctCentri_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], ref dtCdc, ref strErrore))
+                                                if (!owkClsMovmag.DocMag_DistinctCentri_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtCdc, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -395,21 +395,21 @@ namespace VelnoZo
                                                 strTipoOgg = rw["td_tipork"].ToString();
                                                 ClsMovord owkClsMovord = new ClsMovord();
                                                 //Ricerco articoli
-                                                if (!owkClsMovord.Ordini_DistinctArticoli(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], ref dtDocBus, ref strErrore))
+                                                if (!owkClsMovord.Ordini_DistinctArticoli(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtDocBus, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E35", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco commesse
-                                                if (!owkClsMovord.Ordini_DistinctCommesse(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], ref dtCommesse, ref strErrore))
+                                                if (!owkClsMovord.Ordini_DistinctCommesse(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtCommesse, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco centri di costo
-                                                if (!owkClsMovord.Ordini_DistinctCentri(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], ref dtCdc, ref strErrore))
+                                                if (!owkClsMovord.Ordini_DistinctCentri(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtCdc, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -463,7 +463,7 @@ namespace VelnoZo
                                                 }
 
                                                 //ricerco i dati del documento
-                                                if (!owkTestmag.PrimaNota_GetDocumentiDiMagazzino(rw["codditt"].ToString(), (DateTime)rw["pn_datreg"], (int)rw["pn_numReg"], ref dtTemp, ref strErrore))
+                                                if (!owkTestmag.PrimaNota_GetDocumentiDiMagazzino(rw["codditt"].ToString(), (DateTime)rw["pn_datreg"], (int)rw["pn_numReg"], out dtTemp, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E37", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -471,7 +471,7 @@ namespace VelnoZo
                                                 }
 
                                                 //Ricerco lead derivanti da prima nota              
-                                                if (!owkClsPrinot.GetLeadsPrimaNota(rw["codditt"].ToString(), (DateTime)rw["pn_datreg"], (int)rw["pn_numreg"], ref lstIdCF, ref strErrore))
+                                                if (!owkClsPrinot.GetLeadsPrimaNota(rw["codditt"].ToString(), (DateTime)rw["pn_datreg"], (int)rw["pn_numreg"], out lstIdCF, ref strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -494,7 +494,7 @@ namespace VelnoZo
                                                 clsGeneric oclsGenerico = new clsGeneric();
                                                 List<String> lstCampoChiave = null;
 
-                                                if (!oclsGenerico.getListFileds(oOggetti.TabellaGestionale, oCfgDtt.AziendaBusiness, ref lstCampoChiave))
+                                                if (!oclsGenerico.getListFileds(oOggetti.TabellaGestionale, oCfgDtt.AziendaBusiness, out lstCampoChiave))
                                                 {
                                                     oclsGestDiffLog.appendE("Errore lettura dettglio generico", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -540,18 +540,18 @@ namespace VelnoZo
                                         if (serieDocBus != strSerie && !string.IsNullOrEmpty(serieDocBus))
                                         {
                                             oclsBusAssFile2.Serie = serieDocBus;
-                                            bret = oclsInt.SDKArchiviazioneDifferita(oclsBusAssFile2, idCatFound, (int)vIdDocBF, true, ref strErrore);
+                                            bret = oclsInt.SDKArchiviazioneDifferita(oclsBusAssFile2, idCatFound, (int)vIdDocBF, true, out strErrore);
                                             if (!bret)
                                             {
                                                 // Ultimo tentativo alla serie settaggi poco prima di uscire con errore.
                                                 oclsBusAssFile2.Serie = strSerie;
-                                                bret = oclsInt.SDKArchiviazioneDifferita(oclsBusAssFile2, idCatFound, (int)vIdDocBF, true, ref strErrore);
+                                                bret = oclsInt.SDKArchiviazioneDifferita(oclsBusAssFile2, idCatFound, (int)vIdDocBF, true, out strErrore);
                                             }
                                         }
                                         else
                                         {
                                             oclsBusAssFile2.Serie = strSerie;
-                                            bret = oclsInt.SDKArchiviazioneDifferita(oclsBusAssFile2, idCatFound, (int)vIdDocBF, true, ref strErrore);
+                                            bret = oclsInt.SDKArchiviazioneDifferita(oclsBusAssFile2, idCatFound, (int)vIdDocBF, true, out strErrore);
                                         }
 
                                         if (!bret)

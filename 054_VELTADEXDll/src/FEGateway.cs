@@ -10,7 +10,7 @@ using GestoreFiles;
 using ZalvoLia;
 using NTSConvPdf;
 using System.IO;
-using Utility.ClsStrutture;
+using static Utility.ClsStrutture;
 using Newtonsoft.Json;
 using System.Net;
 using System.Xml.Serialization;
@@ -193,12 +193,12 @@ namespace VELTADEX.Dll
                 //Inizio elaborazione
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_EMESSE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {
                     if (ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                     {
                         //Lettura Configurazioni Ditte Impronta Informatica
-                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                         {
                             SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                             if (ElaboraFattureEmesse(fe_parametri, out err))
@@ -288,12 +288,12 @@ namespace VELTADEX.Dll
                 //Inizio elaborazione
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_EMESSE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {
                     if (ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                     {
                         //Lettura Configurazioni Ditte Impronta Informatica
-                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                         {
                             SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                             //Elaborazione
@@ -376,13 +376,13 @@ namespace VELTADEX.Dll
                 //Inizio elaborazione
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_RICEVUTE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {
                     if (ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                     {
 
                         //Lettura Configurazioni Ditte Impronta Informatica
-                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                         {
                             SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                             //Elaborazione
@@ -493,12 +493,12 @@ namespace VELTADEX.Dll
             {
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_RICEVUTE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {
                     if (ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                     {
                         //Lettura Configurazioni Ditte Impronta Informatica
-                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(ref fe_parametri, ref err))
+                        if (oSdk.SDK_FEGateway_GetParametriDitteImpInf(out fe_parametri, out err))
                         {
                             SDK_ScriviLog("LetturaParametriDitteImpInf(). Lettura dati Ditte Impronta Informatica completata con successo");
                             //Elaborazione
@@ -552,7 +552,7 @@ namespace VELTADEX.Dll
             {
                 ImpostaFlussoElabDati = EnumTipoElabSemaforo.FE_RICEVUTE;
                 SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {
                     if (ControlloSemaforoBloccoElaborazione(ImpostaFlussoElabDati, EnumTipoOperSemaforo.CREA, out err))
                     {
@@ -601,10 +601,10 @@ namespace VELTADEX.Dll
             ClsDitte.Ditte_Collection listaDitteBF = new ClsDitte.Ditte_Collection();
             try
             {
-                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, ref err))
+                if (oSdk.SDK_FEGateway_Initialize(Setting_Username, Setting_Password, Setting_Ditta, out err))
                 {
                     SDK_ScriviLog("--------------------Initialize(). Inizializzazione SDK completata con successo");
-                    if (oSdk.SDK_BFile_GetElencoDitte(ref listaDitteBF, ref err))
+                    if (oSdk.SDK_BFile_GetElencoDitte(out listaDitteBF, out err))
                     {
                         SDK_ScriviLog("SDK_Handshake(). Collegamento con Ambiente di Business File avvenuto con successo");
                         if (listaDitteBF != null && listaDitteBF.Count > 0)
@@ -632,7 +632,7 @@ namespace VELTADEX.Dll
 
             try
             {
-                bLogin = oSdk.SDK_FEGateway_Initialize(username, password, ditta, ref err);
+                bLogin = oSdk.SDK_FEGateway_Initialize(username, password, ditta, out err);
             }
             catch (Exception ex)
             {
@@ -1030,7 +1030,7 @@ namespace VELTADEX.Dll
                 //Ottiene path del file originario estratto dal file .xml.p7m
                 if (!FattElettr_GetXmlFattElettrFromP7m(pathFileP7m, ref pathXml, ref err)) return false;
                 //Ottiene versione del file originario estratto dal file .xml.p7m
-                if (!ClsVersione.GetVersioneXmlFatturaElettr(pathXml, ref versione)) return false;
+                if (!ClsVersione.GetVersioneXmlFatturaElettr(pathXml, out versione)) return false;
                 //Ottiene fatt elettr file originario estratto dal file .xml.p7m
                 fileByte = Encoding.UTF8.GetBytes(File.ReadAllText(pathXml));
                 if (!FattElettr_GetObjFattElettrStreamXml(versione, ref fileByte, ref objFattElettr, out err)) return false;
@@ -1172,7 +1172,7 @@ namespace VELTADEX.Dll
                                 Thread.Sleep(Setting_IntervalloRitSecInvioFattureEmessa * 1000);
 
                             //Invio a Sdi
-                            if (!oSdk.SDK_FEGateway_InviaFattElettSdi(dittaBf, utenteBf, idConsolle, ref fattElettrInviate, ref err))
+                            if (!oSdk.SDK_FEGateway_InviaFattElettSdi(dittaBf, utenteBf, idConsolle, out fattElettrInviate, out err))
                             {
                                 err = "Errore invio a Sdi da consolle: " + err;
                                 return false;
@@ -1190,7 +1190,7 @@ namespace VELTADEX.Dll
                     //Invio con DocEasy
                     case EnumTipoDriverFornitore.DOC:
                         //Invio a DocEasy
-                        if (!oSdk.SDK_FEGateway_InviaFattElettDocEasy(dittaBf, utenteBf, idConsolle, ref fattElettrInviate, ref err))
+                        if (!oSdk.SDK_FEGateway_InviaFattElettDocEasy(dittaBf, utenteBf, idConsolle, out fattElettrInviate, out err))
                         {
                             err = "Errore invio a DocEasy da consolle: " + err;
                             return false;
@@ -1265,7 +1265,7 @@ namespace VELTADEX.Dll
             idConsolle = 0;
             try
             {
-                if (!oSdk.SDK_FEGateway_ImportaFattElettManuale(dittaBf, utenteBf, nomeFatturaCompleto, nomeFatturaEstensione, ref idConsolle, ref err))
+                if (!oSdk.SDK_FEGateway_ImportaFattElettManuale(dittaBf, utenteBf, nomeFatturaCompleto, nomeFatturaEstensione, out idConsolle, out err))
                 {
                     err = "Errore importazione manuale nella consolle: " + err;
                     return false;
@@ -1295,12 +1295,12 @@ namespace VELTADEX.Dll
             SDK_ScriviLog("----------Inizio elaborazione Stato DocEasy Fatture Elettroniche Emesse");
             try
             {
-                if (!oSdk.SDK_FEGateway_ControllaStatoDocEasy(dittaBf, utenteBf, idConsolle, ref err))
+                if (!oSdk.SDK_FEGateway_ControllaStatoDocEasy(dittaBf, utenteBf, idConsolle, out err))
                 {
                     SDK_ScriviLog("ControllaStatoDocEasy(). Errore nel controllo stato DocEasy " + err);
                     return false;
                 }
-                if (!ClsFEGateway.LeggiStatoDocEasy(dittaBf, nomeFatturaEstensione, ref statoDocEasy, ref err))
+                if (!ClsFEGateway.LeggiStatoDocEasy(dittaBf, nomeFatturaEstensione, out statoDocEasy, out err))
                 {
                     SDK_ScriviLog("LeggiStatoDocEasy(). Errore nella lettura stato DocEasy " + err);
                     return false;
@@ -1331,7 +1331,7 @@ namespace VELTADEX.Dll
             fE_Consolle = null;
             try
             {
-                return oSdk.SDK_FEGateway_LeggiFattElettEmesseAggiornareConsolle(dittaBf, utenteBf, isPubbAmm, elaboraTuttiStati, ref fE_Consolle, ref err);
+                return oSdk.SDK_FEGateway_LeggiFattElettEmesseAggiornareConsolle(dittaBf, utenteBf, isPubbAmm, elaboraTuttiStati, out fE_Consolle, out err);
             }
             catch (Exception ex)
             {
@@ -1445,14 +1445,14 @@ namespace VELTADEX.Dll
                         SDK_ScriviLog(err);
                         SDK_ScriviFepaLog(nomeFattura, 0, "", DateTime.Now, StatoElabFepaLog.KO, err, 0, 0, GetNomeFileLog);
                     }
-                    else if (!ClsFEGateway.LeggiNuovoIdSdi(GetDittaBfCod, ref idSdi, ref err))
+                    else if (!ClsFEGateway.LeggiNuovoIdSdi(GetDittaBfCod, out idSdi, out err))
                     {
                         err = "Errore lettura nuovo Id SDI " + err;
                         SDK_ScriviLog(err);
                         SDK_ScriviFepaLog(nomeFattura, 0, "", DateTime.Now, StatoElabFepaLog.KO, err, 0, 0, GetNomeFileLog);
                     }
                     //Controlo se fattura già presente con lo stesso provider
-                    else if (!ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeFattura, ref esistente, ref err))
+                    else if (!ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeFattura, out esistente, out err))
                     {
                         err = "Errore nel controllo esistenza fattura importata. " + err;
                         SDK_ScriviLog(err);
@@ -1591,7 +1591,7 @@ namespace VELTADEX.Dll
             //Se all'utente è stata impostata la flag di scaricamento tutte le stimo dall'id provider = 0
             if (!scaricaTutte)
             {
-                if (!ClsFEGateway.LeggiNuovoIdDocProvider(GetDittaBfCod, EnumTipoDriverFornitore.DOC.ToString(), ref idDocProvider, ref err))
+                if (!ClsFEGateway.LeggiNuovoIdDocProvider(GetDittaBfCod, EnumTipoDriverFornitore.DOC.ToString(), out idDocProvider, out err))
                     return false;
             }
             Uri uri = new Uri(urlApiDocEasy + "/api/DocumentoPassivo/elenco/" + idDocProvider);//Scarica tutto l'elenco se è la prima volta che viene richiamato
@@ -1785,7 +1785,7 @@ namespace VELTADEX.Dll
                         {
                             nomeFattura = item.NomeFile.Substring(0, item.NomeFile.IndexOf("."));
                             //Controlo se fattura già presente prima
-                            if (ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeFattura, ref esistente, ref err) && !esistente)
+                            if (ClsFEGateway.VerificaGiaImportataProvider(GetDittaBfCod, nomeFattura, out esistente, out err) && !esistente)
                                 temp.Add(item);
                         }
                     }
@@ -1947,7 +1947,7 @@ namespace VELTADEX.Dll
                 {
                     foreach (DatiNotificheSdi notifica in notifiche.notificheSdi)
                     {
-                        if (notifica.tipo == DatiNotificheSdi.TipoNotifica.Fattura)
+                        if (notifica.tipo == DatiNotificheSdi.TipoNotifica.METADATI_FATTURA)
                             notificheFatture.Add(notifica);
                         else notifichePure.Add(notifica);
                     }
@@ -1988,7 +1988,7 @@ namespace VELTADEX.Dll
                     Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + @") Fattura: " + (String.IsNullOrEmpty(Path.GetFileName(fp.pathFile)) ? "non presente" : Path.GetFileName(fp.pathFile)) + ". ID: " + idSdi + " in elaborazione");
                     SDK_ScriviLog("Fattura: " + (String.IsNullOrEmpty(Path.GetFileName(fp.pathFile)) ? "non presente" : Path.GetFileName(fp.pathFile)) + ". ID: " + idSdi + " in elaborazione");
                     //Controlo se fattura già presente prima
-                    if (!ClsFEGateway.VerificaGiaImportata(GetDittaBfCod, nomeFattura, idSdi, ref esistente, ref err))
+                    if (!ClsFEGateway.VerificaGiaImportata(GetDittaBfCod, nomeFattura, idSdi, out esistente, out err))
                     {
                         err = "Errore nel controllo esistenza fattura importata " + err;
                         SDK_ScriviLog(err);
@@ -2456,7 +2456,7 @@ namespace VELTADEX.Dll
             bAggConsolle = false;
             switch (nSDI.tipo)
             {
-                case DatiNotificheSdi.TipoNotifica.Scarto:
+                case DatiNotificheSdi.TipoNotifica.SCARTO_SDI:
                     if (fe_consolle.StatoSDI == "INV")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2465,7 +2465,7 @@ namespace VELTADEX.Dll
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.Consegna:
+                case DatiNotificheSdi.TipoNotifica.CONSEGNA_PA:
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2475,7 +2475,7 @@ namespace VELTADEX.Dll
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.MancataConsegna:
+                case DatiNotificheSdi.TipoNotifica.MANCATA_CONSEGNA_PA:
                     if (fe_consolle.StatoSDI == "INV")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2484,7 +2484,7 @@ namespace VELTADEX.Dll
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.FatturaPAAccettata:
+                case DatiNotificheSdi.TipoNotifica.ACCETTAZIONE_P7M_PA:
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2493,7 +2493,7 @@ namespace VELTADEX.Dll
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.FatturaPARifiutata:
+                case DatiNotificheSdi.TipoNotifica.RIFIUTO_P7M_PA:
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2502,7 +2502,7 @@ namespace VELTADEX.Dll
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.FatturaPADecorrenzaTermini:
+                case DatiNotificheSdi.TipoNotifica.DECORRENZA_TERMINI:
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2511,7 +2511,7 @@ namespace VELTADEX.Dll
                         bAggConsolle = true;
                     }
                     break;
-                case DatiNotificheSdi.TipoNotifica.AttestazioneTrasmissioneFattura:
+                case DatiNotificheSdi.TipoNotifica.IMPOSSIBILITA_RECAPITO_PA:
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -2575,7 +2575,7 @@ namespace VELTADEX.Dll
             SDK_ScriviLog("----------Inizio elaborazione Notifiche Fatture Elettroniche Emesse Pec/Sdi");
             try
             {
-                if (oSdk.InitFunzioniGestione(utenteBf, "", dittaBf, false, ref err))
+                if (oSdk.InitFunzioniGestione(utenteBf, "", dittaBf, false, out err))
                 {
                     if (!LetturaNotificheFattElettrEmessePecSdi(out err))
                     {
@@ -2623,7 +2623,7 @@ namespace VELTADEX.Dll
                     fileName = Path.GetFileName(file.FullName);
                     nomeFattura = Path.GetFileNameWithoutExtension(file.FullName); //Nome Fattura senza estensione
 
-                    if (ClsFEGateway.LeggiFattureScartate(dittabf, nomeFattura, ref codDitta, ref annoProt, ref progrProt, ref pathCedPrest, ref dateE, ref err))
+                    if (ClsFEGateway.LeggiFattureScartate(dittabf, nomeFattura, out codDitta, out annoProt, out progrProt, out pathCedPrest, out dateE, out err))
                     {
                         SDK_ScriviLog("Fattura: " + nomeFattura + " Ditta: " + dittabf + " idSdi: " + codDitta + " Anno Protocollo: " + annoProt + " Progr Protocollo: " + progrProt + " in elaborazione");
                         int IDDocumentoArchivia;
@@ -2747,7 +2747,7 @@ namespace VELTADEX.Dll
                         #region Elaborazione Importazione e Invio
 
                         #region Importazione
-                        if (ClsFEGateway.VerificaEsistenzaFattElettrEmessa(dittaBf, fileName, ref idConsolle, ref esistente, ref inviata, ref err))
+                        if (ClsFEGateway.VerificaEsistenzaFattElettrEmessa(dittaBf, fileName, out idConsolle, out esistente, out inviata, out err))
                         {
                             if (!esistente)
                             {
@@ -2865,7 +2865,7 @@ namespace VELTADEX.Dll
                 #endregion
 
                 Console.WriteLine("CMD -> (" + DateTime.Now.ToString("HH:mm:ss") + @") Fattura: " + nomeFattura + " in elaborazione");
-                if (ClsFEGateway.EliminaFattElettrRicevuta(nomeFattura, ref processoSuccesso, ref err))
+                if (ClsFEGateway.EliminaFattElettrRicevuta(nomeFattura, out processoSuccesso, out err))
                 {
                     if (processoSuccesso)
                     {
@@ -3001,7 +3001,7 @@ namespace VELTADEX.Dll
                     #endregion
 
                     #region NuovoProtocollo
-                    if (!ClsFEGateway.LeggiNuovoProtocollo(dittabf, annoProt, ref progrProt, ref err))
+                    if (!ClsFEGateway.LeggiNuovoProtocollo(dittabf, annoProt, out progrProt, out err))
                     {
                         err = "Errore nella lettura del db per il protocollo interno: " + err;
                         SDK_ScriviLog(err);
@@ -3013,7 +3013,7 @@ namespace VELTADEX.Dll
                     #region Scrittura Importazione Fatture
                     if (!ClsFEGateway.ScriviFatturaElettrImportata(dittabf, nomeFatturaFile, lotto ? nomeFattura : null, idSdi.ToString(), numDocLotto,
                         annoLotto, progrLotto, codFiscale, partIva, ragSoc, nome, cognome, 0, tipoDoc.ToString(), "", numDoc, 0, "", data, numPar, 0, "", dtPar, dc, dataRicezione, "N", "N",
-                        Path.GetFileName(pathFile), versioneTracciato, fatturaPassivaNote, enumTipoProvider.ToString(), idDocProvider, annoProt, progrProt, notifica, ref err))
+                        Path.GetFileName(pathFile), versioneTracciato, fatturaPassivaNote, enumTipoProvider.ToString(), idDocProvider, annoProt, progrProt, notifica, out err))
                     {
                         err = "Errore nella scrittura della fattura nel db: " + err;
                         SDK_ScriviLog(err);
@@ -3025,7 +3025,7 @@ namespace VELTADEX.Dll
                     #region Scrittura Importazione Lotto
                     if (lotto && indexFatturaPassivaBody == 0)
                     {
-                        if (!ClsFEGateway.ScriviLottoImportato(nomeFattura, idSdi, streamFile, Path.GetFileName(pathFile), enumTipoProvider.ToString(), idDocProvider, versioneTracciato, ref err))
+                        if (!ClsFEGateway.ScriviLottoImportato(nomeFattura, idSdi, streamFile, Path.GetFileName(pathFile), enumTipoProvider.ToString(), idDocProvider, versioneTracciato, out err))
                         {
                             err = "Errore nella scrittura del lotto nel db: " + err;
                             SDK_ScriviLog(err);
@@ -3237,7 +3237,7 @@ namespace VELTADEX.Dll
             try
             {
                 if (oSdk.SDK_FEGateway_ArchiviaDocumento(dittabf, utenteBf, codCateg, pathFile, pathFileXmlChiaro, vAnnoProtocollo,
-                    vNumProtocollo, numCampoAnnoProtocollo, numCampoNumProtocollo, ref idDocumento, ref err))
+                    vNumProtocollo, numCampoAnnoProtocollo, numCampoNumProtocollo, out idDocumento, out err))
                 {
                     return true;
                 }

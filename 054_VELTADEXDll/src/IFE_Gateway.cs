@@ -1,4 +1,4 @@
-using FEGateway;
+using static VELTADEX.Dll.FEGateway;
 using System;
 
 namespace VELTADEX.Dll

@@ -14,8 +14,6 @@ using GestoreMessaggi;
 using TelerikWinFormGriglie;
 using Utility;
 using GestoreFiles;
-using static TelerikWinFormGriglie.ClsGestioneLayoutGriglia;
-using Utility.Helpers;
 using System.Windows.Forms.VisualStyles;
 using UtilityInterfaccia;
 using System.IO;
@@ -177,8 +175,8 @@ namespace LorneLin
             DataTable dtElenco = new DataTable();
             string sErrore = "";
 
-            if (bElencoRpt) bEsito = this.busCorrente.GetElencoPathRpt(ref bElencoTrovato, ref dtElenco, ref sErrore);
-            else bEsito = this.busCorrente.GetElencoPathAgg(ref bElencoTrovato, ref dtElenco, ref sErrore);
+            if (bElencoRpt) bEsito = this.busCorrente.GetElencoPathRpt(out bElencoTrovato, ref dtElenco, ref sErrore);
+            else bEsito = this.busCorrente.GetElencoPathAgg(out bElencoTrovato, ref dtElenco, ref sErrore);
 
             if (bEsito && bElencoTrovato && dtElenco != null && dtElenco.Rows.Count > 0)
             {
@@ -206,7 +204,7 @@ namespace LorneLin
         {
             this.Cursor = Cursors.WaitCursor;
             bool IntegraSbcBus = false;
-            if (this.busCorrente.TestConnessione(ref IntegraSbcBus))
+            if (this.busCorrente.TestConnessione(out IntegraSbcBus))
             {
                 ClsGestioneMessaggi.GeneraErrore(this, null, (Utility.clsErrori.enumTipoErrore)230, Utility.ClsStrutture.enumTipoErrore.Informativo);
             }

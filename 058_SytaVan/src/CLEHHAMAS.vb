@@ -18,7 +18,7 @@ Public Class CLEHHAMAS
     Public strRemoteServerApp As String
     Public strRemotePortApp As String
     Public oCldhhAmas As CLDHHAMAS
-    Public ocleBusF As BusinessFileService = Nothing
+    Public ocleBusF As CLEHHBUSF = Nothing
 #Region "Eventi"
     ''' <summary>
     ''' AzzeraProgressBar sets the maximum to the number of documents found, and
@@ -65,7 +65,7 @@ Public Class CLEHHAMAS
 
         Try
             ' A failure to attach the assembly resolver is ignored, so Init still returns True.
-            AddHandler System.AppDomain.CurrentDomain.AssemblyResolve, New System.ResolveEventHandler(AddressOf BusinessFileService.ResolveEventHandler)
+            AddHandler System.AppDomain.CurrentDomain.AssemblyResolve, New System.ResolveEventHandler(AddressOf CLEHHBUSF.ResolveEventHandler)
         Catch ex As Exception
 
         End Try
@@ -113,11 +113,11 @@ Public Class CLEHHAMAS
     End Function
 
     ''' <summary>
-    ''' Every read calls IstanziaObjBusf, which builds a new BusinessFileService and replaces
+    ''' Every read calls IstanziaObjBusf, which builds a new CLEHHBUSF and replaces
     ''' ocleBusF, so two reads give two different instances. IstanziaObjBusf only returns True or
     ''' throws.
     ''' </summary>
-    Public Overridable ReadOnly Property ObjBusf() As BusinessFileService
+    Public Overridable ReadOnly Property ObjBusf() As CLEHHBUSF
         Get
             If (IstanziaObjBusf() = False) Then
                 Return Nothing
@@ -174,7 +174,7 @@ Public Class CLEHHAMAS
     End Sub
 
     Public Overridable Sub IS_ShowFileOnSbcBF(ByVal frmRif As Object, ByVal strFileName As String)
-        BusinessFileService.IS_ShowFileOnSbcBF(frmRif, strFileName)
+        CLEHHBUSF.IS_ShowFileOnSbcBF(frmRif, strFileName)
     End Sub
 
     ''' <summary>
@@ -610,7 +610,7 @@ Public Class CLEHHAMAS
                 End If
             End If
 
-            enMsgBoxTypeOld = BusinessFileService.TipoMessaggio
+            enMsgBoxTypeOld = CLEHHBUSF.TipoMessaggio
             ms = New MemoryStream()
             sw = New StreamWriter(ms)
             ' AutoFlush pushes every WriteLine straight into the MemoryStream. Without it,
@@ -683,8 +683,8 @@ Public Class CLEHHAMAS
 
             ' One message at a time plus an emptied list lets GetErroriBF pair the collected
             ' messages with the failing document. The previous mode is put back in Finally.
-            BusinessFileService.TipoMessaggio = ClsStrutture.enumMessaggeType.UnMessaggioAlVolta
-            BusinessFileService.AzzeraListaMessaggiErrore()
+            CLEHHBUSF.TipoMessaggio = ClsStrutture.enumMessaggeType.UnMessaggioAlVolta
+            CLEHHBUSF.AzzeraListaMessaggiErrore()
 
             RaiseEvent AzzeraProgressBar(dstDati.Rows.Count)
 
@@ -796,7 +796,7 @@ Public Class CLEHHAMAS
                 File.WriteAllBytes(nomeFileLog, ms.ToArray())
                 ' Under SBC the path is handed to the client through EVENTO_APERTURA_FILE_SBC.
                 ' Otherwise Process.Start opens it with the program associated with .txt.
-                If (BusinessFileService.IsSBC) Then
+                If (CLEHHBUSF.IsSBC) Then
                     MyBase.ThrowRemoteEvent(New NTSEventArgs(EVENTO_APERTURA_FILE_SBC, nomeFileLog))
                 Else
                     Process.Start(nomeFileLog)
@@ -832,7 +832,7 @@ Public Class CLEHHAMAS
             End If
         Finally
             ' Restores the message mode even when the run ends early or with an error.
-            BusinessFileService.TipoMessaggio = enMsgBoxTypeOld
+            CLEHHBUSF.TipoMessaggio = enMsgBoxTypeOld
         End Try
 
     End Function
@@ -843,12 +843,12 @@ Public Class CLEHHAMAS
     ''' is vbCrLf &amp; "Errori Business File: " &amp; vbCrLf &amp; "----   b" &amp; vbCrLf &amp;
     ''' "----   a". An empty list gives "", and nothing is added to the log line.
     ''' </summary>
-    Public Overridable Function GetErroriBF(ByVal objBF As BusinessFileService) As String
+    Public Overridable Function GetErroriBF(ByVal objBF As CLEHHBUSF) As String
         Try
             Dim ret As String = ""
             Dim stErrore As String = ""
             Dim listaMsg As System.Collections.Generic.List(Of GestoreMessaggi.ClsErrore) = Nothing
-            listaMsg = BusinessFileService.GetListaMessaggiErrore()
+            listaMsg = CLEHHBUSF.GetListaMessaggiErrore()
             If (listaMsg IsNot Nothing) Then
                 For i As Integer = listaMsg.Count - 1 To 0 Step -1
                     stErrore = listaMsg(i).Descrizione
@@ -856,7 +856,7 @@ Public Class CLEHHAMAS
                 Next
             End If
             'resetta
-            BusinessFileService.AzzeraListaMessaggiErrore()
+            CLEHHBUSF.AzzeraListaMessaggiErrore()
 
             If (ret.Trim() <> "") Then
                 ret = vbCrLf & "Errori Business File: " & ret

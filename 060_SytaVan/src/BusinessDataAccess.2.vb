@@ -3,7 +3,7 @@ Imports System.Data.Common
 Imports SytaVan.CLE__APP
 Imports System.Data
 
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
 #Region "Contabilizzazione"

@@ -3,7 +3,7 @@ Imports System.CodeDom
 Imports System.text
 Imports System.Xml.XPath
 
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
 #Region "Metodi per gestione Visita Ispettiva"

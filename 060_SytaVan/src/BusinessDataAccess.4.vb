@@ -3,7 +3,7 @@ Imports FattElettr_1_2
 Imports SytaVan.StandardConversions
 Imports SytaVan.CLE__APP
 
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
     ''' <summary>

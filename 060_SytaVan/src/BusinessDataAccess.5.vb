@@ -2,7 +2,7 @@ Imports System.IO
 Imports System.Data.Common
 Imports System.Xml.Serialization
 
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
 

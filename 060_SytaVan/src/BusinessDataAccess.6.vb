@@ -2,7 +2,7 @@ Imports System.Data.Common
 Imports System.Data.SqlClient
 Imports SytaVan.StandardConversions
 
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
 

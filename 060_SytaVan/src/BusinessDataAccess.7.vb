@@ -23,7 +23,7 @@ Imports NTSFatturaElettronica.Entities
 Imports NTSFatturaElettronica.Stack
 
 
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
     Public Overridable Function FattElettr_Console_IsCliente(dittaCorrente As String, codicefiscale As String, partitaiva As String, ByRef isCliente As Boolean, ByRef warning As String, ByRef strErrore As String) As Boolean

@@ -1,4 +1,4 @@
-Partial Public Class BusinessDataAccess
+Partial Public Class CLDHHBUSF
     Inherits CLD__BASE
 
     Public Overridable Function UsaRamoReportPers(ByVal nomeRamo As String) As Boolean

@@ -21,7 +21,7 @@ namespace QuateRa
                 GestoreFramework.ClsGruppi objgrup = new GestoreFramework.ClsGruppi();
                 List<GestoreFramework.ClsGruppi> lstGruppi = new List<GestoreFramework.ClsGruppi>();
 
-                if (objgrup.GetGruppi(ref lstGruppi))
+                if (objgrup.GetGruppi(out lstGruppi))
                 {
                     cmbGruppoImportUtenti.DisplayMember = "CodGruppo";
                     cmbGruppoImportUtenti.ValueMember = "CodGruppo";

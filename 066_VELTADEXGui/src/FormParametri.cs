@@ -284,7 +284,7 @@ namespace VELTADEX.Gui
                 if (oBFLive.CreaRootCartelle(out errore))
                 {
                     // Controllo aggiornamenti locali 
-                    if (oBFLive.ControllaAggiornamentiLocali(ref reinstall_ui_flag, ref aggiornamento_auto_enabled, ref errore))
+                    if (oBFLive.ControllaAggiornamentiLocali(out reinstall_ui_flag, out aggiornamento_auto_enabled, out errore))
                     {
                         if (!aggiornamento_auto_enabled)
                         {
@@ -306,7 +306,7 @@ namespace VELTADEX.Gui
                     }
 
                     // Controllo aggiornamenti online 
-                    if (oBFLive.ControllaAggiornamentiOnline(ref reinstall_ui_flag, ref reinstall_comp_flag, ref ui_avaible, ref errore))
+                    if (oBFLive.ControllaAggiornamentiOnline(out reinstall_ui_flag, out reinstall_comp_flag, out ui_avaible, out errore))
                     {
                         if (ui_avaible)
                         {
@@ -337,7 +337,7 @@ namespace VELTADEX.Gui
 
                                     if (flag)
                                     {
-                                        if (oBFLive.ScaricaSetupComponentiLocale(ref setup_comp_disponibile))
+                                        if (oBFLive.ScaricaSetupComponentiLocale(out setup_comp_disponibile))
                                         {
                                             if (!oBFLive.Setting_AbilitaInstallCompAuto || oBFLive.GetWindowStateNormal)
                                             {
@@ -345,7 +345,7 @@ namespace VELTADEX.Gui
                                             }
                                             if (flag)
                                             {
-                                                oBFLive.ElaboraAggiornamentoComponenti(ref setup_comp_disponibile);
+                                                oBFLive.ElaboraAggiornamentoComponenti(out setup_comp_disponibile);
                                             }
                                         }
                                     }
@@ -429,7 +429,7 @@ namespace VELTADEX.Gui
                     
                     if (flag)
                     {
-                        if (oBFLive.ScaricaSetupComponentiLocale(ref errore))
+                        if (oBFLive.ScaricaSetupComponentiLocale(out errore))
                         {
                             if (!oBFLive.Setting_AbilitaInstallCompAuto || oBFLive.GetWindowStateNormal)
                             {
@@ -437,7 +437,7 @@ namespace VELTADEX.Gui
                             }
                             if (flag)
                             {
-                                oBFLive.ElaboraAggiornamentoComponenti(ref errore);
+                                oBFLive.ElaboraAggiornamentoComponenti(out errore);
                             }
                         }
                         else
@@ -557,7 +557,7 @@ namespace VELTADEX.Gui
                 CreateNoWindow = true,
                 UseShellExecute = true,
                 WorkingDirectory = Environment.CurrentDirectory,                
-                FileName = isMaster ? oBFLive.LeggiNomeFileSetup(ref errore) : FILENAME_PROGRAM_EXE 
+                FileName = isMaster ? oBFLive.LeggiNomeFileSetup(out errore) : FILENAME_PROGRAM_EXE 
             };
             
             if (isMaster)
@@ -610,7 +610,7 @@ namespace VELTADEX.Gui
 
                 SetUI_RunProc(elaborazione: true);
 
-                if (oBFLive.ControllaAggiornamentiLocali(ref reinstall_ui_flag, ref aggiornamento_auto_enabled, ref errore))
+                if (oBFLive.ControllaAggiornamentiLocali(out reinstall_ui_flag, out aggiornamento_auto_enabled, out errore))
                 {
                     if (aggiornamento_auto_enabled && !reinstall_ui_flag)
                     {
@@ -619,7 +619,7 @@ namespace VELTADEX.Gui
                         return;
                     }
 
-                    if (oBFLive.ControllaAggiornamentiOnline(ref reinstall_ui_flag, ref reinstall_comp_flag, ref ui_avaible, ref errore))
+                    if (oBFLive.ControllaAggiornamentiOnline(out reinstall_ui_flag, out reinstall_comp_flag, out ui_avaible, out errore))
                     {
                         if (ui_avaible && !reinstall_ui_flag)
                         {

@@ -317,7 +317,7 @@ namespace ElroZo
                 //provvede alla chiamata alla dll di interfaccia per il salvataggio del documento per categoria
                 IntegrazioneOutlook.OUTLOOK_IntegrazioneByCategorie(Id_Msg, PathCartellaTmp, objOutlook,
                     bAutomatico, ElencoCampi, codiceCategoria, bForzaCategoria,
-                    ref strMessaggioUtente);
+                    out strMessaggioUtente);
 
                 GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.MessageBox;
                 List<GestoreMessaggi.ClsErrore> listaErrori = GestoreMessaggi.ClsGestioneMessaggi.GetListaMessaggiErrore();
@@ -780,7 +780,7 @@ namespace ElroZo
         private void ScriviLogOutlookAddin(bool elaborazione)
         {
             string stato = "";
-            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.WriteSystemOutlookLog, ClsFramework.CodiceDitta, ClsFramework.Login, ref stato))
+            if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.WriteSystemOutlookLog, ClsFramework.CodiceDitta, ClsFramework.Login, out stato))
             {
                 if (stato.Trim().ToUpper() == "S")
                 {

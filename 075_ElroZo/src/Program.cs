@@ -28,7 +28,7 @@ namespace ElroZo
             if (!cSecurity.IsComputerAbilitatoModulo(ClsStrutture.enumModuli.BF03))
             {
                 ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "Attenzione! Il modulo BF03 non è attivo. Impossibile continuare",
-                     (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                     ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                 Application.Exit();
                 return;
             }
@@ -37,7 +37,7 @@ namespace ElroZo
             {
                 //Se arriva qui c'è da sempre un errore dentro outlook perchè :  'The add-in will be removed and restored when Outlook is restarted because it is improperly 
 	            //	implemented: CustomTaskPanes must not be displayed in a Dialog within Outlook'   !!
-                ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "La procedura deve essere eseguita in modalità batch (riga di comando)", (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "La procedura deve essere eseguita in modalità batch (riga di comando)", ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                 return;
             }
 
@@ -52,7 +52,7 @@ namespace ElroZo
                     if (!new System.IO.FileInfo(args[0]).Exists)
                     {
                         ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "Attenzione file delle impostazione di Outlook non esistente o non è raggiungibile. " + Environment.NewLine +
-                                                            " File non trovato: '" + args[0] + "'", (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                                                            " File non trovato: '" + args[0] + "'", ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                         Application.Exit();
                         return;
                     }
@@ -62,7 +62,7 @@ namespace ElroZo
                 {
                     ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "Attenzione file delle impostazione di Outlook non è formattato correttamente. " + Environment.NewLine +
                                                         " File non trovato: '" + args[0] + "'" + Environment.NewLine + "ERR: '" + XMlEx.ToString() + "'",
-                                         (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                                         ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                     Application.Exit();
                     return;
                 }
@@ -88,7 +88,7 @@ namespace ElroZo
                 if (string.IsNullOrEmpty(sWindowsUser))
                 {
                     ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "Attenzione, errore nel recupero dell'utente di Windows. Contattare l'amministratore di sistema",
-                            (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                            ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                     Application.Exit();
                     return;
                 }
@@ -100,11 +100,11 @@ namespace ElroZo
             if (!string.IsNullOrEmpty(sWindowsUser))
             {
                 bool bCambioUtente2User = false;
-                if (!ClsSecurity.ValidaLoginBusinessFile(sWindowsUser, ref sUtente, ref sDitta, ClsStrutture.enumTipoProvenienzaLog.Outlook, ref bCambioUtente2User))
+                if (!ClsSecurity.ValidaLoginBusinessFile(sWindowsUser, out sUtente, out sDitta, ClsStrutture.enumTipoProvenienzaLog.Outlook, ref bCambioUtente2User))
                 {
                     ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.Console;
                     ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "Attenzione, l'utente '" + sWindowsUser + "' non è correttamente configurato nella " +
-                                        "gestione Utenti di Business File per Outlook Add-in", (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                                        "gestione Utenti di Business File per Outlook Add-in", ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                     Application.Exit();
                     return;
                 }
@@ -112,11 +112,11 @@ namespace ElroZo
             else
             {
                 bool bCambioUtente2User = false;
-                if (!ClsSecurity.ValidaLoginBusinessFile(sUtente, "", sDitta, ref bGestisciCambioUtente, true, false, ClsStrutture.enumTipoProvenienzaLog.Outlook, ref bCambioUtente2User))
+                if (!ClsSecurity.ValidaLoginBusinessFile(sUtente, "", sDitta, out bGestisciCambioUtente, true, false, ClsStrutture.enumTipoProvenienzaLog.Outlook, ref bCambioUtente2User))
                     {
                         ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.Console;
                         ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, "Attenzione, l'utente '" + sUtente + "' non è correttamente configurato nella " +
-                                            "gestione Utenti di Business File", (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                                            "gestione Utenti di Business File", ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                         Application.Exit();
                         return;
                     }
@@ -139,7 +139,7 @@ namespace ElroZo
             {
                 string sValoreParam = "";
                 if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.OUTLOOK_REGISTRA_LOG, 
-                                ClsFramework.CodiceDitta, ClsFramework.Login, ref sValoreParam) &&
+                                ClsFramework.CodiceDitta, ClsFramework.Login, out sValoreParam) &&
                     sValoreParam.Trim().ToUpper() == "S")
                 {
                     DateTime dtDataCreaz = DateTime.Now;
@@ -157,14 +157,14 @@ namespace ElroZo
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, ex.ToString(),(int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, ex.ToString(),ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
             }
 
             string sErr = "";
             Frm_ImpostazioniArchiviazioni writeForm = new Frm_ImpostazioniArchiviazioni(cOutInt, ref sErr);
             if (!string.IsNullOrEmpty(sErr))
             {
-                ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, sErr, (int)ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
+                ClsGestioneMessaggi.GeneraErrore("", ClsFramework.NomeDelModulo, sErr, ClsStrutture.enumTipoErrore.ERRORE_BLOCCANTE);
                 return;
             }
             else
@@ -229,7 +229,7 @@ namespace ElroZo
                     //SE il parametro di scrivere log è attivo, scrivo
                     string sValoreParam = "";
                     if (ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.OUTLOOK_REGISTRA_LOG,
-                                    ClsFramework.CodiceDitta, ClsFramework.Login, ref sValoreParam) &&
+                                    ClsFramework.CodiceDitta, ClsFramework.Login, out sValoreParam) &&
                         sValoreParam.Trim().ToUpper() == "S")
                         UtilityBF.LogOutlook(Id_MsgOutlook, ClsFramework.Login, ClsFramework.CodiceDitta, DateTime.Now,
                                                     "delete : " + sOutlook_LOG, "", "", "", "");

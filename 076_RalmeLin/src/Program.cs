@@ -60,7 +60,7 @@ namespace RalmeLin
                     string sLogin = args[0];
                     string sDitta = args[1];
                     bool bDBVuoto = false;
-                    if (!ClsSecurity.ValidaLoginBusinessFile(sLogin, "", sDitta, ref bLoginOK, false, false, ClsStrutture.enumTipoProvenienzaLog.FromBatch, ref bDBVuoto))
+                    if (!ClsSecurity.ValidaLoginBusinessFile(sLogin, "", sDitta, out bLoginOK, false, false, ClsStrutture.enumTipoProvenienzaLog.FromBatch, ref bDBVuoto))
                     {
                         ClsGestioneMessaggi.GeneraErrore("", "", "Attenzione login non effettuato.", ClsStrutture.enumTipoErrore.Interno);
                         return;
@@ -87,7 +87,7 @@ namespace RalmeLin
                     bool bRes;
                     if (args.Length == 2)
                     {
-                        bRes = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(null, ref sLogErrore);
+                        bRes = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(null, out sLogErrore);
                     }
                     else
                     {
@@ -103,7 +103,7 @@ namespace RalmeLin
                                 return;
                             }
                         }
-                        bRes = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(ls_TestBase, ref sLogErrore);
+                        bRes = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(ls_TestBase, out sLogErrore);
                     }
                     if (!bRes)
                     {

@@ -35,7 +35,7 @@ namespace RalmeLin
                 
                 testaTabellaBaseCollectionBindingSource.DataSource = tb_coll;
                 int iWidth = 0, iHeigth = 0;
-                if (rec.GetRecent(ClsFramework.Login, "FORM_AGG_MASSIVO_TABELLE_BASE_IMPOSTAZIONI", ref iWidth, ref iHeigth))
+                if (rec.GetRecent(ClsFramework.Login, "FORM_AGG_MASSIVO_TABELLE_BASE_IMPOSTAZIONI", out iWidth, out iHeigth))
                 {
                     this.Width = iWidth;
                     this.Height = iHeigth;
@@ -92,7 +92,7 @@ namespace RalmeLin
             Application.UseWaitCursor = true;
 
             string sLogErrore = "";
-            bool bRes = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(ls_TestBase, ref sLogErrore);
+            bool bRes = ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(ls_TestBase, out sLogErrore);
             //Ripristina il cursore di default
             Application.UseWaitCursor = false;
             if (!bRes)
@@ -116,6 +116,15 @@ namespace RalmeLin
         private void btnEsci_Click(object sender, EventArgs e)
         {
             Application.Exit();
+        }
+
+        private void Seleziona(bool bSeleziona)
+        {
+            foreach (TestaTabellaBase el in tb_coll)
+            {
+                el.Selected = bSeleziona;
+            }
+            testaTabellaBaseCollectionBindingSource.ResetBindings(false);
         }
 
         

@@ -1,4 +1,3 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class FRMAZIONI
     Inherits FRM__CHIL
 

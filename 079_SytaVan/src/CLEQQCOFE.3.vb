@@ -623,7 +623,7 @@ Partial Public Class CLEQQCOFE
 
 
             'REIMPOSTO IL TOTALE NETTO, SCADENZE..
-            If oCldCofe.AggiornaTabelleDocumento(CLDQQCOFE.EnumTipoOperazAggTabelleFatt.TOF_AggiornaFatturaImporacq, NTSCStr(drRowOriginale.Item("codditt")), NTSCStr(drRowOriginale.Item("hh_tipork")), NTSCInt(drRowOriginale.Item("hh_anno")), NTSCStr(drRowOriginale.Item("hh_serie")), NTSCInt(drRowOriginale.Item("hh_numdoc")), False, True, Me.bModuloCOGEAttivo, Me.bModuloCONAIAttivo, Me.bForzaScadSaldate, NTSCInt(drRowOriginale.Item("hh_Id_DatiGenerali")), Me.bPopolAutomaticoBeneficiario, Me.bAddNoteADescrRiga, True, Me.sStringaDescrRigaVuota, drRow, strMsg) = False Then
+            If oCldCofe.AggiornaTabelleDocumento(CLDQQCOFE.EnumTipoOperazAggTabelleFatt.UPDATE, NTSCStr(drRowOriginale.Item("codditt")), NTSCStr(drRowOriginale.Item("hh_tipork")), NTSCInt(drRowOriginale.Item("hh_anno")), NTSCStr(drRowOriginale.Item("hh_serie")), NTSCInt(drRowOriginale.Item("hh_numdoc")), False, True, Me.bModuloCOGEAttivo, Me.bModuloCONAIAttivo, Me.bForzaScadSaldate, NTSCInt(drRowOriginale.Item("hh_Id_DatiGenerali")), Me.bPopolAutomaticoBeneficiario, Me.bAddNoteADescrRiga, True, Me.sStringaDescrRigaVuota, drRow, strMsg) = False Then
                 strErrore = strMsg
                 Return False
             End If

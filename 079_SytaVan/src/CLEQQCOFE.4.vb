@@ -358,7 +358,7 @@ Partial Public Class CLEQQCOFE
                 ' A CalcolaScadenze failure above ends the whole run with False. A failure here is
                 ' only logged, the loop goes on, and the method still returns True.
                 With oCldCofe
-                    If Not .AggiornaTabelleDocumento(CLDQQCOFE.EnumTipoOperazAggTabelleFatt.Aggiornamento,
+                    If Not .AggiornaTabelleDocumento(CLDQQCOFE.EnumTipoOperazAggTabelleFatt.UPDATE,
                                                      NTSCStr(drRow("codditt")),
                                                      NTSCStr(drRow("hh_tipork")),
                                                      NTSCInt(drRow("hh_anno")),

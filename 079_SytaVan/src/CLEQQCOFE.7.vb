@@ -23,13 +23,13 @@ Partial Public Class CLEQQCOFE
             ' Rows still in the imported state have no generated e-invoice, so there is nothing to
             ' open in the viewer. The comparison ignores case.
             If NTSCStr(drRow("xx_stato")).ToUpper = STATO_IMPORTATO_COD.ToUpper Then
-                MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", "La fattura elettronica non è ancora stata generata"))
+                MyBase.ThrowRemoteEvent(New NTSEventArgs("", "La fattura elettronica non è ancora stata generata"))
                 Exit Sub
             End If
 
             ' An ID of zero means the row has no linked business file; the viewer is not called.
             If NTSCInt(NTSCInt(drRow("hh_Id_BusinessFile"))) = 0 Then
-                MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", "ID BusinessFile della fattura non trovato"))
+                MyBase.ThrowRemoteEvent(New NTSEventArgs("", "ID BusinessFile della fattura non trovato"))
                 Exit Sub
             End If
 
@@ -37,8 +37,8 @@ Partial Public Class CLEQQCOFE
             ObjBusf.FattElettr_Console_Visualizzatore(strDittaCorrente, lidBusinessFile)
 
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Sub
 
@@ -104,8 +104,8 @@ Partial Public Class CLEQQCOFE
             ' learns of the error only through strMsg and the False result.
             strMsg = ex.Message
             If visualizzaErrori Then
-                If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-                MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+                If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+                MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
             End If
         End Try
         Return False
@@ -127,8 +127,8 @@ Partial Public Class CLEQQCOFE
                 Return True
             End If
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Function
 
@@ -150,8 +150,8 @@ Partial Public Class CLEQQCOFE
                 Return True
             End If
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Function
 
@@ -182,8 +182,8 @@ Partial Public Class CLEQQCOFE
                     Return " "
             End Select
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
             Return " "
         End Try
     End Function
@@ -208,7 +208,7 @@ Partial Public Class CLEQQCOFE
                 ' In SBC mode the client opens the file through the event. Otherwise Process.Start
                 ' opens it with the program associated locally.
                 If IsSbc() Then
-                    MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs(EVENTO_APERTURA_FILE_SBC, NTSCStr(drRow("hh_path_xml_sim")).Trim))
+                    MyBase.ThrowRemoteEvent(New NTSEventArgs(EVENTO_APERTURA_FILE_SBC, NTSCStr(drRow("hh_path_xml_sim")).Trim))
                 Else
                     Process.Start(NTSCStr(drRow("hh_path_xml_sim")).Trim)
                 End If
@@ -224,17 +224,17 @@ Partial Public Class CLEQQCOFE
                     End If
 
                     If IsSbc() Then
-                        MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs(EVENTO_APERTURA_FILE_SBC, strPath))
+                        MyBase.ThrowRemoteEvent(New NTSEventArgs(EVENTO_APERTURA_FILE_SBC, strPath))
                     Else
                         Process.Start(strPath)
                     End If
                 Else
-                    MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", "ID BusinessFile della fattura non trovato"))
+                    MyBase.ThrowRemoteEvent(New NTSEventArgs("", "ID BusinessFile della fattura non trovato"))
                 End If
             End If
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Sub
 
@@ -263,8 +263,8 @@ Partial Public Class CLEQQCOFE
                 End If
             End If
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Sub
 
@@ -289,8 +289,8 @@ Partial Public Class CLEQQCOFE
                 End If
             End If
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Sub
 
@@ -309,8 +309,8 @@ Partial Public Class CLEQQCOFE
             Next
             Return strStatiCanc
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
             Return ""
         End Try
     End Function
@@ -335,8 +335,8 @@ Partial Public Class CLEQQCOFE
                 Return False
             End If
         Catch ex As Exception
-            If GestErrorCallThrow() Then Throw New SOLNONEXException(GestError(ex, Me, , oApp.InfoError))
-            MyBase.ThrowRemoteEvent(New SOLNONEXEventArgs("", GestError(ex, Me, , oApp.InfoError)))
+            If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me, , oApp.InfoError))
+            MyBase.ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me, , oApp.InfoError)))
         End Try
     End Function
 

@@ -6,6 +6,7 @@ using System.Windows.Forms;
 using Telerik.WinControls.UI;
 using UtilityInterfaccia;
 using Utility;
+using GestoreMessaggi;
 
 namespace TorroTia {
     /// <summary>

@@ -153,7 +153,7 @@ namespace TorroTia {
           {
               cmbDitteBusinessFile.DataSource = null;
               List<ClsDitte> lstTutte = new List<ClsDitte>();
-              if (ClsFile.GetDitte(ref lstTutte))
+              if (new ClsDitte().GetDitte(out lstTutte))
               {
                   lstTutte.Add(new ClsDitte("ALL", "(Tutte)"));
                   lstDitte = lstTutte;

@@ -180,7 +180,7 @@ namespace TorroTia
                 GestoreFramework.ClsDitte objDitte = new ClsDitte();
                 
 
-                if (objDitte.GetDitte(ref lst))
+                if (objDitte.GetDitte(out lst))
                 {
                     lstDitte = lst;
                     cmbDitteBusiness.DisplayMember = "Descrizione";

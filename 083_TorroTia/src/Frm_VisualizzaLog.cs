@@ -135,7 +135,7 @@ namespace TorroTia
 
                 VelnoZo.clsGestione_Diff_Log alert = new VelnoZo.clsGestione_Diff_Log();
               
-                cmbAvvertimenti.DataSource = alert.Alert;
+                cmbAvvertimenti.DataSource = alert.get_Alert();
                 opTutti.IsChecked = true;
                 loadGriglia();
               

@@ -139,9 +139,9 @@ namespace VELTADEX.Gui
             TxtNumCampoNumeroProtocollo.Value     =   oFEGateway.Setting_NumCampoNumeroProtocollo > 0 ? oFEGateway.Setting_NumCampoNumeroProtocollo : 1;
             TxtNumeroGiorniIndieFattureSdiPecRicevute.Value = oFEGateway.Setting_NumeroGiorniIndieFattureSdiPecRicevute > 0 ? oFEGateway.Setting_NumeroGiorniIndieFattureSdiPecRicevute : 10;
             CboProviderInvioFeEmesse.Items.Add(new RadListDataItem() { Text = "Seleziona...", Value = 0 });
-            CboProviderInvioFeEmesse.Items.Add(new RadListDataItem() { Text = "Pec/Sdi", Value = Convert.ToInt32(FEGateway.EnumTipoDriverFornitore.PecSdi) });
-            CboProviderInvioFeEmesse.Items.Add(new RadListDataItem() { Text = "DocEasy", Value = Convert.ToInt32(FEGateway.EnumTipoDriverFornitore.DocEasy) });
-            CboProviderInvioFeEmesse.SelectedValue                =   oFEGateway.Setting_IdProviderInvioFattureEmesse > 0 ? oFEGateway.Setting_IdProviderInvioFattureEmesse : Convert.ToInt32(FEGateway.EnumTipoDriverFornitore.PecSdi);
+            CboProviderInvioFeEmesse.Items.Add(new RadListDataItem() { Text = "Pec/Sdi", Value = Convert.ToInt32(FEGateway.EnumTipoDriverFornitore.PEC) });
+            CboProviderInvioFeEmesse.Items.Add(new RadListDataItem() { Text = "DocEasy", Value = Convert.ToInt32(FEGateway.EnumTipoDriverFornitore.DOC) });
+            CboProviderInvioFeEmesse.SelectedValue                =   oFEGateway.Setting_IdProviderInvioFattureEmesse > 0 ? oFEGateway.Setting_IdProviderInvioFattureEmesse : Convert.ToInt32(FEGateway.EnumTipoDriverFornitore.PEC);
             ChkFirmaFattElettrEmesse.Checked      =   oFEGateway.Setting_FirmaFattElettrEmessa;
             ChkArchiviaInBusinessFile.Checked     =   oFEGateway.Setting_ArchiviaFepaBf;
             ChkArchiviaInBusinessFile.ToggleStateChanging += SelezionaCheckBox_ToggleStateChanging;

@@ -64,6 +64,16 @@ namespace DevExpress.XtraGrid
         public void BeginInit() { }
         public void EndInit() { RebuildColumns(); }
 
+        /// <summary>
+        /// When the bound list is emptied (a BindingSource given a new DataSource), Mono's DataGridView moves its current row through a
+        /// CurrencyManager that still points at a row the list no longer has, which throws: the grid is then left without a current cell.
+        /// </summary>
+        protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
+        {
+            try { return base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick); }
+            catch (IndexOutOfRangeException) when (DataSource != null && BindingContext != null && rowIndex >= BindingContext[DataSource, DataMember].Count) { return false; }
+        }
+
         /// <summary>Makes the DataGridView columns from the visible columns of the main view (or lets the data source make them when the view has none).</summary>
         public void RebuildColumns()
         {
@@ -147,7 +157,17 @@ namespace DevExpress.XtraGrid.Columns
         public string FieldName { get => fieldName; set { fieldName = value; Refresh(); } }
         public string Caption { get => caption; set { caption = value; if (Shown != null) Shown.HeaderText = value; } }
         public bool Visible { get => visible; set { if (visible == value) return; visible = value; if (value && visibleIndex < 0) visibleIndex = View?.Columns.Count ?? 0; Refresh(); } }
-        public int VisibleIndex { get => visible ? visibleIndex : -1; set { visibleIndex = value; visible = value >= 0; Refresh(); } }
+        /// <summary>The place among the shown columns: setting it puts the column there and moves the columns from there on one place right.</summary>
+        public int VisibleIndex
+        {
+            get => visible ? visibleIndex : -1;
+            set
+            {
+                if (value >= 0 && View != null)
+                    foreach (var c in View.Columns) if (c != this && c.visible && c.visibleIndex >= value) c.visibleIndex++;
+                visibleIndex = value; visible = value >= 0; Refresh();
+            }
+        }
         public int Width { get => Shown?.Width ?? width; set { width = value; if (Shown != null) Shown.Width = value; } }
         public int AbsoluteIndex => View?.Columns.IndexOf(this) ?? -1;
         public RepositoryItem ColumnEdit { get => columnEdit; set { columnEdit = value; Refresh(); } }
@@ -566,10 +586,16 @@ namespace DevExpress.XtraGrid.Views.Grid
         public event RowHeightEventHandler CalcRowHeight;
         public event CustomRowCellEditEventHandler CustomRowCellEdit;
 
+        /// <summary>The height of the rows, at least the font's height with the cell's margins (Mono's DataGridView draws no text in a lower row).</summary>
         public int RowHeight
         {
             get => rowHeight;
-            set { rowHeight = value; if (GridControl != null && value > 0) GridControl.RowTemplate.Height = value; }
+            set { rowHeight = value; ApplyRowHeight(); }
+        }
+
+        private void ApplyRowHeight()
+        {
+            if (GridControl != null && rowHeight > 0) GridControl.RowTemplate.Height = Math.Max(rowHeight, GridControl.Font.Height + 8);
         }
 
         /// <summary>Footer totals are not drawn by the DataGridView: nothing to refresh.</summary>
@@ -587,7 +613,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         protected override void OnAttached(GridControl grid)
         {
             base.OnAttached(grid);
-            if (rowHeight > 0) grid.RowTemplate.Height = rowHeight;
+            ApplyRowHeight();
             grid.RowPrePaint += (s, e) =>
             {
                 if (CalcRowHeight == null || e.RowIndex < 0) return;

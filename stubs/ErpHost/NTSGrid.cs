@@ -34,11 +34,13 @@ namespace SytaVan
             set { OptionsColumn.AllowEdit = value; OptionsColumn.ReadOnly = !value; }
         }
 
+        /// <summary>The kind and caption of the column; a column given no field shows the field it is named after (as the ERP names its columns).</summary>
         private void Param(string strCaption, string strTipo)
         {
             NTSTipoColonna = strTipo;
             NTSCaption = strCaption;
             if (string.IsNullOrEmpty(Caption)) Caption = strCaption;
+            if (string.IsNullOrEmpty(FieldName) && !string.IsNullOrEmpty(Name)) FieldName = Name;
         }
 
         public bool NTSForzaVisZoom { get; set; }

@@ -10,6 +10,8 @@ namespace System.Data.SqlClient
         private readonly SqlCommand _command;
         private readonly MySqlCommand _mySqlCommand;
         private readonly MySqlDataReader _reader;
+        // SQL Server types COUNT(*), CAST(.. AS INT) and the like as int; MariaDB as BIGINT. A BIGINT column that comes from no table is read as int.
+        private bool[] _int32;
 
         internal SqlDataReader(SqlCommand command, MySqlCommand mySqlCommand, MySqlDataReader reader)
         {
@@ -23,11 +25,23 @@ namespace System.Data.SqlClient
         public override bool HasRows { get { return _reader.HasRows; } }
         public override bool IsClosed { get { return _reader.IsClosed; } }
         public override int RecordsAffected { get { return _reader.RecordsAffected; } }
-        public override object this[int ordinal] { get { return _reader[ordinal]; } }
-        public override object this[string name] { get { return _reader[name]; } }
+        public override object this[int ordinal] { get { return GetValue(ordinal); } }
+        public override object this[string name] { get { return GetValue(GetOrdinal(name)); } }
 
         public override bool Read() { return SqlException.Run(() => _reader.Read()); }
-        public override bool NextResult() { return SqlException.Run(() => _reader.NextResult()); }
+        public override bool NextResult() { _int32 = null; return SqlException.Run(() => _reader.NextResult()); }
+
+        private bool IsInt32(int ordinal)
+        {
+            if (_int32 == null)
+            {
+                var colonne = _reader.GetColumnSchema();
+                _int32 = new bool[colonne.Count];
+                for (int i = 0; i < colonne.Count; i++)
+                    _int32[i] = colonne[i].DataType == typeof(long) && string.IsNullOrEmpty(colonne[i].BaseTableName);
+            }
+            return _int32[ordinal];
+        }
 
         public override void Close()
         {
@@ -43,13 +57,29 @@ namespace System.Data.SqlClient
             base.Dispose(disposing);
         }
 
-        public override DataTable GetSchemaTable() { return _reader.GetSchemaTable(); }
+        public override DataTable GetSchemaTable()
+        {
+            DataTable schema = _reader.GetSchemaTable();
+            if (schema != null)
+                foreach (DataRow riga in schema.Rows)
+                    if (IsInt32((int)riga["ColumnOrdinal"])) riga["DataType"] = typeof(int);
+            return schema;
+        }
         public override string GetName(int ordinal) { return _reader.GetName(ordinal); }
         public override int GetOrdinal(string name) { return _reader.GetOrdinal(name); }
         public override string GetDataTypeName(int ordinal) { return _reader.GetDataTypeName(ordinal); }
-        public override Type GetFieldType(int ordinal) { return _reader.GetFieldType(ordinal); }
-        public override object GetValue(int ordinal) { return _reader.GetValue(ordinal); }
-        public override int GetValues(object[] values) { return _reader.GetValues(values); }
+        public override Type GetFieldType(int ordinal) { return IsInt32(ordinal) ? typeof(int) : _reader.GetFieldType(ordinal); }
+        public override object GetValue(int ordinal)
+        {
+            object valore = _reader.GetValue(ordinal);
+            return IsInt32(ordinal) && valore is long ? (object)checked((int)(long)valore) : valore;
+        }
+        public override int GetValues(object[] values)
+        {
+            int n = Math.Min(values.Length, FieldCount);
+            for (int i = 0; i < n; i++) values[i] = GetValue(i);
+            return n;
+        }
         public override bool IsDBNull(int ordinal) { return _reader.IsDBNull(ordinal); }
         public override bool GetBoolean(int ordinal) { return _reader.GetBoolean(ordinal); }
         public override byte GetByte(int ordinal) { return _reader.GetByte(ordinal); }

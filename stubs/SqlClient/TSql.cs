@@ -26,6 +26,7 @@ namespace System.Data.SqlClient
             // CONVERT(type, x) without a style: CAST(x AS type)
             Rule(@"\bCONVERT\s*\(\s*(\w+(?:\s*\(\s*\w+\s*\))?)\s*,\s*((?:[^(),]|\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))+?)\s*\)", "CAST($2 AS $1)"),
             Rule(@"\bWITH\s*\(\s*NOLOCK\s*\)", ""),
+            Rule(@"\bCOLLATE\s+\w+_CS_AS\b", "COLLATE utf8mb4_bin"),   // case- and accent-sensitive comparison
             Rule(@"\bdbo\s*\.\s*", ""),                 // dbo.Table: MariaDB has no schemas
             // INFORMATION_SCHEMA of SQL Server shows the current database only; MariaDB's shows every database.
             Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+(?:AS\s+)?)(?!WHERE\b)(\w+)(\s+WHERE\s+)", "$1$2$3$4$3.TABLE_SCHEMA = DATABASE() AND "),

@@ -1128,6 +1128,12 @@ namespace Telerik.WinControls.UI
             Raise(() => CellBeginEdit?.Invoke(this, a));
             e.Cancel = a.Cancel;
         }
+        /// <summary>Leaving the grid (focus to another control) commits a typed new row, as in Telerik.</summary>
+        protected override void OnLeave(EventArgs e)
+        {
+            base.OnLeave(e);
+            if (CurrentRow is GridViewNewRowInfo nuova && nuova.IsModified) nuova.EndAddNewRow();
+        }
         /// <summary>The grid binds its rows itself (DataSource above), DataGridView's own binding is not used: a binding context made
         /// for the form later (the first time a drop-down asks for one, while its cell begins editing) must not end the edit and move the current cell.</summary>
         protected override void OnBindingContextChanged(EventArgs e) { if (base.DataSource != null) base.OnBindingContextChanged(e); }

@@ -91,6 +91,9 @@ namespace Tests.Programmi
         {
             if (menu != null && !menu.IsDisposed) menu.Dispose();
             db.Esci();
+            // i font delle maschere chiuse si liberano qui e non durante il test successivo: libgdiplus non regge le due cose insieme
+            GC.Collect();
+            GC.WaitForPendingFinalizers();
         }
 
         private static T Campo<T>(object oggetto, string nome)

@@ -69,7 +69,9 @@ namespace ZalvoLia
         public enum enumProtServerSmtp
         {
             SSL,
-            START_TLS
+            START_TLS,
+            /// <summary>Plain SMTP, neither SSL nor STARTTLS (named so by the plug-ins' passive e-invoice console).</summary>
+            smtpNoSecure
         }
 
         /// <summary>

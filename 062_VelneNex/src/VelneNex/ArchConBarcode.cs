@@ -996,31 +996,31 @@ namespace VelneNex
 
 
                             // trascodifiche
-                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_TIPOLOGIE, ref codTipoOggetto)) return false;
-                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_SERIE, ref codSerie)) return false;
+                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref codTipoOggetto)) return false;
+                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref codSerie)) return false;
 
-                            if (!objSdk.SDK_BAR_DocMag_ClienteFornitore(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), IsNotePrelievo(codTipoOggetto), ref codUt, ref msgErrore))
+                            if (!objSdk.SDK_BAR_DocMag_ClienteFornitore(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), IsNotePrelievo(codTipoOggetto), out codUt, out msgErrore))
                             {
                                 return false;
                             }
 
                             int codDestinazione = 0;
-                            if (!objSdk.SDK_BAR_DocMag_Destinazione(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), IsNotePrelievo(codTipoOggetto), ref codDestinazione, ref msgErrore))
+                            if (!objSdk.SDK_BAR_DocMag_Destinazione(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), IsNotePrelievo(codTipoOggetto), out codDestinazione, out msgErrore))
                             {
                                 return false;
                             }
 
-                            if (!objSdk.SDK_BAR_DocMag_DistinctArticoli(IsFatturaDifferita(codTipoOggetto), dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), ref dtbArticoli, ref msgErrore))
+                            if (!objSdk.SDK_BAR_DocMag_DistinctArticoli(IsFatturaDifferita(codTipoOggetto), dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), out dtbArticoli, ref msgErrore))
                             {
                                 return false;
                             }
 
-                            if (!objSdk.SDK_BAR_DocMag_DistinctCommesse(IsFatturaDifferita(codTipoOggetto), dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)),  ref dtbCommesse, ref msgErrore))
+                            if (!objSdk.SDK_BAR_DocMag_DistinctCommesse(IsFatturaDifferita(codTipoOggetto), dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)),  out dtbCommesse, ref msgErrore))
                             {
                                 return false;
                             }
 
-                            if (!objSdk.SDK_BAR_DocMag_DistinctCentri(IsFatturaDifferita(codTipoOggetto), dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), ref dtbCentri, ref msgErrore))
+                            if (!objSdk.SDK_BAR_DocMag_DistinctCentri(IsFatturaDifferita(codTipoOggetto), dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), out dtbCentri, ref msgErrore))
                             {
                                 return false;
                             }
@@ -1076,16 +1076,16 @@ namespace VelneNex
                             DataTable dtbCentri = new DataTable();
 
                             // trascodifiche
-                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_TIPOLOGIE, ref codTipoOggetto)) return false;
-                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_SERIE, ref codSerie)) return false;
+                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref codTipoOggetto)) return false;
+                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref codSerie)) return false;
 
 
-                            if (!objSdk.SDK_BAR_Ordini_ClienteFornitore(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), ref codUt, ref msgErrore))
+                            if (!objSdk.SDK_BAR_Ordini_ClienteFornitore(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)), out codUt, ref msgErrore))
                             {
                                 return false;
                             }
 
-                            if (!objSdk.SDK_BAR_Ordini_Destinazione(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)),ref codUtDestinatario, ref msgErrore))
+                            if (!objSdk.SDK_BAR_Ordini_Destinazione(dittaBusiness, codTipoOggetto, codSerie_esercizio, codSerie, Convert.ToInt32(barcode.Substring(12, 9)),out codUtDestinatario, ref msgErrore))
                             {
                                 return false;
                             }
@@ -1132,10 +1132,10 @@ namespace VelneNex
                         DataTable dtbCommesse_contratti = new DataTable();
 
                         // trascodifiche
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_TIPOLOGIE, ref codTipoOggetto)) return false;
-                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_SERIE, ref codSerie)) return false;
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref codTipoOggetto)) return false;
+                        if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref codSerie)) return false;
 
-                        if (!objSdk.SDK_BAR_CS_Contratti_ClienteFornitore_Commessa(dittaBusiness, codContratto, ref codUt_contratto, ref CodCommessa_contratti, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CS_Contratti_ClienteFornitore_Commessa(dittaBusiness, codContratto, out codUt_contratto, out CodCommessa_contratti, ref msgErrore))
                         {
                             return false;
                         }
@@ -1181,12 +1181,12 @@ namespace VelneNex
                             return false;
                         }
 
-                        if (!objSdk.SDK_BAR_PrimaNota_GetDocumentiDiMagazzino(dittaBusiness, datPn, codPn, ref dtbDocMag_PN, ref msgErrore))
+                        if (!objSdk.SDK_BAR_PrimaNota_GetDocumentiDiMagazzino(dittaBusiness, datPn, codPn, out dtbDocMag_PN, out msgErrore))
                         {
                            return false;
                         }
 
-                        if (!objSdk.SDK_BAR_PrimaNota_GetLeads(dittaBusiness, datPn, codPn, ref codLeads, ref msgErrore))
+                        if (!objSdk.SDK_BAR_PrimaNota_GetLeads(dittaBusiness, datPn, codPn, out codLeads, ref msgErrore))
                         {
                             return false;
                         }
@@ -1245,7 +1245,7 @@ namespace VelneNex
 
                         int codForn = 0;
                         // ottengo il codice del fornitore di Business
-                        if (!objSdk.SDK_BAR_Vettori_GetFornitore(dittaBusiness, codVett, ref codForn, ref msgErrore))
+                        if (!objSdk.SDK_BAR_Vettori_GetFornitore(dittaBusiness, codVett, out codForn, ref msgErrore))
                         {
                             return false;
                         }
@@ -1292,10 +1292,10 @@ namespace VelneNex
                             #endregion
 
                             // trascodifiche
-                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_TIPOLOGIE, ref codTipoOggetto)) return false;
-                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.DOC_MAG_SERIE, ref codSerie)) return false;
+                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_TIPORK, ref codTipoOggetto)) return false;
+                            if (!TranscodificheBarcode_Decodifica(ClsBarcodeTranscodifiche.enumTipologieTranscodifiche.TRANSCODIFICA_SERIE, ref codSerie)) return false;
 
-                            if (!objSdk.SDK_BAR_CRM_Offerte_Lead(dittaBusiness, codTipoOggetto, esercizio_Of, codSerie, codOfferta_CRM, codRevisione_CRM, ref codLead_CRM, ref msgErrore))
+                            if (!objSdk.SDK_BAR_CRM_Offerte_Lead(dittaBusiness, codTipoOggetto, esercizio_Of, codSerie, codOfferta_CRM, codRevisione_CRM, out codLead_CRM, ref msgErrore))
                             {
                                 return false;
                             }
@@ -1362,13 +1362,13 @@ namespace VelneNex
                         codTipoOggetto = "";
 
                         int cod_Lead_Opp = 0;
-                        if (!objSdk.SDK_BAR_CRM_Opportunita_Lead(dittaBusiness, cod_Opportunita, ref cod_Lead_Opp, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Opportunita_Lead(dittaBusiness, cod_Opportunita, out cod_Lead_Opp, ref msgErrore))
                         {
                             return false;
                         }
 
                         string cod_Art = null;
-                        if (!objSdk.SDK_BAR_CRM_Opportunita_Articolo(dittaBusiness, cod_Opportunita, ref cod_Art, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Opportunita_Articolo(dittaBusiness, cod_Opportunita, out cod_Art, ref msgErrore))
                         {
                             return false;
                         }
@@ -1397,7 +1397,7 @@ namespace VelneNex
                         codTipoOggetto = "";
 
                         int cod_LeadAtt = 0;
-                        if (!objSdk.SDK_BAR_CRM_Attivita_Lead(dittaBusiness, cod_Att, ref cod_LeadAtt, ref msgErrore))
+                        if (!objSdk.SDK_BAR_CRM_Attivita_Lead(dittaBusiness, cod_Att, out cod_LeadAtt, ref msgErrore))
                         {
                             return false;
                         }
@@ -1435,7 +1435,7 @@ namespace VelneNex
 
                 // Reperisce le categorie associate per la replica dell'archiviazione
                 msgLogListaCategoria = "";
-                if (!objSdk.SDKGetCategorieAssociate(objBusSalv, false,  bIndicizzazioneMultipla, ref codiciCategorieTrovate, ref msgLogListaCategoria))
+                if (!objSdk.SDKGetCategorieAssociate(objBusSalv, false,  bIndicizzazioneMultipla, out codiciCategorieTrovate, out msgLogListaCategoria))
                 {
                     msgErrore = "Non è stata trovata una categoria per l'archiviazione tramite barcode per l'oggetto='" + nomeOggetto + "' - tipo oggetto='" + codTipoOggetto + "' - serie='" + codSerie + "' - registro='" + codRegistro + "' " + msgLogListaCategoria;
                     return false;
@@ -1482,7 +1482,7 @@ namespace VelneNex
 
                     // Verifica se ci sono vecchi Files in Categoria Archiviata Automaticamente
                     msgLogListaCategoria = "";
-                    if (!objSdk.SDKCheckVecchiFilesArchiviatiAutomaticamente(objBusSalv, CategoriaArchiviazione, ref codiciFilesTrovati, ref bGiaFileinArchiviaSign, ref bGiaFileinArchivLotto, ref bHaArchiviatoPartendoDaFirma, ref msgLogListaCategoria))
+                    if (!objSdk.SDKCheckVecchiFilesArchiviatiAutomaticamente(objBusSalv, CategoriaArchiviazione, out codiciFilesTrovati, out bGiaFileinArchiviaSign, out bGiaFileinArchivLotto, out bHaArchiviatoPartendoDaFirma, out msgLogListaCategoria))
                     {
                         msgErrore += "Il sistema non è riuscito a verificare se c'erano già altri file archiviati per l'oggetto in esame " + msgLogListaCategoria;
                         tuttoAndatoBene = false;
@@ -1493,7 +1493,7 @@ namespace VelneNex
                     // Inizializzo le variabili della logica decisionale
                     bDoveArchiviare_Sostituisci_o_Lascia = true;
 
-                    if (nSostituisciIlFileSePresente == opzioniArchSeFilePresente.NESSUNA_MODIFICA)
+                    if (nSostituisciIlFileSePresente == opzioniArchSeFilePresente.NON_ARCHIVIARE)
                     {
                         if (archiviaPer_NumFilesGia > 0)
                         {
@@ -1538,7 +1538,7 @@ namespace VelneNex
                             // Nuovo archiviamento del file 
                             msgLogListaCategoria = "";
                             int documentiTrovati = -1;
-                            if (!objSdk.SDKIndicizzazioneAutomatica(objBusSalv, file, false, CategoriaArchiviazione, null, barcode, bIndicizzazioneMultipla, bReplicaSuPiuCategorie, ref documentiTrovati, ref msgLogListaCategoria))
+                            if (!objSdk.SDKIndicizzazioneAutomatica(objBusSalv, file, false, CategoriaArchiviazione, null, barcode, bIndicizzazioneMultipla, bReplicaSuPiuCategorie, out documentiTrovati, out msgLogListaCategoria))
                             {
                                 msgErrore += "Il sistema non è riuscito ad archiviare automaticamente il file " + msgLogListaCategoria;
                                 tuttoAndatoBene = false;
@@ -1553,7 +1553,7 @@ namespace VelneNex
                             filesSostituzione.Add(codiciFilesTrovati[0], file);
 
                             msgLogListaCategoria = "";
-                            if (!objSdk.SDKAggiornaPrecedenteArchiviazioneAutomatica(objBusSalv, CategoriaArchiviazione, filesSostituzione, ref msgLogListaCategoria))
+                            if (!objSdk.SDKAggiornaPrecedenteArchiviazioneAutomatica(objBusSalv, CategoriaArchiviazione, filesSostituzione, out msgLogListaCategoria))
                             {
                                 msgErrore += "Il sistema non è riuscito ad sostituire automaticamente il file che era già associato " + msgLogListaCategoria;
                                 tuttoAndatoBene = false;
@@ -1599,7 +1599,7 @@ namespace VelneNex
                 elencoFiltri.Add(ClsIntegrazioneSdk.CampoBarcodeNtsp, barcode);
 
                 // effettua l'archiviazione
-                if (!objSdk.SDKArchiviaDocumentoInCategoria(codCategoriaArchBarcodeGenerici, elencoFiltri, file, false, ref idDocumento, ref msgErrore))
+                if (!objSdk.SDKArchiviaDocumentoInCategoria(codCategoriaArchBarcodeGenerici, elencoFiltri, file, false, out idDocumento, out msgErrore))
                 {
                     msgErrore = "Il sistema non è riuscito ad archiviare il file" + msgErrore;
                     return false;
@@ -1629,7 +1629,7 @@ namespace VelneNex
             try
             {
                 int idDocumento = 0;
-               if (!objSdk.SDK_ArchiviaDocumentoInCategoriaDaBarcode(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness, barcode.CodCategoria, barcode.CodMappatura, barcode.Barcode, file, false, true, ref idDocumento, ref msgErrore))
+               if (!objSdk.SDK_ArchiviaDocumentoInCategoriaDaBarcode(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness, barcode.CodCategoria, barcode.CodMappatura, barcode.Barcode, file, false, true, out idDocumento, out msgErrore))
                 {
                     msgErrore = "Il sistema non è riuscito ad archiviare il file " + msgErrore;
                     return false;
@@ -1669,7 +1669,7 @@ namespace VelneNex
             try
             {
                 string configurazioneFile = ""; // xml di configurazioen; non serve più, infatti non eseguo controlli di esistenza
-                if (!objSdk.GetCategoriaGenericaBarcode(ref codCategoria, ref configurazioneFile, ref msgErrore))
+                if (!objSdk.GetCategoriaGenericaBarcode(out codCategoria, out configurazioneFile, out msgErrore))
                 {
                     msgErrore = "Errore della procedura dell'oggetto barcode " + msgErrore;
                     return false;
@@ -1715,7 +1715,7 @@ namespace VelneNex
                     }
 
                     // testo la presenza del sistema informativo
-                    if (!objSdk.ChekConnessione(objSdk.AziendaBusiness,ref msgErrore))
+                    if (!objSdk.ChekConnessione(objSdk.AziendaBusiness,out msgErrore))
                     {
                         msgErrore = "Il sistema non è riuscito a trovare i parametri di connessione al database del gestionale per l'azienda con codice " + objSdk.AziendaBusiness + " " + msgErrore;
                         return false;
@@ -2036,7 +2036,7 @@ namespace VelneNex
                                 int codCategoria = 0;
                                 int codMappatura = 0;
                                 string descrCategoria = "";
-                                if (objSdk.SDK_GetCategoriaBarcodePersonalizzati(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness, valBarcode, ref codCategoria, ref codMappatura, ref descrCategoria, ref msgErrore))
+                                if (objSdk.SDK_GetCategoriaBarcodePersonalizzati(objSdk.UtenteBusiness, objSdk.AziendaBusiness, objSdk.DittaBusiness, valBarcode, out codCategoria, out codMappatura, out descrCategoria, ref msgErrore))
                                 {
                                     infoBarcode.Barcode=valBarcode;
                                     infoBarcode.CodCategoria = codCategoria;
@@ -2390,7 +2390,7 @@ namespace VelneNex
         private void InvioMail(List<string> fileDaAllegare)
         {
             string email = "";
-            if (!objSdk.GetDestinatariEmailProblemiArchBarcode(ClsIntegrazioneSdk.LoginBF, ClsIntegrazioneSdk.DittaBF, ref email))
+            if (!objSdk.GetDestinatariEmailProblemiArchBarcode(ClsIntegrazioneSdk.LoginBF, ClsIntegrazioneSdk.DittaBF, out email))
             {
                 return;
             }
