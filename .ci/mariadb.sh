@@ -10,7 +10,7 @@ if ! mysqladmin ping --silent >/dev/null 2>&1; then
   [ -d /var/lib/mysql/mysql ] || mysql_install_db --user=mysql --datadir=/var/lib/mysql >/dev/null
   mkdir -p /run/mysqld && chown mysql:mysql /run/mysqld
   # Table names are case-insensitive, as on SQL Server.
-  setsid mysqld_safe --user=mysql --bind-address=127.0.0.1 --lower-case-table-names=1 </dev/null >/dev/null 2>&1 &
+  setsid mysqld_safe --user=mysql --bind-address=127.0.0.1 --lower-case-table-names=1 --max-connections=1000 </dev/null >/dev/null 2>&1 &
   for _ in $(seq 60); do mysqladmin ping --silent >/dev/null 2>&1 && break; sleep 1; done
   mysqladmin ping --silent >/dev/null 2>&1 || { echo "MariaDB did not answer" >&2; exit 1; }
 fi
@@ -18,4 +18,5 @@ fi
 mariadb -e "CREATE USER IF NOT EXISTS 'bf'@'127.0.0.1' IDENTIFIED BY 'bf';
 CREATE USER IF NOT EXISTS 'bf'@'localhost' IDENTIFIED BY 'bf';
 GRANT ALL PRIVILEGES ON *.* TO 'bf'@'127.0.0.1';
-GRANT ALL PRIVILEGES ON *.* TO 'bf'@'localhost';"
+GRANT ALL PRIVILEGES ON *.* TO 'bf'@'localhost';
+SET GLOBAL max_connections = 1000;"
