@@ -2110,7 +2110,6 @@ CREATE TABLE [WF_Attivita] (
     [NotePerRespinta] NVARCHAR(MAX) NULL,
     [NoteUtente] NVARCHAR(MAX) NULL,
     [wmc_CodicePadre] INT NULL,
-    [DescrizioneFascicolo] NVARCHAR(255) NULL,
     CONSTRAINT [PK_WF_Attivita] PRIMARY KEY ([IdAttivitaWorkFlow])
 )
 GO

@@ -70,10 +70,12 @@ namespace SytaVan {
   
 			try {
 				// recupero il path della Businesslogic check
-				strDirChecker = System.IO.Path.GetDirectoryName(System.Diagnostics.Process.GetCurrentProcess().MainModule.FileName);
+				// (the folder of the hook's assembly: under Mono the process's main module is the runtime, not the ERP's program)
+				strDirChecker = System.IO.Path.GetDirectoryName(typeof(CLEHHBUSF).Assembly.Location);
   
 				// recupero tutte le dll referenziate dalla BEHHBUSF.dll
-				Assembly _assembly = Assembly.ReflectionOnlyLoadFrom(System.IO.Path.Combine(strDirChecker, "BEHHBUSF.DLL"));
+				// (the hook BEHHBUSF is built into SytaVan.Programmi)
+				Assembly _assembly = Assembly.ReflectionOnlyLoadFrom(typeof(CLEHHBUSF).Assembly.Location);
 				AssemblyName[] All_Assemblies = _assembly.GetReferencedAssemblies();
   
 				for (int i = 0; i <= All_Assemblies.Length - 1; i++) {

@@ -199,7 +199,8 @@ namespace SytaVan
 
 		private Assembly GetAssemblyByName(string name)
 		{
-			return Assembly.Load(name);
+			// The data layer BDQQAGDB, whose resources are the scripts, is built into SytaVan.Dati (no BDQQAGDB.dll).
+			return name == "BDQQAGDB" ? typeof(CLDQQAGDB).Assembly : Assembly.Load(name);
 		}
 
 		private bool ElaboraScript(ref int lProgAzienda, ref int lProgProgrammi)

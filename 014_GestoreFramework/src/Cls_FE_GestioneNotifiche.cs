@@ -609,7 +609,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
         {
             switch (nSDI.tipo)
             {
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.MT: //La fattura è stata correttamente inviata allo SDI
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.METADATI_FATTURA: //La fattura è stata correttamente inviata allo SDI
                     if (fe_consolle.StatoSDI == "INV")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -618,7 +618,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
                         bAggConsolle = true;
                     }
                     break;
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.RC: //La notifica di ricevuta di consegna la fattura è stata recapitata all’Ufficio Destinatario (notifica resa disponibile al CSP)
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.CONSEGNA_PA: //La notifica di ricevuta di consegna la fattura è stata recapitata all’Ufficio Destinatario (notifica resa disponibile al CSP)
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -628,7 +628,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
                         bAggConsolle = true;
                     }
                     break;
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.NS:
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.SCARTO_SDI:
                     //Rif. specifica SDI "In questo caso si applicano le stesse regole per la FatturaPA previste dal regime transitorio per le Amministrazioni predette, 
                     //vale a dire che quest’ultima è considerata presa in carico entro 5 giorni dalla sua trasmissione allo SDI, se non è disponibile alcuna ricevuta di consegna o notifica di impossibilità di consegna."
                     //La notifica di mancata consegna ha lo stesso significato della notifica di ricevuta di avvenuta presa in carico, e la gestiamo in questo modo.
@@ -640,7 +640,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
                         bAggConsolle = true;
                     }
                     break;
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.EC: //La fattura è stata processata dal CSP e accettata dal Sistema di Interscambio
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.ACCETTAZIONE_P7M_PA: //La fattura è stata processata dal CSP e accettata dal Sistema di Interscambio
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -649,7 +649,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
                         bAggConsolle = true;
                     }
                     break;
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.ER: //La fattura è stata processata dal CSP, ma rifiutata dal Sistema di Interscambio
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.RIFIUTO_P7M_PA: //La fattura è stata processata dal CSP, ma rifiutata dal Sistema di Interscambio
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -658,7 +658,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
                         bAggConsolle = true;
                     }
                     break;
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.AT: //La fattura è stata consegnata alla PA, ma l’Ufficio destinatario non l’ha resa disponibile al CSP
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.IMPOSSIBILITA_RECAPITO_PA: //La fattura è stata consegnata alla PA, ma l’Ufficio destinatario non l’ha resa disponibile al CSP
                     if (fe_consolle.StatoSDI == "CON" || fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;
@@ -667,7 +667,7 @@ Path file XML: {4}", new object[] { nSDI.tipo.ToString(), Path.GetFileNameWithou
                         bAggConsolle = true;
                     }
                     break;
-                case ZalvoLia.DatiNotificheSdi.TipoNotifica.MC: //Attestazione di avvenuta trasmissione della fattura con impossibilità di recapito
+                case ZalvoLia.DatiNotificheSdi.TipoNotifica.MANCATA_CONSEGNA_PA: //Attestazione di avvenuta trasmissione della fattura con impossibilità di recapito
                     if (fe_consolle.StatoSDI == "INV" || fe_consolle.StatoSDI == "MAN")
                     {
                         fe_consolle.IdSdi = nSDI.idSdi;

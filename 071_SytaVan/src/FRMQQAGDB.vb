@@ -45,7 +45,7 @@ Public Class FRMQQAGDB
         End If
 
         ' Throws InvalidCastException if the created object is not a CLEQQAGDB.
-        oCleAgdb = CType(oCLEAGDB, CLEQQAGDB)
+        Me.oCleAgdb = CType(oCLEAGDB, CLEQQAGDB) ' Me.: the local oCLEAGDB hides the field (names are not case-sensitive)
 
         ' Attached before oCleAgdb.Init so any RemoteEvent raised during Init reaches
         ' GestisciEventiEntity.

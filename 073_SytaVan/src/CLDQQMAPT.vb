@@ -2,7 +2,8 @@ Imports System.Data.SqlClient
 
 ''' <summary>
 ''' Data access of the e-invoice mapping tables (BDQQMAPT): each TabellaInMap is a table
-''' HHNTSPJ_FE_Map_* read into a DataTable of the same name (the codes of the text-keyed tables as
+''' HHNTSPJ_FE_Map_* (the FatturaPA payment modes of received invoices: HHNTSPJ_FEPA_Map_ModalitaPagamento,
+''' as the registration reads them) read into a DataTable of the same name (the codes of the text-keyed tables as
 ''' codice_xxx, the ERP descriptions of payments and VAT codes as xx_ columns) and written back by
 ''' its key; the FatturaPA values to choose from are in the tables HHNTSPJ_FE_Map_D_*.
 ''' </summary>
@@ -25,7 +26,7 @@ Public Class CLDQQMAPT
         {TabellaInMap.ModalitaPagamento, New Mappa With {.Tabella = "HHNTSPJ_FE_Map_ModalitaPagamento", .NumChiavi = 2, .Decodifica = "HHNTSPJ_FE_Map_D_ModalitaPagamento",
             .Colonne = {{"ID_TipoPagamento", "ID_TipoPagamento"}, {"ID_CodicePagamento", "ID_CodicePagamento"}, {"ModalitaPagamento", "ModalitaPagamento"}},
             .Join = ", (SELECT MAX(p.tb_despaga) FROM tabpaga p WHERE p.tb_codpaga = m.ID_CodicePagamento) AS xx_descrpagamento"}},
-        {TabellaInMap.ModalitaPagamentoFP, New Mappa With {.Tabella = "HHNTSPJ_FE_Map_ModalitaPagamentoFP", .NumChiavi = 1, .Decodifica = "HHNTSPJ_FE_Map_D_SottotipiPagamento",
+        {TabellaInMap.ModalitaPagamentoFP, New Mappa With {.Tabella = "HHNTSPJ_FEPA_Map_ModalitaPagamento", .NumChiavi = 1, .Decodifica = "HHNTSPJ_FE_Map_D_SottotipiPagamento",
             .Colonne = {{"ModalitaPagamentoFP", "ModalitaPagamentoFP"}, {"ID_TipoPagamentoFP", "ID_TipoPagamentoFP"}, {"ID_SottotipoPagamentoFP", "ID_SottotipoPagamentoFP"}}}},
         {TabellaInMap.Natura, New Mappa With {.Tabella = "HHNTSPJ_FE_Map_Natura", .NumChiavi = 1, .Decodifica = "HHNTSPJ_FE_Map_D_Natura",
             .Colonne = {{"ID_CodiceIva", "ID_CodiceIva"}, {"Natura", "Natura"}},

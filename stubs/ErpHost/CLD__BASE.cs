@@ -220,6 +220,7 @@ namespace SytaVan
         public virtual bool ScriviTabellaSemplice(string strDitta, string strTabella, ref DataTable dtt, string strActLogProg = "", string strActLogNomOggLog = "", string strActLogDesLog = "")
         {
             var conn = ApriDB();
+            var tableCols = new HashSet<string>(Columns(strTabella, conn).Select(r => Convert.ToString(r["COLUMN_NAME"])), StringComparer.OrdinalIgnoreCase);
             var tr = conn.BeginTransaction();
             try
             {
@@ -229,13 +230,12 @@ namespace SytaVan
                     cmd.Transaction = (SqlTransaction)tr;
                     cmd.CommandText = "SELECT k.COLUMN_NAME FROM INFORMATION_SCHEMA.TABLE_CONSTRAINTS t JOIN INFORMATION_SCHEMA.KEY_COLUMN_USAGE k" +
                         " ON k.CONSTRAINT_NAME = t.CONSTRAINT_NAME AND k.TABLE_NAME = t.TABLE_NAME AND k.TABLE_SCHEMA = t.TABLE_SCHEMA" +
-                        " WHERE t.CONSTRAINT_TYPE = 'PRIMARY KEY' AND t.TABLE_NAME = @t AND (t.TABLE_SCHEMA = @db OR t.TABLE_CATALOG = @db)";
+                        " WHERE t.CONSTRAINT_TYPE = 'PRIMARY KEY' AND t.TABLE_NAME = @t AND (t.TABLE_SCHEMA = @db OR t.CONSTRAINT_CATALOG = @db)";
                     cmd.Parameters.AddWithValue("@t", strTabella);
                     cmd.Parameters.AddWithValue("@db", conn.Database);
                     using (var rd = cmd.ExecuteReader()) while (rd.Read()) keys.Add(rd.GetString(0));
                 }
                 if (keys.Count == 0) keys.AddRange(dtt.PrimaryKey.Select(c => c.ColumnName));
-                var tableCols = new HashSet<string>(Columns(strTabella, conn).Select(r => Convert.ToString(r["COLUMN_NAME"])), StringComparer.OrdinalIgnoreCase);
                 var cols = dtt.Columns.Cast<DataColumn>().Where(c => tableCols.Contains(c.ColumnName)).ToList();
                 foreach (DataRow row in dtt.Rows)
                 {
@@ -273,22 +273,40 @@ namespace SytaVan
         private static readonly Dictionary<string, string> CodeColumns = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase)
         {
             { "OPERAT", "opnome" }, { "TABCIVA", "tb_codciva" }, { "TABCAUC", "tb_codcauc" }, { "ANAGRA", "an_conto" },
+            { "TABANAZ", "codditt" }, { "ANAGRAF", "an_conto" }, { "ANAGRAS", "an_conto" }, { "TABPAGA", "tb_codpaga" }, { "TABCENA", "tb_codcena" },
+            { "TABCFAM", "tb_codcfam" }, { "COMMESS", "co_comme" }, { "ANAGCA", "ac_conto" },
+        };
+
+        /// <summary>The ERP's views of a table: suppliers (ANAGRAF) and ledger accounts (ANAGRAS) are the accounts of anagra of that kind.</summary>
+        private static readonly Dictionary<string, string[]> Viste = new Dictionary<string, string[]>(StringComparer.OrdinalIgnoreCase)
+        {
+            { "ANAGRAF", new[] { "anagra", "an_tipo = 'F'" } }, { "ANAGRAS", new[] { "anagra", "an_tipo = 'S'" } },
+        };
+
+        /// <summary>Description columns: ValCodiceDb gives the code's description back when the caller names no column.</summary>
+        private static readonly Dictionary<string, string> Descrizioni = new Dictionary<string, string>(StringComparer.OrdinalIgnoreCase)
+        {
+            { "TABCIVA", "tb_desciva" }, { "TABCAUC", "tb_descauc" }, { "ANAGRA", "an_descr1" }, { "ANAGRAF", "an_descr1" }, { "ANAGRAS", "an_descr1" },
+            { "TABPAGA", "tb_despaga" }, { "TABCENA", "tb_descena" }, { "TABCFAM", "tb_descfam" }, { "COMMESS", "co_descr1" }, { "ANAGCA", "ac_descr1" },
         };
 
         /// <summary>
         /// Checks that code strCodice exists in table strTabella (of company strDitta when the table has one): its row comes back in dtt and,
-        /// when strCampoDescr names one of its columns, that column's value in strCampoDescr. strTipo "A" is a text code, others numeric.
+        /// when strCampoDescr names one of its columns, that column's value in strCampoDescr (when it is empty, the code's description).
+        /// strTipo "A" and "S" are text codes, others numeric.
         /// </summary>
         public virtual bool ValCodiceDb(string strCodice, string strDitta, string strTabella, string strTipo, ref string strCampoDescr, ref DataTable dtt,
             string strFiltro1 = "", string strFiltro2 = "", string strFiltro3 = "", DbConnection dbConn = null)
         {
             if (!CodeColumns.TryGetValue(strTabella, out var col)) throw new NTSException("Tabella " + strTabella + " non gestita da ValCodiceDb");
-            var sql = "SELECT * FROM [" + strTabella + "] WHERE [" + col + "] = @cod";
-            foreach (var f in new[] { strFiltro1, strFiltro2, strFiltro3 }.Where(f => !string.IsNullOrWhiteSpace(f))) sql += " AND (" + f + ")";
+            var vista = Viste.TryGetValue(strTabella, out var v) ? v : new[] { strTabella, "" };
+            var sql = "SELECT * FROM [" + vista[0] + "] WHERE [" + col + "] = @cod";
+            // A filter is a condition; a bare number is a value of the caller's own row, not a filter of the table
+            foreach (var f in new[] { vista[1], strFiltro1, strFiltro2, strFiltro3 }.Where(f => !string.IsNullOrWhiteSpace(f) && !decimal.TryParse(f, out _))) sql += " AND (" + f + ")";
             var dt = new DataTable(strTabella);
             Run(sql, dbConn, cmd =>
             {
-                ((SqlCommand)cmd).Parameters.AddWithValue("@cod", strTipo == "A" ? (object)CLN__STD.NTSCStr(strCodice) : CLN__STD.NTSCDec(strCodice));
+                ((SqlCommand)cmd).Parameters.AddWithValue("@cod", strTipo == "A" || strTipo == "S" || col == "codditt" ? (object)CLN__STD.NTSCStr(strCodice) : CLN__STD.NTSCDec(strCodice));
                 using (var da = new SqlDataAdapter((SqlCommand)cmd)) da.Fill(dt);
                 return 0;
             });
@@ -298,6 +316,7 @@ namespace SytaVan
             dtt = dt;
             if (dt.Rows.Count == 0) return false;
             if (!string.IsNullOrEmpty(strCampoDescr) && dt.Columns.Contains(strCampoDescr)) strCampoDescr = CLN__STD.NTSCStr(dt.Rows[0][strCampoDescr]);
+            else if (string.IsNullOrEmpty(strCampoDescr) && Descrizioni.TryGetValue(strTabella, out var descr) && dt.Columns.Contains(descr)) strCampoDescr = CLN__STD.NTSCStr(dt.Rows[0][descr]);
             return true;
         }
 

@@ -257,6 +257,15 @@ namespace SytaVan
     {
         public NTSComboBox() { DropDownStyle = ComboBoxStyle.DropDownList; }
         public string NTSDbField { get; set; } = "";
+
+        /// <summary>Bound to a list, the ERP's combo tells its selection once it has its value member (handlers read SelectedValue as the value), not before.</summary>
+        protected override void OnSelectedIndexChanged(EventArgs e) { if (DataSource == null || !string.IsNullOrEmpty(ValueMember)) base.OnSelectedIndexChanged(e); }
+
+        protected override void OnValueMemberChanged(EventArgs e)
+        {
+            base.OnValueMemberChanged(e);
+            if (DataSource != null && !string.IsNullOrEmpty(ValueMember) && SelectedIndex >= 0) base.OnSelectedIndexChanged(e);
+        }
         string INTSDbField.NTSBindingProperty => "SelectedValue";
         public void NTSSetParam(string strCaption) { }
     }

@@ -157,9 +157,16 @@ namespace SytaVan
         {
             if (!NTSAllowInsert || GridControl == null) return;
             GridControl.EndEdit();
-            if (Source != null) { Source.EndEdit(); Source.AddNew(); }
-            else if (GridControl.DataSource is DataTable dt) dt.Rows.Add(dt.NewRow());
-            else return;
+            // Mono's DataGridView takes a row added to its list while it shows the new-item row for one the user added, and fails: the new-item row is off meanwhile
+            var newItemRow = GridControl.AllowUserToAddRows;
+            GridControl.AllowUserToAddRows = false;
+            try
+            {
+                if (Source != null) { Source.EndEdit(); Source.AddNew(); }
+                else if (GridControl.DataSource is DataTable dt) dt.Rows.Add(dt.NewRow());
+                else return;
+            }
+            finally { GridControl.AllowUserToAddRows = newItemRow; }
             FocusedRowHandle = RowCount - 1;
             NTSNewRow?.Invoke(this, EventArgs.Empty);
         }
@@ -186,12 +193,17 @@ namespace SytaVan
         /// <summary>After the entity restored the row: shows the data again.</summary>
         public void NTSRipristinaRigaCorrenteAfter() => GridControl?.Refresh();
 
-        /// <summary>Deletes the current row (asking first when bChiedi); False when there is none, deleting is not allowed or the user says no.</summary>
-        public bool NTSDeleteRigaCorrente(BindingSource dc, bool bChiedi, object oPar)
+        /// <summary>
+        /// Deletes the current row (asking first when bChiedi); False when there is none, deleting is not allowed or the user says no.
+        /// The row comes back in oPar as it was (its current and original values: callers read either), out of the grid's data.
+        /// </summary>
+        public bool NTSDeleteRigaCorrente(BindingSource dc, bool bChiedi, ref object oPar)
         {
             if (!NTSAllowDelete || dc == null || dc.Current == null) return false;
             if (bChiedi && MessageBox.Show("Confermi la cancellazione della riga?", NTSCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes) return false;
             GridControl?.CancelEdit();
+            var r = (dc.Current as DataRowView)?.Row;
+            if (r != null) { var copia = r.Table.Clone(); copia.ImportRow(r); oPar = copia.Rows.Count > 0 ? copia.Rows[0] : null; }
             dc.RemoveCurrent();
             return true;
         }

@@ -28,13 +28,19 @@ namespace System.Data.SqlClient
             Rule(@"\bWITH\s*\(\s*NOLOCK\s*\)", ""),
             Rule(@"\bCOLLATE\s+\w+_CS_AS\b", "COLLATE utf8mb4_bin"),   // case- and accent-sensitive comparison
             Rule(@"\bdbo\s*\.\s*", ""),                 // dbo.Table: MariaDB has no schemas
+            // sys.databases: the schemas, as the databases of a current SQL Server (level 150) in the simple recovery model
+            Rule(@"\bsys\s*\.\s*databases\b", "(SELECT SCHEMA_NAME AS name, 150 AS compatibility_level, 'SIMPLE' AS recovery_model_desc FROM INFORMATION_SCHEMA.SCHEMATA) AS [databases]"),
             // INFORMATION_SCHEMA of SQL Server shows the current database only; MariaDB's shows every database.
             Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+(?:AS\s+)?)(?!WHERE\b)(\w+)(\s+WHERE\s+)", "$1$2$3$4$3.TABLE_SCHEMA = DATABASE() AND "),
             Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+WHERE\s+)", "$1$2$1.TABLE_SCHEMA = DATABASE() AND "),
+            // CONSTRAINT_COLUMN_USAGE joined to TABLE_CONSTRAINTS by name: MariaDB has KEY_COLUMN_USAGE, and names its keys PRIMARY in every table.
+            Rule(@"\bINFORMATION_SCHEMA\s*\.\s*CONSTRAINT_COLUMN_USAGE\s+(\w+)\s+ON\s+(\w+)\s*\.\s*CONSTRAINT_NAME\s*=\s*\1\s*\.\s*CONSTRAINT_NAME\b",
+                "INFORMATION_SCHEMA.KEY_COLUMN_USAGE $1 ON $2.CONSTRAINT_NAME = $1.CONSTRAINT_NAME AND $2.TABLE_SCHEMA = $1.TABLE_SCHEMA AND $2.TABLE_NAME = $1.TABLE_NAME AND $2.TABLE_SCHEMA = DATABASE()"),
             Rule(@"\bDELETE\s+(?!FROM\b)(?=(?:\w+|\u0002\d+\u0002)(?:\s*$|\s+(?!FROM\b)\w))", "DELETE FROM "), // DELETE Table WHERE ...
             Rule(@"^\s*;+", ""),                         // ;WITH ...: no empty statement before
             Rule(@"\bROW_NUMBER\b(?!\s*\()", "[row_number]"), // row_number as a name
-            Rule(@"(?<![\w.])(\d+)(?=(?:AND|OR)\b)", "$1 "),  // 10AND x: a number ends where the word begins
+            Rule(@"(?<=\bFROM\s+)RELEASE\b", "[Release]"),    // the table Release (a keyword of MariaDB)
+            Rule(@"(?<![\w.])(\d+)(?=(?:AND|OR|GROUP|ORDER)\b)", "$1 "),  // 10AND x: a number ends where the word begins
             Rule(@"(\u0001\d+\u0001)\s*\+", "$1 ||"),   // 'text' + x
             Rule(@"\+(\s*N?\u0001\d+\u0001)", "||$1"),  // x + 'text'
             // DDL: column types and table options
@@ -46,10 +52,17 @@ namespace System.Data.SqlClient
             Rule(@"\bDATETIME\b(?!\s*\()", "DATETIME(3)"),
             Rule(@"\bBIT\b", "BOOLEAN"),
             Rule(@"\b(?:NON)?CLUSTERED\b|\bON\s+PRIMARY\b", ""),
+            // CREATE TABLE ... ALTER TABLE ... in one batch: a ';' between the statements
+            Rule(@"(?<=[^\s;])\s+(?=ALTER\s+TABLE\b)", "; "),
+            // ALTER TABLE t ADD CONSTRAINT name DEFAULT (x) FOR col: the column's default
+            Rule(@"\bADD\s+CONSTRAINT\s+(?:\u0002\d+\u0002|\w+)\s*DEFAULT\s*(\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))\s*FOR\s+(\u0002\d+\u0002|\w+)", "ALTER COLUMN $2 SET DEFAULT $1"),
         };
 
         // SELECT [DISTINCT] TOP n / TOP (n): becomes LIMIT n at the end of that SELECT.
         static readonly Regex Top = new Regex(@"\bSELECT(\s+(?:DISTINCT|ALL))?\s+TOP\s*(?:\(\s*(?<n>[^()]+?)\s*\)|(?<n>\d+|@\w+))(?<pct>\s+PERCENT)?\s+", Options);
+
+        // A table looked for in sys.objects by OBJECT_ID(N'[dbo].[name]') and type U: MariaDB lists its tables in INFORMATION_SCHEMA.TABLES.
+        static readonly Regex SysObjectsTable = new Regex(@"\bsys\s*\.\s*objects\s+WHERE\s+object_id\s*=\s*OBJECT_ID\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\[\]]+)\]?'\s*\)\s*AND\s+type\s+IN\s*\(\s*N?'U'\s*\)", Options);
 
         static KeyValuePair<Regex, string> Rule(string pattern, string replacement)
         {
@@ -59,6 +72,7 @@ namespace System.Data.SqlClient
         public static string Rewrite(string sql)
         {
             if (string.IsNullOrEmpty(sql)) return sql;
+            sql = SysObjectsTable.Replace(sql, "INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = '$1'");
             var pieces = new List<string>();
             string text = Pieces.Replace(sql, m =>
             {

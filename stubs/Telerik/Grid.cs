@@ -131,7 +131,17 @@ namespace Telerik.WinControls.UI
         }
         object dataSource; string displayMember = "", valueMember = "";
         Dictionary<object, string> texts;
-        public object DataSource { get => dataSource; set { dataSource = value; texts = null; foreach (var c in Cells()) c.DataSource = value; } }
+        /// <summary>Any enumerable (a Dictionary too, as Telerik takes it); the cells get it as a list.</summary>
+        public object DataSource
+        {
+            get => dataSource;
+            set
+            {
+                dataSource = value; texts = null;
+                object list = value == null || value is IList || value is IListSource ? value : ((IEnumerable)value).Cast<object>().ToList();
+                foreach (var c in Cells()) c.DataSource = list;
+            }
+        }
         public string DisplayMember { get => displayMember; set { displayMember = value; texts = null; foreach (var c in Cells()) c.DisplayMember = value; } }
         public string ValueMember { get => valueMember; set { valueMember = value; texts = null; foreach (var c in Cells()) c.ValueMember = value; } }
         internal bool TryGetValueOf(string text, out object value)
@@ -485,10 +495,11 @@ namespace Telerik.WinControls.UI
         int Here => Rows.IndexOf(g.CurrentRow);
         public bool SelectFirstRow() => Go(0);
         public bool SelectLastRow() => Go(g.ChildRows.Count - 1);
-        /// <summary>Down from the row for new records commits the typed record, as in Telerik; from a record, the next row.</summary>
+        /// <summary>Down from the row for new records commits the typed record, which goes last among the records, and the (empty)
+        /// row for new records stays current, as in Telerik; from a record, the next row.</summary>
         public bool SelectNextRow(int step)
         {
-            if (g.CurrentRow is GridViewNewRowInfo nuova) { nuova.EndAddNewRow(); return true; }
+            if (g.CurrentRow is GridViewNewRowInfo nuova) { nuova.EndAddNewRow(); return Go(Rows.Count - 1); }
             return Go(Here + step);
         }
         public bool SelectNextRow(int step, bool shift, bool control) => SelectNextRow(step);
@@ -947,7 +958,8 @@ namespace Telerik.WinControls.UI
                     items.Add(item);
                 }
                 row.Item = item;
-                foreach (DataGridViewColumn c in base.Columns) WriteBack(row, c);
+                // only the values given in the new row: the record keeps its own defaults for the others, as in Telerik
+                foreach (DataGridViewColumn c in base.Columns) if (row.Row.Cells[c.Index].Value != null) WriteBack(row, c);
                 (item as IEditableObject)?.EndEdit();
             }
             catch (Exception) { }

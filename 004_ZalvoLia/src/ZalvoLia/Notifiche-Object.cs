@@ -50,14 +50,6 @@ namespace ZalvoLia
             , RIFIUTO_P7M_PA = 12
             , ACCETTAZIONE_FATTURA_ATTIVA = 13
             , RIFIUTO_FATTURA_ATTIVA = 14
-            //codici dei file di notifica SDI, usati da GestoreFramework
-            , MT = METADATI_FATTURA
-            , RC = CONSEGNA_PA
-            , NS = SCARTO_SDI
-            , EC = ACCETTAZIONE_P7M_PA
-            , ER = RIFIUTO_P7M_PA
-            , AT = IMPOSSIBILITA_RECAPITO_PA
-            , MC = MANCATA_CONSEGNA_PA
         }
 
         public TipoNotifica tipo;

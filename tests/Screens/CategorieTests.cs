@@ -1,0 +1,117 @@
+using System;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using Xunit;
+
+namespace Tests.Screens
+{
+    public class DatabaseCategorie : DatabaseSchermate
+    {
+        public DatabaseCategorie() : base("bf_test_schermi_categorie") { }
+    }
+
+    /// <summary>
+    /// Frm_Categorie: una categoria nuova prende i campi personalizzati scritti in Frm_InserCampiExtraCategoria e, confermata con
+    /// la password dell'utente, e' salvata con la sua struttura e la tabella dei suoi documenti; da Frm_Gruppo un gruppo riceve
+    /// i diritti sulla categoria (Frm_DirittiGruppo).
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class CategorieTests : IClassFixture<DatabaseCategorie>
+    {
+        private readonly DatabaseCategorie db;
+        public CategorieTests(DatabaseCategorie db) { this.db = db; }
+
+        /// <summary>Risposta a Frm_RichiediPassword: la password dell'utente collegato.</summary>
+        public static Func<Form, bool> PasswordUtente()
+        {
+            return f =>
+            {
+                if (!(f is Frm_RichiediPassword)) return false;
+                Finestre.Trova<RadTextBox>(f, "txtPassword").Text = DatabaseSchermate.Pwd;
+                Finestre.Trova<RadButton>(f, "btnConferma").PerformClick();
+                return true;
+            };
+        }
+
+        private static void NuovoCampo(Form f, string nome, string tipo, int lunghezza)
+        {
+            RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+            Schermate.Evento(f, "btnNuovoCampo_Click");
+            grd.EditingControl.Text = nome;
+            Schermate.Scrivi(grd, "cmbTipo", tipo);
+            if (lunghezza > 0) Schermate.Scrivi(grd, "Lunghezza", lunghezza); // la lunghezza si scrive solo per i campi alfanumerici
+            Schermate.Evento(f, "btnSalvaCampo_Click");
+        }
+
+        /// <summary>Una categoria nuova con i campi dati (nome, tipo, lunghezza), salvata dalla schermata; i campi mostrati prima di salvare.</summary>
+        public static string[] NuovaCategoria(string nome, params object[] campi)
+        {
+            string[] mostrati;
+            using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
+            {
+                Schermate.NessunMessaggio();
+                Schermate.Evento(frm, "btnNuovaCategoria_Click");
+                Finestre.Trova<RadTextBox>(frm, "txtNomeCategoria").Text = nome;
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnGestioneCampiPersonalizzati_Click"), f =>
+                {
+                    if (!(f is Frm_InserCampiExtraCategoria)) return false;
+                    for (int i = 0; i < campi.Length; i += 3) NuovoCampo(f, (string)campi[i], (string)campi[i + 1], (int)campi[i + 2]);
+                    Schermate.Evento(f, "btnSalvaEsci_Click");
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+                mostrati = Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdCategoria"), "Descrizione");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaNuovaEsci_Click"), PasswordUtente());
+                Schermate.NessunMessaggio();
+            }
+            return mostrati;
+        }
+
+        [Fact]
+        public void CreaUnaCategoriaConISuoiCampi()
+        {
+            string[] campi = NuovaCategoria("Fatture fornitori", "Numero fattura", "A", 20, "Data fattura", "D", 0);
+
+            Assert.Contains("Numero fattura", campi);
+            Assert.Contains("Data fattura", campi);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Fatture fornitori'");
+            Assert.NotEqual("", codice);
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM StrutturaProspettive WHERE CodScheda = @p0 AND Descrizione = 'Numero fattura' AND Tipo = 'A' AND Lunghezza = 20", codice));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM StrutturaProspettive WHERE CodScheda = @p0 AND Descrizione = 'Data fattura' AND Tipo = 'D'", codice));
+            // la tabella dei documenti della categoria, con i campi personalizzati e quelli di sistema
+            string colonne = db.Valore("SELECT GROUP_CONCAT(column_name) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'P_Fatture fornitori'");
+            Assert.Contains("E!Numero fattura", colonne);
+            Assert.Contains("E!Data fattura", colonne);
+            Assert.Contains("NomeFileOriginale", colonne);
+        }
+
+        [Fact]
+        public void DaAUnGruppoIDirittiSullaCategoria()
+        {
+            db.Esegui("INSERT INTO Gruppi_Anagrafe (CodGruppo, DescrizioneEstesa, flagAmministratore) VALUES ('LEGALE', 'Ufficio legale', 'N')");
+            NuovaCategoria("Contratti", "Controparte", "A", 40);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Contratti'");
+            string[] categorie = null;
+            using (Frm_Gruppo frm = Schermate.Apri<Frm_Gruppo>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grd"), "CodGruppo", "LEGALE");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnDirittiCategoria_Click"), f =>
+                {
+                    if (!(f is Frm_DirittiGruppo)) return false;
+                    categorie = Finestre.Valori(Finestre.Trova<RadGridView>(f, "grd"), "DescrizioneOggetto");
+                    Schermate.Evento(f, "rdmSelezionaScrittura_Click");
+                    Schermate.Evento(f, "rdmSaveQuit_Click");
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Contains("Contratti", categorie);
+            Assert.Equal("S", db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
+            Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
+        }
+    }
+}

@@ -1,0 +1,79 @@
+using System;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using Xunit;
+
+namespace Tests.Screens
+{
+    public class DatabaseFattureElettroniche : DatabaseSchermate
+    {
+        public DatabaseFattureElettroniche() : base("bf_test_schermi_fe")
+        {
+            // fatture della consolle: due della ditta collegata, una di un'altra ditta; le notifiche SDI della prima, una obsoleta
+            Fattura(1, Ditta, "1/2024", "Rossi srl", "ARC");
+            Fattura(2, Ditta, "2/2024", "Bianchi spa", "FIR");
+            Fattura(3, "ALTRA", "9/2024", "Verdi snc", "ARC");
+            Notifica(1, "Ricevuta di consegna", "N");
+            Notifica(1, "Notifica di esito", "N");
+            Notifica(1, "Notifica di scarto superata", "S");
+        }
+
+        private void Fattura(int id, string ditta, string numero, string cliente, string stato)
+        {
+            Esegui("INSERT INTO FE_Consolle (ID_Record, CodiceDitta, CodiceDittaImprontaInformatica, StatoCodice, DocData, DocNum, DocTipo, DocClienteRagioneSociale, TipoArchiviazione) " +
+                "VALUES (@p0, @p1, 'IMPRONTA', @p2, @p3, @p4, 'TD01', @p5, 'A')", id, ditta, stato, new DateTime(2024, 3, id), numero, cliente);
+        }
+
+        private void Notifica(int idRecord, string descrizione, string obsoleta)
+        {
+            Esegui("INSERT INTO FE_Consolle_Notifiche (ID_Record, Tipo, DataArrivoMail, TipoPec, TipoSDI, Descrizione, Obsoleta, SyncroPec) VALUES (@p0, 'S', @p1, 0, 0, @p2, @p3, 'N')",
+                idRecord, DateTime.Now, descrizione, obsoleta);
+        }
+    }
+
+    /// <summary>
+    /// frm_FE_Consolle: elenca le fatture elettroniche della ditta collegata; per la fattura scelta frm_FE_Notifiche elenca le sue
+    /// notifiche, senza quelle obsolete.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class FattureElettronicheTests : IClassFixture<DatabaseFattureElettroniche>
+    {
+        private readonly DatabaseFattureElettroniche db;
+        public FattureElettronicheTests(DatabaseFattureElettroniche db) { this.db = db; }
+
+        [Fact]
+        public void ElencaLeFattureDellaDitta()
+        {
+            using (frm_FE_Consolle frm = Schermate.Apri<frm_FE_Consolle>())
+            {
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza); // i moduli della licenza (firma) non sono abilitati
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdConsolle");
+                Assert.Equal(new[] { "2/2024", "1/2024" }, Finestre.Valori(grd, "DocNum"));
+                Assert.Equal(new[] { "Bianchi spa", "Rossi srl" }, Finestre.Valori(grd, "DocClienteRagioneSociale"));
+            }
+        }
+
+        [Fact]
+        public void ElencaLeNotificheDellaFattura()
+        {
+            string[] notifiche = null;
+            using (frm_FE_Consolle frm = Schermate.Apri<frm_FE_Consolle>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grdConsolle"), "DocNum", "1/2024");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnNotifiche_Click"), f =>
+                {
+                    if (!(f is frm_FE_Notifiche)) return false;
+                    notifiche = Finestre.Valori(Finestre.Trova<RadGridView>(f, "grdConsolle_Notifiche"), "Descrizione");
+                    f.Close();
+                    return true;
+                });
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza); // i moduli della licenza (firma) non sono abilitati
+            }
+
+            Assert.Equal(new[] { "Ricevuta di consegna", "Notifica di esito" }, notifiche.OrderByDescending(n => n.StartsWith("Ricevuta")).ToArray());
+        }
+    }
+}

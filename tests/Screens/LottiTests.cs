@@ -1,0 +1,70 @@
+using System;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using Utility;
+using Xunit;
+
+namespace Tests.Screens
+{
+    public class DatabaseLotti : DatabaseSchermate
+    {
+        public DatabaseLotti() : base("bf_test_schermi_lotti")
+        {
+            // i parametri della conservazione: il gruppo che gestisce i lotti; un tipo documento e un lotto gia' chiuso
+            Esegui("UPDATE RALVENIA_Parametri SET CodGruppo = 'ADMIN' WHERE id = 1");
+            Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, TipoDocImprontaInf, flgDocEasy, LUL) VALUES (1, 'Fatture attive', 'N', 'N', 1, 'N', 'N')");
+            Lotto(1, "FATTURE 2022", "F", "PacchettoArchiviato", 2022); // firmato e conservato
+            Lotto(2, "FATTURE 2023", "C", " ", 2023);                   // chiuso
+        }
+
+        private void Lotto(int codice, string descrizione, string stato, string statoConservazione, int anno)
+        {
+            Esegui("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, CodDescrittivo, TipoDocumento, Stato, DataCreazione, DataChiusura, AnnoImpostaImprontaInf, PDA_Stato, DataUltimaModifica) " +
+                "VALUES (@p0, @p1, @p2, 1, @p3, @p4, @p4, @p5, @p6, @p7)", codice, Ditta, descrizione, stato, new DateTime(anno + 1, 1, 10), anno, statoConservazione, new DateTime(1900, 1, 1));
+        }
+    }
+
+    /// <summary>
+    /// frm_lotti: elenca i lotti della conservazione sostitutiva della ditta, all'apertura quelli firmati e conservati, poi quelli dei filtri
+    /// scelti; una riga nuova (descrizione, tipo documento, anno) diventa un lotto aperto.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class LottiTests : IClassFixture<DatabaseLotti>
+    {
+        private readonly DatabaseLotti db;
+        public LottiTests(DatabaseLotti db) { this.db = db; }
+
+        [Fact]
+        public void ElencaILottiECreaUnLotto()
+        {
+            string[] prima, dopo;
+            using (frm_lotti frm = Schermate.Apri<frm_lotti>())
+            {
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza);
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdLottiGestione");
+                Assert.Equal(new[] { "FATTURE 2022" }, Finestre.Valori(grd, "CodDescrittivo"));
+                Finestre.Trova<RadDropDownList>(frm, "ddlStato").SelectedValue = "C";
+                Finestre.Trova<RadDropDownList>(frm, "ddlStatoConservazione").SelectedValue = "";
+                Schermate.Evento(frm, "btnFiltra_Click");
+                prima = Finestre.Valori(grd, "CodDescrittivo");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "CodDescrittivo", "FATTURE 2024");
+                Schermate.Scrivi(grd, "TipoDocumento", 1);
+                Schermate.Scrivi(grd, "AnnoImpostaImprontaInf", 2024);
+                Schermate.Evento(frm, "btnSalvaRiga_Click");
+                string messaggi = Schermate.Messaggi();
+                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.MessaggioInfoSalvataggio.ToString()), messaggi);
+                dopo = Finestre.Valori(grd, "CodDescrittivo");
+            }
+
+            Assert.Equal(new[] { "FATTURE 2023" }, prima);
+            Assert.Contains("FATTURE 2024", dopo);
+            Assert.Equal("A", db.Valore("SELECT Stato FROM AS_Lotti_Testata WHERE CodDescrittivo = 'FATTURE 2024'"));
+            Assert.Equal("1", db.Valore("SELECT TipoDocumento FROM AS_Lotti_Testata WHERE CodDescrittivo = 'FATTURE 2024'"));
+            Assert.Equal(DatabaseSchermate.Ditta, db.Valore("SELECT CodiceDitta FROM AS_Lotti_Testata WHERE CodDescrittivo = 'FATTURE 2024'"));
+        }
+    }
+}

@@ -1,0 +1,104 @@
+using System;
+using System.Linq;
+using System.Windows.Forms;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using Utility;
+using Xunit;
+
+namespace Tests.Screens
+{
+    public class DatabaseTabelleBase : DatabaseSchermate
+    {
+        public DatabaseTabelleBase() : base("bf_test_schermi_tabellebase")
+        {
+            // un archivio che ha gia' una tabella di base: il codice della nuova e' il massimo dei codici piu' uno (DB.Tabelle.GetProgressivo,
+            // che su una tabella Tabelle vuota non ha un massimo)
+            Esegui("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale, Schedulazione) VALUES (1, 'Province', 'N', 'S', 'N')");
+            Esegui("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) " +
+                "VALUES (1, 1, 1, 'Sigla', 'A', 2, 'S', '', 'S', 'S', 'S', 'N')");
+            Esegui("CREATE TABLE [T_Province] ([Sigla] NVARCHAR(2) NOT NULL PRIMARY KEY)");
+        }
+    }
+
+    /// <summary>
+    /// frm_TabellaBase crea una tabella di base con i campi scritti nella griglia (tipo, lunghezza, chiave); frm_AlimentaTabellaBase
+    /// ne mostra le righe e una riga nuova scritta nella griglia diventa un record della tabella.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class TabelleBaseTests : IClassFixture<DatabaseTabelleBase>
+    {
+        private readonly DatabaseTabelleBase db;
+        public TabelleBaseTests(DatabaseTabelleBase db) { this.db = db; }
+
+        private static void NuovoCampo(frm_TabellaBase frm, string nome, string tipo, int lunghezza, bool chiave)
+        {
+            RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabellaBase");
+            Schermate.Evento(frm, "btnNuovoCampo_Click");
+            grd.EditingControl.Text = nome;
+            Schermate.Scrivi(grd, "cmbTipo", tipo);
+            if (lunghezza > 0) Schermate.Scrivi(grd, "Lunghezza", lunghezza);
+            if (chiave) Schermate.Scrivi(grd, "chkChiavePrimaria", true);
+            Schermate.Evento(frm, "btnSalvaCampo_Click");
+        }
+
+        /// <summary>Una tabella di base nuova, creata dalla schermata: un codice chiave e una ragione sociale.</summary>
+        private static void NuovaTabella(string nome)
+        {
+            using (frm_TabellaBase frm = Schermate.Apri<frm_TabellaBase>())
+            {
+                Schermate.NessunMessaggio();
+                Schermate.Evento(frm, "btnNuovaTabellaBase_Click");
+                Finestre.Trova<RadTextBox>(frm, "txtNomeTabellaBase").Text = nome;
+                NuovoCampo(frm, "Codice", "A", 10, true);
+                NuovoCampo(frm, "Ragione sociale", "A", 60, false);
+                Schermate.Evento(frm, "btnSalvaNuovaEsci_Click");
+                string messaggi = Schermate.Messaggi().Trim();
+                Assert.True(messaggi == clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.SALVATAGGIO_EFFETTUATO), messaggi);
+            }
+        }
+
+        [Fact]
+        public void CreaUnaTabellaDiBase()
+        {
+            NuovaTabella("Fornitori");
+
+            string codice = db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Fornitori'");
+            Assert.NotEqual("", codice);
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM CampiTabella WHERE CodTabella = @p0 AND Nome = 'Codice' AND ChiavePrimaria = 'S' AND Lunghezza = 10", codice));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM CampiTabella WHERE CodTabella = @p0 AND Nome = 'Ragione sociale' AND Tipo = 'A' AND Lunghezza = 60", codice));
+            string colonne = db.Valore("SELECT GROUP_CONCAT(column_name) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Fornitori'");
+            Assert.Contains("Codice", colonne);
+            Assert.Contains("Ragione sociale", colonne);
+        }
+    
+
+        [Fact]
+        public void AggiungeRigheAUnaTabellaDiBase()
+        {
+            NuovaTabella("Clienti");
+            string[] righe;
+            using (frm_AlimentaTabellaBase frm = Schermate.Apri<frm_AlimentaTabellaBase>())
+            {
+                RadDropDownList tabelle = Finestre.Trova<RadDropDownList>(frm, "cmbTabBase");
+                tabelle.SelectedValue = Convert.ToInt32(db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Clienti'"));
+                Application.DoEvents();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabellaBase");
+                foreach (string[] cliente in new[] { new[] { "C001", "Rossi srl" }, new[] { "C002", "Bianchi spa" } })
+                {
+                    Schermate.Evento(frm, "btnNuovaRiga_Click");
+                    Schermate.Scrivi(grd, "Codice", cliente[0]);
+                    Schermate.Scrivi(grd, "Ragione sociale", cliente[1]);
+                    Schermate.Evento(frm, "btnSalvaRiga_Click");
+                }
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza); // il modulo dei dati di base del gestionale non e' abilitato
+                righe = Finestre.Valori(grd, "Ragione sociale");
+            }
+
+            Assert.Equal(new[] { "Rossi srl", "Bianchi spa" }, righe);
+            Assert.Equal("Rossi srl", db.Valore("SELECT [Ragione sociale] FROM [T_Clienti] WHERE Codice = 'C001' AND CodiceDitta = @p0", DatabaseSchermate.Ditta));
+            Assert.Equal("Bianchi spa", db.Valore("SELECT [Ragione sociale] FROM [T_Clienti] WHERE Codice = 'C002' AND CodiceDitta = @p0", DatabaseSchermate.Ditta));
+        }
+    }
+}

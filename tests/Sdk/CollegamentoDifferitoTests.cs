@@ -1,0 +1,135 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Data.SqlClient;
+using System.IO;
+using System.Linq;
+using DB;
+using GestoreFramework;
+using GestoreMessaggi;
+using Utility;
+using VelnoZo;
+using Xunit;
+
+namespace Tests.Sdk
+{
+    /// <summary>
+    /// Il motore del collegamento differito (VelnoZo.clsLD_Engine): per ogni documento del gestionale nell'intervallo scelto cerca
+    /// nella categoria collegata all'oggetto il documento di Business File con gli stessi valori nei campi collegati; se lo trova e
+    /// non è ancora collegato, lo collega con l'archiviazione differita dell'SDK; scrive nel log (DIFF_log) che cosa ha fatto.
+    /// Le tabelle del gestionale stanno qui nello stesso database (la ditta non ha un'azienda di Business con connessione propria).
+    /// L'archiviazione differita fa il login dell'SDK: senza licenza il collegamento è rifiutato e il motore lo annota.
+    /// </summary>
+    public class CollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
+    {
+        private const string Categoria = "DdtGestionale", Oggetto = "ERPDDT", Tabella = "erp_ddt", Tipo = "V";
+        private readonly string archivio;
+        private readonly string aziendaPrecedente;
+        private readonly bool visualizzaMessaggio = ClsGestioneMessaggi.VisualizzaMessaggio;
+
+        public CollegamentoDifferitoTests(DatabaseSdk database) : base(database)
+        {
+            archivio = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), database.NomeDb + "_diff")).FullName;
+            aziendaPrecedente = ClsFramework.AziendaBusiness;
+            ClsEncryptionSecurity.valorizzaInitGDPR(); // le regole GDPR sono quelle di questo database
+            ClsGestioneMessaggi.VisualizzaMessaggio = false; // il motore gira in batch: i messaggi si raccolgono
+        }
+
+        public override void Dispose()
+        {
+            ClsFramework.AziendaBusiness = aziendaPrecedente;
+            ClsGestioneMessaggi.VisualizzaMessaggio = visualizzaMessaggio;
+            base.Dispose();
+            Directory.Delete(archivio, true);
+        }
+
+        private static void Esegui(string sql, params object[] valori)
+        {
+            var comando = new SqlCommand(sql);
+            for (int i = 0; i < valori.Length; i++) comando.Parameters.Add(new SqlParameter("@p" + i, valori[i]));
+            TnetSql.ExecuteNonQuery(comando);
+        }
+
+        /// <summary>Un documento archiviato nella categoria (senza chiavi del gestionale), con il numero del DDT tra gli attributi.</summary>
+        private static int Archivia(int codCategoria, int campoNumero, string numero, string file)
+        {
+            File.WriteAllText(file, "DDT " + numero);
+            using (ClsDocumento documento = ClsDocumento.GetDocumentoById(codCategoria, 0))
+            {
+                documento.ValoriCorpo.Find(c => c.CorpoCat.NumCampo == campoNumero).Valore = numero;
+                documento.LoadStreamFromfile(file);
+                documento.PathCompletoFile = file;
+                documento.SetNomeFile(Path.GetFileName(file));
+                documento.MantieniFileOriginale = true;
+                Assert.True(documento.SalvaDocumento(), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+                return documento.IdDocumento.Value;
+            }
+        }
+
+        [Fact]
+        public void IlMotoreTrovaIDocumentiDelGestionaleInBusinessFileEAnnotaCollegamentiEMancanze()
+        {
+            // La ditta di Business File è del gestionale nello stesso database: azienda di Business vuota.
+            Esegui("UPDATE BUS_Ditte SET AziendaBusiness = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
+            database.EntraDopoIlLogin();
+            ClsFramework.AziendaBusiness = "";
+
+            ClsParametri parametri = ClsParametri.GetRecordParametri();
+            parametri.PathBaseFileIndicizzati = archivio;
+            Assert.Equal(1, parametri.Update());
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = Categoria;
+            categoria.CorpoCAT = new List<CorpoCategoria>
+            {
+                new CorpoCategoria(null) { Nome = "NumeroDdt", Descrizione = "Numero DDT", Tipo = "A", Lunghezza = 10, Posizione = 1, Visibile = true, ValDefault = "" }
+            };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<global::GestoreFramework.ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+            int codCategoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == Categoria).Codice.Value;
+            var letta = new ClsCategoria(null);
+            Assert.True(letta.ValorizzaClasseCategoriaByCodice(codCategoria));
+            int campoNumero = letta.CorpoCAT.Single(c => c.Nome == "NumeroDdt").NumCampo.Value;
+
+            // Il gestionale: i suoi DDT di vendita; l'oggetto di Business con la sua tabella, i campi di ricerca e di collegamento.
+            Esegui("CREATE TABLE [" + Tabella + "] ([codditt] NVARCHAR(12) NOT NULL, [tm_tipork] NVARCHAR(1) NOT NULL, [tm_anno] SMALLINT NOT NULL, " +
+                   "[tm_numdoc] INT NOT NULL, [cliente] NVARCHAR(60) NULL, CONSTRAINT [PK_" + Tabella + "] PRIMARY KEY ([codditt], [tm_tipork], [tm_anno], [tm_numdoc]))");
+            Esegui("INSERT INTO [" + Tabella + "] VALUES (@p0, @p1, 2023, 11, 'Rossi'), (@p0, @p1, 2024, 12, 'Verdi'), (@p0, @p1, 2024, 40, 'Neri')", DatabaseSdk.DittaBus, Tipo);
+            Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc, CampiSalvataggioDoc, CampoRicerca, CampoTipoDoc) " +
+                   "VALUES (@p0, 'DDT del gestionale', 'S', @p1, 'S', 'N', 'S', 'codditt,tm_tipork,tm_anno', 'tm_numdoc', 'tm_tipork')", Oggetto, Tabella);
+            Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES (@p0, @p1, 'DDT', 'DDT di vendita')", Oggetto, Tipo);
+            Esegui("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro, TabellaGestionale) " +
+                   "VALUES ('', @p0, @p1, @p2, '*', '*', @p3)", Oggetto, Tipo, codCategoria, Tabella);
+            Esegui("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) " +
+                   "VALUES ('', @p0, @p1, @p2, 'tm_numdoc', @p3, '*', '*')", Oggetto, Tipo, codCategoria, campoNumero);
+
+            // In Business File: i DDT 11 e 12 sono archiviati (non ancora collegati al gestionale), il 40 no.
+            Archivia(codCategoria, campoNumero, "11", Path.Combine(archivio, "ddt11.txt"));
+            Archivia(codCategoria, campoNumero, "12", Path.Combine(archivio, "ddt12.txt"));
+
+            var motore = new clsLD_Engine { tipoElaborazione = "Manuale", assMultipla = false };
+            List<ClsDitte> ditte = new ClsDitte().GetAllCollection().Where(d => d.Codice == DatabaseSdk.Ditta).ToList();
+            var tipi = new List<object> { new ClsBus_CodificaInternaOggetti { CodOggetto = Oggetto, TipologiaOggetto = Tipo } };
+            Assert.True(motore.CD_Engine(ditte, ClsBusOggetti.GetByPK(Oggetto), tipi, 1, 100, true), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+
+            // Tre DDT elaborati: l'11 e il 12 sono in Business File ma il collegamento (archiviazione differita, login dell'SDK) senza
+            // licenza è rifiutato; il 40 non è in Business File. Nessun collegamento è stato scritto.
+            Assert.Equal(3, motore.getDocElaborati);
+            Assert.Equal(0, motore.getDocCollegati);
+            Assert.Equal(0, TnetSql.ExecuteReader("SELECT COUNT(*) FROM BUS_SalvataggioDoc").Rows[0].Field<int>(0));
+            Assert.Contains(DatabaseSdk.Errori(), FEGatewayTests.RifiutoDiLicenza);
+
+            // Il log dell'elaborazione: una riga per ogni passo, con la ditta di Business e la categoria.
+            List<DataRow> log = TnetSql.ExecuteReader("SELECT * FROM DIFF_log ORDER BY NRiga").Rows.Cast<DataRow>().ToList();
+            Assert.Equal(new[] { "I1", "E27", "I31", "I31A", "E27", "I31", "I31A", "W25", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
+            Assert.Single(log.Select(r => r["Id_Elab"]).Distinct());
+            Assert.All(log, r => Assert.Equal(DatabaseSdk.DittaBus, r["DittaBusiness"].ToString()));
+            Assert.EndsWith(":='11'", log[1]["Note"].ToString());
+            Assert.Equal(codCategoria, Convert.ToInt32(log[1]["CodCategoria"]));
+            Assert.EndsWith(":='12'", log[4]["Note"].ToString());
+            Assert.Equal("Non sono stati collegati: 2 documenti", log[6]["Note"].ToString().Trim());
+            Assert.Equal("Documento non presente in BF tm_numdoc=  :='40'", log[7]["Note"].ToString().Trim());
+        }
+    }
+}
