@@ -570,6 +570,8 @@ Partial Public Class CLEHHBUSF
                 ' The computer needs at least one of the two modules, integration or management
                 ' functions.
                 If Not objSdk.IsComputerAbilitatoModulo(Utility.ClsStrutture.enumModuli.AbilitaIntegrazione) And Not objSdk.IsComputerAbilitatoModulo(Utility.ClsStrutture.enumModuli.AbilitaFunzioniGestione) Then
+                    objSdk.Dispose()
+                    objSdk = Nothing
                     Return False
                 End If
                 ' In SBC mode the SBC licence is also required. Without it the object is disposed

@@ -62,7 +62,7 @@ Public Class CLEQQVEFE
     ''' dtGrid gets one row per VAT rate of the invoice (hh_aliquota, hh_aliquotaiva "22%",
     ''' hh_xmlimponibile, hh_xmliva; the booked hh_busimponibile and hh_busiva at 0) with the
     ''' invoice's number and date (numDocXML, dataXML). False with a message when the lot or its
-    ''' invoice cannot be read.
+    ''' invoice cannot be read; no rows for an empty or 0 SDI id (FRMQQVEFE.SetGrid passes "0" without a booking).
     ''' </summary>
     Public Overridable Function GetData(ByVal nomeFattura As String, ByVal idSdi As String, ByRef dtGrid As DataTable) As Boolean
         Dim dtLotto As New DataTable
@@ -80,7 +80,7 @@ Public Class CLEQQVEFE
             dtGrid.Columns.Add("hh_busiva", GetType(Decimal))
             dtGrid.Columns.Add("numDocXML", GetType(String))
             dtGrid.Columns.Add("dataXML", GetType(Date))
-            If NTSCStr(idSdi).Trim = "" Then Return True
+            If NTSCStr(idSdi).Trim = "" OrElse NTSCStr(idSdi).Trim = "0" Then Return True
 
             Using dbConn As SqlConnection = CType(ocldBase.ApriDB(CLE__APP.DBTIPO.DBAZI), SqlConnection)
                 Using cmd As New SqlCommand("SELECT l.lo_fatt_firm, l.lo_file_name, f.ie_lotto_posizFatt FROM HHNTSPJ_FEPA_Lotti l" &

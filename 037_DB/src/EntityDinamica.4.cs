@@ -354,7 +354,7 @@ namespace DB
         if (EntityDinamica.GetCategorieAssociateAlCampoTabellaBase(CampoTabella.CodCampo, CampoTabella.CodTabella) == string.Empty)
         {
 
-          if (EntityDinamica.DropColonnaTabDinamica(CampoTabella.CodCampo, CampoTabella.CodTabella, ClsStrutture.Prefisso.Prefisso_Base) == -1)
+          if (EntityDinamica.DropColonnaTabDinamica(CampoTabella.CodTabella, CampoTabella.CodCampo, ClsStrutture.Prefisso.Prefisso_Base) == -1)
           {
             CampoTabella.Delete();
             res = "OK.";

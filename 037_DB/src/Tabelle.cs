@@ -173,7 +173,7 @@ namespace DB {
 
         public static int GetProgressivo()
         {
-            return (Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(Codice) AS massimo FROM  [Tabelle]").Rows[0].Field<int>(0).ToString())) + 1;
+            return (Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(Codice) AS massimo FROM  [Tabelle]").Rows[0].Field<int?>(0))) + 1;
         }
         #endregion Public Methods
 

@@ -98,7 +98,12 @@ namespace SytaVan
         public event NTSRowColChangeEventHandler NTSRowColChange;
         public event EventHandler NTSNewRow;
 
-        public void NTSSetParam(CLE__MENU oMenu, string strCaption) { NTSCaption = strCaption; }
+        private CLE__APP app;
+        public void NTSSetParam(CLE__MENU oMenu, string strCaption) { NTSCaption = strCaption; app = oMenu?.App; }
+
+        /// <summary>Asks the user; a batch session (no user) takes the default button, Yes.</summary>
+        private DialogResult Chiedi(string strTesto, MessageBoxButtons buttons)
+            => app != null && app.Batch ? DialogResult.Yes : MessageBox.Show(strTesto, NTSCaption, buttons, MessageBoxIcon.Question);
 
         private BindingSource Source => GridControl?.DataSource as BindingSource;
         private string sortSospeso;
@@ -149,7 +154,8 @@ namespace SytaVan
             var rc = new NTSRowColChangeEventArgs(lastRow, e.FocusedRowHandle);
             lastRow = e.FocusedRowHandle;
             NTSRowColChange?.Invoke(this, ref rc);
-            NTSFocusedRowChanged?.Invoke(this, e);
+            // Raised for a row of data (the handlers read the focused row's cells): the stand-in's grid passes through no row while it binds
+            if (GetDataRow(e.FocusedRowHandle) != null) NTSFocusedRowChanged?.Invoke(this, e);
         }
 
         /// <summary>Adds a row to the grid's data and focuses it.</summary>
@@ -178,13 +184,13 @@ namespace SytaVan
             dc?.EndEdit();
             if (!bChanged) return DialogResult.Ignore;
             if (!bChiedi) return DialogResult.Yes;
-            return MessageBox.Show("Salvare le modifiche?", NTSCaption, MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question);
+            return Chiedi("Salvare le modifiche?", MessageBoxButtons.YesNoCancel);
         }
 
         /// <summary>Before restoring the current row: ends its edit, asking first when bChiedi. False when the user says no.</summary>
         public bool NTSRipristinaRigaCorrenteBefore(BindingSource dc, bool bChiedi)
         {
-            if (bChiedi && MessageBox.Show("Ripristinare i valori originali?", NTSCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes) return false;
+            if (bChiedi && Chiedi("Ripristinare i valori originali?", MessageBoxButtons.YesNo) != DialogResult.Yes) return false;
             GridControl?.CancelEdit();
             dc?.CancelEdit();
             return true;
@@ -200,7 +206,7 @@ namespace SytaVan
         public bool NTSDeleteRigaCorrente(BindingSource dc, bool bChiedi, ref object oPar)
         {
             if (!NTSAllowDelete || dc == null || dc.Current == null) return false;
-            if (bChiedi && MessageBox.Show("Confermi la cancellazione della riga?", NTSCaption, MessageBoxButtons.YesNo, MessageBoxIcon.Question) != DialogResult.Yes) return false;
+            if (bChiedi && Chiedi("Confermi la cancellazione della riga?", MessageBoxButtons.YesNo) != DialogResult.Yes) return false;
             GridControl?.CancelEdit();
             var r = (dc.Current as DataRowView)?.Row;
             if (r != null) { var copia = r.Table.Clone(); copia.ImportRow(r); oPar = copia.Rows.Count > 0 ? copia.Rows[0] : null; }

@@ -1,6 +1,7 @@
 // Stand-in for System.Data.SqlClient.SqlCommand (SQL Server): runs the command on MariaDB through MySqlConnector,
 // after TSql has rewritten the T-SQL forms that MariaDB does not take.
 using System.Data.Common;
+using System.Text.RegularExpressions;
 using MySqlConnector;
 
 namespace System.Data.SqlClient
@@ -12,6 +13,8 @@ namespace System.Data.SqlClient
         private SqlTransaction _transaction;
         private readonly SqlParameterCollection _parameters = new SqlParameterCollection();
         private MySqlCommand _running;
+        // SQL Server counts no rows for CREATE/ALTER/DROP: ExecuteNonQuery gives -1 (MariaDB 0).
+        private static readonly Regex NoCount = new Regex(@"^\s*(?:CREATE|ALTER|DROP)\b(?!.*\b(?:INSERT|UPDATE|DELETE)\b)", RegexOptions.IgnoreCase | RegexOptions.Singleline);
 
         public SqlCommand() { CommandTimeout = 30; }
 
@@ -105,7 +108,7 @@ namespace System.Data.SqlClient
             {
                 int n = SqlException.Run(() => cmd.ExecuteNonQuery());
                 TakeOutputs(cmd);
-                return n;
+                return n == 0 && NoCount.IsMatch(_commandText) ? -1 : n;
             }
         }
 

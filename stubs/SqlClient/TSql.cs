@@ -22,6 +22,7 @@ namespace System.Data.SqlClient
             Rule(@"\bGETDATE\s*\(\s*\)", "NOW()"),
             Rule(@"\bISNULL\s*\(", "IFNULL("),
             Rule(@"\bLEN\s*\(", "CHAR_LENGTH("),
+            Rule(@"(?<=[^\s;(])\s*(?=SELECT\s+(?:@@IDENTITY\b|SCOPE_IDENTITY\s*\())", "; "), // INSERT ... VALUES (...) SELECT @@IDENTITY: two statements
             Rule(@"\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "LAST_INSERT_ID()"),
             // CONVERT(type, x) without a style: CAST(x AS type)
             Rule(@"\bCONVERT\s*\(\s*(\w+(?:\s*\(\s*\w+\s*\))?)\s*,\s*((?:[^(),]|\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))+?)\s*\)", "CAST($2 AS $1)"),
@@ -43,6 +44,11 @@ namespace System.Data.SqlClient
             Rule(@"(?<![\w.])(\d+)(?=(?:AND|OR|GROUP|ORDER)\b)", "$1 "),  // 10AND x: a number ends where the word begins
             Rule(@"(\u0001\d+\u0001)\s*\+", "$1 ||"),   // 'text' + x
             Rule(@"\+(\s*N?\u0001\d+\u0001)", "||$1"),  // x + 'text'
+            Rule(@"\+(?=\s*IFNULL\s*\([^()]*,\s*N?\u0001\d+\u0001\s*\))", "||"), // x + ISNULL(y, 'text')
+            // (SELECT x AS [text()] FROM (SELECT DISTINCT ... FROM t WHERE ...) a FOR XML PATH('')): the values joined, the inner FROM
+            // taken up (MariaDB's derived tables see no outer columns)
+            Rule(@"\bSELECT\s+((?:(?!\b(?:FROM|SELECT)\b)[^;])+?)\s+AS\s+\u0002\d+\u0002\s+FROM\s*\(\s*SELECT\s+DISTINCT\s+(?:(?!\bFROM\b)[^;])+?\s+FROM\s+([^;]+?)\)\s*\w+\s+FOR\s+XML\s+PATH\s*\(\s*\u0001\d+\u0001\s*\)",
+                "SELECT GROUP_CONCAT(DISTINCT $1 SEPARATOR '') FROM $2"),
             // DDL: column types and table options
             Rule(@"\bIDENTITY\s*\(\s*\d+\s*,\s*\d+\s*\)", "AUTO_INCREMENT"),
             Rule(@"\bN?VARCHAR\s*\(\s*MAX\s*\)|\bNTEXT\b", "LONGTEXT"),

@@ -1,0 +1,57 @@
+using System;
+using GestoreFramework;
+using GestoreMessaggi;
+using Tests.Programmi;
+using Utility;
+using Xunit;
+
+namespace Tests.Security
+{
+    public class DatabaseLogin : DatabaseDiProva
+    {
+        public const string Login = "login_prova", Pwd = "Login.Prova1", Ditta = "DEFAULT";
+
+        public DatabaseLogin() : base("bf_test_login")
+        {
+            string cifrata = "", errore = "";
+            Assert.True(ClsEncryptionSecurity.EncryptDataOne(Pwd, ref cifrata, ref errore), errore);
+            Esegui("INSERT INTO Utenti (Login, Password, Disattivo, ObbligoCambioPwd, DataModificaPassword) VALUES (@p0, @p1, 'N', 'N', @p2)", Login, cifrata, DateTime.Now);
+            Esegui("INSERT INTO Gruppi_AssociazioneUtenti (CodGruppo, Utente) VALUES ('ADMIN', @p0)", Login);
+        }
+    }
+
+    /// <summary>
+    /// ClsSecurity.ValidaLoginBusinessFile su un database con un utente e la sua ditta: la password sbagliata e' rifiutata prima
+    /// della licenza; con la password giusta rifiuta la licenza, che qui non c'e'.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class LoginTests : IClassFixture<DatabaseLogin>, IDisposable
+    {
+        public LoginTests(DatabaseLogin db) { ClsGestioneMessaggi.SetMessaggiArray(true); }
+
+        public void Dispose() { ClsGestioneMessaggi.GettMessaggiArray(true); }
+
+        private static bool Valida(string password)
+        {
+            bool amministratore, cambioPassword = false;
+            return ClsSecurity.ValidaLoginBusinessFile(DatabaseLogin.Login, password, DatabaseLogin.Ditta, out amministratore, false, true, true,
+                ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref cambioPassword);
+        }
+
+        [Fact]
+        public void LaPasswordSbagliataERifiutataPrimaDellaLicenza()
+        {
+            Assert.False(Valida("Sbagliata.1"));
+            string messaggi = ClsGestioneMessaggi.GettMessaggiArray(true);
+            Assert.Contains("Combinazione Utente/Password Errata", messaggi);
+            Assert.DoesNotContain("licenza", messaggi, StringComparison.OrdinalIgnoreCase);
+        }
+
+        [Fact]
+        public void ConLaPasswordGiustaSenzaLicenzaIlLoginERifiutato()
+        {
+            Assert.False(Valida(DatabaseLogin.Pwd));
+            Assert.DoesNotContain("Combinazione Utente/Password Errata", ClsGestioneMessaggi.GettMessaggiArray(true));
+        }
+    }
+}
