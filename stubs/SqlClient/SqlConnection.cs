@@ -136,6 +136,8 @@ namespace System.Data.SqlClient
             SqlException.Run(() => { Inner.ChangeDatabase(databaseName); return 0; });
         }
 
+        public override DataTable GetSchema(string collectionName) => SqlException.Run(() => Inner.GetSchema(collectionName));
+
         public new SqlTransaction BeginTransaction()
         {
             return BeginTransaction(IsolationLevel.Unspecified);

@@ -129,11 +129,16 @@ namespace Telerik.WinControls.UI
         public ContentAlignment TextAlignment { get => TextAlign; set => TextAlign = value; }
         public event StateChangedEventHandler ToggleStateChanged;
         public event StateChangingEventHandler ToggleStateChanging;
-        protected override void OnCheckStateChanged(EventArgs e)
+        ToggleState raised;
+        /// <summary>Once per new state: Mono raises only CheckedChanged when Checked is set, both when CheckState is.</summary>
+        void RaiseToggleStateChanged()
         {
-            base.OnCheckStateChanged(e);
+            if (raised == ToggleState) return;
+            raised = ToggleState;
             ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState));
         }
+        protected override void OnCheckStateChanged(EventArgs e) { base.OnCheckStateChanged(e); RaiseToggleStateChanged(); }
+        protected override void OnCheckedChanged(EventArgs e) { base.OnCheckedChanged(e); RaiseToggleStateChanged(); }
         protected override void OnClick(EventArgs e)
         {
             if (ToggleStateChanging != null)

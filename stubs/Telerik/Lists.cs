@@ -153,7 +153,8 @@ namespace Telerik.WinControls.UI
             get => DataSource != null ? base.SelectedValue : SelectedItem?.Value;
             set
             {
-                if (DataSource != null) { base.SelectedValue = value; return; }
+                // bound with no ValueMember the values are the bound items (Mono's ComboBox cannot select by them); null selects nothing
+                if (DataSource != null && !string.IsNullOrEmpty(ValueMember) && value != null) { base.SelectedValue = value; return; }
                 SelectedIndex = Items.ToList().FindIndex(i => Equals(i.Value, value));
             }
         }

@@ -45,9 +45,11 @@ namespace Telerik.WinControls.UI
         public RadButtonElement ButtonElement { get; } = new RadButtonElement();
     }
 
+    /// <summary>A horizontal menu in the controls' font: its items wrap onto further rows where the width ends, and it keeps to the top of its parent (docked Fill too).</summary>
     public class RadMenu : MenuStrip, ISupportInitialize
     {
-        public RadMenu() { Items = new RadItemOwnerCollection(() => base.Items); }
+        public RadMenu() { Items = new RadItemOwnerCollection(() => base.Items); LayoutStyle = ToolStripLayoutStyle.Flow; Font = DefaultFont; }
+        public override DockStyle Dock { get => base.Dock; set => base.Dock = value == DockStyle.Fill ? DockStyle.Top : value; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
@@ -94,7 +96,10 @@ namespace Telerik.WinControls.UI
         protected override ToolStripItem CreateHost()
         {
             var box = new CheckBox { AutoSize = true, BackColor = Color.Transparent };
-            box.CheckStateChanged += (s, e) => ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(ToggleState));
+            var raised = ToggleState.Off; // once per new state: Mono raises only CheckedChanged when Checked is set
+            EventHandler raise = (s, e) => { if (raised != (ToggleState)(int)box.CheckState) { raised = (ToggleState)(int)box.CheckState; ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(raised)); } };
+            box.CheckStateChanged += raise;
+            box.CheckedChanged += raise;
             return new ToolStripControlHost(box);
         }
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }

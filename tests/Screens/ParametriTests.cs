@@ -1,0 +1,64 @@
+using System.ComponentModel;
+using System.Windows.Forms;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using Utility;
+using Xunit;
+
+namespace Tests.Screens
+{
+    public class DatabaseParametri : DatabaseSchermate
+    {
+        public DatabaseParametri() : base("bf_test_schermi_parametri") { }
+    }
+
+    /// <summary>
+    /// Frm_Parametri: i parametri generali mostrati nella griglia delle proprieta', salvati con Salva.
+    /// Frm_Metadato: i metadati (nome, descrizione, tipo, lunghezza) scritti in una riga nuova della griglia e salvati.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class ParametriTests : IClassFixture<DatabaseParametri>
+    {
+        private readonly DatabaseParametri db;
+        public ParametriTests(DatabaseParametri db) { this.db = db; }
+
+        [Fact]
+        public void SalvaIParametriGenerali()
+        {
+            using (Frm_Parametri frm = Schermate.Apri<Frm_Parametri>())
+            {
+                Schermate.NessunMessaggio();
+                PropertyGrid griglia = Finestre.Trova<PropertyGrid>(frm, "prgProprieta");
+                TypeDescriptor.GetProperties(griglia.SelectedObject)["CartellaAggiornamenti"].SetValue(griglia.SelectedObject, "/srv/aggiornamenti");
+                griglia.Refresh();
+                Finestre.Trova<RadButton>(frm, "btnSalva").PerformClick();
+                Application.DoEvents();
+                string messaggi = Schermate.Messaggi();
+                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.SALVATAGGIO_EFFETTUATO.ToString()), messaggi);
+                Assert.False(frm.Visible);
+            }
+
+            Assert.Equal("/srv/aggiornamenti", db.Valore("SELECT CartellaAggiornamenti FROM Parametri"));
+        }
+
+        [Fact]
+        public void SalvaUnMetadatoNuovo()
+        {
+            using (Frm_Metadato frm = Schermate.Apri<Frm_Metadato>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "Nome", "Protocollo");
+                Schermate.Scrivi(grd, "Descrizione", "Numero di protocollo");
+                Schermate.Scrivi(grd, "cmbTipo", "A");
+                Schermate.Scrivi(grd, "Lunghezza", 20);
+                Schermate.Evento(frm, "btnSalva_Click");
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("Numero di protocollo|A|20", db.Valore("SELECT CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) FROM Metadato WHERE Nome = 'Protocollo'"));
+        }
+    }
+}
