@@ -45,7 +45,7 @@ namespace WebServices
                 string contenuto = parte.Substring(fineIntestazione + 4).TrimEnd('\r', '\n', '-');
                 try
                 {
-                    new XmlDocument().LoadXml(contenuto);
+                    new XmlDocument().LoadXml(contenuto.TrimStart('\uFEFF'));
                 }
                 catch (XmlException ex)
                 {

@@ -1,21 +1,26 @@
 // Stand-in for the DocEasy WSGateway V2 web service (SOAP, basicHttp): sessions, folders, documents and e-invoices sent to the SDI,
-// served with WCF on 127.0.0.1 from the service contract the client uses (WelreNia.DoceasyWS.WSGateway).
+// served with WCF on 127.0.0.1 from the service contract the client uses (WelreNia.DoceasyWS.WSGateway); at UrlV1 the first
+// contract (http://Alias.DocEasy.WSGateway) with the operations the COM proxy (Alias.Braviro.WSG.COMProxy) calls.
 using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Net;
 using System.Net.Sockets;
 using System.ServiceModel;
+using System.Threading;
 using System.Xml;
 using WelreNia.DoceasyWS;
+using V1 = Alias.Braviro.WSG.COMProxy.DocEasyWSG;
 
 namespace WebServices
 {
     public class DocEasyWSGateway : IDisposable
     {
-        private readonly ServiceHost host;
+        private readonly ServiceHost host, hostV1;
 
         public string Url { get; private set; }
+
+        public string UrlV1 { get; private set; }
 
         public ServizioDocEasy Servizio { get; private set; }
 
@@ -29,17 +34,40 @@ namespace WebServices
             Servizio = new ServizioDocEasy(utente, password, dominio);
             host = new ServiceHost(Servizio, new Uri(Url));
             host.AddServiceEndpoint(typeof(WSGateway), new BasicHttpBinding { MaxReceivedMessageSize = int.MaxValue }, "");
-            host.Open();
+            UrlV1 = "http://127.0.0.1:" + porta + "/WSGatewayV1.svc";
+            hostV1 = new ServiceHost(Servizio, new Uri(UrlV1));
+            hostV1.AddServiceEndpoint(typeof(WSGatewayV1), new BasicHttpBinding { MaxReceivedMessageSize = int.MaxValue }, "");
+            SuAltroThread(() => { host.Open(); hostV1.Open(); });
+        }
+
+        /// <summary>Mono's ServiceHost leaves an ambient transaction (TransactionScope) on the thread that opens or closes it: that is done
+        /// on a thread of its own, so the caller's database connections do not find it.</summary>
+        private static void SuAltroThread(Action azione)
+        {
+            Exception errore = null;
+            Thread thread = new Thread(() => { try { azione(); } catch (Exception ex) { errore = ex; } });
+            thread.Start();
+            thread.Join();
+            if (errore != null) throw errore;
         }
 
         public void Dispose()
         {
-            host.Close();
+            SuAltroThread(() => { host.Close(); hostV1.Close(); });
         }
     }
 
+    [ServiceContract(Namespace = "http://Alias.DocEasy.WSGateway", Name = "WSGateway")]
+    public interface WSGatewayV1
+    {
+        [OperationContract] V1.WSGSessione inizializzaSessione(string NomeUtente, string Password, string Dominio);
+        [OperationContract] void terminaSessione(string SessioneID);
+        [OperationContract] V1.WSGRispostaGenerica fatturaInviaDocumento(string SessioneID, byte[] Fattura, int CartellaID, string FatturaID);
+        [OperationContract] V1.WSGFatturaStatoInvio fatturaControllaInvio(string SessioneID, string FatturaID);
+    }
+
     [ServiceBehavior(InstanceContextMode = InstanceContextMode.Single, ConcurrencyMode = ConcurrencyMode.Multiple)]
-    public class ServizioDocEasy : WSGateway
+    public class ServizioDocEasy : WSGateway, WSGatewayV1
     {
         public class Oggetto
         {
@@ -223,6 +251,34 @@ namespace WebServices
             if (!tutti)
                 return Esito(new WSGRispostaGenerica(), false, "Documenti non trovati");
             return Salva(SessioneID, 0, "PdV_" + string.Join("_", Documenti), System.Text.Encoding.UTF8.GetBytes(string.Join(",", Documenti)), null);
+        }
+
+        private static T EsitoV1<T>(T entita, WSGEntity v2) where T : V1.WSGEntity
+        {
+            entita.Risposta = new V1.WSGEntityResponse { Stato = v2.Risposta.Stato, Messaggio = v2.Risposta.Messaggio, CodiceErrore = v2.Risposta.CodiceErrore };
+            return entita;
+        }
+
+        V1.WSGSessione WSGatewayV1.inizializzaSessione(string NomeUtente, string Password, string Dominio)
+        {
+            WSGSessione sessione = inizializzaSessione(NomeUtente, Password, Dominio);
+            return EsitoV1(new V1.WSGSessione { SessioneID = sessione.SessioneID, NomeUtente = sessione.NomeUtente }, sessione);
+        }
+
+        V1.WSGRispostaGenerica WSGatewayV1.fatturaInviaDocumento(string SessioneID, byte[] Fattura, int CartellaID, string FatturaID)
+        {
+            int id;
+            WSGRispostaGenerica risposta = fatturaPASalvaDocumento(SessioneID, Fattura, CartellaID, int.TryParse(FatturaID, out id) ? id : (int?)null, true, false, FatturaID);
+            return EsitoV1(new V1.WSGRispostaGenerica { OggettoID = risposta.OggettoID }, risposta);
+        }
+
+        V1.WSGFatturaStatoInvio WSGatewayV1.fatturaControllaInvio(string SessioneID, string FatturaID)
+        {
+            int id;
+            WSGFatturaPAStatoInvio stato = fatturaPAControllaInvio(SessioneID, int.TryParse(FatturaID, out id) ? id : 0);
+            return EsitoV1(new V1.WSGFatturaStatoInvio { FatturaID = stato.FatturaID, Messaggio = stato.Messaggio,
+                StatoFattura = (V1.WSGFatturaPAStatoFatturaEnum)Enum.Parse(typeof(V1.WSGFatturaPAStatoFatturaEnum), stato.StatoFattura.ToString()),
+                StatoInvio = (V1.WSGFatturaPAStatoInvioEnum)(int)stato.StatoInvio }, stato);
         }
     }
 }

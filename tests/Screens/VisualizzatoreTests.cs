@@ -1,0 +1,126 @@
+using System;
+using System.Collections.Generic;
+using System.Globalization;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Runtime.ExceptionServices;
+using System.Threading;
+using System.Windows.Forms;
+using GestoreFramework;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using UglyToad.PdfPig.Core;
+using UglyToad.PdfPig.Fonts.Standard14Fonts;
+using UglyToad.PdfPig.Writer;
+using Utility;
+using Vintasoft.Imaging.UI;
+using Xunit;
+
+namespace Tests.Screens
+{
+    /// <summary>
+    /// Una categoria con un PDF di due pagine archiviato dal percorso dell'archiviazione (ClsDocumento.SalvaDocumento); la categoria e'
+    /// quella degli allegati nei parametri, che il visualizzatore mostra anche senza i moduli della licenza.
+    /// </summary>
+    public class DatabaseVisualizzatore : DatabaseSchermate, IDisposable
+    {
+        public readonly string Archivio = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bf_test_visualizzatore_" + Guid.NewGuid().ToString("N"))).FullName;
+        public readonly int Categoria;
+
+        public DatabaseVisualizzatore() : base("bf_test_schermi_visualizzatore")
+        {
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
+            Esegui("UPDATE Parametri SET PathBaseFileIndicizzati = @p0", Archivio);
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = "Contratti firmati";
+            categoria.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria(null) { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 40, Posizione = 1, Visibile = true, ValDefault = "" } };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<global::GestoreFramework.ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Schermate.Messaggi());
+            Categoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "Contratti firmati").Codice.Value;
+            Esegui("UPDATE Parametri SET idCategorieAllegati = @p0", Categoria);
+
+            string file = Path.Combine(Archivio, "Contratto_Rossi.pdf");
+            PdfDocumentBuilder pdf = new PdfDocumentBuilder();
+            PdfDocumentBuilder.AddedFont font = pdf.AddStandard14Font(Standard14Font.Helvetica);
+            for (int pagina = 1; pagina <= 2; pagina++) pdf.AddPage(595, 842).AddText("Contratto, pagina " + pagina, 24, new PdfPoint(72, 770), font);
+            File.WriteAllBytes(file, pdf.Build());
+            // i passi dell'archiviazione di un file (ClsArchiviazioneMassiva)
+            ClsDocumento doc = ClsDocumento.GetDocumentoById(Categoria, 0, false);
+            doc.PathCompletoFileDowload = doc.PathCompletoFile = file;
+            doc.LoadStreamFromfile(file, false);
+            doc.SetNomeFile(Path.GetFileName(file));
+            doc.ValoriCorpo.Single(v => v.CorpoCat.Nome == "Cliente").Valore = "Rossi";
+            Assert.True(doc.SalvaDocumento(), Schermate.Messaggi());
+        }
+
+        public new void Dispose()
+        {
+            base.Dispose();
+            Directory.Delete(Archivio, true);
+        }
+    }
+
+    /// <summary>
+    /// frm_Visualizzatore, la ricerca base del menu: il visualizzatore registra per prima cosa la licenza della libreria di imaging, che
+    /// qui non c'e' e rifiuta; il test comincia dietro quel controllo, con i passi che frmVisualizzatore fa dopo la registrazione e il
+    /// caricamento delle categorie della ricerca base. Scelta la categoria, la schermata carica il suo documento: gli attributi e le
+    /// pagine del file nel visualizzatore.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class VisualizzatoreTests : IClassFixture<DatabaseVisualizzatore>
+    {
+        private readonly DatabaseVisualizzatore db;
+        public VisualizzatoreTests(DatabaseVisualizzatore db)
+        {
+            this.db = db;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
+        }
+
+        private static void Passo(frm_Visualizzatore frm, string metodo, params object[] argomenti)
+        {
+            MethodInfo m = typeof(frm_Visualizzatore).GetMethods(BindingFlags.Instance | BindingFlags.NonPublic).Single(x => x.Name == metodo && x.GetParameters().Length == argomenti.Length);
+            try { m.Invoke(frm, argomenti); }
+            catch (TargetInvocationException e) { ExceptionDispatchInfo.Capture(e.InnerException).Throw(); }
+        }
+
+        [Fact]
+        public void CercaLaCategoriaEMostraIlDocumento()
+        {
+            string[] moduliDellaLicenza = Schermate.SenzaLicenza.Concat(new[] { "Id Modulo non valido." }).ToArray();
+            Schermate.Messaggi();
+            frm_Visualizzatore frm = new frm_Visualizzatore(false);
+            try
+            {
+                Assert.Contains("Licenza della libreria di visualizzazione non registrata.", Schermate.Messaggi()); // il costruttore si ferma qui
+                // i passi di frmVisualizzatore dopo la registrazione, poi il caricamento delle categorie del costruttore della ricerca base
+                Passo(frm, "LodDimensioniMiniature");
+                Passo(frm, "InitializeComponent");
+                Passo(frm, "LoadComboCategoria", false);
+                frm.Show();
+                Application.DoEvents();
+                Schermate.NessunMessaggio(moduliDellaLicenza);
+
+                RadDropDownList categorie = Finestre.Trova<RadDropDownList>(frm, "cmbCambiaCategoria");
+                Assert.Equal(new[] { "Contratti firmati" }, categorie.Items.Select(i => i.Text));
+                categorie.SelectedValue = db.Categoria;
+                Application.DoEvents();
+                Schermate.NessunMessaggio(moduliDellaLicenza);
+
+                ImageViewer pagine = Finestre.Trova<ImageViewer>(frm, "imageViewer");
+                Assert.Equal(2, pagine.Images.Count);
+                Assert.Equal(0, pagine.FocusedIndex);
+                Assert.Equal("1", Finestre.Trova<RadTextBox>(frm, "txtIdDocumentoCorrente").Text);
+                Assert.Equal(" \\ 1", Finestre.Trova<RadLabel>(frm, "lblTotDocumenti").Text);
+                Assert.Contains("Rossi", Finestre.Trova<Control>(frm, "pnlCampi").Controls.OfType<TextBox>().Select(t => t.Text));
+            }
+            finally
+            {
+                frm.Close();
+            }
+        }
+    }
+}
