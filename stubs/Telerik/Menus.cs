@@ -95,11 +95,8 @@ namespace Telerik.WinControls.UI
         CheckBox Box => (CheckBox)((ToolStripControlHost)Host).Control;
         protected override ToolStripItem CreateHost()
         {
-            var box = new CheckBox { AutoSize = true, BackColor = Color.Transparent };
-            var raised = ToggleState.Off; // once per new state: Mono raises only CheckedChanged when Checked is set
-            EventHandler raise = (s, e) => { if (raised != (ToggleState)(int)box.CheckState) { raised = (ToggleState)(int)box.CheckState; ToggleStateChanged?.Invoke(this, new StateChangedEventArgs(raised)); } };
-            box.CheckStateChanged += raise;
-            box.CheckedChanged += raise;
+            var box = new RadCheckBox { AutoSize = true, BackColor = Color.Transparent };
+            box.ToggleStateChanged += (s, a) => ToggleStateChanged?.Invoke(this, a);
             return new ToolStripControlHost(box);
         }
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }
