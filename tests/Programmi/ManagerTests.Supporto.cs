@@ -42,6 +42,15 @@ namespace Tests.Programmi
             TnetSql.ExecuteNonQuery(cmd);
         }
 
+        /// <summary>Un utente attivo del gruppo ADMIN, con la password cifrata come la salva il programma.</summary>
+        public void InserisciAmministratore(string login, string pwd)
+        {
+            string cifrata = "", errore = "";
+            Assert.True(ClsEncryptionSecurity.EncryptDataOne(pwd, ref cifrata, ref errore), errore);
+            Esegui("INSERT INTO Utenti (Login, Password, Disattivo, ObbligoCambioPwd, DataModificaPassword) VALUES (@p0, @p1, 'N', 'N', @p2)", login, cifrata, DateTime.Now);
+            Esegui("INSERT INTO Gruppi_AssociazioneUtenti (CodGruppo, Utente) VALUES ('ADMIN', @p0)", login);
+        }
+
         public int Conta(string sql, params object[] valori)
         {
             SqlCommand cmd = new SqlCommand(sql);

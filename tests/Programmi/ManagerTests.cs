@@ -17,10 +17,7 @@ namespace Tests.Programmi
         public DatabaseManager() : base("bf_test_manager")
         {
             // Un amministratore fatto dal test; il login parte da ClsSecurity.ImpostaDatiLogin senza i controlli di licenza dei moduli.
-            string cifrata = "", errore = "";
-            Assert.True(ClsEncryptionSecurity.EncryptDataOne(Pwd, ref cifrata, ref errore), errore);
-            Esegui("INSERT INTO Utenti (Login, Password, Disattivo, ObbligoCambioPwd, DataModificaPassword) VALUES (@p0, @p1, 'N', 'N', @p2)", Login, cifrata, DateTime.Now);
-            Esegui("INSERT INTO Gruppi_AssociazioneUtenti (CodGruppo, Utente) VALUES ('ADMIN', @p0)", Login);
+            InserisciAmministratore(Login, Pwd);
             bool cambioPassword = false;
             Assert.True(ClsSecurity.ImpostaDatiLogin(Login, Pwd, "DEFAULT", true, false, ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref cambioPassword));
         }

@@ -27,10 +27,7 @@ namespace Tests.Screens
         protected DatabaseSchermate(string nome) : base(nome)
         {
             ClsGestioneMessaggi.SetMessaggiArray(true);
-            string cifrata = "", errore = "";
-            Assert.True(ClsEncryptionSecurity.EncryptDataOne(Pwd, ref cifrata, ref errore), errore);
-            Esegui("INSERT INTO Utenti (Login, Password, Disattivo, ObbligoCambioPwd, DataModificaPassword) VALUES (@p0, @p1, 'N', 'N', @p2)", Login, cifrata, DateTime.Now);
-            Esegui("INSERT INTO Gruppi_AssociazioneUtenti (CodGruppo, Utente) VALUES ('ADMIN', @p0)", Login);
+            InserisciAmministratore(Login, Pwd);
             bool cambioPassword = false;
             Assert.True(ClsSecurity.ImpostaDatiLogin(Login, Pwd, Ditta, true, false, ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref cambioPassword));
             ClsGestioneMessaggi.SetMessaggiArray(true);

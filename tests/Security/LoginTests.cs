@@ -13,10 +13,7 @@ namespace Tests.Security
 
         public DatabaseLogin() : base("bf_test_login")
         {
-            string cifrata = "", errore = "";
-            Assert.True(ClsEncryptionSecurity.EncryptDataOne(Pwd, ref cifrata, ref errore), errore);
-            Esegui("INSERT INTO Utenti (Login, Password, Disattivo, ObbligoCambioPwd, DataModificaPassword) VALUES (@p0, @p1, 'N', 'N', @p2)", Login, cifrata, DateTime.Now);
-            Esegui("INSERT INTO Gruppi_AssociazioneUtenti (CodGruppo, Utente) VALUES ('ADMIN', @p0)", Login);
+            InserisciAmministratore(Login, Pwd);
         }
     }
 
