@@ -191,9 +191,18 @@ namespace DevExpress.XtraBars
 
         public void BeginInit() { }
 
+        /// <summary>The sides of the dock controls in the order the designer adds them, for those it gives no Dock.</summary>
+        private static readonly DockStyle[] Roles = { DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right };
+
         public void EndInit()
         {
             foreach (var i in Items) i.Manager = this;
+            for (var n = 0; n < DockControls.Count; n++)
+            {
+                var d = DockControls[n];
+                if (d.Dock == DockStyle.None && n < Roles.Length) d.Dock = Roles[n];
+                if (d.Dock == DockStyle.Top || d.Dock == DockStyle.Bottom) d.Height = 0; else d.Width = 0;
+            }
             foreach (var b in Bars)
             {
                 b.Manager = this;
@@ -203,7 +212,7 @@ namespace DevExpress.XtraBars
                     : b.DockStyle == BarDockStyle.Right ? DockStyle.Right : DockStyle.Top;
                 var host = DockControls.FirstOrDefault(d => d.Dock == dock);
                 ts.Dock = dock;
-                if (host != null) { host.Controls.Add(ts); if (dock == DockStyle.Top || dock == DockStyle.Bottom) host.Height = ts.Height; }
+                if (host != null) { host.Controls.Add(ts); if (dock == DockStyle.Top || dock == DockStyle.Bottom) host.Height = ts.Height; else host.Width = ts.Width; }
                 else form?.Controls.Add(ts);
             }
         }
@@ -353,7 +362,7 @@ namespace DevExpress.XtraBars
         public AppearanceObject MenuBar { get; } = new AppearanceObject();
     }
 
-    /// <summary>The strip of a form's side that holds the bars docked there.</summary>
+    /// <summary>The strip of a form's side that holds the bars docked there: no room where it holds none.</summary>
     public class BarDockControl : Panel
     {
         public BarManager Manager { get; set; }

@@ -5,6 +5,7 @@ using System.ComponentModel;
 using System.Data;
 using System.Drawing;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using DevExpress.Utils;
 using DevExpress.XtraEditors.Repository;
@@ -56,6 +57,7 @@ namespace DevExpress.XtraGrid
             set
             {
                 if (value is DataSet ds) { base.DataMember = ds.Tables.Count > 0 ? ds.Tables[0].TableName : ""; }
+                if (value != null && BindingContext?[value, DataMember] is CurrencyManager cm) { cm.ListChanged -= OnListReset; cm.ListChanged += OnListReset; }
                 base.DataSource = value;
                 RebuildColumns();
             }
@@ -63,6 +65,16 @@ namespace DevExpress.XtraGrid
 
         public void BeginInit() { }
         public void EndInit() { RebuildColumns(); }
+
+        /// <summary>
+        /// A list given a shorter one keeps its position past the end while it tells its grid, and Mono's DataGridView moves there and
+        /// throws: the position (the manager's protected listposition, whose setter would end the edit of that missing row) is brought within the list before.
+        /// </summary>
+        private void OnListReset(object sender, ListChangedEventArgs e)
+        {
+            var cm = (CurrencyManager)sender;
+            if (cm.Count > 0 && cm.Position >= cm.Count) typeof(CurrencyManager).GetField("listposition", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(cm, cm.Count - 1);
+        }
 
         /// <summary>
         /// When the bound list is emptied (a BindingSource given a new DataSource), Mono's DataGridView moves its current row through a
@@ -191,7 +203,7 @@ namespace DevExpress.XtraGrid.Columns
             if (columnEdit is RepositoryItemCheckEdit chk)
                 c = new DataGridViewCheckBoxColumn { TrueValue = chk.ValueChecked, FalseValue = chk.ValueUnchecked };
             else if (columnEdit is RepositoryItemLookUpEdit lu)
-                c = new DataGridViewComboBoxColumn { DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
+                c = new DataGridViewComboBoxColumn { CellTemplate = new LookUpCell(), DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
             else
                 c = new DataGridViewTextBoxColumn();
             c.DataPropertyName = fieldName;
@@ -207,6 +219,28 @@ namespace DevExpress.XtraGrid.Columns
             ApplyReadOnly();
             return c;
         }
+    }
+
+    /// <summary>A choice cell showing the description (DisplayMember) of the code it holds (ValueMember): Mono's combo cell shows and commits the text as it is.</summary>
+    internal class LookUpCell : DataGridViewComboBoxCell
+    {
+        private object Map(object v, string from, string to)
+        {
+            var list = (DataSource as IListSource)?.GetList() ?? DataSource as System.Collections.IList;
+            if (list == null || string.IsNullOrEmpty(from) || string.IsNullOrEmpty(to)) return v;
+            foreach (var item in list)
+            {
+                var p = TypeDescriptor.GetProperties(item);
+                if (p[from] != null && p[to] != null && Convert.ToString(p[from].GetValue(item)) == Convert.ToString(v)) return p[to].GetValue(item);
+            }
+            return v;
+        }
+
+        protected override object GetFormattedValue(object value, int rowIndex, ref DataGridViewCellStyle cellStyle, TypeConverter valueTypeConverter, TypeConverter formattedValueTypeConverter, DataGridViewDataErrorContexts context)
+            => base.GetFormattedValue(Map(value, ValueMember, DisplayMember), rowIndex, ref cellStyle, valueTypeConverter, formattedValueTypeConverter, context);
+
+        public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+            => base.ParseFormattedValue(Map(formattedValue, DisplayMember, ValueMember), cellStyle, formattedValueTypeConverter, valueTypeConverter);
     }
 
     /// <summary>The footer total of a column: kept, the DataGridView draws no footer.</summary>
@@ -225,8 +259,9 @@ namespace DevExpress.XtraGrid.Columns
             ?? this.FirstOrDefault(c => string.Equals(c.Name, fieldName, StringComparison.OrdinalIgnoreCase));
         public GridColumn ColumnByFieldName(string fieldName) => this[fieldName];
         public GridColumn ColumnByName(string name) => this.FirstOrDefault(c => string.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase));
-        public new void Add(GridColumn c) { c.View = view; base.Add(c); view.GridControl?.RebuildColumns(); }
-        public new void AddRange(IEnumerable<GridColumn> cols) { foreach (var c in cols) { c.View = view; base.Add(c); } view.GridControl?.RebuildColumns(); }
+        /// <summary>Adds the columns not in the collection yet.</summary>
+        public new void Add(GridColumn c) { c.View = view; if (!Contains(c)) base.Add(c); view.GridControl?.RebuildColumns(); }
+        public new void AddRange(IEnumerable<GridColumn> cols) { foreach (var c in cols) { c.View = view; if (!Contains(c)) base.Add(c); } view.GridControl?.RebuildColumns(); }
         public GridColumn AddField(string fieldName) { var c = new GridColumn { FieldName = fieldName, Visible = true }; Add(c); return c; }
     }
 }
@@ -601,14 +636,12 @@ namespace DevExpress.XtraGrid.Views.Grid
         /// <summary>Footer totals are not drawn by the DataGridView: nothing to refresh.</summary>
         public void UpdateSummary() { }
 
+        /// <summary>The grid shows no new-item row (Mono's bound DataGridView fails on a row the user adds there): rows are added from code.</summary>
         protected internal void ApplyOptions()
         {
             if (GridControl == null) return;
             GridControl.ReadOnly = !Editable;
-            GridControl.AllowUserToAddRows = Editable && OptionsView.NewItemRowPosition != NewItemRowPosition.None && AllowNewRows;
         }
-
-        protected virtual bool AllowNewRows => true;
 
         protected override void OnAttached(GridControl grid)
         {

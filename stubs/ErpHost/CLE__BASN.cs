@@ -2,6 +2,7 @@
 using System;
 using System.Data;
 using System.IO;
+using System.Linq;
 
 namespace SytaVan
 {
@@ -133,10 +134,10 @@ namespace SytaVan
             return ok;
         }
 
-        /// <summary>Gives row nRow of the rows strFilter selects its saved values back.</summary>
+        /// <summary>Gives row nRow of the rows strFilter selects its saved values back, in the entity's table (or, where its tables are named otherwise, the one with changes).</summary>
         public virtual bool Ripristina(int nRow, string strFilter)
         {
-            dsShared.Tables[strNomeTabella].Select(strFilter)[nRow].RejectChanges();
+            (dsShared.Tables[strNomeTabella] ?? dsShared.Tables.Cast<DataTable>().First(t => t.GetChanges() != null)).Select(strFilter)[nRow].RejectChanges();
             bHasChanges = false;
             return true;
         }

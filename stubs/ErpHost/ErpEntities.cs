@@ -83,8 +83,11 @@ namespace SytaVan
     /// <summary>Customers and suppliers.</summary>
     public abstract class CLE__CLIE : CLE__ERP { }
 
-    /// <summary>Accounting: journal entries, open items, statements, deadlines.</summary>
-    public abstract class CLECGPRIN : CLE__ERP
+    /// <summary>
+    /// Accounting: journal entries (BECGPRIN), open items, statements, deadlines. The journal entry is made by the host (NTSIstanziaDll), so
+    /// the plug-ins that post through it start and log; its operations end as those of the other programs.
+    /// </summary>
+    public class CLECGPRIN : CLE__ERP
     {
         public object ANNO_PARTITA_DOCUMENTO, CAMBIO_DOCUMENTO, CODCCOS_DOCUMENTO, CONTOCF_DOCUMENTO, DATA_DOCUMENTO, DESCRIZIONE_DOCUMENTO,
             NUMERO_DOCUMENTO, NUMERO_PARTITA_DOCUMENTO, NUMPRO1_DOCUMENTO, NUMPRO2_DOCUMENTO, REGIVA1_DOCUMENTO, REGIVA2_DOCUMENTO,

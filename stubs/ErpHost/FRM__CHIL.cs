@@ -167,11 +167,12 @@ namespace SytaVan
             }
         }
 
-        /// <summary>Shows or enables a control or bar item (the ERP's rules could only narrow this: the stand-in host has none).</summary>
-        public virtual void GctlSetVisEnab(object ctrl, bool bEnable)
+        /// <summary>Gives a control, grid column or bar item its normal state, enabled, whatever bSetMenu (the ERP's per-user rules could only narrow this: the stand-in host has none).</summary>
+        public virtual void GctlSetVisEnab(object ctrl, bool bSetMenu)
         {
-            if (ctrl is Control c) c.Enabled = bEnable;
-            else if (ctrl is DevExpress.XtraBars.BarItem b) b.Enabled = bEnable;
+            if (ctrl is Control c) c.Enabled = true;
+            else if (ctrl is NTSGridColumn g) g.Enabled = true;
+            else if (ctrl is DevExpress.XtraBars.BarItem b) b.Enabled = true;
         }
 
         /// <summary>Validates the control that has the focus, so its value reaches the data.</summary>

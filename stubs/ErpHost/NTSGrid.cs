@@ -91,7 +91,6 @@ namespace SytaVan
         /// <summary>The sub-menu shown on a right click in the grid.</summary>
         public DevExpress.XtraBars.BarSubItem NTSMenuContext { get; set; }
         public override bool Editable => base.Editable && NTSAllowUpdate;
-        protected override bool AllowNewRows => allowInsert;
 
         public event RowAllowEventHandler NTSBeforeRowUpdate;
         public event FocusedRowChangedEventHandler NTSFocusedRowChanged;
@@ -163,16 +162,9 @@ namespace SytaVan
         {
             if (!NTSAllowInsert || GridControl == null) return;
             GridControl.EndEdit();
-            // Mono's DataGridView takes a row added to its list while it shows the new-item row for one the user added, and fails: the new-item row is off meanwhile
-            var newItemRow = GridControl.AllowUserToAddRows;
-            GridControl.AllowUserToAddRows = false;
-            try
-            {
-                if (Source != null) { Source.EndEdit(); Source.AddNew(); }
-                else if (GridControl.DataSource is DataTable dt) dt.Rows.Add(dt.NewRow());
-                else return;
-            }
-            finally { GridControl.AllowUserToAddRows = newItemRow; }
+            if (Source != null) { Source.EndEdit(); Source.AddNew(); }
+            else if (GridControl.DataSource is DataTable dt) dt.Rows.Add(dt.NewRow());
+            else return;
             FocusedRowHandle = RowCount - 1;
             NTSNewRow?.Invoke(this, EventArgs.Empty);
         }

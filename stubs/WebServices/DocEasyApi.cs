@@ -1,4 +1,4 @@
-// Stand-in for the DocEasy REST API (received invoices): login, client change, list and download of the invoices received for a VAT number.
+// Stand-in for the DocEasy REST API (received invoices): login, client change, list and download of the invoices received for a VAT number, the buyer's outcome on one.
 using System;
 using System.Collections.Generic;
 using System.Linq;
@@ -17,6 +17,8 @@ namespace WebServices
             public string NomeFile;
             public byte[] Contenuto;
             public DateTime DataRicezione;
+            public string Stato = "RICEVUTO";
+            public string Descrizione;
         }
 
         private readonly string utente, password;
@@ -88,7 +90,7 @@ namespace WebServices
             int id;
             if (parti.Length == 4 && parti[1] == "documentopassivo" && parti[2] == "elenco" && int.TryParse(parti[3], out id))
             {
-                Json(risposta, 200, delCliente.Where(f => f.ID > id).Select(f => new { f.ID, f.NomeFile, f.PartitaIva, f.DataRicezione, StatoDocumento = "RICEVUTO" }));
+                Json(risposta, 200, delCliente.Where(f => f.ID > id).Select(f => new { f.ID, f.NomeFile, f.PartitaIva, f.DataRicezione, StatoDocumento = f.Stato }));
                 return;
             }
             if (parti.Length == 4 && parti[1] == "documentopassivo" && parti[3] == "file" && int.TryParse(parti[2], out id))
@@ -100,12 +102,33 @@ namespace WebServices
                     Scrivi(risposta, 200, "application/octet-stream", fattura.Contenuto);
                 return;
             }
+            if (parti.Length == 4 && parti[1] == "documentopassivo" && parti[3] == "esito" && int.TryParse(parti[2], out id))
+            {
+                FatturaRicevuta fattura = delCliente.FirstOrDefault(f => f.ID == id);
+                EsitoApi esito = JsonConvert.DeserializeObject<EsitoApi>(Encoding.UTF8.GetString(corpo));
+                if (fattura == null)
+                    Json(risposta, 404, new { Messaggio = "Documento " + id + " non trovato" });
+                else if (esito?.Esito == null)
+                    Json(risposta, 422, new { Messaggio = "Esito mancante" });
+                else
+                {
+                    lock (fatture) { fattura.Stato = esito.Esito.Value ? "ACCETTATO" : "RIFIUTATO"; fattura.Descrizione = esito.Descrizione; }
+                    Json(risposta, 200, new { });
+                }
+                return;
+            }
             Json(risposta, 404, new { Messaggio = richiesta.Url.AbsolutePath });
         }
 
         private static void Json(HttpListenerResponse risposta, int codice, object dati)
         {
             Scrivi(risposta, codice, "application/json", Encoding.UTF8.GetBytes(JsonConvert.SerializeObject(dati)));
+        }
+
+        private class EsitoApi
+        {
+            public bool? Esito { get; set; }
+            public string Descrizione { get; set; }
         }
 
         private class LoginRequestApi
