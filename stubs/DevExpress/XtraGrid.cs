@@ -636,17 +636,33 @@ namespace DevExpress.XtraGrid.Views.Grid
         /// <summary>Footer totals are not drawn by the DataGridView: nothing to refresh.</summary>
         public void UpdateSummary() { }
 
-        /// <summary>The grid shows no new-item row (Mono's bound DataGridView fails on a row the user adds there): rows are added from code.</summary>
+        /// <summary>
+        /// The grid shows no new-item row (Mono's bound DataGridView fails on a row the user adds there): a click below the rows, or Down on
+        /// the last one, adds a row to the data where the view has a new-item row.
+        /// </summary>
         protected internal void ApplyOptions()
         {
             if (GridControl == null) return;
             GridControl.ReadOnly = !Editable;
         }
 
+        private bool HasNewItemRow => Editable && OptionsView.NewItemRowPosition != NewItemRowPosition.None && AllowNewRows;
+
+        protected virtual bool AllowNewRows => true;
+
+        /// <summary>Adds a row to the grid's data and focuses it.</summary>
+        protected virtual void AddNewItemRow()
+        {
+            GridControl.BindingContext[GridControl.DataSource, GridControl.DataMember].AddNew();
+            FocusedRowHandle = RowCount - 1;
+        }
+
         protected override void OnAttached(GridControl grid)
         {
             base.OnAttached(grid);
             ApplyRowHeight();
+            grid.MouseClick += (s, e) => { if (HasNewItemRow && grid.DataSource != null && grid.HitTest(e.X, e.Y).Type == DataGridViewHitTestType.None) AddNewItemRow(); };
+            grid.KeyDown += (s, e) => { if (e.KeyCode == Keys.Down && HasNewItemRow && grid.DataSource != null && FocusedRowHandle == RowCount - 1) AddNewItemRow(); };
             grid.RowPrePaint += (s, e) =>
             {
                 if (CalcRowHeight == null || e.RowIndex < 0) return;

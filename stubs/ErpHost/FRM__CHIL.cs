@@ -175,8 +175,16 @@ namespace SytaVan
             else if (ctrl is DevExpress.XtraBars.BarItem b) b.Enabled = true;
         }
 
-        /// <summary>Validates the control that has the focus, so its value reaches the data.</summary>
-        public virtual bool ValidaLastControl() => Validate();
+        /// <summary>Validates the control that has the focus, so its value reaches the data (Mono's Validate does not: its bindings, or a grid's row, are written).</summary>
+        public virtual bool ValidaLastControl()
+        {
+            for (var c = ActiveControl; c != null; c = (c as ContainerControl)?.ActiveControl)
+            {
+                foreach (Binding b in c.DataBindings) b.WriteValue();
+                ((c as DevExpress.XtraGrid.GridControl)?.MainView as DevExpress.XtraGrid.Views.Base.ColumnView)?.UpdateCurrentRow();
+            }
+            return Validate();
+        }
 
         /// <summary>Checks the ERP's rules on the values of the form's controls: the stand-in host has none.</summary>
         public virtual bool GctlControllaOutNotEqual() => true;

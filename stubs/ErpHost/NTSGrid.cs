@@ -157,6 +157,11 @@ namespace SytaVan
             if (GetDataRow(e.FocusedRowHandle) != null) NTSFocusedRowChanged?.Invoke(this, e);
         }
 
+        protected override bool AllowNewRows => allowInsert;
+
+        /// <summary>A row the user adds below the others is added as the toolbar's New adds it.</summary>
+        protected override void AddNewItemRow() => NTSNuovo("");
+
         /// <summary>Adds a row to the grid's data and focuses it.</summary>
         public void NTSNuovo(string strPar)
         {
