@@ -122,4 +122,26 @@ Public Class ConsollePassiveTests
         End Using
     End Sub
 
+    ''' <summary>Behind the licence: the buyer's refusal of an invoice received through DocEasy is posted there, and the invoice is marked as notified.</summary>
+    <Fact>
+    Public Sub LEsitoDelCommittenteSiInviaADocEasy()
+        Dim menu As CLE__MENU = database.Menu()
+        Using frm As FRMQQFAEP = ApriConsolle(menu, New CLE__CLDP()), api As New WebServices.DocEasyApi("utente", "segreta")
+            Dim id As Integer = api.RiceviFattura("IT01234567890", "IT22222222222_0002.xml", Text.Encoding.UTF8.GetBytes("<fattura/>"))
+            database.Esegui("UPDATE HHNTSPJ_FEPA_Fatture SET ie_id_provider = 'DOC', ie_id_doc_provider = @p0, ie_stato = 'R', ie_motivo_rif = 'Importo errato', ie_file_name = 'IT22222222222_0002_1.xml' " &
+                            "WHERE ie_nome_fattura = 'IT22222222222_0002'", id)
+            Dim cle As CLEQQFAEP = frm.oCleFaep
+            cle.urlApiDocEasy = api.Url : cle.userApiDocEasy = "utente" : cle.pwdApiDocEasy = "segreta"
+            Dim token As String = "", errore As String = "", avvisi As String = ""
+            Assert.True(cle.LoginApiDocEasy(token, errore) AndAlso cle.CambioClienteDocEasy(token, errore), errore)
+
+            Assert.True(cle.InviaNotificheEsitoDocEasy(token, avvisi, errore), errore)
+            Assert.Equal("", avvisi)
+            Assert.Equal("S", CStr(TnetSql.ExecuteScalar("SELECT ie_notificaInviata FROM HHNTSPJ_FEPA_Fatture WHERE ie_nome_fattura = 'IT22222222222_0002'")))
+            Dim fatture As List(Of DocumentoPassivoApiModel) = Nothing
+            Assert.True(cle.LeggiElencoFatturePassiveDocEasy(token, fatture, CLEQQFAEP.MetodoDocEasy.ELENCO, 0, errore))
+            Assert.Equal("RIFIUTATO", fatture.Single().StatoDocumento)
+        End Using
+    End Sub
+
 End Class

@@ -70,9 +70,21 @@ Public Class MappatureFETests
             Assert.Equal({"5|7|MP05"}, Righe("SELECT ID_TipoPagamento, ID_CodicePagamento, ModalitaPagamento FROM HHNTSPJ_FE_Map_ModalitaPagamento"))
             Assert.Equal("Bonifico 30 gg fm", CStr(frm.dsMapt.Tables("ModalitaPagamento").Rows(0)("xx_descrpagamento")))
 
-            ' The same payment again is refused
+            ' The choice shows its description; one made in the grid keeps the code
+            Dim cella As DataGridViewCell = frm.grTipPag.Rows(0).Cells(frm.modalitapagamento.Name)
+            Assert.Equal("bonifico", CStr(cella.FormattedValue))
+            frm.grTipPag.CurrentCell = cella
+            frm.grTipPag.BeginEdit(True)
+            frm.grTipPag.EditingControl.Text = "contanti"
+            frm.grTipPag.EndEdit()
+            Assert.Equal("MP01", CStr(frm.dsMapt.Tables("ModalitaPagamento").Rows(0)("ModalitaPagamento")))
+            frm.dsMapt.Tables("ModalitaPagamento").RejectChanges()
+
+            ' The same payment again is refused, and Ripristina takes the row away
             NuovaRiga(frm, frm.dcMapt_TipPag, "ID_CodicePagamento", 7, "ModalitaPagamento", "MP01")
             Assert.Single(Righe("SELECT * FROM HHNTSPJ_FE_Map_ModalitaPagamento"))
+            frm.tlbRipristina_ItemClick(Nothing, Nothing)
+            Assert.Equal(1, frm.dsMapt.Tables("ModalitaPagamento").Rows.Count)
 
             ' The FatturaPA mode MP05 of received invoices becomes the ERP's type 5, subtype 1
             frm.tbMap.SelectedTabPage = frm.tbpModalitaPagamentoFP

@@ -94,6 +94,7 @@ Public Class ModelliRegistrazioneTests
             ' No model: the form opens on a new one, number 1 of the counter
             Assert.Equal(1, frm.dsMrfp.Tables(frm.oCleMrfp.strTabModelli).Rows.Count)
             Assert.Equal("1", Membro(Of Control)(frm, "edtb_codmodello").Text)
+            Assert.True(frm.tlbSalva.Enabled AndAlso frm.tlbRipristina.Enabled AndAlso frm.tsGriglie.Enabled)
 
             ' A causal that enters the withholdings cannot be registered automatically: nothing is written
             Compila(frm, 20)

@@ -45,6 +45,8 @@ Public Class ZoomTests
             Attendi()
             Assert.Equal("*diretta*", Membro(Of Control)(frm, "edDescr").Text)
             Assert.Equal({"Rimessa diretta"}, Righe(frm))
+            ' Each search shows the columns once
+            Assert.Equal(2, Membro(Of NTSGrid)(frm, "grZoom").Columns.Count)
 
             Membro(Of Control)(frm, "edDescr").Text = "*60*"
             frm.cmdRicerca_Click(frm, EventArgs.Empty)
