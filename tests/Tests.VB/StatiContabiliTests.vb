@@ -38,6 +38,15 @@ Public Class StatiContabiliTests
             Assert.Equal("5", CStr(CType(frm.dcStco.Current, DataRowView)("tb_idstatocontabile")))
             Assert.False(frm.tb_idstatocontabile.Enabled)
 
+            ' The toolbar's buttons are not covered: the control at Salva's place is the toolbar
+            Dim barra As ToolStrip = frm.tlbMain.ToolStrip
+            Dim punto As Drawing.Point = barra.PointToScreen(barra.Items("tlbSalva").Bounds.Location + New Drawing.Size(3, 3))
+            Dim sotto As Control = frm
+            Do While sotto.GetChildAtPoint(sotto.PointToClient(punto)) IsNot Nothing
+                sotto = sotto.GetChildAtPoint(sotto.PointToClient(punto))
+            Loop
+            Assert.Same(barra, sotto)
+
             ' A new state takes the highest code plus one
             frm.tlbNuovo_ItemClick(Nothing, Nothing)
             Dim r As DataRowView = CType(frm.dcStco.Current, DataRowView)
