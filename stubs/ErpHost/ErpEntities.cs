@@ -7,8 +7,8 @@ namespace SytaVan
 {
     /// <summary>
     /// An entity of one of the ERP's own programs. The stand-in host has none of those programs: the entities exist so the hook code that
-    /// reads them is there (their data as plain fields), are never created by the host (NTSIstanziaDll does not find them), and their
-    /// operations end with an NTSException saying the program is not there.
+    /// reads them is there (their data as plain fields), are not created by the host (NTSIstanziaDll does not find them; the journal entry
+    /// CLECGPRIN is made), and their operations end with an NTSException saying the program is not there.
     /// </summary>
     public abstract class CLE__ERP : CLE__BASE
     {
