@@ -18,7 +18,6 @@ namespace WebServices
             public byte[] Contenuto;
             public DateTime DataRicezione;
             public string Stato = "RICEVUTO";
-            public string Descrizione;
         }
 
         private readonly string utente, password;
@@ -112,7 +111,7 @@ namespace WebServices
                     Json(risposta, 422, new { Messaggio = "Esito mancante" });
                 else
                 {
-                    lock (fatture) { fattura.Stato = esito.Esito.Value ? "ACCETTATO" : "RIFIUTATO"; fattura.Descrizione = esito.Descrizione; }
+                    lock (fatture) fattura.Stato = esito.Esito.Value ? "ACCETTATO" : "RIFIUTATO";
                     Json(risposta, 200, new { });
                 }
                 return;
@@ -128,7 +127,6 @@ namespace WebServices
         private class EsitoApi
         {
             public bool? Esito { get; set; }
-            public string Descrizione { get; set; }
         }
 
         private class LoginRequestApi
