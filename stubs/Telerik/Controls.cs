@@ -306,7 +306,7 @@ namespace Telerik.WinControls.UI
     {
         internal int Weight;
         public SplitPanelSizeMode SizeMode { get; set; } = SplitPanelSizeMode.Auto;
-        public Size AbsoluteSize { get; set; }
+        public Size AbsoluteSize { get; set; } = new Size(100, 100);
         public SizeF AutoSizeScale { get; set; }
         public Size MaximumSize { get; set; }
         public Size MinimumSize { get; set; }
@@ -353,7 +353,7 @@ namespace Telerik.WinControls.UI
             {
                 var si = Info(parts[i]);
                 if (si.Weight == 0) si.Weight = Math.Max(1, Along(parts[i].Size));
-                if (si.SizeMode == SplitPanelSizeMode.Absolute) size[i] = Along(si.AbsoluteSize);
+                if (si.SizeMode == SplitPanelSizeMode.Absolute) size[i] = Math.Min(Math.Max(Along(si.AbsoluteSize), Along(si.MinimumSize)), Along(si.MaximumSize) > 0 ? Along(si.MaximumSize) : int.MaxValue);
                 else if (Along(si.MaximumSize) > 0) size[i] = Math.Min(si.Weight, Along(si.MaximumSize));
                 else { size[i] = -1; weights += si.Weight; continue; }
                 rest -= size[i];

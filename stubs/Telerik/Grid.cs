@@ -1239,10 +1239,13 @@ namespace Telerik.WinControls.UI
             try { base.Rows.Remove(newRow); base.Rows.Add(newRow); }
             finally { syncing = false; }
         }
+        /// <summary>What an image cell with no picture (DBNull) shows: nothing.</summary>
+        static readonly Image noImage = new Bitmap(1, 1);
         protected override void OnCellFormatting(DataGridViewCellFormattingEventArgs e)
         {
             base.OnCellFormatting(e);
             if (e.RowIndex < 0 || e.ColumnIndex < 0) return;
+            if (e.Value is DBNull && ColAt(e.ColumnIndex) is GridViewImageColumn) { e.Value = noImage; e.FormattingApplied = true; }
             if (ColAt(e.ColumnIndex) is GridViewCommandColumn cc && cc.UseDefaultText) e.Value = cc.DefaultText;
             if (ColAt(e.ColumnIndex) is GridViewComboBoxColumn cbc && cbc.TryGetText(e.Value, out var shown)) { e.Value = shown; e.FormattingApplied = true; }
             if (RowFormatting != null)
@@ -1296,8 +1299,8 @@ namespace Telerik.WinControls.UI
         void CheckCurrentRow()
         {
             var row = CurrentRow;
-            // DataGridView drops its current cell for a while on its own (layout, filter): not a change of row.
-            if (row == lastRowInfo || row == null && Rows.Count > 0) return;
+            // DataGridView drops its current cell for a while on its own (layout, filter), and has none while only the new-row line is there: not a change of row.
+            if (row == lastRowInfo || row == null && base.Rows.Count > 0) return;
             var old = lastRowInfo;
             lastRowInfo = row;
             Raise(() => CurrentRowChanged?.Invoke(this, new CurrentRowChangedEventArgs(old, row)));

@@ -91,10 +91,18 @@ namespace Telerik.WinControls.UI
         bool IRadListOwner.IsSelected(int index) => isSel(index);
         void IRadListOwner.Select(int index, bool selected) => sel(index, selected);
 
-        public void Add(T item) { list.Add(item); item.owner = this; if (item.SelectedFlag) sel(list.IndexOf(item), true); }
+        /// <summary>An item added to a bound list shows its own text beside the bound rows: the list then holds the views of its rows and the item, unbound.</summary>
+        void Unbind()
+        {
+            if (ctl.DataSource == null) return;
+            var views = this.ToList();
+            ctl.DataSource = null;
+            foreach (var v in views) { v.boundIndex = -1; list.Add(v); }
+        }
+        public void Add(T item) { Unbind(); list.Add(item); item.owner = this; item.boundIndex = -1; if (item.SelectedFlag) sel(list.IndexOf(item), true); }
         public void Add(string text) => Add(new T { Text = text });
         public void AddRange(IEnumerable<T> items) { foreach (var i in items) Add(i); }
-        public void Insert(int index, T item) { list.Insert(index, item); item.owner = this; }
+        public void Insert(int index, T item) { Unbind(); list.Insert(index, item); item.owner = this; item.boundIndex = -1; }
         public void Remove(T item) { list.Remove(item); item.owner = null; }
         public void RemoveAt(int index) => list.RemoveAt(index);
         public void Clear() => list.Clear();

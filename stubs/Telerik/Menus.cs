@@ -122,8 +122,10 @@ namespace Telerik.WinControls.UI
 
     // ---- Command bar: rows of strips, each strip a ToolStrip in a flow panel. ----
 
+    /// <summary>Its rows of tool strips, at the height of its rows whatever its Dock (docked Fill too it keeps to the top of its parent).</summary>
     public class RadCommandBar : FlowLayoutPanel, ISupportInitialize
     {
+        public override DockStyle Dock { get => base.Dock; set => base.Dock = value == DockStyle.Fill ? DockStyle.Top : value; }
         public RadCommandBar()
         {
             AutoSizeMode = AutoSizeMode.GrowAndShrink;

@@ -16,7 +16,7 @@ namespace Tests.Screens
     /// <summary>
     /// Frm_Categorie: una categoria nuova prende i campi personalizzati scritti in Frm_InserCampiExtraCategoria e, confermata con
     /// la password dell'utente, e' salvata con la sua struttura e la tabella dei suoi documenti; da Frm_Gruppo un gruppo riceve
-    /// i diritti sulla categoria (Frm_DirittiGruppo).
+    /// i diritti sulla categoria (Frm_DirittiGruppo); Cat-TipoDoc (frm_AsCategorieLotti) mostra i campi della categoria.
     /// </summary>
     [Collection("Accessodb.ini")]
     public class CategorieTests : IClassFixture<DatabaseCategorie>
@@ -112,6 +112,19 @@ namespace Tests.Screens
             Assert.Contains("Contratti", categorie);
             Assert.Equal("S", db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
             Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
+        }
+
+        [Fact]
+        public void CatTipoDocMostraICampiDellaCategoria()
+        {
+            NuovaCategoria("Ordini", "Numero ordine", "A", 20);
+            using (frm_AsCategorieLotti frm = Schermate.Apri<frm_AsCategorieLotti>())
+            {
+                Schermate.Evento(frm, "radMenuItem10_Click"); // Ricarica
+                Schermate.NessunMessaggio();
+                Assert.Equal("", Finestre.Trova<RadDropDownList>(frm, "ddlTipologiaDocumento").SelectedValue);
+                Assert.Contains("Numero ordine", Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grd"), "CategoriaDescrizione"));
+            }
         }
     }
 }

@@ -16,6 +16,7 @@ namespace Tests.Screens
     /// <summary>
     /// Frm_Parametri: i parametri generali mostrati nella griglia delle proprieta', salvati con Salva.
     /// Frm_Metadato: i metadati (nome, descrizione, tipo, lunghezza) scritti in una riga nuova della griglia e salvati.
+    /// frm_FormatoFoglio: si apre sulla tabella vuota dei formati.
     /// </summary>
     [Collection("Accessodb.ini")]
     public class ParametriTests : IClassFixture<DatabaseParametri>
@@ -59,6 +60,16 @@ namespace Tests.Screens
             }
 
             Assert.Equal("Numero di protocollo|A|20", db.Valore("SELECT CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) FROM Metadato WHERE Nome = 'Protocollo'"));
+        }
+
+        [Fact]
+        public void FormatoFogliSiApreSuUnaTabellaVuota()
+        {
+            using (frm_FormatoFoglio frm = Schermate.Apri<frm_FormatoFoglio>())
+            {
+                Schermate.NessunMessaggio();
+                Assert.Empty(Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdFormatoFogli"), "Descrizione"));
+            }
         }
     }
 }
