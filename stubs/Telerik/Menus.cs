@@ -122,10 +122,13 @@ namespace Telerik.WinControls.UI
 
     // ---- Command bar: rows of strips, each strip a ToolStrip in a flow panel. ----
 
-    /// <summary>Its rows of tool strips, at the height of its rows whatever its Dock (docked Fill too it keeps to the top of its parent).</summary>
+    /// <summary>Its rows of tool strips, at the height of its rows whatever its Dock: docked Fill it keeps to the top of its parent,
+    /// and its strips wrap onto further rows where Telerik's would overflow, so its siblings fill the space below it.</summary>
     public class RadCommandBar : FlowLayoutPanel, ISupportInitialize
     {
-        public override DockStyle Dock { get => base.Dock; set => base.Dock = value == DockStyle.Fill ? DockStyle.Top : value; }
+        bool fill;
+        public override DockStyle Dock { get => base.Dock; set { fill = value == DockStyle.Fill; base.Dock = fill ? DockStyle.Top : value; } }
+        protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); if (fill) SendToBack(); }
         public RadCommandBar()
         {
             AutoSizeMode = AutoSizeMode.GrowAndShrink;
