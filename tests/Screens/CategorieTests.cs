@@ -1,9 +1,11 @@
 using System;
+using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
+using Utility;
 using Xunit;
 
 namespace Tests.Screens
@@ -16,7 +18,8 @@ namespace Tests.Screens
     /// <summary>
     /// Frm_Categorie: una categoria nuova prende i campi personalizzati scritti in Frm_InserCampiExtraCategoria e, confermata con
     /// la password dell'utente, e' salvata con la sua struttura e la tabella dei suoi documenti; da Frm_Gruppo un gruppo riceve
-    /// i diritti sulla categoria (Frm_DirittiGruppo); Cat-TipoDoc (frm_AsCategorieLotti) mostra i campi della categoria.
+    /// i diritti sulla categoria (Frm_DirittiGruppo); Cat-TipoDoc (frm_AsCategorieLotti) mostra i campi della categoria;
+    /// il filtro dei documenti (frmFiltroDinamico) mostra le righe, senza anteprime.
     /// </summary>
     [Collection("Accessodb.ini")]
     public class CategorieTests : IClassFixture<DatabaseCategorie>
@@ -112,6 +115,22 @@ namespace Tests.Screens
             Assert.Contains("Contratti", categorie);
             Assert.Equal("S", db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
             Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
+        }
+
+        [Fact]
+        public void IlFiltroMostraIDocumentiSenzaAnteprima()
+        {
+            NuovaCategoria("Preventivi", "Cliente", "A", 40);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Preventivi'");
+            for (int i = 1; i <= 2; i++)
+                db.Esegui("INSERT INTO [P_Preventivi] ([E!Cliente], PathFile, CodiceDitta, IdCampo, [Ultima Revisione]) VALUES (@p0, @p1, 'DEFAULT', @p2, 'S')", "Cliente " + i, "/tmp/preventivo" + i + ".pdf", i);
+            using (frmFiltroDinamico frm = new frmFiltroDinamico(ClsStrutture.enumProvenienzaZoom.FILTROCAT, int.Parse(codice), new List<ClsFiltroGenerico>(), new List<ClsFiltroGenerico>()))
+            {
+                frm.Show();
+                Schermate.Evento(frm, "cmdAggiornaFiltro_Click");
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza); // le anteprime non si fanno senza licenza
+                Assert.Equal(new[] { "Cliente 1", "Cliente 2" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grd"), "Cliente"));
+            }
         }
 
         [Fact]
