@@ -92,7 +92,8 @@ namespace VelnoZo
 
                     if (oCfgDtt == null)
                     {
-                        oclsGestDiffLog.appendE("E10", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, 0, tipoElaborazione);
+                        oclsGestDiffLog.appendE("E10", ClsFramework.DittaBusiness, ClsFramework.UtenteBusiness, 0, tipoElaborazione, oDtt.Codice);
+                        continue;
                     }
                     if (!validate(lstTipiDoc, oCfgDtt.DittaBusiness, oOggetti.AmmetteTipoDoc))
                         return false;

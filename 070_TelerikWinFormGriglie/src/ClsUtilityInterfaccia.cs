@@ -141,7 +141,7 @@ namespace TelerikWinFormGriglie
                 objRange = (Microsoft.Office.Interop.Excel.Range)objWoorksheet.Cells[1, "B"];
                 nomeTB = objRange.FormulaR1C1.ToString();
 
-                if (!clsTabBase.IsTabellaEsistente("BUSINESS_TB_" + nomeTB))
+                if (!clsTabBase.IsTabellaEsistente(Utility.ClsStrutture.GetPrefissoTabellaBase() + nomeTB))
                 {
                     if (nomeTB.Equals(string.Empty))
                     {

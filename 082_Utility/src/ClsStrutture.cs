@@ -423,7 +423,7 @@ namespace Utility
             MODIFICA = Update, Modifica = Update, modifica = Update, aggiorna = Update, operazioneEdit = Update,
             ELIMINAZIONE = Delete, elimina = Delete,
             VISUALIZZAZIONE };
-        public enum enumTipoDiOggetto { ANAGRAFE, CATEGORIA, FASCICOLO, TABELLA_DIZIONARIO = ANAGRAFE, Categoria = CATEGORIA, categoria = CATEGORIA, TIPODOCUMENTO };
+        public enum enumTipoDiOggetto { ANAGRAFE, CATEGORIA, FASCICOLO, TIPODOCUMENTO, TABELLA_DIZIONARIO = TIPODOCUMENTO, Categoria = CATEGORIA, categoria = CATEGORIA };
         public enum enumTipoInserimentoTabellaBaseInProspettiva { NUOVO_GRUPPO, MODIFICA_GRUPPO_INSERITO };
         public enum enumPermessi { NESSUN_PERMESSO = 0, LETTURA = 1, LETTURA_COPIA_FILE = 2, SCRITTURA_LETTURA = 3, LETTURA_DOC = 4,
             NESSUNO = NESSUN_PERMESSO, NONE = NESSUN_PERMESSO, Nessuno = NESSUN_PERMESSO, nessuno = NESSUN_PERMESSO, Nega = NESSUN_PERMESSO, NoPermessi = NESSUN_PERMESSO,

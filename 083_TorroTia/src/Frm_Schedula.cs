@@ -472,7 +472,7 @@ namespace TorroTia
             }
             List<Telerik.WinControls.UI.RadListDataItem> lstAdd = new List<Telerik.WinControls.UI.RadListDataItem>();
             BindingSource bs = (BindingSource)sender;
-            if (bs.Current == null) return;
+            if (bs.Position < 0 || bs.Current == null) return;
             m_objDiffSched = (clsDIFF_Schedulazione)bs.Current;
             loadOggetiCodificaInterna(m_objDiffSched.OggettoBusiness, false);
             foreach (string str in m_objDiffSched.ElencoTipiDoc.Split(','))

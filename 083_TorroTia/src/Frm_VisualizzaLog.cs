@@ -112,7 +112,7 @@ namespace TorroTia
                     cmbDitteBusiness.DisplayMember = "DittaBed";
                     cmbDitteBusiness.ValueMember = "DittaBusiness";
                     cmbDitteBusiness.DataSource = lstDitteBusiness;
-                    cmbDitteBusiness.SelectedValue = ClsFramework.CodiceDitta;
+                    cmbDitteBusiness.SelectedValue = ClsFramework.DittaBusiness;
                 }
 
 

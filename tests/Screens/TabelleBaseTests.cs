@@ -1,6 +1,9 @@
 using System;
+using System.IO;
 using System.Linq;
 using System.Windows.Forms;
+using ClosedXML.Excel;
+using GestoreFramework;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
@@ -99,6 +102,36 @@ namespace Tests.Screens
             Assert.Equal(new[] { "Rossi srl", "Bianchi spa" }, righe);
             Assert.Equal("Rossi srl", db.Valore("SELECT [Ragione sociale] FROM [T_Clienti] WHERE Codice = 'C001' AND CodiceDitta = @p0", DatabaseSchermate.Ditta));
             Assert.Equal("Bianchi spa", db.Valore("SELECT [Ragione sociale] FROM [T_Clienti] WHERE Codice = 'C002' AND CodiceDitta = @p0", DatabaseSchermate.Ditta));
+        }
+
+        /// <summary>Strumenti (Frm_TabelleBaseExcel): il modello Excel di una tabella di base, compilato con due righe, le importa.</summary>
+        [Fact]
+        public void ImportaInUnaTabellaDiBaseIlModelloExcelCompilato()
+        {
+            NuovaTabella("Vettori");
+            string modello = Path.Combine(ClsFramework.PathApplicazione, ClsFramework.GetCartellaExcel, "Vettori.xls");
+            File.Delete(modello);
+            using (Frm_TabelleBaseExcel frm = Schermate.Apri<Frm_TabelleBaseExcel>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "cmbTabellaBase").SelectedValue = Convert.ToInt32(db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Vettori'"));
+                Schermate.Evento(frm, "btnCreaModello_Click");
+                Schermate.Messaggi(); // il modello si apre con il programma predefinito, che qui non c'e'
+                using (XLWorkbook libro = new XLWorkbook(new MemoryStream(File.ReadAllBytes(modello))))
+                using (MemoryStream compilato = new MemoryStream())
+                {
+                    IXLWorksheet foglio = libro.Worksheet("BusinessFile_Modello_Import");
+                    foglio.Cell(5, 1).Value = "V001"; foglio.Cell(5, 2).Value = "Rapida srl";
+                    foglio.Cell(6, 1).Value = "V002"; foglio.Cell(6, 2).Value = "Lenta spa";
+                    libro.SaveAs(compilato);
+                    File.WriteAllBytes(modello, compilato.ToArray());
+                }
+                Finestre.Trova<RadTextBox>(frm, "txtFile").Text = modello;
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnImporta_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza.Concat(new[] { clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.info_importCompletato) }).ToArray());
+            }
+            Assert.Equal("Lenta spa", db.Valore("SELECT [Ragione sociale] FROM [T_Vettori] WHERE Codice = 'V002' AND CodiceDitta = @p0", DatabaseSchermate.Ditta));
+            Assert.Equal(2, db.Conta("SELECT COUNT(*) FROM [T_Vettori]"));
+            File.Delete(modello);
         }
     }
 }

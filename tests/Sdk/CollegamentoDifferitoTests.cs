@@ -4,9 +4,13 @@ using System.Data;
 using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
+using System.Windows.Forms;
 using DB;
 using GestoreFramework;
 using GestoreMessaggi;
+using Telerik.WinControls.UI;
+using Tests.Programmi;
+using TorroTia;
 using Utility;
 using VelnoZo;
 using Xunit;
@@ -43,7 +47,7 @@ namespace Tests.Sdk
             Directory.Delete(archivio, true);
         }
 
-        private static void Esegui(string sql, params object[] valori)
+        internal static void Esegui(string sql, params object[] valori)
         {
             var comando = new SqlCommand(sql);
             for (int i = 0; i < valori.Length; i++) comando.Parameters.Add(new SqlParameter("@p" + i, valori[i]));
@@ -109,7 +113,10 @@ namespace Tests.Sdk
             Archivia(codCategoria, campoNumero, "12", Path.Combine(archivio, "ddt12.txt"));
 
             var motore = new clsLD_Engine { tipoElaborazione = "Manuale", assMultipla = false };
-            List<ClsDitte> ditte = new ClsDitte().GetAllCollection().Where(d => d.Codice == DatabaseSdk.Ditta).ToList();
+            // "(Tutte)" in Frm_ElaboraLink: tutte le ditte e la voce stessa; quelle senza configurazione (DEFAULT, ALL) sono annotate E10.
+            List<ClsDitte> ditte;
+            Assert.True(new ClsDitte().GetDitte(out ditte));
+            ditte.Add(new ClsDitte("ALL", "(Tutte)"));
             var tipi = new List<object> { new ClsBus_CodificaInternaOggetti { CodOggetto = Oggetto, TipologiaOggetto = Tipo } };
             Assert.True(motore.CD_Engine(ditte, ClsBusOggetti.GetByPK(Oggetto), tipi, 1, 100, true), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
 
@@ -122,14 +129,72 @@ namespace Tests.Sdk
 
             // Il log dell'elaborazione: una riga per ogni passo, con la ditta di Business e la categoria.
             List<DataRow> log = TnetSql.ExecuteReader("SELECT * FROM DIFF_log ORDER BY NRiga").Rows.Cast<DataRow>().ToList();
-            Assert.Equal(new[] { "I1", "E27", "I31", "I31A", "E27", "I31", "I31A", "W25", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
+            Assert.Equal(new[] { "I1", "E10", "E27", "I31", "I31A", "E27", "I31", "I31A", "W25", "E10", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
             Assert.Single(log.Select(r => r["Id_Elab"]).Distinct());
             Assert.All(log, r => Assert.Equal(DatabaseSdk.DittaBus, r["DittaBusiness"].ToString()));
-            Assert.EndsWith(":='11'", log[1]["Note"].ToString());
-            Assert.Equal(codCategoria, Convert.ToInt32(log[1]["CodCategoria"]));
-            Assert.EndsWith(":='12'", log[4]["Note"].ToString());
-            Assert.Equal("Non sono stati collegati: 2 documenti", log[6]["Note"].ToString().Trim());
-            Assert.Equal("Documento non presente in BF tm_numdoc=  :='40'", log[7]["Note"].ToString().Trim());
+            Assert.Equal("DittaBF=DEFAULT inesistente", log[1]["Note"].ToString().Trim());
+            Assert.EndsWith(":='11'", log[2]["Note"].ToString());
+            Assert.Equal(codCategoria, Convert.ToInt32(log[2]["CodCategoria"]));
+            Assert.EndsWith(":='12'", log[5]["Note"].ToString());
+            Assert.Equal("Non sono stati collegati: 2 documenti", log[7]["Note"].ToString().Trim());
+            Assert.Equal("Documento non presente in BF tm_numdoc=  :='40'", log[8]["Note"].ToString().Trim());
+        }
+    }
+
+    /// <summary>
+    /// Le schermate di TorroTia, aperte dietro il login come le apre il menu: Visualizza Log mostra le elaborazioni della ditta del
+    /// gestionale e le loro righe; Schedulazione si apre sulla schedulazione salvata, con Id, utente e i tipi del suo oggetto.
+    /// </summary>
+    public class SchermateCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
+    {
+        private readonly string aziendaPrecedente = ClsFramework.AziendaBusiness;
+
+        public SchermateCollegamentoDifferitoTests(DatabaseSdk database) : base(database) { }
+
+        public override void Dispose()
+        {
+            ClsFramework.AziendaBusiness = aziendaPrecedente;
+            base.Dispose();
+        }
+
+        private static T Apri<T>() where T : Form, new()
+        {
+            T frm = new T();
+            frm.Show();
+            Application.DoEvents();
+            return frm;
+        }
+
+        [Fact]
+        public void VisualizzaLogMostraLElaborazioneELeSueRighe()
+        {
+            database.EntraDopoIlLogin();
+            new clsLD_Engine { tipoElaborazione = "M" }.CD_Engine(new List<ClsDitte> { new ClsDitte("ALL", "(Tutte)") }, null, new List<object>(), 1, 100, false);
+            using (Frm_VisualizzaLog frm = Apri<Frm_VisualizzaLog>())
+            {
+                Assert.Equal(1, Finestre.Trova<RadDropDownList>(frm, "cmdDataLog").Items.Count);
+                Assert.Equal(new[] { "I1", "E10", "I33" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
+            }
+            Assert.Empty(DatabaseSdk.Errori());
+        }
+
+        [Fact]
+        public void SchedulazioneSiApreSullaSchedulazioneSalvata()
+        {
+            // il gestionale e' nello stesso database (azienda di Business vuota), come nel test del motore
+            CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET AziendaBusiness = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
+            database.EntraDopoIlLogin();
+            ClsFramework.AziendaBusiness = "";
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('SCHEDDDT', 'DDT', 'S', 'erp_ddt', 'S', 'N', 'S')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('SCHEDDDT', 'V', 'DDT', 'DDT di vendita'), ('SCHEDDDT', 'A', 'DDA', 'DDT di acquisto')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'SCHEDDDT', '', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            using (Frm_Schedula frm = Apri<Frm_Schedula>())
+            {
+                Assert.Equal("7", Finestre.Trova<RadTextBox>(frm, "txtid").Text);
+                Assert.Equal(DatabaseSdk.OperatoreBus, Finestre.Trova<RadTextBox>(frm, "txtUtente").Text);
+                Assert.Equal(2, Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").Items.Count);
+            }
+            Assert.Empty(DatabaseSdk.Errori());
         }
     }
 }
