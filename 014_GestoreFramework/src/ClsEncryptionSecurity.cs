@@ -9,12 +9,10 @@ namespace GestoreFramework
 {
     /// <summary>
     /// Cifratura (Converita = 2) di password e documenti e regole GDPR sulle password (complessità, scadenza, inattività).
-    /// Testi: Base64(IV + AES-256-CBC); EncryptDataOne dà sempre lo stesso testo per la stessa password (il login confronta i testi cifrati).
+    /// Testi: Base64(IV + AES-256-CBC), con la chiave di VELTADEX_Utility_Cript.ClsHelperCripty; EncryptDataOne dà sempre lo stesso testo per la stessa password (il login confronta i testi cifrati).
     /// </summary>
     public static class ClsEncryptionSecurity
     {
-        private const string ChiaveApplicazione = "GestoreFramework.ClsEncryptionSecurity";
-        private static readonly byte[] SaleChiave = Encoding.UTF8.GetBytes("BusinessFile-GDPR");
         private const int LunghezzaIV = 16;
 
         private static bool? _GDPR_Modulo;
@@ -319,10 +317,9 @@ namespace GestoreFramework
         {
             if (_Chiave == null)
             {
-                using (Rfc2898DeriveBytes kdf = new Rfc2898DeriveBytes(ChiaveApplicazione, SaleChiave, 10000))
-                {
-                    _Chiave = kdf.GetBytes(32);
-                }
+                string chiave = "", errore = "";
+                VELTADEX_Utility_Cript.ClsHelperCripty.GetKey(VELTADEX_Utility_Cript.ClsHelperCripty.CHIAVE_CONFIGURAZIONE, ref chiave, ref errore);
+                _Chiave = Convert.FromBase64String(chiave);
             }
             return _Chiave;
         }

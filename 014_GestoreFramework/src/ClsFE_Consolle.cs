@@ -1398,10 +1398,10 @@ namespace GestoreFramework
                 string[] statiSDI = new string[] { };
                 // Se utente è pubblica ammnistrazione si include anche lo stato di Consegnato del destinatario
                 FE_Consolle_Query objdbQ = new FE_Consolle_Query();
-                statiSDI = new string[] { "Attesa", "DaInviare", "InviatoSdI" };
+                statiSDI = new string[] { "InCarico" };
                 if(isPubbAmm)
                 {
-                    statiSDI = new string[] { "Attesa", "DaInviare", "InviatoSdI", "ConsegnatoDestinatario" };
+                    statiSDI = new string[] { "InCarico", "ConsegnatoSDI" };
                 }
                 objdbQ.AddWhereUguale("CodiceDitta", codiceDitta);
                 objdbQ.AddWhereIn("StatoDocEasy", statiSDI);

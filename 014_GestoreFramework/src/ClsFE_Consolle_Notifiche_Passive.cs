@@ -544,7 +544,7 @@ Path file XML: {4}",
                 ClsFE_Consolle_Notifiche_Passive notSDI = new ClsFE_Consolle_Notifiche_Passive()
                 {
                     CodiceDitta = ClsFramework.CodiceDitta,
-                    NomeFattura = nSDI.fatturaPassiva.nomeFileNoExt,
+                    NomeFattura = nSDI.fatturaPassiva != null ? nSDI.fatturaPassiva.nomeFileNoExt : strNomeFileTmp,
                     Id_Sdi = nSDI.idSdi,
                     CodiceCategoria = codiceCategoria,
                     ChiaveRecordCategoria = chiave,

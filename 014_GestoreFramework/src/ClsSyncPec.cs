@@ -788,6 +788,7 @@ namespace GestoreFramework
 
             try
             {
+                Directory.CreateDirectory(CARTELLA_LAVORO_NOTIFICHE);
                 bool oBody = true;
                 string TextToSearch = u_IdNotifica;
                 imap.SearchFetchBundle(string.Format("BODY \"{0}\"", TextToSearch), oBody, ref BUNDLE);

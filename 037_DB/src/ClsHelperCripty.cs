@@ -5,12 +5,13 @@ using System.Text;
 namespace VELTADEX_Utility_Cript
 {
     /// <summary>
-    /// Cifratura simmetrica (AES) dei valori di configurazione: righe del file di connessione (Accessodb.ini) e password delle connessioni.
+    /// Cifratura simmetrica (AES) dei valori di configurazione: righe del file di connessione (Accessodb.ini) e password delle connessioni
+    /// (la chiave è quella di GestoreFramework.ClsEncryptionSecurity, che le salva).
     /// Il testo cifrato è in Base64: vettore iniziale (16 byte) seguito dai dati cifrati.
     /// </summary>
     public static class ClsHelperCripty
     {
-        private const string CHIAVE_CONFIGURAZIONE = "VELTADEX_Utility_Cript.ClsHelperCripty";
+        public const string CHIAVE_CONFIGURAZIONE = "VELTADEX_Utility_Cript.ClsHelperCripty";
 
         /// <summary>
         /// Ricava la chiave (Base64, 256 bit) dal codice passato

@@ -185,11 +185,9 @@ public static class TnetSql
                 }
 
                 string _Error = string.Empty;
-                string _IntialVector = string.Empty;
                 string _DecriptedValue = string.Empty;
 
-                if (ClsHelperCripty.GetKey(CodiceStr, ref _IntialVector, ref _Error)
-                    && ClsHelperCripty.DecryptData(_IntialVector, passwordDb, ref _DecriptedValue, ref _Error))
+                if (ClsHelperCripty.DencryptData(passwordDb, ref _DecriptedValue, ref _Error))
                 {
                     passwordDb = _DecriptedValue;
                     return true;

@@ -370,6 +370,7 @@ namespace Login
 
                 if(new ClsSecurity(this).LeggiLicenzaDaDB() == false)
                 {
+                    this.Close();
                     Application.Exit();
                     return;
                 }

@@ -1940,9 +1940,35 @@ namespace TelerikWinFormGriglie
 
         }
 
-        /// <summary>Agganciato dal designer: il valore della cella cambia nell'editor</summary>
+        /// <summary>Spuntato o tolto Associato: il fascicolo entra o esce dalle associazioni (GetB_Ass) che Seleziona salva</summary>
         private void grdRisultati_ValueChanged(object sender, EventArgs e)
         {
+            CorpoFascicoli_Collection Fascicoli;
+            Fascicoli = new CorpoFascicoli_Collection();
+            if (GetB_Ass(ref Fascicoli))
+            {
+                if (grdRisultati.ActiveEditor is RadCheckBoxEditor)
+                {
+                    TestaFascicolo t = (TestaFascicolo)grdRisultati.CurrentRow.DataBoundItem;
+                    if (t != null)
+                    {
+                        t.Associato = Convert.ToBoolean(grdRisultati.ActiveEditor.Value);
+                        CorpoFascicolo corpoCr = Fascicoli.Find(x => x.CodFascicolo == t.Codice);
+                        if (t.Associato && corpoCr == null)
+                        {
+                            corpoCr = new CorpoFascicolo();
+                            corpoCr.CodFascicolo = t.Codice;
+                            corpoCr.CodiceDitta = GestoreFramework.ClsFramework.CodiceDitta;
+                            corpoCr.DaFascicolazioneAutomatica = "N";
+                            Fascicoli.Add(corpoCr);
+                        }
+                        if (!t.Associato && corpoCr != null)
+                        {
+                            Fascicoli.Remove(corpoCr);
+                        }
+                    }
+                }
+            }
         }
     }
 }

@@ -504,8 +504,8 @@ namespace Utility
             private Prefisso(string prefisso) { this.prefisso = prefisso; }
             public override string ToString() { return prefisso; }
             public static readonly Prefisso P_ = new Prefisso("P_"), T_ = new Prefisso("T_"), BUS_ = new Prefisso("BUS_");
-            public static readonly Prefisso Categoria = P_, CategorieProspettive = P_, PCategorie = P_, P_table = P_, Prefisso_Prospettiva = P_, scat = P_, Documenti = P_, PRO_ = P_, BF_ = P_;
-            public static readonly Prefisso TabBase = T_, Tabella = T_, Prefisso_Base = T_, sTB = T_, tabelle = T_, AS_ = T_;
+            public static readonly Prefisso Categoria = P_, CategorieProspettive = P_, PCategorie = P_, Prefisso_Prospettiva = P_, scat = P_, Documenti = P_, PRO_ = P_, BF_ = P_;
+            public static readonly Prefisso TabBase = T_, P_table = T_, Tabella = T_, Prefisso_Base = T_, sTB = T_, tabelle = T_, AS_ = T_;
         }
         public static Prefisso GetPrefissoCategoria() { return Prefisso.P_; }
         public static Prefisso GetPrefissoTabellaBase() { return Prefisso.T_; }

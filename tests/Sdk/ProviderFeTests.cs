@@ -143,8 +143,11 @@ namespace Tests.Sdk
                 Assert.Equal(nome, fattura.Nome);
                 Assert.Equal("InCarico", new ClsFE_Consolle().GetByPk(id).StatoDocEasy);
 
-                // /s /a: le fatture inviate a DocEasy della ditta; per ognuna i passi di SDK_FEGateway_ControllaStatoDocEasy e LeggiStatoDocEasy.
+                // /s (senza /a: la fattura presa in carico, in attesa dell'esito) e /s /a: le fatture inviate a DocEasy della ditta;
+                // per ognuna i passi di SDK_FEGateway_ControllaStatoDocEasy e LeggiStatoDocEasy.
                 List<ClsFE_Consolle> daAggiornare;
+                Assert.True(ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(DatabaseSdk.Ditta, false, false, out daAggiornare, out err), err);
+                Assert.Equal(id, daAggiornare.Single().ID_Record);
                 Assert.True(ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(DatabaseSdk.Ditta, false, true, out daAggiornare, out err), err);
                 Assert.Equal(id, daAggiornare.Single().ID_Record);
                 ditta = DatabaseSdk.Ditta;
@@ -155,6 +158,11 @@ namespace Tests.Sdk
                 string stato;
                 Assert.True(ClsFEGateway.LeggiStatoDocEasy(DatabaseSdk.Ditta, nome, out stato, out err), err);
                 Assert.Equal(V2.WSGFatturaPAStatoFatturaEnum.ConsegnatoSDI.ToString(), stato);
+                // consegnata: /s la rilegge solo per una pubblica amministrazione, che deve ancora dare l'esito
+                Assert.True(ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(DatabaseSdk.Ditta, false, false, out daAggiornare, out err), err);
+                Assert.Empty(daAggiornare);
+                Assert.True(ClsFEGateway.LeggiFattElettEmesseAggiornareConsolle(DatabaseSdk.Ditta, true, false, out daAggiornare, out err), err);
+                Assert.Equal(id, daAggiornare.Single().ID_Record);
             }
         }
 
