@@ -120,7 +120,6 @@ namespace Login
         private void BtnAccedi_Click(object sender, EventArgs e)
         {
             this.Accedi();
-            ClsAS_Allert.AlertCheckLottiConControlloIntegritaInScadenza();
         }
 
         private void BtnAnnulla_Click(object sender, EventArgs e)
@@ -371,7 +370,6 @@ namespace Login
                 if(new ClsSecurity(this).LeggiLicenzaDaDB() == false)
                 {
                     this.Close();
-                    Application.Exit();
                     return;
                 }
 
@@ -469,6 +467,7 @@ namespace Login
                             }
                         }
 
+                        ClsAS_Allert.AlertCheckLottiConControlloIntegritaInScadenza();
                         this.Close();
                     }
                 }
