@@ -180,6 +180,34 @@ namespace Tests.Programmi
             Assert.True(menu.IsDisposed);
         }
 
+        /// <summary>
+        /// Il login dei programmi senza menu (LanviRa, PRIRITOR, LorneLin, QuateRa: Application.Run del login): rifiutato alla
+        /// licenza dopo Accedi, la finestra si chiude e Run finisce, cosi' il programma.
+        /// </summary>
+        [Fact]
+        public void IlLoginRifiutatoAllaLicenzaFinisceIlProgramma()
+        {
+            var login = new Login.FrmLogin(true);
+            bool accedi = true;
+            var timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                Form messaggio = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.Visible && f.Modal);
+                if (messaggio != null) Premi(messaggio, "btnOK");
+                else if (accedi)
+                {
+                    accedi = false;
+                    Campo<RadTextBox>(login, "txtUtente").Text = "Admin";
+                    login.BeginInvoke(new Action(Campo<RadButton>(login, "btnAccedi").PerformClick)); // fuori dal Tick, che non rientra
+                }
+            };
+            timer.Start();
+            Application.Run(login); // quando il programma resta aperto, anche la prova non finisce
+            timer.Dispose();
+
+            Assert.True(login.IsDisposed, "Il login rifiutato non ha chiuso il programma");
+        }
+
         /// <summary>Il menu dopo il login riuscito, senza il suo caricamento (connessione, login, verifica dei moduli in licenza).</summary>
         private FrmMenu ApriDietroIlLogin()
         {
