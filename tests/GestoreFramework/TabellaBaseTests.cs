@@ -21,7 +21,7 @@ namespace Tests.GestoreFramework
         private readonly DatabaseTabellaBase db;
         public TabellaBaseTests(DatabaseTabellaBase db) { this.db = db; }
 
-        private static CorpoTabellaBase Campo(int posizione, string nome, short lunghezza, string chiave)
+        internal static CorpoTabellaBase Campo(int posizione, string nome, short lunghezza, string chiave)
         {
             return new CorpoTabellaBase { CodCampo = 0, CodTabella = 0, Posizione = posizione, Nome = nome, Tipo = "A", Lunghezza = lunghezza, ChiavePrimaria = chiave,
                 Autoincrementante = "N", Obbligatorio = "N", Univoco = "N", ValDefault = string.Empty, Visibile = "S", CampoOggettoBus = string.Empty };
@@ -41,6 +41,53 @@ namespace Tests.GestoreFramework
             Assert.True(tabella.CreaTabellaBase(), ClsGestioneMessaggi.GettMessaggiArray(true));
             Assert.Equal("1", db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Fornitori'"));
             Assert.Equal("'N'", db.Valore("SELECT COLUMN_DEFAULT FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Fornitori' AND column_name = 'Importato'"));
+        }
+    }
+
+    public class DatabaseAlimentaTabelleBase : DatabaseSchermate
+    {
+        public DatabaseAlimentaTabelleBase() : base("bf_test_gestoreframework_alimentatb") { }
+    }
+
+    /// <summary>
+    /// PRIRITOR_AggiornamentoTabelleBase &lt;login&gt; &lt;ditta&gt; 1 dopo il login (ClsAlimentaTabelleBaseMassiva.AlimentaMassiva): la tabella
+    /// di base perde le righe importate della ditta e riprende le righe attive della sua azienda dalla tabella del gestionale, letta con la
+    /// connessione che LorneLin salva (ClsBusConnessioni, password cifrata) e apre per nome.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class AlimentaTabelleBaseTests : IClassFixture<DatabaseAlimentaTabelleBase>
+    {
+        private readonly DatabaseAlimentaTabelleBase db;
+        public AlimentaTabelleBaseTests(DatabaseAlimentaTabelleBase db) { this.db = db; }
+
+        [Fact]
+        public void LaTabellaDiBaseSiAlimentaDalGestionale()
+        {
+            ClsTabellaBase tabella = new ClsTabellaBase
+            {
+                TestataTB = new TestaTabellaBase { Descrizione = "Fornitori", Generale = "N", Schedulazione = "N", CaricamentoAutomaticoDatiInCategorie = "N" },
+                CorpoTB = new List<CorpoTabellaBase> { TabellaBaseTests.Campo(1, "Codice", 10, "S"), TabellaBaseTests.Campo(2, "Nome", 60, "N") },
+                DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0),
+                DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0)
+            };
+            Assert.True(tabella.CreaTabellaBase(), ClsGestioneMessaggi.GettMessaggiArray(true));
+            db.Esegui("INSERT INTO T_Fornitori (Codice, Nome, CodiceDitta, Importato) VALUES ('F9', 'Vecchio', 'DEFAULT', 'S')");
+
+            // il gestionale: una tabella sullo stesso server, con la connessione salvata come la salva LorneLin
+            db.Esegui("CREATE TABLE ERP_Fornitori (Ditta VARCHAR(12), Codice VARCHAR(10), RagSoc VARCHAR(60), Attivo CHAR(1))");
+            db.Esegui("INSERT INTO ERP_Fornitori VALUES ('D1', 'F1', 'Alfa', 'S'), ('D1', 'F2', 'Beta', 'N'), ('D2', 'F3', 'Gamma', 'S')");
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ERP", Descrizione = "Gestionale", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            db.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')"); // il codice cliente che la lettura delle connessioni legge
+            db.Esegui("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'ERP', 'D1')");
+            db.Esegui("INSERT INTO BUS_LinkTabBaseTabGestionale (AziendaBusiness, CodTabBase, TabellaGestionale, FiltroWhere, CampoCodiceDittaGestionale, Attivo) " +
+                "VALUES ('ERP', 1, 'ERP_Fornitori', 'Attivo = ''S''', 'Ditta', 'S')");
+            db.Esegui("INSERT INTO BUS_LinkCampiTabBaseCampiGestionale (AziendaBusiness, CodTabBase, CodCampoTabBase, CampoTabellaGestionale) " +
+                "SELECT 'ERP', CodTabella, CodCampo, CASE Nome WHEN 'Codice' THEN 'Codice' ELSE 'RagSoc' END FROM CampiTabella WHERE CodTabella = 1 AND Nome IN ('Codice', 'Nome')");
+
+            string errore;
+            Assert.True(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(new List<int> { 1 }, out errore), errore);
+            Assert.Equal("F1 Alfa DEFAULT S", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', Codice, Nome, CodiceDitta, Importato)) FROM T_Fornitori"));
         }
     }
 }
