@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
 using System.Reflection;
 using ChilkatWrapper;
 using DB;
@@ -121,6 +122,94 @@ Content-Disposition: attachment; filename=""daticert.xml""
                     Assert.Equal(BitConverter.ToString(md5.ComputeHash(System.Text.Encoding.UTF8.GetBytes(daticert))).Replace("-", "").ToLowerInvariant(), Valore(allegato, "Md5"));
                 Assert.Equal(2, casella.Conta("INBOX"));
             }
+        }
+
+        /// <summary>La PEC dello SDI con la notifica di decorrenza termini (DT) di una fattura ricevuta, nel messaggio di posta certificata.</summary>
+        private static string PecDecorrenzaTermini(string idNotifica)
+        {
+            return @"From: ""Per conto di: sdi01@pec.fatturapa.it"" <posta-certificata@pec.fatturapa.it>
+To: ditta@pec.example.it
+Subject: POSTA CERTIFICATA: Notifica di decorrenza termini 33333
+Date: Mon, 01 Jul 2024 10:00:00 +0200
+Message-ID: <" + idNotifica + @">
+MIME-Version: 1.0
+Content-Type: multipart/mixed; boundary=""b1""
+
+--b1
+Content-Type: text/plain; charset=utf-8
+
+Messaggio di posta certificata " + idNotifica + @"
+--b1
+Content-Type: application/xml; name=""daticert.xml""
+Content-Disposition: attachment; filename=""daticert.xml""
+
+<?xml version=""1.0"" encoding=""UTF-8""?>
+<postacert tipo=""posta-certificata"" errore=""nessuno""><intestazione><mittente>sdi01@pec.fatturapa.it</mittente></intestazione><dati><identificativo>" + idNotifica + @"</identificativo></dati></postacert>
+--b1
+Content-Type: message/rfc822; name=""postacert.eml""
+Content-Disposition: attachment; filename=""postacert.eml""
+
+From: sdi01@pec.fatturapa.it
+To: ditta@pec.example.it
+Subject: Notifica di decorrenza termini 33333
+MIME-Version: 1.0
+Content-Type: multipart/mixed; boundary=""b2""
+
+--b2
+Content-Type: text/plain; charset=utf-8
+
+Decorrenza termini
+--b2
+Content-Type: application/xml; name=""IT09876543210_00007_DT_001.xml""
+Content-Disposition: attachment; filename=""IT09876543210_00007_DT_001.xml""
+
+<?xml version=""1.0"" encoding=""UTF-8""?>
+<types:NotificaDecorrenzaTermini xmlns:types=""http://www.fatturapa.gov.it/sdi/messaggi/v1.0""><IdentificativoSdI>33333</IdentificativoSdI><NomeFile>IT09876543210_00007.xml</NomeFile><Descrizione>Decorsi i termini</Descrizione></types:NotificaDecorrenzaTermini>
+--b2--
+--b1--
+";
+        }
+
+        [Fact]
+        public void DietroLoSbloccoLaDecorrenzaTerminiDiUnaFatturaRicevutaEntraTraLeNotifiche()
+        {
+            const string idNotifica = "opec30@pec.fatturapa.it";
+            bool connesso = false;
+            // l'utente di servizio con cui /n entra nella ditta, poi la categoria delle notifiche ricevute e dove archiviarle
+            Assert.True(ClsSecurity.ImpostaDatiLogin("admin", "", DatabasePec.Ditta, false, false, true, ClsStrutture.enumTipoProvenienzaLog.Servizio, ref connesso, true));
+            string archivio = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), database.NomeDb + "_notifiche")).FullName;
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = "NotificheRicevute";
+            categoria.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria(null) { Nome = "Oggetto", Descrizione = "Oggetto", Tipo = "A", Lunghezza = 200, Posizione = 1, Visibile = true, ValDefault = "" } };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<global::GestoreFramework.ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), ClsGestioneMessaggi.GettMessaggiArray(true));
+            ClsParametri parametri = ClsParametri.GetRecordParametri();
+            parametri.PathBaseFileIndicizzati = archivio;
+            parametri.idCategoriaNotifichePassive = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "NotificheRicevute").Codice;
+            Assert.Equal(1, parametri.Update());
+
+            using (var casella = new CasellaImap())
+            using (var sincronizza = new ClsSyncPec(null))
+            {
+                casella.Aggiungi("INBOX", PecDecorrenzaTermini(idNotifica));
+                Directory.CreateDirectory(Path.Combine(ClsFramework.PATH_APPLICAZIONE, "App"));
+                var imap = new ImapWrapper(UtilityBF.PathChilkat()) { Port = casella.Porta };
+                Assert.True(imap.Connect("127.0.0.1") && imap.Login("ditta@pec.example.it", "segreta") && imap.SelectMailbox("INBOX"), imap.LastErrorText);
+
+                // ElaboraArchiviazioneFePassive scarica la notifica che in Business File manca, con i dati SDI della ditta
+                var impronta = new ClsImpInf { NomeXMLAllegatoCertificazione = "daticert.xml", IndirizzoPecSdi = "sdi01@pec.fatturapa.it", CodiceTrasmittente = "IT01234567890",
+                    TestoPreavvisoNonConsegna = "", PassiveCodDest = "0000000" };
+                object[] argomenti = { idNotifica, imap, impronta, null };
+                Assert.True((bool)typeof(ClsSyncPec).GetMethod("ScaricaNotifica", BindingFlags.NonPublic | BindingFlags.Instance).Invoke(sincronizza, argomenti), (string)argomenti[3]);
+                imap.Disconnect();
+            }
+            Directory.Delete(archivio, true);
+
+            // la notifica c'e' ora per la fattura e l'identificativo SDI con cui /n la cerca
+            FE_Consolle_Notifiche_Passive notifica = Assert.Single(FE_Consolle_Notifiche_Passive.GetByPkNomeFatturaId_Sdi("IT09876543210_00007", "33333"));
+            Assert.Equal(idNotifica + " 7", notifica.U_IdNotifica + " " + notifica.TipoSDI);
         }
     }
 }
