@@ -120,7 +120,6 @@ namespace Login
         private void BtnAccedi_Click(object sender, EventArgs e)
         {
             this.Accedi();
-            ClsAS_Allert.AlertCheckLottiConControlloIntegritaInScadenza();
         }
 
         private void BtnAnnulla_Click(object sender, EventArgs e)
@@ -370,7 +369,7 @@ namespace Login
 
                 if(new ClsSecurity(this).LeggiLicenzaDaDB() == false)
                 {
-                    Application.Exit();
+                    this.Close();
                     return;
                 }
 
@@ -468,6 +467,7 @@ namespace Login
                             }
                         }
 
+                        ClsAS_Allert.AlertCheckLottiConControlloIntegritaInScadenza();
                         this.Close();
                     }
                 }
