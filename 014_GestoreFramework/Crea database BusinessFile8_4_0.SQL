@@ -2231,11 +2231,17 @@ INSERT INTO [GDPR_Parametri] ([ID], [ModuloGDPR], [PasswordStrong], [LunghezzaMi
 GO
 INSERT INTO [RALVENIA_Parametri] ([id]) VALUES (1)
 GO
+INSERT INTO [Barcode_Parametri] ([id], [PercentualeTolleranza], [ProgressivoBarcodeGenerico], [CodCategoriaArchiviazioneBarcodeGenerici], [GestisciBarcodeSpecifici], [GestisciBarcodeGenerici], [UtilizzaSerieTreCaratteri], [NumeroMassimoPagine]) VALUES (1, 0, 0, 0, 'N', 'N', 'N', 0)
+GO
+INSERT INTO [AS_ImprontaInf_TipiDocumento] ([Codice], [Descrizione], [ValoreTagXml]) VALUES (1, 'Fatture attive', '1'), (2, 'Fatture passive', '2'), (3, 'Libro giornale', '3'), (4, 'Libro inventari', '4'), (5, 'Registro IVA acquisti', '5'), (6, 'Registro IVA vendite', '6'), (7, 'Registro dei corrispettivi', '7'), (8, 'Registro dei beni ammortizzabili', '8'), (9, 'Documenti di trasporto', '9'), (10, 'Libro unico del lavoro', '10'), (11, 'Dichiarazioni fiscali', '11'), (12, 'Contratti', '12'), (13, 'Altri documenti rilevanti ai fini tributari', '13')
+GO
+INSERT INTO [FE_DEC_TipoDocumento] ([Codice], [Descrizione]) VALUES ('TD01', 'fattura'), ('TD02', 'acconto/anticipo su fattura'), ('TD03', 'acconto/anticipo su parcella'), ('TD04', 'nota di credito'), ('TD05', 'nota di debito'), ('TD06', 'parcella'), ('TD16', 'integrazione fattura reverse charge interno'), ('TD17', 'integrazione/autofattura per acquisto servizi dall''estero'), ('TD18', 'integrazione per acquisto di beni intracomunitari'), ('TD19', 'integrazione/autofattura per acquisto di beni ex art.17 c.2 DPR 633/72'), ('TD20', 'autofattura'), ('TD21', 'autofattura per splafonamento'), ('TD22', 'estrazione beni da Deposito IVA'), ('TD23', 'estrazione beni da Deposito IVA con versamento dell''IVA'), ('TD24', 'fattura differita di cui all''art.21, comma 4, lett. a)')
+GO
 INSERT INTO [Ditte] ([Codice], [Descrizione]) VALUES ('DEFAULT', 'DEFAULT')
 GO
 INSERT INTO [Gruppi_Anagrafe] ([CodGruppo], [DescrizioneEstesa], [flagAmministratore]) VALUES ('ADMIN', 'Amministratori', 'S')
 GO
-INSERT INTO [Utenti] ([Login], [Disattivo], [ObbligoCambioPwd]) VALUES ('Admin', 'N', 'N')
+INSERT INTO [Utenti] ([Login], [Password], [Disattivo], [ObbligoCambioPwd]) VALUES ('Admin', '4ZHU0Lb3O+FJ81xTdkVXFOxoxPqmLezodFlRq33yGek=', 'N', 'N')
 GO
 INSERT INTO [Gruppi_AssociazioneUtenti] ([CodGruppo], [Utente]) VALUES ('ADMIN', 'Admin')
 GO

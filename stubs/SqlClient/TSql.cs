@@ -70,6 +70,12 @@ namespace System.Data.SqlClient
         // A table looked for in sys.objects by OBJECT_ID(N'[dbo].[name]') and type U: MariaDB lists its tables in INFORMATION_SCHEMA.TABLES.
         static readonly Regex SysObjectsTable = new Regex(@"\bsys\s*\.\s*objects\s+WHERE\s+object_id\s*=\s*OBJECT_ID\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\[\]]+)\]?'\s*\)\s*AND\s+type\s+IN\s*\(\s*N?'U'\s*\)", Options);
 
+        // DROP CONSTRAINT [PK_...]: MariaDB names every primary key PRIMARY.
+        static readonly Regex DropPrimaryKey = new Regex(@"\bDROP\s+CONSTRAINT\s+\[PK_(?:[^\]]|\]\])*\]", Options);
+
+        // EXECUTE sp_rename 'dbo.[old]', 'new', 'OBJECT' (literals or parameters): the table renamed.
+        static readonly Regex RenameTable = new Regex(@"\bEXEC(?:UTE)?\s+sp_rename\s+(N?'(?:[^']|'')*'|@\w+)\s*,\s*(N?'(?:[^']|'')*'|@\w+)\s*(?:,\s*N?'OBJECT'\s*)?$", Options);
+
         static KeyValuePair<Regex, string> Rule(string pattern, string replacement)
         {
             return new KeyValuePair<Regex, string>(new Regex(pattern, Options), replacement);
@@ -79,6 +85,8 @@ namespace System.Data.SqlClient
         {
             if (string.IsNullOrEmpty(sql)) return sql;
             sql = SysObjectsTable.Replace(sql, "INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = '$1'");
+            sql = DropPrimaryKey.Replace(sql, "DROP PRIMARY KEY");
+            sql = RenameTable.Replace(sql, "EXECUTE IMMEDIATE CONCAT('RENAME TABLE ', IF($1 LIKE 'dbo.%', SUBSTRING($1, 5), $1), ' TO [', $2, ']')");
             var pieces = new List<string>();
             string text = Pieces.Replace(sql, m =>
             {

@@ -121,7 +121,7 @@ namespace Tests.Imaging
                 testata = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == descrizione);
 
                 new global::DB.TipiFileGestiti { CodGruppo = DatabaseBatch.Gruppo, Estensione = ".pdf", Descrizione = "PDF" }.Insert();
-                new global::DB.Barcode_Parametri { id = 1, PercentualeTolleranza = 90, CodCategoriaArchiviazioneBarcodeGenerici = testata.Codice, GestisciBarcodeGenerici = "S", GestisciBarcodeSpecifici = "N" }.Insert();
+                new global::DB.Barcode_Parametri { id = 1, PercentualeTolleranza = 90, CodCategoriaArchiviazioneBarcodeGenerici = testata.Codice, GestisciBarcodeGenerici = "S", GestisciBarcodeSpecifici = "N" }.Update();
             }
             return testata.Codice.Value;
         }

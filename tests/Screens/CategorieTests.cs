@@ -89,6 +89,31 @@ namespace Tests.Screens
         }
 
         [Fact]
+        public void UnCampoAggiuntoAUnaCategoriaSalvataLasciaISuoiDocumenti()
+        {
+            NuovaCategoria("Ordini", "Numero ordine", "A", 20);
+            int codice = Convert.ToInt32(db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Ordini'"));
+            db.Esegui("INSERT INTO [P_Ordini] ([E!Numero ordine]) VALUES ('ORD-1')");
+            using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
+            {
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnModificaCategoria_Click"), Finestre.Tasto("btnOK"));
+                Finestre.Trova<RadDropDownList>(frm, "cmbCategoria").SelectedValue = codice;
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnGestioneCampiPersonalizzati_Click"), f =>
+                {
+                    if (!(f is Frm_InserCampiExtraCategoria)) return false;
+                    NuovoCampo(f, "Data consegna", "D", 0);
+                    Schermate.Evento(f, "btnSalvaEsci_Click");
+                    return true;
+                });
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaModifica_Click"), Finestre.Tasto("btnYes"), PasswordUtente());
+                Schermate.NessunMessaggio("SALVATAGGIO_AVVENUTO_CON_SUCCESSO");
+            }
+
+            Assert.Equal("ORD-1", db.Valore("SELECT [E!Numero ordine] FROM [P_Ordini]"));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'P_Ordini' AND column_name = 'E!Data consegna'"));
+        }
+
+        [Fact]
         public void DaAUnGruppoIDirittiSullaCategoria()
         {
             db.Esegui("INSERT INTO Gruppi_Anagrafe (CodGruppo, DescrizioneEstesa, flagAmministratore) VALUES ('LEGALE', 'Ufficio legale', 'N')");

@@ -15,6 +15,7 @@ namespace Tests.Screens
 
     /// <summary>
     /// Frm_Parametri: i parametri generali mostrati nella griglia delle proprieta', salvati con Salva.
+    /// Frm_ParametriBarcode: i parametri dell'archiviazione con barcode di un database nuovo, salvati con Salva.
     /// Frm_Metadato: i metadati (nome, descrizione, tipo, lunghezza) scritti in una riga nuova della griglia e salvati.
     /// </summary>
     [Collection("Accessodb.ini")]
@@ -40,6 +41,20 @@ namespace Tests.Screens
             }
 
             Assert.Equal("/srv/aggiornamenti", db.Valore("SELECT CartellaAggiornamenti FROM Parametri"));
+        }
+
+        [Fact]
+        public void SalvaIParametriBarcodeDiUnDatabaseNuovo()
+        {
+            using (Frm_ParametriBarcode frm = Schermate.Apri<Frm_ParametriBarcode>())
+            {
+                Schermate.NessunMessaggio();
+                Finestre.Trova<RadMaskedEditBox>(frm, "txtPercentualeTolleranzaMinima").Text = "80";
+                Schermate.Evento(frm, "btnSalva_Click");
+                Schermate.NessunMessaggio(clsErrori.enumTipoErrore.Msg875.ToString());
+            }
+
+            Assert.Equal("80", db.Valore("SELECT PercentualeTolleranza FROM Barcode_Parametri WHERE id = 1"));
         }
 
         [Fact]
