@@ -1,4 +1,5 @@
 using System.IO;
+using System.Linq;
 using System.Xml.Linq;
 using DB;
 using GestoreFramework;
@@ -79,6 +80,14 @@ namespace Tests.FatturaPA
             string errore = Importa(Fattura(ns, versione, formato, false));
             Assert.StartsWith(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Errore_1304, ""), errore);
             Assert.Contains("CessionarioCommittente", errore);
+        }
+
+        [Fact]
+        public void LAutofatturaTD20PassaLoSchemaELaLettura()
+        {
+            XElement fattura = Fattura("http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2", "FPR12", "FPR12", true);
+            fattura.Descendants("TipoDocumento").Single().Value = "TD20";
+            Assert.Equal(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Errore_1306, "TD20"), Importa(fattura));
         }
     }
 }

@@ -8,7 +8,7 @@ namespace FattElettr_1_2
     public enum FormatoTrasmissioneType { FPA12, FPR12 }
 
     [Serializable, XmlType(Namespace="http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2")]
-    public enum TipoDocumentoType { TD01, TD02, TD03, TD04, TD05, TD06 }
+    public enum TipoDocumentoType { TD01, TD02, TD03, TD04, TD05, TD06, TD16, TD17, TD18, TD19, TD20, TD21, TD22, TD23, TD24 }
 
     [Serializable, XmlType(Namespace="http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2")]
     public enum TipoRitenutaType { RT01, RT02 }
