@@ -233,7 +233,8 @@ namespace Vintasoft.Imaging
                     {
                         immagine.SelectActiveFrame(dimensione, i);
                         Bitmap pagina = new Bitmap(immagine);
-                        pagina.SetResolution(immagine.HorizontalResolution, immagine.VerticalResolution);
+                        if (immagine.HorizontalResolution > 0 && immagine.VerticalResolution > 0) // a file without resolution tags keeps the page's
+                            pagina.SetResolution(immagine.HorizontalResolution, immagine.VerticalResolution);
                         VintasoftImage frame = new VintasoftImage(pagina) { SourceInfo = new ImageSourceInfo(filename, i) };
                         Aggancia(frame);
                         base.Add(frame);

@@ -29,7 +29,9 @@ namespace Tests.Screens
         public readonly string Archivio = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bf_test_visualizzatore_" + Guid.NewGuid().ToString("N"))).FullName;
         public readonly int Categoria;
 
-        public DatabaseVisualizzatore() : base("bf_test_schermi_visualizzatore")
+        public DatabaseVisualizzatore() : this("bf_test_schermi_visualizzatore", "Contratto_Rossi.pdf", Pdf()) { }
+
+        protected DatabaseVisualizzatore(string nome, string nomeFile, byte[] contenuto) : base(nome)
         {
             Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
             Esegui("UPDATE Parametri SET PathBaseFileIndicizzati = @p0", Archivio);
@@ -43,11 +45,8 @@ namespace Tests.Screens
             Categoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "Contratti firmati").Codice.Value;
             Esegui("UPDATE Parametri SET idCategorieAllegati = @p0", Categoria);
 
-            string file = Path.Combine(Archivio, "Contratto_Rossi.pdf");
-            PdfDocumentBuilder pdf = new PdfDocumentBuilder();
-            PdfDocumentBuilder.AddedFont font = pdf.AddStandard14Font(Standard14Font.Helvetica);
-            for (int pagina = 1; pagina <= 2; pagina++) pdf.AddPage(595, 842).AddText("Contratto, pagina " + pagina, 24, new PdfPoint(72, 770), font);
-            File.WriteAllBytes(file, pdf.Build());
+            string file = Path.Combine(Archivio, nomeFile);
+            File.WriteAllBytes(file, contenuto);
             // i passi dell'archiviazione di un file (ClsArchiviazioneMassiva)
             ClsDocumento doc = ClsDocumento.GetDocumentoById(Categoria, 0, false);
             doc.PathCompletoFileDowload = doc.PathCompletoFile = file;
@@ -57,10 +56,40 @@ namespace Tests.Screens
             Assert.True(doc.SalvaDocumento(), Schermate.Messaggi());
         }
 
+        private static byte[] Pdf()
+        {
+            PdfDocumentBuilder pdf = new PdfDocumentBuilder();
+            PdfDocumentBuilder.AddedFont font = pdf.AddStandard14Font(Standard14Font.Helvetica);
+            for (int pagina = 1; pagina <= 2; pagina++) pdf.AddPage(595, 842).AddText("Contratto, pagina " + pagina, 24, new PdfPoint(72, 770), font);
+            return pdf.Build();
+        }
+
         public new void Dispose()
         {
             base.Dispose();
             Directory.Delete(Archivio, true);
+        }
+    }
+
+    /// <summary>Il documento della categoria e' una scansione TIFF di una pagina 2x2 grigia senza i tag della risoluzione.</summary>
+    public class DatabaseVisualizzatoreTiff : DatabaseVisualizzatore
+    {
+        public DatabaseVisualizzatoreTiff() : base("bf_test_schermi_visualizzatore_tiff", "Scansione_Rossi.tif", Tiff()) { }
+
+        private static byte[] Tiff()
+        {
+            MemoryStream ms = new MemoryStream();
+            BinaryWriter w = new BinaryWriter(ms);
+            w.Write(new byte[] { 0x49, 0x49, 42, 0 }); // little endian, prima IFD a 8
+            w.Write(8);
+            // larghezza, altezza, bit, compressione, fotometria, strip, campioni, righe per strip, byte della strip: nessuna risoluzione
+            short[][] tag = { new short[] { 256, 3, 2 }, new short[] { 257, 3, 2 }, new short[] { 258, 3, 8 }, new short[] { 259, 3, 1 }, new short[] { 262, 3, 1 },
+                new short[] { 273, 4, 8 + 2 + 9 * 12 + 4 }, new short[] { 277, 3, 1 }, new short[] { 278, 3, 2 }, new short[] { 279, 4, 4 } };
+            w.Write((short)tag.Length);
+            foreach (short[] t in tag) { w.Write(t[0]); w.Write(t[1]); w.Write(1); w.Write((int)t[2]); }
+            w.Write(0);
+            w.Write(new byte[] { 0, 255, 255, 0 });
+            return ms.ToArray();
         }
     }
 
@@ -87,35 +116,68 @@ namespace Tests.Screens
             catch (TargetInvocationException e) { ExceptionDispatchInfo.Capture(e.InnerException).Throw(); }
         }
 
+        private static readonly string[] ModuliDellaLicenza = Schermate.SenzaLicenza.Concat(new[] { "Id Modulo non valido." }).ToArray();
+
+        /// <summary>Il visualizzatore dietro la registrazione della licenza, con la categoria scelta; chi lo apre lo chiude.</summary>
+        public static frm_Visualizzatore Mostra(int categoria)
+        {
+            Schermate.Messaggi();
+            frm_Visualizzatore frm = new frm_Visualizzatore(false);
+            Assert.Contains("Licenza della libreria di visualizzazione non registrata.", Schermate.Messaggi()); // il costruttore si ferma qui
+            // i passi di frmVisualizzatore dopo la registrazione, poi il caricamento delle categorie del costruttore della ricerca base
+            Passo(frm, "LodDimensioniMiniature");
+            Passo(frm, "InitializeComponent");
+            Passo(frm, "LoadComboCategoria", false);
+            frm.Show();
+            Application.DoEvents();
+            Schermate.NessunMessaggio(ModuliDellaLicenza);
+
+            RadDropDownList categorie = Finestre.Trova<RadDropDownList>(frm, "cmbCambiaCategoria");
+            Assert.Equal(new[] { "Contratti firmati" }, categorie.Items.Select(i => i.Text));
+            categorie.SelectedValue = categoria;
+            Application.DoEvents();
+            Schermate.NessunMessaggio(ModuliDellaLicenza);
+            return frm;
+        }
+
         [Fact]
         public void CercaLaCategoriaEMostraIlDocumento()
         {
-            string[] moduliDellaLicenza = Schermate.SenzaLicenza.Concat(new[] { "Id Modulo non valido." }).ToArray();
-            Schermate.Messaggi();
-            frm_Visualizzatore frm = new frm_Visualizzatore(false);
+            frm_Visualizzatore frm = Mostra(db.Categoria);
             try
             {
-                Assert.Contains("Licenza della libreria di visualizzazione non registrata.", Schermate.Messaggi()); // il costruttore si ferma qui
-                // i passi di frmVisualizzatore dopo la registrazione, poi il caricamento delle categorie del costruttore della ricerca base
-                Passo(frm, "LodDimensioniMiniature");
-                Passo(frm, "InitializeComponent");
-                Passo(frm, "LoadComboCategoria", false);
-                frm.Show();
-                Application.DoEvents();
-                Schermate.NessunMessaggio(moduliDellaLicenza);
-
-                RadDropDownList categorie = Finestre.Trova<RadDropDownList>(frm, "cmbCambiaCategoria");
-                Assert.Equal(new[] { "Contratti firmati" }, categorie.Items.Select(i => i.Text));
-                categorie.SelectedValue = db.Categoria;
-                Application.DoEvents();
-                Schermate.NessunMessaggio(moduliDellaLicenza);
-
                 ImageViewer pagine = Finestre.Trova<ImageViewer>(frm, "imageViewer");
                 Assert.Equal(2, pagine.Images.Count);
                 Assert.Equal(0, pagine.FocusedIndex);
                 Assert.Equal("1", Finestre.Trova<RadTextBox>(frm, "txtIdDocumentoCorrente").Text);
                 Assert.Equal(" \\ 1", Finestre.Trova<RadLabel>(frm, "lblTotDocumenti").Text);
                 Assert.Contains("Rossi", Finestre.Trova<Control>(frm, "pnlCampi").Controls.OfType<TextBox>().Select(t => t.Text));
+            }
+            finally
+            {
+                frm.Close();
+            }
+        }
+    }
+
+    /// <summary>frm_Visualizzatore mostra la pagina di una scansione TIFF senza risoluzione.</summary>
+    [Collection("Accessodb.ini")]
+    public class VisualizzatoreTiffTests : IClassFixture<DatabaseVisualizzatoreTiff>
+    {
+        private readonly DatabaseVisualizzatoreTiff db;
+        public VisualizzatoreTiffTests(DatabaseVisualizzatoreTiff db)
+        {
+            this.db = db;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
+        }
+
+        [Fact]
+        public void MostraUnTiffSenzaRisoluzione()
+        {
+            frm_Visualizzatore frm = VisualizzatoreTests.Mostra(db.Categoria);
+            try
+            {
+                Assert.Equal(1, Finestre.Trova<ImageViewer>(frm, "imageViewer").Images.Count);
             }
             finally
             {
