@@ -19,7 +19,8 @@ namespace Tests.Security
 
     /// <summary>
     /// ClsSecurity.ValidaLoginBusinessFile su un database con un utente e la sua ditta: la password sbagliata e' rifiutata prima
-    /// della licenza; con la password giusta rifiuta la licenza, che qui non c'e'.
+    /// della licenza; con la password giusta rifiuta la licenza, che qui non c'e'. L'Admin dello script entra con la password vuota
+    /// dietro la licenza (ClsSecurity.ImpostaDatiLogin senza i controlli dei moduli).
     /// </summary>
     [Collection("Accessodb.ini")]
     public class LoginTests : IClassFixture<DatabaseLogin>, IDisposable
@@ -42,6 +43,14 @@ namespace Tests.Security
             string messaggi = ClsGestioneMessaggi.GettMessaggiArray(true);
             Assert.Contains("Combinazione Utente/Password Errata", messaggi);
             Assert.DoesNotContain("licenza", messaggi, StringComparison.OrdinalIgnoreCase);
+        }
+
+        [Fact]
+        public void LAdminDelDatabaseNuovoEntraConLaPasswordVuotaDietroLaLicenza()
+        {
+            bool cambioPassword = false;
+            Assert.True(ClsSecurity.ImpostaDatiLogin("Admin", "", DatabaseLogin.Ditta, true, false, ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref cambioPassword),
+                ClsGestioneMessaggi.GettMessaggiArray(true));
         }
 
         [Fact]
