@@ -66,5 +66,24 @@ namespace Tests.Screens
             Assert.Equal("1", db.Valore("SELECT TipoDocumento FROM AS_Lotti_Testata WHERE CodDescrittivo = 'FATTURE 2024'"));
             Assert.Equal(DatabaseSchermate.Ditta, db.Valore("SELECT CodiceDitta FROM AS_Lotti_Testata WHERE CodDescrittivo = 'FATTURE 2024'"));
         }
+
+        [Fact]
+        public void DaAUnaTipologiaIlTipoDocumentoDellaConservazione()
+        {
+            // una tipologia senza tipo documento, con il campo delle date di validita'
+            db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, flgDocEasy, LUL, TipoProceduraSolrilin) VALUES (2, 'Contratti', 'N', 'N', 'N', 'N', '')");
+            db.Esegui("INSERT INTO AS_TipiDocumento_Corpo (CodTipoDocumento, CodCampo, Descrizione, Tipo, DataInizioValiditaDocumenti, DataFineValiditaDocumenti) VALUES (2, 1, 'Data contratto', 'D', 'S', 'S')");
+            using (frm_TipologieDocumento frm = Schermate.Apri<frm_TipologieDocumento>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTipologia");
+                Finestre.Seleziona(grd, "Descrizione", "Contratti");
+                Schermate.Scrivi(grd, "TipoDoc", (short)12);
+                Schermate.Evento(frm, "btnSalvaRiga_Click");
+                Schermate.NessunMessaggio(clsErrori.enumTipoErrore.TipologieDocumento_SalvaTestataOk.ToString());
+            }
+
+            Assert.Equal("12", db.Valore("SELECT TipoDocImprontaInf FROM AS_TipiDocumento_Testata WHERE Codice = 2"));
+        }
     }
 }
