@@ -2241,7 +2241,7 @@ INSERT INTO [Ditte] ([Codice], [Descrizione]) VALUES ('DEFAULT', 'DEFAULT')
 GO
 INSERT INTO [Gruppi_Anagrafe] ([CodGruppo], [DescrizioneEstesa], [flagAmministratore]) VALUES ('ADMIN', 'Amministratori', 'S')
 GO
-INSERT INTO [Utenti] ([Login], [Password], [Disattivo], [ObbligoCambioPwd]) VALUES ('Admin', '4ZHU0Lb3O+FJ81xTdkVXFOxoxPqmLezodFlRq33yGek=', 'N', 'N')
+INSERT INTO [Utenti] ([Login], [Password], [Disattivo], [ObbligoCambioPwd]) VALUES ('Admin', 'xGfFeZMZaHrUzitpQ82+aHj3u7No2j17dQXYXuthZOk=', 'N', 'N')
 GO
 INSERT INTO [Gruppi_AssociazioneUtenti] ([CodGruppo], [Utente]) VALUES ('ADMIN', 'Admin')
 GO
