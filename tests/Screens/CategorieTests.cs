@@ -161,13 +161,13 @@ namespace Tests.Screens
         [Fact]
         public void CatTipoDocMostraICampiDellaCategoria()
         {
-            NuovaCategoria("Ordini", "Numero ordine", "A", 20);
+            NuovaCategoria("Bolle", "Numero bolla", "A", 20);
             using (frm_AsCategorieLotti frm = Schermate.Apri<frm_AsCategorieLotti>())
             {
                 Schermate.Evento(frm, "radMenuItem10_Click"); // Ricarica
                 Schermate.NessunMessaggio();
                 Assert.Equal("", Finestre.Trova<RadDropDownList>(frm, "ddlTipologiaDocumento").SelectedValue);
-                Assert.Contains("Numero ordine", Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grd"), "CategoriaDescrizione"));
+                Assert.Contains("Numero bolla", Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grd"), "CategoriaDescrizione"));
             }
         }
     }
