@@ -198,7 +198,8 @@ namespace Telerik.WinControls.UI
                 if (a.Cancel) return;
             }
             last = now;
-            base.OnSelectedIndexChanged(e);
+            // no selection on a bound list stays none (Mono's list would move its rows' position back to the first row)
+            if (now >= 0 || DataSource == null) base.OnSelectedIndexChanged(e);
             SelectedIndexChanged?.Invoke(this, new PositionChangedEventArgs(now));
             var v = SelectedValue;
             if (!Equals(old, v)) SelectedValueChanged?.Invoke(this, new ValueChangedEventArgs(old, v));

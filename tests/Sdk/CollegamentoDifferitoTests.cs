@@ -143,7 +143,8 @@ namespace Tests.Sdk
 
     /// <summary>
     /// Le schermate di TorroTia, aperte dietro il login come le apre il menu: Visualizza Log mostra le elaborazioni della ditta del
-    /// gestionale e le loro righe; Schedulazione si apre sulla schedulazione salvata, con Id, utente e i tipi del suo oggetto.
+    /// gestionale e le loro righe; Schedulazione si apre sulla schedulazione salvata, con Id, utente e i tipi del suo oggetto; NUOVO ne salva una con due tipi,
+    /// senza ditta la rifiuta.
     /// </summary>
     public class SchermateCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
     {
@@ -179,22 +180,40 @@ namespace Tests.Sdk
         }
 
         [Fact]
-        public void SchedulazioneSiApreSullaSchedulazioneSalvata()
+        public void SchedulazioneSiApreSullaSchedulazioneSalvataENuovoNeSalvaUnaConDueTipi()
         {
             // il gestionale e' nello stesso database (azienda di Business vuota), come nel test del motore
             CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET AziendaBusiness = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
             database.EntraDopoIlLogin();
             ClsFramework.AziendaBusiness = "";
-            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('SCHEDDDT', 'DDT', 'S', 'erp_ddt', 'S', 'N', 'S')");
-            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('SCHEDDDT', 'V', 'DDT', 'DDT di vendita'), ('SCHEDDDT', 'A', 'DDA', 'DDT di acquisto')");
-            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'SCHEDDDT', '', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('DOC_MAG', 'DDT', 'S', 'erp_ddt', 'S', 'N', 'S')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('DOC_MAG', 'V', 'DDT', 'DDT di vendita'), ('DOC_MAG', 'A', 'DDA', 'DDT di acquisto')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'DOC_MAG', '', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
             using (Frm_Schedula frm = Apri<Frm_Schedula>())
             {
                 Assert.Equal("7", Finestre.Trova<RadTextBox>(frm, "txtid").Text);
                 Assert.Equal(DatabaseSdk.OperatoreBus, Finestre.Trova<RadTextBox>(frm, "txtUtente").Text);
                 Assert.Equal(2, Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").Items.Count);
+
+                // NUOVO (le domande di salvataggio della 7 e della nuova: no), due tipi a destra, SALVA (si', poi no alla ricarica)
+                RadListControl tipi = Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna");
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnNuovo"), Finestre.Tasto("btnNo"), Finestre.Tasto("btnNo"));
+                tipi.SetSelected(0, true);
+                tipi.SetSelected(1, true);
+                Finestre.Trova<RadButton>(frm, "btnAdd").PerformClick();
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnSalva"), Finestre.Tasto("btnYes"), Finestre.Tasto("btnNo"));
+                Assert.Empty(DatabaseSdk.Errori());
+                DataRow nuova = TnetSql.ExecuteReader("SELECT * FROM DIFF_Schedulazione WHERE Id = 8").Rows[0];
+                Assert.Equal(new object[] { DatabaseSdk.Ditta, "DOC_MAG", "A,V" }, new[] { nuova["DittaBF"], nuova["OggettoBusiness"], nuova["ElencoTipiDoc"] });
+
+                // la ditta del gestionale non porta a una ditta di Business File: la nuova schedulazione senza ditta non si salva
+                CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET DittaBed = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnNuovo"), Finestre.Tasto("btnNo"));
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnSalva"), Finestre.Tasto("btnYes"));
+                Assert.Equal(2, TnetSql.ExecuteReader("SELECT COUNT(*) FROM DIFF_Schedulazione").Rows[0].Field<int>(0));
+                Assert.Single(DatabaseSdk.Errori());
+                CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET DittaBed = @p0 WHERE DittaBed = @p1", DatabaseSdk.Ditta, "");
             }
-            Assert.Empty(DatabaseSdk.Errori());
         }
     }
 }
