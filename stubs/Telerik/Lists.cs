@@ -103,7 +103,12 @@ namespace Telerik.WinControls.UI
         public void Add(string text) => Add(new T { Text = text });
         public void AddRange(IEnumerable<T> items) { foreach (var i in items) Add(i); }
         public void Insert(int index, T item) { Unbind(); list.Insert(index, item); item.owner = this; item.boundIndex = -1; }
-        public void Remove(T item) { list.Remove(item); item.owner = null; }
+        public void Remove(T item)
+        {
+            // a bound row leaves the list as Telerik's does: the list then holds the views of the other rows, unbound
+            if (item.boundIndex >= 0) { Unbind(); item = this.FirstOrDefault(i => i.DataBoundItem == item.DataBoundItem) ?? item; }
+            list.Remove(item); item.owner = null;
+        }
         public void RemoveAt(int index) => list.RemoveAt(index);
         public void Clear() => list.Clear();
         public bool Contains(T item) => IndexOf(item) >= 0;

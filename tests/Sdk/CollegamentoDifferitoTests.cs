@@ -143,8 +143,8 @@ namespace Tests.Sdk
 
     /// <summary>
     /// Le schermate di TorroTia, aperte dietro il login come le apre il menu: Visualizza Log mostra le elaborazioni della ditta del
-    /// gestionale e le loro righe; Schedulazione si apre sulla schedulazione salvata, con Id, utente e i tipi del suo oggetto; NUOVO ne salva una con due tipi,
-    /// senza ditta la rifiuta.
+    /// gestionale e le loro righe; Schedulazione si apre sulla schedulazione salvata, con Id, utente e i tipi del suo oggetto (a destra
+    /// quelli scelti); NUOVO ne salva una con due tipi, senza ditta la rifiuta.
     /// </summary>
     public class SchermateCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
     {
@@ -188,12 +188,13 @@ namespace Tests.Sdk
             ClsFramework.AziendaBusiness = "";
             CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('DOC_MAG', 'DDT', 'S', 'erp_ddt', 'S', 'N', 'S')");
             CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('DOC_MAG', 'V', 'DDT', 'DDT di vendita'), ('DOC_MAG', 'A', 'DDA', 'DDT di acquisto')");
-            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'DOC_MAG', '', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'DOC_MAG', 'A', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
             using (Frm_Schedula frm = Apri<Frm_Schedula>())
             {
                 Assert.Equal("7", Finestre.Trova<RadTextBox>(frm, "txtid").Text);
                 Assert.Equal(DatabaseSdk.OperatoreBus, Finestre.Trova<RadTextBox>(frm, "txtUtente").Text);
-                Assert.Equal(2, Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").Items.Count);
+                Assert.Equal(new[] { "V - DDT di vendita" }, Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").Items.Select(i => i.Text));
+                Assert.Equal(new[] { "A - DDT di acquisto" }, Finestre.Trova<RadListControl>(frm, "lstCodOggettiInternaadd").Items.Select(i => i.Text));
 
                 // NUOVO (le domande di salvataggio della 7 e della nuova: no), due tipi a destra, SALVA (si', poi no alla ricarica)
                 RadListControl tipi = Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna");
