@@ -88,6 +88,38 @@ namespace Tests.FatturaPA
             XElement fattura = Fattura("http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2", "FPR12", "FPR12", true);
             fattura.Descendants("TipoDocumento").Single().Value = "TD20";
             Assert.Equal(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Errore_1306, "TD20"), Importa(fattura));
+
+            // Mapp. tipi documento (frm_FE_DataEntry, SalvaRiga): TD20 a una categoria; poi l'import la porta in consolle e nella categoria.
+            ClsParametri parametri = ClsParametri.GetRecordParametri();
+            parametri.PathBaseFileIndicizzati = Path.GetTempPath();
+            parametri.Update();
+            var categoria = new ClsCategoria(null) { CorpoCAT = new System.Collections.Generic.List<CorpoCategoria>
+                { new CorpoCategoria(null) { Nome = "Numero", Descrizione = "Numero", Tipo = "A", Lunghezza = 20, Posizione = 1, Visibile = true, ValDefault = "" } },
+                RegolaNomeFile = new System.Collections.Generic.List<ClsRegolaNomeFile>(),
+                UtenteVisibilita = new System.Collections.Generic.List<ClsUtenteVisibilita>(), BarcodeMappatura = new System.Collections.Generic.List<global::GestoreFramework.ClsBarcodeMappatura>() };
+            categoria.TestataCAT.Descrizione = "Autofatture";
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), string.Join(System.Environment.NewLine, DatabaseSdk.Errori()));
+            int codice = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "Autofatture").Codice.Value;
+            var fe = new ClsFE_Entity { CodFE = "TD20", Serie = "*", CodCategoria = codice, IsNew = true };
+            string errore;
+            Assert.True(fe.Valida(FE_TabellaDecodifica.FE_TipiDocumento, false, out errore) && fe.Insert(FE_TabellaDecodifica.FE_TipiDocumento), errore);
+
+            new AS_ImprontaInf_AnagrafiDitte { Codice = "IMPRTD20", Descrizione = "Impronta" }.Insert();
+            new AS_ImprontaInf_DitteBFDitteImpronta { CodiceDittaBF = DatabaseSdk.Ditta, CodiceAnagrafeDittaImprInf = "IMPRTD20", Predefinito = "S" }.Insert();
+            fattura.Save(file);
+            string ditta = "", msg = "", cf = "", piva = "", numero = "", ragione = "", tipo = "", cfPrestatore = "";
+            bool firmato = false;
+            var tipoFe = new ClsFE_TipoDocumento();
+            var doc = new ClsDocumento(null);
+            System.DateTime data = System.DateTime.MinValue;
+            int id = 0;
+            Assert.True(ClsFE_Consolle.GetDocFatturaElettronicaImportManuale(file, false, true, ref ditta, ref firmato, ref tipoFe, ref msg, ref doc, ref data,
+                ref cf, ref piva, ref numero, ref ragione, ref tipo, ref cfPrestatore), msg);
+            doc.MantieniFileOriginale = true;
+            Assert.True(doc.SalvaDocumentoNoMessaggiVideo(ref msg), msg);
+            Assert.True(ClsFE_Consolle.AggiornaConsollePostImport(false, ditta, firmato, tipoFe, doc, ref id, ref msg), msg);
+            ClsFE_Consolle consolle = new ClsFE_Consolle().GetByPk(id);
+            Assert.Equal(new int?[] { codice, doc.IdDocumento }, new[] { consolle.CodiceCategoria, consolle.ChiaveRecordCategoria });
         }
     }
 }
