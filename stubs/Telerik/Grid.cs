@@ -122,6 +122,12 @@ namespace Telerik.WinControls.UI
             public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter) =>
                 OwningColumn is GridViewComboBoxColumn c && c.TryGetValueOf(formattedValue as string, out var v) ? v
                 : base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+            /// <summary>A cell with no value opens its editor on no item, as in Telerik (binding the list selects its first item).</summary>
+            public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
+            {
+                base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
+                if (GetValue(rowIndex) == null || GetValue(rowIndex) is DBNull) ((ComboBox)DataGridView.EditingControl).SelectedIndex = -1;
+            }
         }
         IEnumerable<DataGridViewComboBoxCell> Cells()
         {

@@ -159,16 +159,35 @@ namespace Tests.Screens
         }
 
         [Fact]
-        public void CatTipoDocMostraICampiDellaCategoria()
+        public void CatTipoDocMostraICampiDellaCategoriaESalvaIlCollegamento()
         {
             NuovaCategoria("Bolle", "Numero bolla", "A", 20);
+            int codice = int.Parse(db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Bolle'"));
+            // una classe e una tipologia (sul tipo documento 9, Documenti di trasporto, della conservazione) col suo campo
+            db.Esegui("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('DDT', 'Trasporto')");
+            db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, TipoDocImprontaInf, flgDocEasy, LUL) VALUES (9, 'DDT', 'N', 'N', 9, 'N', 'N')");
+            db.Esegui("INSERT INTO AS_TipiDocumento_Corpo (CodTipoDocumento, CodCampo, Descrizione, Tipo, Lunghezza) VALUES (9, 1, 'Numero', 'A', 20)");
             using (frm_AsCategorieLotti frm = Schermate.Apri<frm_AsCategorieLotti>())
             {
+                Finestre.Trova<RadDropDownList>(frm, "ddlCategoria").SelectedValue = codice;
                 Schermate.Evento(frm, "radMenuItem10_Click"); // Ricarica
                 Schermate.NessunMessaggio();
                 Assert.Equal("", Finestre.Trova<RadDropDownList>(frm, "ddlTipologiaDocumento").SelectedValue);
-                Assert.Contains("Numero bolla", Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grd"), "CategoriaDescrizione"));
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Assert.Contains("Numero bolla", Finestre.Valori(grd, "CategoriaDescrizione"));
+
+                Finestre.Trova<RadDropDownList>(frm, "ddlTipologiaDocumento").SelectedValue = 9;
+                Finestre.Trova<RadDropDownList>(frm, "ddlClasseRaggruppamento").SelectedValue = "DDT";
+                Finestre.Seleziona(grd, "CategoriaDescrizione", "Numero bolla");
+                Assert.True(grd.CurrentRow.Cells["TipiDocumento_CodCampo"].BeginEdit());
+                grd.EditingControl.Focus(); // la tendina scelta dall'utente: ha il fuoco
+                ((ComboBox)grd.EditingControl).SelectedValue = 1;
+                Schermate.Evento(frm, "radMenuItem6_Click"); // Salva
+                string messaggi = Schermate.Messaggi();
+                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.M01_SALVATAGGIO_EFFETTUATO.ToString()), messaggi);
             }
+
+            Assert.Equal("9 DDT", db.Valore("SELECT CONCAT(CodTipoDocumento, ' ', CodClasseRaggruppamento) FROM AS_Categorie WHERE CodCategoria = @p0", codice));
         }
     }
 }
