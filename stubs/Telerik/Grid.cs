@@ -1163,7 +1163,7 @@ namespace Telerik.WinControls.UI
             editor = ctl is ComboBox ? new RadDropDownListEditor(this) : (BaseGridEditor)new RadTextBoxEditor(this);
             if (ctl != null && hooked.Add(ctl))
             {
-                if (ctl is ComboBox cb) cb.SelectedIndexChanged += (s, x) => { if (EditingControl == s && cb.Focused) EditorValueChanged(cb.SelectedValue ?? cb.SelectedItem); };
+                if (ctl is ComboBox cb) cb.SelectedIndexChanged += (s, x) => { if (EditingControl == s && (cb.Focused || cb.DroppedDown)) EditorValueChanged(cb.SelectedValue ?? cb.SelectedItem); }; // a choice in the open list leaves Mono's focus on the grid
                 else ctl.TextChanged += (s, x) => { if (EditingControl == s && ctl.Focused) EditorValueChanged(ctl.Text); };
             }
             Raise(() => CellEditorInitialized?.Invoke(EditorManager, new GridViewCellEventArgs(CurrentRow, ColAt(CurrentCell.ColumnIndex), editor)));
