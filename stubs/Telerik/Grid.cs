@@ -122,6 +122,12 @@ namespace Telerik.WinControls.UI
             public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter) =>
                 OwningColumn is GridViewComboBoxColumn c && c.TryGetValueOf(formattedValue as string, out var v) ? v
                 : base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+            /// <summary>A cell with no value opens its editor on no item, as in Telerik (binding the list selects its first item).</summary>
+            public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
+            {
+                base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
+                if (GetValue(rowIndex) == null || GetValue(rowIndex) is DBNull) ((ComboBox)DataGridView.EditingControl).SelectedIndex = -1;
+            }
         }
         IEnumerable<DataGridViewComboBoxCell> Cells()
         {
@@ -1157,7 +1163,7 @@ namespace Telerik.WinControls.UI
             editor = ctl is ComboBox ? new RadDropDownListEditor(this) : (BaseGridEditor)new RadTextBoxEditor(this);
             if (ctl != null && hooked.Add(ctl))
             {
-                if (ctl is ComboBox cb) cb.SelectedIndexChanged += (s, x) => { if (EditingControl == s && cb.Focused) EditorValueChanged(cb.SelectedValue ?? cb.SelectedItem); };
+                if (ctl is ComboBox cb) cb.SelectedIndexChanged += (s, x) => { if (EditingControl == s && (cb.Focused || cb.DroppedDown)) EditorValueChanged(cb.SelectedValue ?? cb.SelectedItem); }; // a choice in the open list leaves Mono's focus on the grid
                 else ctl.TextChanged += (s, x) => { if (EditingControl == s && ctl.Focused) EditorValueChanged(ctl.Text); };
             }
             Raise(() => CellEditorInitialized?.Invoke(EditorManager, new GridViewCellEventArgs(CurrentRow, ColAt(CurrentCell.ColumnIndex), editor)));
