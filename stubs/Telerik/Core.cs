@@ -28,6 +28,8 @@ namespace Telerik.WinControls
             {
                 if (host != null) return host;
                 host = CreateHost();
+                // Mono's finalizer of a control host disposes its control after its font is gone and ends the process: the form disposes it
+                if (host is ToolStripControlHost) GC.SuppressFinalize(host);
                 host.Click += (s, e) => OnClick(e);
                 host.MouseDown += (s, e) => MouseDown?.Invoke(this, e);
                 return host;
