@@ -91,6 +91,7 @@ namespace SytaVan
         /// <summary>The sub-menu shown on a right click in the grid.</summary>
         public DevExpress.XtraBars.BarSubItem NTSMenuContext { get; set; }
         public override bool Editable => base.Editable && NTSAllowUpdate;
+        protected override bool AllowNewRows => allowInsert;
 
         public event RowAllowEventHandler NTSBeforeRowUpdate;
         public event FocusedRowChangedEventHandler NTSFocusedRowChanged;
@@ -156,8 +157,6 @@ namespace SytaVan
             // Raised for a row of data (the handlers read the focused row's cells): the stand-in's grid passes through no row while it binds
             if (GetDataRow(e.FocusedRowHandle) != null) NTSFocusedRowChanged?.Invoke(this, e);
         }
-
-        protected override bool AllowNewRows => allowInsert;
 
         /// <summary>A row the user adds below the others is added as the toolbar's New adds it.</summary>
         protected override void AddNewItemRow() => NTSNuovo("");
