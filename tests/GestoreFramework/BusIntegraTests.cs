@@ -1,0 +1,56 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using GestoreFramework;
+using Tests.Screens;
+using Xunit;
+
+namespace Tests.GestoreFramework
+{
+    public class DatabaseBusIntegra : DatabaseSchermate
+    {
+        public DatabaseBusIntegra() : base("lorne_test_busintegra") { }
+    }
+
+    /// <summary>
+    /// La pagina di verifica di LorneLin (ClsBusIntegra.VerificaCompatibilita) per le connessioni salvate: la release che busaggserver.txt
+    /// (FRAM=) nomina nella cartella aggiornamenti dell'Arc Proc, con Aggnumber.txt, e' cercata in INTEGRAZIONE\IntegrazioneBusStd.xml
+    /// accanto al programma sotto la versione del database; passa per la release elencata e si ferma su una che non c'e'.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class BusIntegraTests : IClassFixture<DatabaseBusIntegra>
+    {
+        private readonly DatabaseBusIntegra db;
+        public BusIntegraTests(DatabaseBusIntegra db) { this.db = db; }
+
+        [Fact]
+        public void LaVerificaPassaSoloPerUnaReleaseElencata()
+        {
+            string erp = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "lorne_erp_" + Guid.NewGuid().ToString("N"))).FullName;
+            string agg = Directory.CreateDirectory(Path.Combine(erp, "Agg")).FullName, rpt = Directory.CreateDirectory(Path.Combine(erp, "Rpt")).FullName;
+            Directory.CreateDirectory(Path.Combine(erp, "SCRIPT"));
+            File.WriteAllText(Path.Combine(agg, "Aggnumber.txt"), "7");
+            // l'Arc Proc (OPERAT) e l'azienda (tabanaz) del gestionale: tabelle sullo stesso server, connessioni salvate come le salva LorneLin
+            db.Esegui("CREATE TABLE OPERAT (opnome VARCHAR(20))");
+            db.Esegui("CREATE TABLE tabanaz (codditt VARCHAR(12))");
+            db.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')");
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ARCPROC", Descrizione = "Arc Proc", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsArcProc = true, TipoDatabase = "SQLSERVER", PathAgg = agg, PathRpt = rpt }.Insert());
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "AZIENDA", Descrizione = "Azienda", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            try
+            {
+                List<ClsIntegrazioneBF_BUS> integrazioni = null;
+                string errore = "";
+                File.WriteAllText(Path.Combine(agg, "busaggserver.txt"), "FRAM=20\r\n");
+                Assert.True(ClsBusIntegra.VerificaCompatibilita(ref integrazioni, ref errore), errore + integrazioni?[0].Dettaglio);
+                Assert.Equal("Business NET 20", Assert.Single(integrazioni).VersioneBusiness);
+
+                File.WriteAllText(Path.Combine(agg, "busaggserver.txt"), "FRAM=19\r\n");
+                Assert.False(ClsBusIntegra.VerificaCompatibilita(ref integrazioni, ref errore));
+                Assert.Equal("Versione non compatibile.", Assert.Single(integrazioni).Dettaglio.Trim());
+            }
+            finally { Directory.Delete(erp, true); }
+        }
+    }
+}
