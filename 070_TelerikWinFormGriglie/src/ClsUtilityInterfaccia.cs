@@ -152,6 +152,7 @@ namespace TelerikWinFormGriglie
                         GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, Utility.clsErrori.enumTipoErrore.info_tabVuota, Utility.ClsStrutture.enumTipoErrore.errore, nomeTB);
                     }
                     EsciScaricaExcelEApriFile(pathFileExcel, objExcel, objWoorkbook, objWoorksheet, objRange);
+                    return false;
                 }
                 // Se la tabella è esistente ne reperisco la struttura.
                 str_TestaTB = GestoreFramework.TestaTabellaBase.GetByNome(nomeTB);

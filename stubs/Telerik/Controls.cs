@@ -71,6 +71,8 @@ namespace Telerik.WinControls.UI
     {
         string last = "";
         public RadTextBoxBase() { TextBoxElement = new RadTextBoxElement(this); SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
+        /// <summary>A see-through text colour (Telerik's designer sets Transparent) keeps the default: Telerik's box shows its text.</summary>
+        public override Color ForeColor { get => base.ForeColor; set => base.ForeColor = value.A < 255 ? DefaultForeColor : value; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }

@@ -1163,7 +1163,11 @@ namespace Telerik.WinControls.UI
             editor = ctl is ComboBox ? new RadDropDownListEditor(this) : (BaseGridEditor)new RadTextBoxEditor(this);
             if (ctl != null && hooked.Add(ctl))
             {
-                if (ctl is ComboBox cb) cb.SelectedIndexChanged += (s, x) => { if (EditingControl == s && (cb.Focused || cb.DroppedDown)) EditorValueChanged(cb.SelectedValue ?? cb.SelectedItem); }; // a choice in the open list leaves Mono's focus on the grid
+                if (ctl is ComboBox cb)
+                {
+                    cb.SelectedIndexChanged += (s, x) => { if (EditingControl == s && (cb.Focused || cb.DroppedDown)) EditorValueChanged(cb.SelectedValue ?? cb.SelectedItem); }; // a choice in the open list leaves Mono's focus on the grid
+                    cb.FormattingEnabled = true; cb.Format += (s, x) => { if (cb.DisplayMember != "" && x.Value == x.ListItem) x.Value = ""; }; // an item with no display value shows empty, as in Telerik (Mono shows its type name)
+                }
                 else ctl.TextChanged += (s, x) => { if (EditingControl == s && ctl.Focused) EditorValueChanged(ctl.Text); };
             }
             Raise(() => CellEditorInitialized?.Invoke(EditorManager, new GridViewCellEventArgs(CurrentRow, ColAt(CurrentCell.ColumnIndex), editor)));

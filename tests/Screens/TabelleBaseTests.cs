@@ -133,5 +133,26 @@ namespace Tests.Screens
             Assert.Equal(2, db.Conta("SELECT COUNT(*) FROM [T_Vettori]"));
             File.Delete(modello);
         }
+
+        /// <summary>Strumenti: un modello che nomina una tabella di base che non c'e' e' rifiutato con il suo messaggio, senza altri errori dopo.</summary>
+        [Fact]
+        public void RifiutaIlModelloExcelDiUnaTabellaInesistente()
+        {
+            string modello = Path.Combine(Path.GetTempPath(), "ModelloTabellaInesistente.xlsx");
+            using (XLWorkbook libro = new XLWorkbook())
+            {
+                libro.AddWorksheet("BusinessFile_Modello_Import").Cell(1, 2).Value = "Inesistente";
+                libro.SaveAs(modello);
+            }
+            using (Frm_TabelleBaseExcel frm = Schermate.Apri<Frm_TabelleBaseExcel>())
+            {
+                Finestre.Trova<RadTextBox>(frm, "txtFile").Text = modello;
+                Schermate.Evento(frm, "btnImporta_Click");
+            }
+            string messaggi = Schermate.Messaggi();
+            Assert.True(messaggi.Contains(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.info_tabVuota, "Inesistente")) && !messaggi.Contains("ERR_STD_NON_TROVATO")
+                && !messaggi.Contains(clsErrori.enumTipoErrore.info_erroreNellImportExcel.ToString()), messaggi);
+            File.Delete(modello);
+        }
     }
 }
