@@ -58,6 +58,7 @@ namespace DevExpress.XtraGrid
             {
                 if (value is DataSet ds) { base.DataMember = ds.Tables.Count > 0 ? ds.Tables[0].TableName : ""; }
                 if (value != null && BindingContext?[value, DataMember] is CurrencyManager cm) { cm.ListChanged -= OnListReset; cm.ListChanged += OnListReset; }
+                if (value != null && BindingContext?[value, DataMember] is CurrencyManager m && m.List is IBindingList l) { l.ListChanged -= OnRowEnded; l.ListChanged += OnRowEnded; }
                 base.DataSource = value;
                 RebuildColumns();
             }
@@ -74,6 +75,23 @@ namespace DevExpress.XtraGrid
         {
             var cm = (CurrencyManager)sender;
             if (cm.Count > 0 && cm.Position >= cm.Count) typeof(CurrencyManager).GetField("listposition", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(cm, cm.Count - 1);
+        }
+
+        /// <summary>
+        /// A row added to the list (AddNew) is shown at once; when its edit ends the list tells of it as added again, and Mono's DataGridView adds
+        /// a second, blank row for it: that row is taken off. Handled on the list, whose manager (made before) has passed the change to the grid first.
+        /// </summary>
+        private void OnRowEnded(object sender, ListChangedEventArgs e)
+        {
+            if (e.ListChangedType == ListChangedType.ItemAdded && DataSource != null && (BindingContext?[DataSource, DataMember] as CurrencyManager)?.List == sender && Rows.Count > ((System.Collections.IList)sender).Count)
+                Rows.RemoveAt(Rows.Count - 1);
+        }
+
+        /// <summary>Leaving the grid ends the edit of its current row, so a row added there reaches the data.</summary>
+        protected override void OnLeave(EventArgs e)
+        {
+            base.OnLeave(e);
+            (MainView as ColumnView)?.UpdateCurrentRow();
         }
 
         /// <summary>

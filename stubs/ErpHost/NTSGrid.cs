@@ -173,10 +173,13 @@ namespace SytaVan
             NTSNewRow?.Invoke(this, EventArgs.Empty);
         }
 
-        /// <summary>Ends the edit of the current row; with changes asks (bChiedi) whether to save: Yes, No (restore) or Cancel. Ignore when nothing changed.</summary>
+        /// <summary>
+        /// Ends the edit of the current row; with changes asks (bChiedi) whether to save: Yes, No (restore) or Cancel. Ignore when nothing changed;
+        /// Cancel (the row left unsaved) when the cell being edited holds a value its column can't take.
+        /// </summary>
         public DialogResult NTSSalvaRigaCorrente(BindingSource dc, bool bChanged, bool bChiedi)
         {
-            GridControl?.EndEdit();
+            if (GridControl != null && !GridControl.EndEdit()) return DialogResult.Cancel;
             dc?.EndEdit();
             if (!bChanged) return DialogResult.Ignore;
             if (!bChiedi) return DialogResult.Yes;
