@@ -69,7 +69,7 @@ Public Class ModelliRegistrazioneTests
         Next
     End Sub
 
-    ''' <summary>Model 1: counterpart 60010001 at 100%, VAT 22, supplier 40010001 as default, automatic registration with causal 10.</summary>
+    ''' <summary>Model 1: counterpart 60010001 at 100%, VAT 22 (typed in the grid), supplier 40010001 as default, automatic registration with causal 10.</summary>
     Private Sub Compila(ByVal frm As FRMQQMRFP, ByVal nCausale As Integer)
         Scrivi(frm, "edtb_descrmodello", "Consulenze")
         Scrivi(frm, "edtb_causale", nCausale)
@@ -77,7 +77,13 @@ Public Class ModelliRegistrazioneTests
         Scrivi(frm, "edtb_tipocontrop", 2)
         Scrivi(frm, "edtb_regauto", True)
         Attendi()
-        Riga(frm.dsMrfp.Tables(frm.oCleMrfp.strTabIva), "mi_codiva", 22, "mi_rifnormativo", "Art. 17")
+        ' The VAT row is typed in its grid, which is then left for the counterparts' tab
+        frm.grIva.Focus()
+        frm.grvIva.NTSNuovo("")
+        CType(frm.dcIva.Current, DataRowView)("mi_codiva") = 22
+        CType(frm.dcIva.Current, DataRowView)("mi_rifnormativo") = "Art. 17"
+        frm.tsGriglie.SelectedTab = frm.tabContropartite
+        frm.grContro.Focus()
         Riga(frm.dsMrfp.Tables(frm.oCleMrfp.strTabContropartite), "mc_codcontocontr", 60010001, "mc_percentuale", 100)
         Riga(frm.dsMrfp.Tables(frm.oCleMrfp.strTabFornitori), "mf_codconto", 40010001, "mf_default", "S")
     End Sub

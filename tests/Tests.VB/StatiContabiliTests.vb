@@ -56,10 +56,24 @@ Public Class StatiContabiliTests
             frm.tlbSalva_ItemClick(Nothing, Nothing)
             Assert.Equal({"1|Da controllare", "5|Da registrare", "6|Sospesa"}, Righe("SELECT tb_idstatocontabile, tb_descrizione FROM HHNTSPJ_FE_StatoContabile ORDER BY 1"))
 
+            ' A code emptied in the grid is refused: the row stays unsaved (shown once) until it is given a code
+            frm.tlbNuovo_ItemClick(Nothing, Nothing)
+            CType(frm.dcStco.Current, DataRowView)("tb_descrizione") = "Bloccata"
+            Dim griglia As DataGridView = frm.grStatiContabili
+            griglia.CurrentCell = griglia.CurrentRow.Cells("tb_idstatocontabile")
+            griglia.BeginEdit(True)
+            griglia.EditingControl.Text = ""
+            Assert.False(frm.Salva())
+            Assert.Equal(3, Righe("SELECT tb_idstatocontabile FROM HHNTSPJ_FE_StatoContabile").Length)
+            Assert.Equal(frm.dcStco.Count, griglia.Rows.Count)
+            griglia.EditingControl.Text = "9"
+            Assert.True(frm.Salva())
+            Assert.Equal("9|Bloccata", Righe("SELECT tb_idstatocontabile, tb_descrizione FROM HHNTSPJ_FE_StatoContabile ORDER BY 1").Last())
+
             ' A state is deleted at once
             frm.dcStco.Position = 0
             frm.tlbCancella_ItemClick(Nothing, Nothing)
-            Assert.Equal({"5", "6"}, Righe("SELECT tb_idstatocontabile FROM HHNTSPJ_FE_StatoContabile ORDER BY 1"))
+            Assert.Equal({"5", "6", "9"}, Righe("SELECT tb_idstatocontabile FROM HHNTSPJ_FE_StatoContabile ORDER BY 1"))
         End Using
         Assert.Equal("", TestoLog(log))
     End Sub
