@@ -201,7 +201,7 @@ namespace DevExpress.XtraGrid.Columns
         {
             DataGridViewColumn c;
             if (columnEdit is RepositoryItemCheckEdit chk)
-                c = new DataGridViewCheckBoxColumn { TrueValue = chk.ValueChecked, FalseValue = chk.ValueUnchecked };
+                c = new DataGridViewCheckBoxColumn { CellTemplate = new CheckCell { TrueValue = chk.ValueChecked, FalseValue = chk.ValueUnchecked, IndeterminateValue = chk.ValueGrayed } };
             else if (columnEdit is RepositoryItemLookUpEdit lu)
                 c = new DataGridViewComboBoxColumn { CellTemplate = new LookUpCell(), DataSource = lu.DataSource, DisplayMember = lu.DisplayMember, ValueMember = lu.ValueMember, DisplayStyle = DataGridViewComboBoxDisplayStyle.Nothing };
             else
@@ -241,6 +241,44 @@ namespace DevExpress.XtraGrid.Columns
 
         public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
             => base.ParseFormattedValue(Map(formattedValue, DisplayMember, ValueMember), cellStyle, formattedValueTypeConverter, valueTypeConverter);
+    }
+
+    /// <summary>
+    /// A check cell holding its editor's values (Mono's check cell draws and toggles bool values only): it shows ticked exactly when it holds
+    /// ValueChecked (TrueValue), grayed when it holds ValueGrayed, and a click or Space stores ValueChecked or ValueUnchecked.
+    /// </summary>
+    internal class CheckCell : DataGridViewCheckBoxCell
+    {
+        private static bool Holds(object value, object stored) => stored != null && value != null && !(value is DBNull) && Convert.ToString(value) == Convert.ToString(stored);
+
+        private bool Ticked(object value) => IsInEditMode ? Equals(EditingCellFormattedValue, true) : Holds(value, TrueValue);
+
+        public override void PrepareEditingCellForEdit(bool selectAll) => EditingCellFormattedValue = Holds(Value, TrueValue);
+
+        public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
+            => formattedValue is bool b ? (b ? TrueValue : FalseValue) : base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+
+        private void Toggle()
+        {
+            if (ReadOnly) return;
+            if (!IsInEditMode) DataGridView.BeginEdit(false);
+            EditingCellFormattedValue = !Ticked(Value);
+            EditingCellValueChanged = true;
+            DataGridView.InvalidateCell(this);
+        }
+
+        protected override void OnContentClick(DataGridViewCellEventArgs e) => Toggle();
+
+        protected override void OnKeyUp(KeyEventArgs e, int rowIndex) { if (e.KeyCode == Keys.Space) Toggle(); }
+
+        protected override void Paint(Graphics graphics, Rectangle clipBounds, Rectangle cellBounds, int rowIndex, DataGridViewElementStates elementState, object value, object formattedValue, string errorText, DataGridViewCellStyle cellStyle, DataGridViewAdvancedBorderStyle advancedBorderStyle, DataGridViewPaintParts paintParts)
+        {
+            base.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts & ~DataGridViewPaintParts.ContentForeground);
+            if ((paintParts & DataGridViewPaintParts.ContentForeground) == 0) return;
+            var state = Ticked(value) ? System.Windows.Forms.VisualStyles.CheckBoxState.CheckedNormal
+                : Holds(value, IndeterminateValue) ? System.Windows.Forms.VisualStyles.CheckBoxState.MixedNormal : System.Windows.Forms.VisualStyles.CheckBoxState.UncheckedNormal;
+            CheckBoxRenderer.DrawCheckBox(graphics, new Point(cellBounds.X + (cellBounds.Width - 13) / 2, cellBounds.Y + (cellBounds.Height - 13) / 2), state);
+        }
     }
 
     /// <summary>The footer total of a column: kept, the DataGridView draws no footer.</summary>

@@ -134,10 +134,13 @@ namespace SytaVan
             return ok;
         }
 
-        /// <summary>Gives row nRow of the rows strFilter selects its saved values back, in the entity's table (or, where its tables are named otherwise, the one with changes).</summary>
+        /// <summary>
+        /// Gives row nRow of the rows strFilter selects its saved values back, in the entity's table (or, where its tables are named otherwise,
+        /// the one with changes: none when the grid's cancelled edit was the only change, and then nothing is left to restore).
+        /// </summary>
         public virtual bool Ripristina(int nRow, string strFilter)
         {
-            (dsShared.Tables[strNomeTabella] ?? dsShared.Tables.Cast<DataTable>().First(t => t.GetChanges() != null)).Select(strFilter)[nRow].RejectChanges();
+            (dsShared.Tables[strNomeTabella] ?? dsShared.Tables.Cast<DataTable>().FirstOrDefault(t => t.GetChanges() != null))?.Select(strFilter)[nRow].RejectChanges();
             bHasChanges = false;
             return true;
         }

@@ -79,18 +79,23 @@ namespace SytaVan
     /// <summary>A grid view editing the rows of its grid's BindingSource: new, save, restore and delete of the current row.</summary>
     public class NTSGridView : GridView
     {
-        private bool allowInsert = true;
+        private bool allowInsert = true, allowUpdate = true;
         private int lastRow = GridControl.InvalidRowHandle;
         public string NTSCaption { get; set; } = "";
-        public bool NTSAllowUpdate { get; set; } = true;
+        /// <summary>Makes the grid editable or read-only.</summary>
+        public bool NTSAllowUpdate { get => allowUpdate; set { allowUpdate = value; OptionsBehavior.Editable = value; } }
         public bool NTSAllowDelete { get; set; } = true;
-        public bool NTSAllowInsert { get => allowInsert; set { allowInsert = value; ApplyOptions(); } }
+        /// <summary>Lets the user add rows: a view given no new-item row takes one at the bottom.</summary>
+        public bool NTSAllowInsert { get => allowInsert; set { allowInsert = value; if (value && OptionsView.NewItemRowPosition == NewItemRowPosition.None) OptionsView.NewItemRowPosition = NewItemRowPosition.Bottom; ApplyOptions(); } }
         public int NTSForceShowGroupPanel { get; set; }
         public string NTSPictureChecked { get; set; } = "";
         public string NTSPictureUnchecked { get; set; } = "";
         /// <summary>The sub-menu shown on a right click in the grid.</summary>
         public DevExpress.XtraBars.BarSubItem NTSMenuContext { get; set; }
-        public override bool Editable => base.Editable && NTSAllowUpdate;
+        private bool enabled = true;
+        /// <summary>False makes the grid read-only: its rows can still be gone through (a list the user picks from, a log to read).</summary>
+        public new bool Enabled { get => enabled; set { enabled = value; ApplyOptions(); } }
+        public override bool Editable => base.Editable && NTSAllowUpdate && Enabled;
         protected override bool AllowNewRows => allowInsert;
 
         public event RowAllowEventHandler NTSBeforeRowUpdate;
