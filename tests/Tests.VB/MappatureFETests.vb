@@ -80,6 +80,13 @@ Public Class MappatureFETests
             Assert.Equal("MP01", CStr(frm.dsMapt.Tables("ModalitaPagamento").Rows(0)("ModalitaPagamento")))
             frm.dsMapt.Tables("ModalitaPagamento").RejectChanges()
 
+            ' Ripristina right after a choice, the row not left, puts the value back (with no error)
+            frm.grTipPag.BeginEdit(True)
+            frm.grTipPag.EditingControl.Text = "contanti"
+            frm.tlbRipristina_ItemClick(Nothing, Nothing)
+            Assert.Equal("", TestoLog(log))
+            Assert.Equal("MP05", CStr(frm.dsMapt.Tables("ModalitaPagamento").Rows(0)("ModalitaPagamento")))
+
             ' The same payment again is refused, and Ripristina takes the row away
             NuovaRiga(frm, frm.dcMapt_TipPag, "ID_CodicePagamento", 7, "ModalitaPagamento", "MP01")
             Assert.Single(Righe("SELECT * FROM HHNTSPJ_FE_Map_ModalitaPagamento"))

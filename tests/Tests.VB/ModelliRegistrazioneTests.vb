@@ -69,7 +69,10 @@ Public Class ModelliRegistrazioneTests
         Next
     End Sub
 
-    ''' <summary>Model 1: counterpart 60010001 at 100%, VAT 22, supplier 40010001 as default, automatic registration with causal 10.</summary>
+    ''' <summary>
+    ''' Model 1: counterpart 60010001 at 100% (typed in its grid, in the row a click below the rows adds), VAT 22, supplier 40010001 as
+    ''' default, automatic registration with causal 10.
+    ''' </summary>
     Private Sub Compila(ByVal frm As FRMQQMRFP, ByVal nCausale As Integer)
         Scrivi(frm, "edtb_descrmodello", "Consulenze")
         Scrivi(frm, "edtb_causale", nCausale)
@@ -78,7 +81,15 @@ Public Class ModelliRegistrazioneTests
         Scrivi(frm, "edtb_regauto", True)
         Attendi()
         Riga(frm.dsMrfp.Tables(frm.oCleMrfp.strTabIva), "mi_codiva", 22, "mi_rifnormativo", "Art. 17")
-        Riga(frm.dsMrfp.Tables(frm.oCleMrfp.strTabContropartite), "mc_codcontocontr", 60010001, "mc_percentuale", 100)
+        frm.tsGriglie.SelectedTabPage = frm.tsGriglie.TabPages(1)
+        frm.grvContro.NTSNuovo("")
+        For Each cella As String() In {New String() {"mc_codcontocontr", "60010001"}, New String() {"mc_percentuale", "100"}}
+            frm.grContro.CurrentCell = frm.grContro.CurrentRow.Cells(cella(0))
+            Assert.True(frm.grContro.BeginEdit(True))
+            frm.grContro.EditingControl.Text = cella(1)
+            Assert.True(frm.grContro.EndEdit())
+        Next
+        frm.dcControp.EndEdit()
         Riga(frm.dsMrfp.Tables(frm.oCleMrfp.strTabFornitori), "mf_codconto", 40010001, "mf_default", "S")
     End Sub
 

@@ -52,9 +52,14 @@ Public Class StatiContabiliTests
             Dim r As DataRowView = CType(frm.dcStco.Current, DataRowView)
             Assert.Equal(6, CInt(r("tb_idstatocontabile")))
             r("tb_descrizione") = "Sospesa"
-            r("tb_fatturaregistrabile") = "N"
+            ' "Fattura Registrabile" ticked in the grid (as a click does) is written as S
+            Dim cella As DataGridViewCell = frm.grStatiContabili.CurrentRow.Cells("tb_fatturaregistrabile")
+            frm.grStatiContabili.CurrentCell = cella
+            frm.grStatiContabili.BeginEdit(False)
+            CType(cella, IDataGridViewEditingCell).EditingCellFormattedValue = True
+            frm.grStatiContabili.EndEdit()
             frm.tlbSalva_ItemClick(Nothing, Nothing)
-            Assert.Equal({"1|Da controllare", "5|Da registrare", "6|Sospesa"}, Righe("SELECT tb_idstatocontabile, tb_descrizione FROM HHNTSPJ_FE_StatoContabile ORDER BY 1"))
+            Assert.Equal({"1|Da controllare|N", "5|Da registrare|S", "6|Sospesa|S"}, Righe("SELECT tb_idstatocontabile, tb_descrizione, tb_fatturaregistrabile FROM HHNTSPJ_FE_StatoContabile ORDER BY 1"))
 
             ' A state is deleted at once
             frm.dcStco.Position = 0
