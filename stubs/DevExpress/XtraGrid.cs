@@ -87,11 +87,23 @@ namespace DevExpress.XtraGrid
                 Rows.RemoveAt(Rows.Count - 1);
         }
 
-        /// <summary>Leaving the grid ends the edit of its current row, so a row added there reaches the data.</summary>
+        /// <summary>
+        /// Leaving the grid ends the edit of its current row, so a row added there reaches the data. Left from its editor (Tab from the last
+        /// cell), Mono's DataGridView closes the editor that held the focus and the control made active gets none: it is given it.
+        /// </summary>
         protected override void OnLeave(EventArgs e)
         {
+            var editorFocused = EditingControl != null && EditingControl.ContainsFocus;
             base.OnLeave(e);
             (MainView as ColumnView)?.UpdateCurrentRow();
+            if (editorFocused) BeginInvoke((Action)(() => { var f = FindForm(); if (f != null && !f.ContainsFocus) f.ActiveControl?.Focus(); }));
+        }
+
+        /// <summary>A click gives the grid the focus, so what is typed next reaches it (Mono gives none where its form has lost it, as after a message box).</summary>
+        protected override void OnMouseDown(MouseEventArgs e)
+        {
+            if (!ContainsFocus) Focus();
+            base.OnMouseDown(e);
         }
 
         /// <summary>
@@ -259,6 +271,13 @@ namespace DevExpress.XtraGrid.Columns
 
         public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter)
             => base.ParseFormattedValue(Map(formattedValue, DisplayMember, ValueMember), cellStyle, formattedValueTypeConverter, valueTypeConverter);
+
+        /// <summary>The editor opens on the cell's choice (Mono's opens a bound list on its first item, which leaving it would store).</summary>
+        public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
+        {
+            base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
+            if (DataGridView.EditingControl is ComboBox cb) cb.SelectedIndex = cb.FindStringExact(Convert.ToString(initialFormattedValue));
+        }
     }
 
     /// <summary>
