@@ -1296,7 +1296,7 @@ Partial Class FRMQQMRFP
         Me.mi_riga.AppearanceCell.TextOptions.WordWrap = DevExpress.Utils.WordWrap.NoWrap
         Me.mi_riga.Caption = "Riga"
         Me.mi_riga.Enabled = False
-        Me.mi_riga.FieldName = "mi_idriga"
+        Me.mi_riga.FieldName = "mi_riga"
         Me.mi_riga.FilterMode = DevExpress.XtraGrid.ColumnFilterMode.DisplayText
         Me.mi_riga.Name = "mi_riga"
         Me.mi_riga.OptionsColumn.AllowEdit = False

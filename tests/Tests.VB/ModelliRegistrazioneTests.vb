@@ -115,7 +115,7 @@ Public Class ModelliRegistrazioneTests
             ' A causal that enters the withholdings cannot be registered automatically: nothing is written
             Compila(frm, 20)
             Dim iva As DataRow = frm.dsMrfp.Tables(frm.oCleMrfp.strTabIva).Rows(0)
-            Assert.Equal({"Iva 22%", "22", "N", "S", "1", "1"}, {CStr(iva("xx_desciva")), CStr(CInt(iva("mi_aliqiva"))), CStr(iva("mi_tipacq")), CStr(iva("mi_flcee")), CStr(iva("mi_codmodello")), CStr(iva("mi_riga"))})
+            Assert.Equal({"Iva 22%", "22", "N", "S", "1", "1"}, {CStr(iva("xx_desciva")), CStr(CInt(iva("mi_aliqiva"))), CStr(iva("mi_tipacq")), CStr(iva("mi_flcee")), CStr(iva("mi_codmodello")), frm.grvIva.GetRowCellDisplayText(0, frm.mi_riga)})
             frm.tlbSalva_ItemClick(Nothing, Nothing)
             Assert.Equal(0, Conta("HHNTSPJ_FEPA_ModelliRegistrazione", "tb_codmodello", 1))
 
