@@ -558,8 +558,8 @@ namespace DB
         {
             return TnetSql.ExecuteReader(" select [Descrizione] from [LOG_ATTIVITA_BUSINESSFILE] " +
                " where[id]   BETWEEN " + id_Inizio + " "
-               + " AND " + id_Fine + "  and [Operazione] = '" + LOG_TIPO_OPERAZIONE.MODIFICA_INTEGRAZIONE_AGG + "' " +
-               " and[Classe] = '" + LOG_TIPO_OPERAZIONE.INTEGRAZIONE_BUS.ToString() + "' " +
+               + " AND " + id_Fine + "  and [Operazione] = '" + LOG_TIPO_OPERAZIONE.OPERAZIONE_BEGIN + "' " +
+               " and[Classe] = '" + LOG_TIPO_OPERAZIONE.SEZIONE_INTEGRAZIONEBF.ToString() + "' " +
                " order by[Id] ");
         }
 

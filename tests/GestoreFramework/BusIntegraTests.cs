@@ -45,6 +45,11 @@ namespace Tests.GestoreFramework
                 File.WriteAllText(Path.Combine(agg, "busaggserver.txt"), "FRAM=20\r\n");
                 Assert.True(ClsBusIntegra.VerificaCompatibilita(ref integrazioni, ref errore), errore + integrazioni?[0].Dettaglio);
                 Assert.Equal("Business NET 20", Assert.Single(integrazioni).VersioneBusiness);
+                // l'aggiornamento passa la verifica e si ferma all'apertura del pacchetto (lo zip Chilkat rifiuta): "Visualizza log" ne mostra i passi
+                int inizio = 0, fine = 0; bool aggiornato = false;
+                Assert.True(new ClsBusIntegra().AggiornaIntegrazionBF(ref aggiornato, ref inizio, ref fine, ref errore));
+                Assert.False(aggiornato);
+                Assert.Equal(3, ClsBusIntegra.GetLogAggiornamentoIntegrazioneBus(inizio, fine).Rows.Count);
 
                 File.WriteAllText(Path.Combine(agg, "busaggserver.txt"), "FRAM=19\r\n");
                 Assert.False(ClsBusIntegra.VerificaCompatibilita(ref integrazioni, ref errore));
