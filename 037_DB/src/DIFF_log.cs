@@ -212,7 +212,7 @@ namespace DB
 			DIFF_log_Query q = new DIFF_log_Query();
 			q.AddWhereUguale("Id_Elab", par_Id_Elab);
 			q.AddWhereUguale("DittaBusiness", par_DittaBusiness);
-			q.AddWhereUguale("Esito", par_Esito);
+			q.AddWhereLike("Esito", par_Esito);
 			q.AddOrderBy("NRiga");
 			return q.GetCollection();
 		}

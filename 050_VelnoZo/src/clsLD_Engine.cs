@@ -294,7 +294,7 @@ namespace VelnoZo
                                 {
 
                                     long vIdDocBF = Convert.ToInt32(dtrz_DocLostWK1["idCampo"]);
-                                    ClsDocumento oDocDB = ClsDocumento.GetDocumentoById(idCatFound, (int)vIdDocBF, false);
+                                    ClsDocumento oDocDB = ClsDocumento.GetDocumentoById(idCatFound, (int)vIdDocBF, oDtt.Codice, true, false);
 
                                     /// Verifico se il documento non è presente
                                     /// aggiungo l'errore nel log è proseguo nell'elaborazio

@@ -218,7 +218,7 @@ namespace TorroTia
 
         void cmbOggettiBusiness_SelectedIndexChanged(object sender, PositionChangedEventArgs e)
         {
-            string tipoOggetto = cmbOggettiBusiness.SelectedValue.ToString();
+            string tipoOggetto = Convert.ToString(cmbOggettiBusiness.SelectedValue);
 
             loadOggetiCodificaInterna(tipoOggetto, true);
 

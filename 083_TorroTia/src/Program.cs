@@ -15,7 +15,14 @@ namespace TorroTia
             Application.SetCompatibleTextRenderingDefault(false);
 
             ClsComune.mdiPrincipale = new FrmMenu(null);
-            Application.Run(ClsComune.mdiPrincipale);
+            try
+            {
+                Application.Run(ClsComune.mdiPrincipale);
+            }
+            catch (ObjectDisposedException)
+            {
+                // il menu si chiude ed elimina gia' nel suo caricamento (login non fatto); Mono prova poi a mostrarlo
+            }
         }
     }
 }

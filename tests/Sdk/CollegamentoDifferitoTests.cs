@@ -4,6 +4,7 @@ using System.Data;
 using System.Data.SqlClient;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using DB;
 using GestoreFramework;
@@ -26,7 +27,7 @@ namespace Tests.Sdk
     /// </summary>
     public class CollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
     {
-        private const string Categoria = "DdtGestionale", Oggetto = "ERPDDT", Tabella = "erp_ddt", Tipo = "V";
+        private const string Categoria = "DdtGestionale", Oggetto = "ERPDDT", Tabella = "erp_ddt", Tipo = "V", Ditta2 = "SDKDITTA2", DittaBus2 = "DITTABUS2";
         private readonly string archivio;
         private readonly string aziendaPrecedente;
         private readonly bool visualizzaMessaggio = ClsGestioneMessaggi.VisualizzaMessaggio;
@@ -73,8 +74,10 @@ namespace Tests.Sdk
         [Fact]
         public void IlMotoreTrovaIDocumentiDelGestionaleInBusinessFileEAnnotaCollegamentiEMancanze()
         {
-            // La ditta di Business File è del gestionale nello stesso database: azienda di Business vuota.
+            // La ditta di Business File è del gestionale nello stesso database: azienda di Business vuota; così una seconda ditta.
             Esegui("UPDATE BUS_Ditte SET AziendaBusiness = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
+            new Ditte { Codice = Ditta2, Descrizione = "Seconda ditta" }.Insert();
+            new BUS_Ditte { DittaBed = Ditta2, AziendaBusiness = "", DittaBusiness = DittaBus2 }.Insert();
             database.EntraDopoIlLogin();
             ClsFramework.AziendaBusiness = "";
 
@@ -99,7 +102,7 @@ namespace Tests.Sdk
             // Il gestionale: i suoi DDT di vendita; l'oggetto di Business con la sua tabella, i campi di ricerca e di collegamento.
             Esegui("CREATE TABLE [" + Tabella + "] ([codditt] NVARCHAR(12) NOT NULL, [tm_tipork] NVARCHAR(1) NOT NULL, [tm_anno] SMALLINT NOT NULL, " +
                    "[tm_numdoc] INT NOT NULL, [cliente] NVARCHAR(60) NULL, CONSTRAINT [PK_" + Tabella + "] PRIMARY KEY ([codditt], [tm_tipork], [tm_anno], [tm_numdoc]))");
-            Esegui("INSERT INTO [" + Tabella + "] VALUES (@p0, @p1, 2023, 11, 'Rossi'), (@p0, @p1, 2024, 12, 'Verdi'), (@p0, @p1, 2024, 40, 'Neri')", DatabaseSdk.DittaBus, Tipo);
+            Esegui("INSERT INTO [" + Tabella + "] VALUES (@p0, @p1, 2023, 11, 'Rossi'), (@p2, @p1, 2024, 12, 'Verdi'), (@p0, @p1, 2024, 40, 'Neri')", DatabaseSdk.DittaBus, Tipo, DittaBus2);
             Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc, CampiSalvataggioDoc, CampoRicerca, CampoTipoDoc) " +
                    "VALUES (@p0, 'DDT del gestionale', 'S', @p1, 'S', 'N', 'S', 'codditt,tm_tipork,tm_anno', 'tm_numdoc', 'tm_tipork')", Oggetto, Tabella);
             Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES (@p0, @p1, 'DDT', 'DDT di vendita')", Oggetto, Tipo);
@@ -108,9 +111,9 @@ namespace Tests.Sdk
             Esegui("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) " +
                    "VALUES ('', @p0, @p1, @p2, 'tm_numdoc', @p3, '*', '*')", Oggetto, Tipo, codCategoria, campoNumero);
 
-            // In Business File: i DDT 11 e 12 sono archiviati (non ancora collegati al gestionale), il 40 no.
+            // In Business File: i DDT 11 e 12 (questo della seconda ditta) sono archiviati, non ancora collegati al gestionale; il 40 no.
             Archivia(codCategoria, campoNumero, "11", Path.Combine(archivio, "ddt11.txt"));
-            Archivia(codCategoria, campoNumero, "12", Path.Combine(archivio, "ddt12.txt"));
+            Esegui("UPDATE [P_" + Categoria + "] SET CodiceDitta = @p0 WHERE IdCampo = @p1", Ditta2, Archivia(codCategoria, campoNumero, "12", Path.Combine(archivio, "ddt12.txt")));
 
             var motore = new clsLD_Engine { tipoElaborazione = "Manuale", assMultipla = false };
             // "(Tutte)" in Frm_ElaboraLink: tutte le ditte e la voce stessa; quelle senza configurazione (DEFAULT, ALL) sono annotate E10.
@@ -129,22 +132,21 @@ namespace Tests.Sdk
 
             // Il log dell'elaborazione: una riga per ogni passo, con la ditta di Business e la categoria.
             List<DataRow> log = TnetSql.ExecuteReader("SELECT * FROM DIFF_log ORDER BY NRiga").Rows.Cast<DataRow>().ToList();
-            Assert.Equal(new[] { "I1", "E10", "E27", "I31", "I31A", "E27", "I31", "I31A", "W25", "E10", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
+            Assert.Equal(new[] { "I1", "E10", "E27", "I31", "I31A", "W25", "E27", "I31", "I31A", "E10", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
             Assert.Single(log.Select(r => r["Id_Elab"]).Distinct());
-            Assert.All(log, r => Assert.Equal(DatabaseSdk.DittaBus, r["DittaBusiness"].ToString()));
+            Assert.Equal(new[] { 6 }, Enumerable.Range(0, log.Count).Where(i => log[i]["DittaBusiness"].ToString() != DatabaseSdk.DittaBus));
             Assert.Equal("DittaBF=DEFAULT inesistente", log[1]["Note"].ToString().Trim());
             Assert.EndsWith(":='11'", log[2]["Note"].ToString());
             Assert.Equal(codCategoria, Convert.ToInt32(log[2]["CodCategoria"]));
-            Assert.EndsWith(":='12'", log[5]["Note"].ToString());
-            Assert.Equal("Non sono stati collegati: 2 documenti", log[7]["Note"].ToString().Trim());
-            Assert.Equal("Documento non presente in BF tm_numdoc=  :='40'", log[8]["Note"].ToString().Trim());
+            Assert.Equal("Documento non presente in BF tm_numdoc=  :='40'", log[5]["Note"].ToString().Trim());
+            Assert.EndsWith(":='12'", log[6]["Note"].ToString()); // della seconda ditta, trovato sotto di lei
         }
     }
 
     /// <summary>
     /// Le schermate di TorroTia, aperte dietro il login come le apre il menu: Visualizza Log mostra le elaborazioni della ditta del
-    /// gestionale e le loro righe; Schedulazione si apre sulla schedulazione salvata, con Id, utente e i tipi del suo oggetto (a destra
-    /// quelli scelti); NUOVO ne salva una con due tipi, senza ditta la rifiuta.
+    /// gestionale e le loro righe, e col filtro Errori le sole righe E; Schedulazione si apre sulla schedulazione salvata, con Id, utente
+    /// e i tipi del suo oggetto (a destra quelli scelti); NUOVO ne salva una con due tipi, senza ditta la rifiuta.
     /// </summary>
     public class SchermateCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
     {
@@ -158,7 +160,7 @@ namespace Tests.Sdk
             base.Dispose();
         }
 
-        private static T Apri<T>() where T : Form, new()
+        internal static T Apri<T>() where T : Form, new()
         {
             T frm = new T();
             frm.Show();
@@ -175,6 +177,10 @@ namespace Tests.Sdk
             {
                 Assert.Equal(1, Finestre.Trova<RadDropDownList>(frm, "cmdDataLog").Items.Count);
                 Assert.Equal(new[] { "I1", "E10", "I33" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
+                // il filtro Errori (un clic sulla sua opzione) mostra le righe E
+                typeof(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic | BindingFlags.Instance)
+                    .Invoke(Finestre.Trova<RadRadioButton>(frm, "opErrori"), new object[] { new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0) });
+                Assert.Equal(new[] { "E10" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
             }
             Assert.Empty(DatabaseSdk.Errori());
         }
@@ -214,6 +220,56 @@ namespace Tests.Sdk
                 Assert.Equal(2, TnetSql.ExecuteReader("SELECT COUNT(*) FROM DIFF_Schedulazione").Rows[0].Field<int>(0));
                 Assert.Single(DatabaseSdk.Errori());
                 CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET DittaBed = @p0 WHERE DittaBed = @p1", DatabaseSdk.Ditta, "");
+            }
+        }
+
+        /// <summary>TorroTia.exe (il suo Main): il login rifiutato (nessuna licenza) chiude il menu gia' nel caricamento e il programma finisce.</summary>
+        [Fact]
+        public void TorroTiaDopoIlLoginRifiutatoFinisce()
+        {
+            typeof(ClsFramework).GetField("gLogin", BindingFlags.NonPublic | BindingFlags.Static).SetValue(null, ""); // nessuno collegato, come all'avvio
+            Finestre.ConRisposte(() => typeof(FrmMenu).Assembly.EntryPoint.Invoke(null, null), f =>
+            {
+                if (!(f is Login.FrmLogin)) return false;
+                Finestre.Trova<RadTextBox>(f, "txtUtente").Text = DatabaseSdk.Utente;
+                f.BeginInvoke(new Action(Finestre.Trova<RadButton>(f, "btnAccedi").PerformClick));
+                return true;
+            });
+            Assert.Contains("Errore lettura dati licenza DB.", DatabaseSdk.Errori());
+        }
+    }
+
+    /// <summary>Schedulazione in un database il cui oggetto del gestionale non e' DOC_MAG, quello che NUOVO propone.</summary>
+    public class SchedulazioneCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
+    {
+        private readonly string aziendaPrecedente = ClsFramework.AziendaBusiness;
+
+        public SchedulazioneCollegamentoDifferitoTests(DatabaseSdk database) : base(database) { }
+
+        public override void Dispose()
+        {
+            ClsFramework.AziendaBusiness = aziendaPrecedente;
+            base.Dispose();
+        }
+
+        [Fact]
+        public void SchedulazioneSalvaColSiERestaAperta()
+        {
+            // l'oggetto configurato non e' DOC_MAG, quello che NUOVO propone: la nuova schedulazione non ha oggetto nella lista
+            CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET AziendaBusiness = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
+            database.EntraDopoIlLogin();
+            ClsFramework.AziendaBusiness = "";
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('ERPDDT', 'DDT', 'S', 'erp_ddt', 'S', 'N', 'S')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('ERPDDT', 'V', 'DDT', 'DDT di vendita'), ('ERPDDT', 'A', 'DDA', 'DDT di acquisto')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'ERPDDT', 'A', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            using (Frm_Schedula frm = SchermateCollegamentoDifferitoTests.Apri<Frm_Schedula>())
+            {
+                // un tipo in piu' alla 7, poi NUOVO: si' salva la 7, no alla nuova; la schermata resta aperta
+                Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").SetSelected(0, true);
+                Finestre.Trova<RadButton>(frm, "btnAdd").PerformClick();
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnNuovo"), Finestre.Tasto("btnYes"), Finestre.Tasto("btnNo"));
+                Assert.Equal("A,V", TnetSql.ExecuteReader("SELECT ElencoTipiDoc FROM DIFF_Schedulazione WHERE Id = 7").Rows[0][0]);
+                Assert.True(frm.Visible);
             }
         }
     }
