@@ -174,7 +174,7 @@ namespace TorroTia
                     }
                     else
                     {
-                        lst = clsDiff_log.GetByPk(Dittabusiness,(int)cmdDataLog.SelectedValue);
+                        lst = clsDiff_log.GetByPkEsito(Dittabusiness,(int)cmdDataLog.SelectedValue, "W%");
                     }
                 }
                 else

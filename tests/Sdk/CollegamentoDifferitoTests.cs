@@ -145,7 +145,7 @@ namespace Tests.Sdk
 
     /// <summary>
     /// Le schermate di TorroTia, aperte dietro il login come le apre il menu: Visualizza Log mostra le elaborazioni della ditta del
-    /// gestionale e le loro righe, e col filtro Errori le sole righe E; Schedulazione si apre sulla schedulazione salvata, con Id, utente
+    /// gestionale e le loro righe, e coi filtri Errori e Avvertimenti le sole righe E e W; Schedulazione si apre sulla schedulazione salvata, con Id, utente
     /// e i tipi del suo oggetto (a destra quelli scelti); NUOVO ne salva una con due tipi, senza ditta la rifiuta.
     /// </summary>
     public class SchermateCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
@@ -173,14 +173,19 @@ namespace Tests.Sdk
         {
             database.EntraDopoIlLogin();
             new clsLD_Engine { tipoElaborazione = "M" }.CD_Engine(new List<ClsDitte> { new ClsDitte("ALL", "(Tutte)") }, null, new List<object>(), 1, 100, false);
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_log (Id_Elab, NRiga, DataElab, TipoElab, Utente, Esito, Note, CodCategoria, DittaBusiness) " +
+                "SELECT Id_Elab, 4, DataElab, TipoElab, Utente, 'W25', 'Documento non presente in BF', 0, DittaBusiness FROM DIFF_log WHERE Esito = 'I33'");
             using (Frm_VisualizzaLog frm = Apri<Frm_VisualizzaLog>())
             {
                 Assert.Equal(1, Finestre.Trova<RadDropDownList>(frm, "cmdDataLog").Items.Count);
-                Assert.Equal(new[] { "I1", "E10", "I33" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
-                // il filtro Errori (un clic sulla sua opzione) mostra le righe E
-                typeof(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic | BindingFlags.Instance)
-                    .Invoke(Finestre.Trova<RadRadioButton>(frm, "opErrori"), new object[] { new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0) });
-                Assert.Equal(new[] { "E10" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
+                Assert.Equal(new[] { "I1", "E10", "I33", "W25" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
+                // i filtri Errori e Avvertimenti (un clic sulla loro opzione; tra gli avvertimenti <Tutti>) mostrano le righe E e W
+                foreach (var filtro in new[] { Tuple.Create("opErrori", "E10"), Tuple.Create("opAvvertimenti", "W25") })
+                {
+                    typeof(Control).GetMethod("OnMouseClick", BindingFlags.NonPublic | BindingFlags.Instance)
+                        .Invoke(Finestre.Trova<RadRadioButton>(frm, filtro.Item1), new object[] { new MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0) });
+                    Assert.Equal(new[] { filtro.Item2 }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdLog"), "Esito"));
+                }
             }
             Assert.Empty(DatabaseSdk.Errori());
         }
