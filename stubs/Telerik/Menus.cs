@@ -306,8 +306,8 @@ namespace Telerik.WinControls.UI
         bool visible = true;
         public RibbonTab() { Page.Controls.Add(strip); Items = new RadItemOwnerCollection(() => strip.Items); }
         public RadItemOwnerCollection Items { get; }
-        /// <summary>A tab shown by its image alone shows its accessible name while the image is missing.</summary>
-        public override string Text { get => base.Text; set { Page.Text = string.IsNullOrEmpty(value) ? AccessibleName : value; base.Text = value; } }
+        /// <summary>A tab shown by its image alone shows its accessible name while the image is missing; Telerik's HTML-like markup shows as its text.</summary>
+        public override string Text { get => base.Text; set { Page.Text = string.IsNullOrEmpty(value) ? AccessibleName : System.Text.RegularExpressions.Regex.Replace(value, @"\s*<[^>]*>\s*", " ").Trim(); base.Text = value; } }
         public override ElementVisibility Visibility
         {
             get => visible ? ElementVisibility.Visible : ElementVisibility.Collapsed;
