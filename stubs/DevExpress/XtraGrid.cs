@@ -109,9 +109,19 @@ namespace DevExpress.XtraGrid
         /// <summary>
         /// When the bound list is emptied (a BindingSource given a new DataSource), Mono's DataGridView moves its current row through a
         /// CurrencyManager that still points at a row the list no longer has, which throws: the grid is then left without a current cell.
+        /// Mono's DataGridView raises no RowValidating: leaving the current row for another (by a click, a key or the code; not when the list
+        /// moved) raises it here, and a cancel keeps the row current and selected (the click or key selects the other cell or none after).
         /// </summary>
         protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
         {
+            var left = CurrentCellAddress.Y;
+            if (left >= 0 && rowIndex >= 0 && rowIndex != left && left < Rows.Count && (DataSource == null || BindingContext[DataSource, DataMember].Position == left))
+            {
+                var v = new DataGridViewCellCancelEventArgs(CurrentCellAddress.X, left);
+                OnRowValidating(v);
+                if (v.Cancel && IsHandleCreated) BeginInvoke((Action)(() => { ClearSelection(); if (CurrentCell != null) CurrentCell.Selected = true; }));
+                if (v.Cancel) return false;
+            }
             try { return base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick); }
             catch (IndexOutOfRangeException) when (DataSource != null && BindingContext != null && rowIndex >= BindingContext[DataSource, DataMember].Count) { return false; }
         }

@@ -143,7 +143,8 @@ namespace SytaVan
             base.OnAttached(grid);
             grid.RowValidating += (s, e) =>
             {
-                if (!grid.IsCurrentRowDirty && !(GetDataRow(e.RowIndex)?.RowState == DataRowState.Added)) return;
+                var r = GetDataRow(e.RowIndex);
+                if (!grid.IsCurrentRowDirty && !(r != null && (r.RowState == DataRowState.Added || r.RowState == DataRowState.Modified || r.HasVersion(DataRowVersion.Proposed)))) return;
                 var a = new RowAllowEventArgs(e.RowIndex, true);
                 NTSBeforeRowUpdate?.Invoke(this, a);
                 if (!a.Allow) e.Cancel = true;

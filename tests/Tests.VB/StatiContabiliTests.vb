@@ -75,6 +75,12 @@ Public Class StatiContabiliTests
             Assert.True(frm.Salva())
             Assert.Equal("9|Bloccata", Righe("SELECT tb_idstatocontabile, tb_descrizione FROM HHNTSPJ_FE_StatoContabile ORDER BY 1").Last())
 
+            ' A description changed in the grid is saved when the user goes to another row
+            griglia.CurrentCell = griglia.Rows(0).Cells("tb_descrizione")
+            griglia.CurrentCell.Value = "Prima"
+            griglia.CurrentCell = griglia.Rows(1).Cells("tb_descrizione")
+            Assert.Contains(CStr(griglia.Rows(0).Cells("tb_idstatocontabile").Value) & "|Prima", Righe("SELECT tb_idstatocontabile, tb_descrizione FROM HHNTSPJ_FE_StatoContabile"))
+
             ' A state is deleted at once
             frm.dcStco.Position = 0
             frm.tlbCancella_ItemClick(Nothing, Nothing)
