@@ -57,8 +57,11 @@ namespace DevExpress.XtraGrid
             set
             {
                 if (value is DataSet ds) { base.DataMember = ds.Tables.Count > 0 ? ds.Tables[0].TableName : ""; }
-                if (value != null && BindingContext?[value, DataMember] is CurrencyManager cm) { cm.ListChanged -= OnListReset; cm.ListChanged += OnListReset; }
-                if (value != null && BindingContext?[value, DataMember] is CurrencyManager m && m.List is IBindingList l) { l.ListChanged -= OnRowEnded; l.ListChanged += OnRowEnded; }
+                if (value != null && BindingContext?[value, DataMember] is CurrencyManager cm)
+                {
+                    cm.ListChanged -= OnListReset; cm.ListChanged += OnListReset;
+                    if (cm.List is IBindingList l) { l.ListChanged -= OnRowEnded; l.ListChanged += OnRowEnded; }
+                }
                 base.DataSource = value;
                 RebuildColumns();
             }

@@ -126,7 +126,8 @@ namespace Telerik.WinControls.UI
             public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
             {
                 base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
-                if (GetValue(rowIndex) == null || GetValue(rowIndex) is DBNull) ((ComboBox)DataGridView.EditingControl).SelectedIndex = -1;
+                var value = GetValue(rowIndex);
+                if (value == null || value is DBNull) ((ComboBox)DataGridView.EditingControl).SelectedIndex = -1;
             }
         }
         IEnumerable<DataGridViewComboBoxCell> Cells()
