@@ -411,6 +411,8 @@ namespace TorroTia
         private void btnSalvaEsci_Click(object sender, EventArgs e)
         {
             if (m_objDiffSched == null) return;
+            if (this.ContainsFocus)
+                this.ActiveControl = radLabel5;
             if (m_objDiffSched.isChange)
             {
                 getvalueObjectTo();

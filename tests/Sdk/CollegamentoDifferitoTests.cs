@@ -146,7 +146,7 @@ namespace Tests.Sdk
     /// <summary>
     /// Le schermate di TorroTia, aperte dietro il login come le apre il menu: Visualizza Log mostra le elaborazioni della ditta del
     /// gestionale e le loro righe, e coi filtri Errori e Avvertimenti le sole righe E e W; Schedulazione si apre sulla schedulazione salvata, con Id, utente
-    /// e i tipi del suo oggetto (a destra quelli scelti); NUOVO ne salva una con due tipi, senza ditta la rifiuta.
+    /// e i tipi del suo oggetto (a destra quelli scelti); NUOVO ne salva una con due tipi e il codice finale scritto per ultimo, senza ditta la rifiuta.
     /// </summary>
     public class SchermateCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
     {
@@ -213,10 +213,13 @@ namespace Tests.Sdk
                 tipi.SetSelected(0, true);
                 tipi.SetSelected(1, true);
                 Finestre.Trova<RadButton>(frm, "btnAdd").PerformClick();
+                RadTextBox codFine = Finestre.Trova<RadTextBox>(frm, "txtcodfine");
+                codFine.Focus();
+                codFine.Text = "70"; // SALVA con il cursore ancora nella casella
                 Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnSalva"), Finestre.Tasto("btnYes"), Finestre.Tasto("btnNo"));
                 Assert.Empty(DatabaseSdk.Errori());
                 DataRow nuova = TnetSql.ExecuteReader("SELECT * FROM DIFF_Schedulazione WHERE Id = 8").Rows[0];
-                Assert.Equal(new object[] { DatabaseSdk.Ditta, "DOC_MAG", "A,V" }, new[] { nuova["DittaBF"], nuova["OggettoBusiness"], nuova["ElencoTipiDoc"] });
+                Assert.Equal(new object[] { DatabaseSdk.Ditta, "DOC_MAG", "A,V", "70" }, new[] { nuova["DittaBF"], nuova["OggettoBusiness"], nuova["ElencoTipiDoc"], nuova["codFine"] });
 
                 // la ditta del gestionale non porta a una ditta di Business File: la nuova schedulazione senza ditta non si salva
                 CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET DittaBed = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
