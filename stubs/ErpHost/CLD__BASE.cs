@@ -323,16 +323,37 @@ namespace SytaVan
         public virtual string GetSettingBus(string strProg, string strSezione, string strSottoSezione, string strChiave, string strDefault, string strDitta, string strValoreSeAssente)
             => CLE__MENU.GetSetting(oApp, strProg, strSezione, strSottoSezione, strChiave, strDitta, strValoreSeAssente);
 
-        private static string NumaKey(string strDitta, string strTipo, string strSerie, int nAnno) => string.Join("|", "NUMA", strDitta, strTipo, (strSerie ?? "").Trim(), nAnno);
+        /// <summary>The stand-in's own table of the counters, in the ERP database: the last number of each company, kind, series and year.</summary>
+        private const string TabellaNuma = "CREATE TABLE IF NOT EXISTS [erphost_numa] ([codditt] VARCHAR(12) NOT NULL, [tipo] VARCHAR(10) NOT NULL, " +
+            "[serie] VARCHAR(10) NOT NULL, [anno] INT NOT NULL, [numero] INT NOT NULL, PRIMARY KEY ([codditt], [tipo], [serie], [anno]))";
 
-        /// <summary>The next number of a counter (company, kind, series, year); counters are kept for the session.</summary>
+        /// <summary>Runs strSql on a counter (@ditta, @tipo, @serie, @anno, @numero) after making the table when it is missing; gives its first value.</summary>
+        private object Numa(string strSql, string strDitta, string strTipo, string strSerie, int nAnno, int nNumero, DbConnection dbConn)
+        {
+            Execute(TabellaNuma);
+            return Run(strSql, dbConn, cmd =>
+            {
+                var p = ((SqlCommand)cmd).Parameters;
+                p.AddWithValue("@ditta", strDitta ?? "");
+                p.AddWithValue("@tipo", strTipo ?? "");
+                p.AddWithValue("@serie", (strSerie ?? "").Trim());
+                p.AddWithValue("@anno", nAnno);
+                p.AddWithValue("@numero", nNumero);
+                return cmd.ExecuteScalar();
+            });
+        }
+
+        private const string NumaWhere = " WHERE [codditt] = @ditta AND [tipo] = @tipo AND [serie] = @serie AND [anno] = @anno";
+
+        /// <summary>The next number of a counter (company, kind, series, year): the last one recorded in the database, plus one.</summary>
         public virtual int LegNuma(string strDitta, string strTipo, string strSerie, int nAnno, bool bBlocca)
-            => CLN__STD.NTSCInt(CLE__MENU.GetSetting(oApp, NumaKey(strDitta, strTipo, strSerie, nAnno), "", "", "", strDitta, "0")) + 1;
+            => CLN__STD.NTSCInt(Numa("SELECT [numero] FROM [erphost_numa]" + NumaWhere, strDitta, strTipo, strSerie, nAnno, 0, null)) + 1;
 
-        /// <summary>Records nNumero as the last number of the counter and gives it back.</summary>
+        /// <summary>Records nNumero in the database as the last number of the counter and gives it back.</summary>
         public virtual int AggNuma(string strDitta, string strTipo, string strSerie, int nAnno, int nNumero, bool b1, bool b2, ref string strErr, DbConnection dbConn = null)
         {
-            CLE__MENU.SaveSetting(oApp, NumaKey(strDitta, strTipo, strSerie, nAnno), "", "", "", nNumero.ToString(), strDitta);
+            Numa("DELETE FROM [erphost_numa]" + NumaWhere + "; INSERT INTO [erphost_numa] ([codditt], [tipo], [serie], [anno], [numero]) VALUES (@ditta, @tipo, @serie, @anno, @numero)",
+                strDitta, strTipo, strSerie, nAnno, nNumero, dbConn);
             return nNumero;
         }
 

@@ -22,6 +22,8 @@ Public Class ModelliRegistrazioneTests
         For Each t As String In {"HHNTSPJ_FEPA_ModelliRegistrazione", "HHNTSPJ_FEPA_MODELLI_IVA", "HHNTSPJ_FEPA_MODELLI_CONTROP", "HHNTSPJ_FEPA_ModelliFornitori"}
             database.Esegui("DELETE FROM " & t)
         Next
+        ' Without models the company's counter MF starts again (the host keeps it in the database)
+        Call New CLD__BASE With {.oApp = database.Menu().App}.AggNuma(DatabaseSytaVan.Ditta, "MF", " ", 0, 0, True, True, "")
         database.Esegui("DELETE FROM tabcauc WHERE tb_codcauc IN (10, 20)")
         database.Esegui("INSERT INTO tabcauc (tb_codcauc, tb_descauc, tb_flriten, tb_tipmov) VALUES (10, 'Fattura acquisto', 'N', ' '), (20, 'Fattura con ritenuta', 'S', ' ')")
         database.Esegui("DELETE FROM tabciva WHERE tb_codciva = 22")
