@@ -1,5 +1,5 @@
 // Stand-in for Microsoft.Office.Interop.Excel (Excel automation): workbooks are real .xlsx files read and written with ClosedXML;
-// a workbook opened and made visible is shown by the system's default program for the file.
+// a workbook opened and made visible is shown by the system's default program for the file, where there is one.
 using System;
 using System.Collections;
 using System.Collections.Generic;
@@ -40,7 +40,14 @@ namespace Microsoft.Office.Interop.Excel
                 {
                     foreach (Workbook workbook in Workbooks.Aperti)
                     {
-                        Process.Start(workbook.Percorso);
+                        try
+                        {
+                            Process.Start(workbook.Percorso);
+                        }
+                        catch (System.ComponentModel.Win32Exception)
+                        {
+                            // no program opens the file here: it is not shown
+                        }
                     }
                 }
             }

@@ -149,9 +149,7 @@ namespace Tests.Screens
                 Finestre.Trova<RadTextBox>(frm, "txtFile").Text = modello;
                 Schermate.Evento(frm, "btnImporta_Click");
             }
-            string messaggi = Schermate.Messaggi();
-            Assert.True(messaggi.Contains(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.info_tabVuota, "Inesistente")) && !messaggi.Contains("ERR_STD_NON_TROVATO")
-                && !messaggi.Contains(clsErrori.enumTipoErrore.info_erroreNellImportExcel.ToString()), messaggi);
+            Assert.Equal(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.info_tabVuota, "Inesistente"), Schermate.Messaggi().Trim());
             File.Delete(modello);
         }
     }
