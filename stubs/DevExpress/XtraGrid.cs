@@ -26,7 +26,7 @@ namespace DevExpress.XtraGrid
         public const int InvalidRowHandle = int.MinValue;
         public const int NewItemRowHandle = int.MinValue + 1;
         private BaseView mainView;
-        private bool building;
+        private bool building, keyOfList;
 
         public GridControl()
         {
@@ -113,21 +113,39 @@ namespace DevExpress.XtraGrid
         /// When the bound list is emptied (a BindingSource given a new DataSource), Mono's DataGridView moves its current row through a
         /// CurrencyManager that still points at a row the list no longer has, which throws: the grid is then left without a current cell.
         /// Mono's DataGridView raises no RowValidating: leaving the current row for another (by a click, a key or the code; not when the list
-        /// moved) raises it here, and a cancel keeps the row current and selected (the click or key selects the other cell or none after).
+        /// moved) raises it here, with the value of the open editor first committed to the row (as a click does), and a cancel keeps the row
+        /// current and selected (the click or key selects the other cell or none after), as does a row check that reloads the list with fewer
+        /// rows than the row moved to (the grid stays on the list as reloaded).
         /// </summary>
         protected override bool SetCurrentCellAddressCore(int columnIndex, int rowIndex, bool setAnchorCellAddress, bool validateCurrentCell, bool throughMouseClick)
         {
             var left = CurrentCellAddress.Y;
             if (left >= 0 && rowIndex >= 0 && rowIndex != left && left < Rows.Count && (DataSource == null || BindingContext[DataSource, DataMember].Position == left))
             {
+                if (IsCurrentCellInEditMode && !EndEdit()) return false;
                 var v = new DataGridViewCellCancelEventArgs(CurrentCellAddress.X, left);
                 OnRowValidating(v);
-                if (v.Cancel && IsHandleCreated) BeginInvoke((Action)(() => { ClearSelection(); if (CurrentCell != null) CurrentCell.Selected = true; }));
-                if (v.Cancel) return false;
+                var stays = v.Cancel || rowIndex >= Rows.Count;
+                if (stays && IsHandleCreated) BeginInvoke((Action)(() => { ClearSelection(); if (CurrentCell != null) CurrentCell.Selected = true; }));
+                if (stays) return false;
             }
             try { return base.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick); }
             catch (IndexOutOfRangeException) when (DataSource != null && BindingContext != null && rowIndex >= BindingContext[DataSource, DataMember].Count) { return false; }
         }
+
+        /// <summary>
+        /// While a choice cell's list is open, Up, Down and Return belong to the list: Mono's DataGridView hands the keys it gets to its editor
+        /// and then acts on them too (moves, or adds a row below the last): for these keys it does not.
+        /// </summary>
+        protected override bool ProcessKeyEventArgs(ref Message m)
+        {
+            var key = (Keys)(int)m.WParam & Keys.KeyCode;
+            keyOfList = EditingControl is ComboBox cb && cb.DroppedDown && (key == Keys.Up || key == Keys.Down || key == Keys.Return);
+            try { return base.ProcessKeyEventArgs(ref m); }
+            finally { keyOfList = false; }
+        }
+
+        protected override void OnKeyDown(KeyEventArgs e) { if (!keyOfList) base.OnKeyDown(e); }
 
         /// <summary>Makes the DataGridView columns from the visible columns of the main view (or lets the data source make them when the view has none).</summary>
         public void RebuildColumns()
