@@ -472,7 +472,7 @@ namespace TelerikWinFormGriglie
                             }
                             return;
                         }
-                        if (((TestaTipoDocumento)ddlTipologiaDocumento.Items[e.Position].DataBoundItem).Codice != null)
+                        if (((TestaTipoDocumento)ddlTipologiaDocumento.Items[e.Position].DataBoundItem)?.Codice != null)
                         {
                             newvalue = ((TestaTipoDocumento)ddlTipologiaDocumento.Items[e.Position].DataBoundItem).Codice.Value;
 

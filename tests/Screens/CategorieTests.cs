@@ -183,8 +183,7 @@ namespace Tests.Screens
                 grd.EditingControl.Focus(); // la tendina scelta dall'utente: ha il fuoco
                 ((ComboBox)grd.EditingControl).SelectedValue = 1;
                 Schermate.Evento(frm, "radMenuItem6_Click"); // Salva
-                string messaggi = Schermate.Messaggi();
-                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.M01_SALVATAGGIO_EFFETTUATO.ToString()), messaggi);
+                Schermate.NessunMessaggio(clsErrori.enumTipoErrore.M01_SALVATAGGIO_EFFETTUATO.ToString()); // e la schermata si ricarica senza errori
             }
 
             Assert.Equal("9 DDT", db.Valore("SELECT CONCAT(CodTipoDocumento, ' ', CodClasseRaggruppamento) FROM AS_Categorie WHERE CodCategoria = @p0", codice));
