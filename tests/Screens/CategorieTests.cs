@@ -183,7 +183,7 @@ namespace Tests.Screens
                 grd.EditingControl.Focus(); // la tendina scelta dall'utente: ha il fuoco
                 ((ComboBox)grd.EditingControl).SelectedValue = 1;
                 Schermate.Evento(frm, "radMenuItem6_Click"); // Salva
-                Schermate.NessunMessaggio(clsErrori.enumTipoErrore.M01_SALVATAGGIO_EFFETTUATO.ToString()); // e la schermata si ricarica senza errori
+                Assert.Equal(clsErrori.enumTipoErrore.M01_SALVATAGGIO_EFFETTUATO.ToString(), Schermate.Messaggi().Trim()); // e la schermata si ricarica senza errori
             }
 
             Assert.Equal("9 DDT", db.Valore("SELECT CONCAT(CodTipoDocumento, ' ', CodClasseRaggruppamento) FROM AS_Categorie WHERE CodCategoria = @p0", codice));
