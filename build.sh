@@ -9,7 +9,17 @@ dotnet build BusinessFile.slnx -nologo -clp:ErrorsOnly
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe"
 rm -f bin/TestResults*.xml
 cd bin/Debug
-run() { local name=$1; shift; MONO_IOMAP=all xvfb-run -a mono "$runner" "$@" -noshadow -parallel none -xml "../TestResults-$name.xml" || rc=1; }
+# A run that libgdiplus ends by a native crash (seen once: a double free in GdipDeleteFont, after which Mono's crash
+# reporter hung) or that outlasts 10 minutes is stopped and run once more; a failed test is not run again.
+run() {
+  local name=$1 r; shift
+  for try in 1 2; do
+    MONO_IOMAP=all xvfb-run -a timeout -k 10 600 mono "$runner" "$@" -noshadow -parallel none -xml "../TestResults-$name.xml" && r=0 || r=$?
+    [ $r -lt 124 ] && break
+    echo "The tests of $name ended by a signal or the time limit (exit $r)"
+  done
+  [ $r -eq 0 ] || rc=1
+}
 rc=0; rest=()
 for d in ../../tests/*/; do
   d=$(basename "$d"); case $d in obj|bin|Tests.VB) continue;; esac
