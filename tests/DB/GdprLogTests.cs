@@ -1,0 +1,34 @@
+using System;
+using DB;
+using Tests.Programmi;
+using Tests.Sdk;
+using Utility;
+using Xunit;
+
+namespace Tests.DB
+{
+    public class DatabaseGdprLog : DatabaseDiProva
+    {
+        public DatabaseGdprLog() : base("bf_test_db_gdprlog") { }
+    }
+
+    /// <summary>
+    /// GDPR_Log.InsertLog, la via di ogni registrazione del log GDPR: il record porta il nome del PC e l'id della macchina
+    /// (la matricola del volume di sistema, 8 cifre esadecimali come la da' Windows).
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class GdprLogTests : IClassFixture<DatabaseGdprLog>
+    {
+        [Fact]
+        public void IlLogRegistraIlPcELaMacchina()
+        {
+            ProgrammaElreVan.Avvia(); // il log scrive il nome del programma che lo chiama (l'assembly d'ingresso)
+            Assert.Equal(1, GDPR_Log.InsertLog(ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, "Admin", "DEFAULT", ClsStrutture.enumEventoLog.LOGIN, ""));
+
+            GDPR_Log log = GDPR_Log.GetByPk(1);
+            Assert.Equal("LOGIN", log.Evento);
+            Assert.Equal(Environment.MachineName, log.NomePC);
+            Assert.Matches("^[0-9A-F]{8}$", log.IdMacchina);
+        }
+    }
+}
