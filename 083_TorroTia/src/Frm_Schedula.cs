@@ -133,7 +133,9 @@ namespace TorroTia
 
         private void loadDatasource()
         {
-            bindingSource1.DataSource = m_objDiffSched.GetDIFF_Schedulazione();
+            List<clsDIFF_Schedulazione> lstSched = m_objDiffSched.GetDIFF_Schedulazione();
+            if (bindingSource1.Position >= lstSched.Count) bindingSource1.Position = lstSched.Count - 1;
+            bindingSource1.DataSource = lstSched;
             BindingNavigator1.BindingSource = bindingSource1;
             m_objDiffSched.isChange = false;
         }

@@ -247,21 +247,12 @@ namespace Tests.Sdk
         }
     }
 
-    /// <summary>Schedulazione in un database il cui oggetto del gestionale non e' DOC_MAG, quello che NUOVO propone.</summary>
+    /// <summary>Schedulazione in un database il cui oggetto del gestionale non e' DOC_MAG, quello che NUOVO propone; ogni test mette le sue schedulazioni.</summary>
     public class SchedulazioneCollegamentoDifferitoTests : TestSdk, IClassFixture<DatabaseSdk>
     {
         private readonly string aziendaPrecedente = ClsFramework.AziendaBusiness;
 
-        public SchedulazioneCollegamentoDifferitoTests(DatabaseSdk database) : base(database) { }
-
-        public override void Dispose()
-        {
-            ClsFramework.AziendaBusiness = aziendaPrecedente;
-            base.Dispose();
-        }
-
-        [Fact]
-        public void SchedulazioneSalvaColSiERestaAperta()
+        public SchedulazioneCollegamentoDifferitoTests(DatabaseSdk database) : base(database)
         {
             // l'oggetto configurato non e' DOC_MAG, quello che NUOVO propone: la nuova schedulazione non ha oggetto nella lista
             CollegamentoDifferitoTests.Esegui("UPDATE BUS_Ditte SET AziendaBusiness = @p0 WHERE DittaBed = @p1", "", DatabaseSdk.Ditta);
@@ -269,6 +260,20 @@ namespace Tests.Sdk
             ClsFramework.AziendaBusiness = "";
             CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('ERPDDT', 'DDT', 'S', 'erp_ddt', 'S', 'N', 'S')");
             CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('ERPDDT', 'V', 'DDT', 'DDT di vendita'), ('ERPDDT', 'A', 'DDA', 'DDT di acquisto')");
+        }
+
+        public override void Dispose()
+        {
+            CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_Schedulazione");
+            CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_CodificaInternaOggetti WHERE CodOggetto = @p0", "ERPDDT");
+            CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Oggetti WHERE Codice = @p0", "ERPDDT");
+            ClsFramework.AziendaBusiness = aziendaPrecedente;
+            base.Dispose();
+        }
+
+        [Fact]
+        public void SchedulazioneSalvaColSiERestaAperta()
+        {
             CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'ERPDDT', 'A', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
             using (Frm_Schedula frm = SchermateCollegamentoDifferitoTests.Apri<Frm_Schedula>())
             {
@@ -278,6 +283,22 @@ namespace Tests.Sdk
                 Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnNuovo"), Finestre.Tasto("btnYes"), Finestre.Tasto("btnNo"));
                 Assert.Equal("A,V", TnetSql.ExecuteReader("SELECT ElencoTipiDoc FROM DIFF_Schedulazione WHERE Id = 7").Rows[0][0]);
                 Assert.True(frm.Visible);
+            }
+        }
+
+        [Fact]
+        public void EliminaLUltimaSchedulazioneERestaAperta()
+        {
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES " +
+                "(1, @p0, @p1, 'ERPDDT', 'V', 'N'), (2, @p0, @p1, 'ERPDDT', 'A', 'N'), (3, @p0, @p1, 'ERPDDT', 'V,A', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            using (Frm_Schedula frm = SchermateCollegamentoDifferitoTests.Apri<Frm_Schedula>())
+            {
+                // all'ultima, ELIMINA: si' (no alle domande di salvataggio); la 3 e' cancellata e la schermata resta aperta sulla 2
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnUltimaRiga"), Finestre.Tasto("btnNo"), Finestre.Tasto("btnNo"));
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnElimina"), Finestre.Tasto("btnYes"), Finestre.Tasto("btnNo"));
+                Assert.Equal(new object[] { 1, 2 }, TnetSql.ExecuteReader("SELECT Id FROM DIFF_Schedulazione ORDER BY Id").Rows.Cast<DataRow>().Select(r => r[0]));
+                Assert.True(frm.Visible);
+                Assert.Equal("2", Finestre.Trova<RadTextBox>(frm, "txtid").Text);
             }
         }
     }
