@@ -799,6 +799,7 @@ namespace Telerik.WinControls.UI
                 CommitNew(data);
                 SyncNewRow();
                 row = data;
+                Raise(() => UserAddedRow?.Invoke(this, new GridViewRowEventArgs(data)));
             }
             Raise(() => RowValidated?.Invoke(this, new RowValidatedEventArgs(row)));
             row.IsModified = false;
@@ -1118,6 +1119,7 @@ namespace Telerik.WinControls.UI
         public event RowFormattingEventHandler RowFormatting;
         public new event CurrentCellChangedEventHandler CurrentCellChanged;
         public event GridViewRowCancelEventHandler UserAddingRow;
+        public new event GridViewRowEventHandler UserAddedRow;
         public event CurrentRowChangedEventHandler CurrentRowChanged;
         public event CurrentRowChangingEventHandler CurrentRowChanging;
         public event GridViewCellEventHandler CellEditorInitialized;
@@ -1147,6 +1149,10 @@ namespace Telerik.WinControls.UI
             Raise(() => CellBeginEdit?.Invoke(this, a));
             e.Cancel = a.Cancel;
         }
+        /// <summary>Down or Enter in the row for new records commits the typed record, as in Telerik (DataGridView has no row below it to go to).</summary>
+        bool AddsNewRow(Keys keyData) => (keyData == Keys.Down || keyData == Keys.Enter) && CurrentRow is GridViewNewRowInfo && GridNavigator.SelectNextRow(1);
+        protected override bool ProcessDataGridViewKey(KeyEventArgs e) => AddsNewRow(e.KeyData) || base.ProcessDataGridViewKey(e);
+        protected override bool ProcessDialogKey(Keys keyData) => AddsNewRow(keyData) || base.ProcessDialogKey(keyData);
         /// <summary>Leaving the grid (focus to another control) commits a typed new row, as in Telerik.</summary>
         protected override void OnLeave(EventArgs e)
         {
