@@ -190,6 +190,8 @@ namespace Telerik.WinControls.UI
         protected override void OnSelectedValueChanged(EventArgs e) { if (!busy) base.OnSelectedValueChanged(e); }
         /// <summary>Escape and Enter close the list and write nothing: their characters (WM_CHAR) do not reach Mono's box, which takes them for typing and drops the selection.</summary>
         protected override bool ProcessKeyPreview(ref Message m) => m.Msg == 0x102 && ((int)m.WParam == (int)Keys.Escape || (int)m.WParam == (int)Keys.Enter) || base.ProcessKeyPreview(ref m);
+        /// <summary>A click gives the box the keys, as in .NET (Mono's leaves them where a closed message box left them, on no control).</summary>
+        protected override void OnMouseDown(MouseEventArgs e) { if (!Focused) Focus(); base.OnMouseDown(e); }
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             if (busy) return;
