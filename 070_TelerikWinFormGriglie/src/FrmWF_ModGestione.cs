@@ -56,6 +56,10 @@ namespace TelerikWinFormGriglie
                 colGruppo.DataSource = m_WF_MManage.GetAllGruppi();
                 colGruppo.DisplayMember = "DescrizioneEstesa";
                 colGruppo.ValueMember = "CodGruppo";
+                GridViewComboBoxColumn colEmail = (GridViewComboBoxColumn)gridCorpo.Columns["wmc_CodiceEmail"];
+                colEmail.DataSource = m_WF_MManage.GetAllWfEmail();
+                colEmail.DisplayMember = "wfe_CodiceEmail";
+                colEmail.ValueMember = "wfe_CodiceEmail";
                 CaricaModelli();
             }
             catch (Exception ex)
@@ -80,7 +84,19 @@ namespace TelerikWinFormGriglie
             gridTestaCatego.DataSource = m_WF_MManage.ocol_T_Cat;
             gridCorpo.DataSource = null;
             gridCorpo.DataSource = m_WF_MManage.ocol_Corpo;
+            CaricaAttivitaPadre();
             VisualizzaCategorieAttivita();
+        }
+
+        /// <summary>Le attività del modello tra cui scegliere il padre di un'attività (la prima, vuota, per la radice)</summary>
+        private void CaricaAttivitaPadre()
+        {
+            List<clsWF_MCorpo> attivita = new List<clsWF_MCorpo> { new clsWF_MCorpo() };
+            attivita.AddRange(m_WF_MManage.ocol_Corpo);
+            GridViewComboBoxColumn colPadre = (GridViewComboBoxColumn)gridCorpo.Columns["padreId"];
+            colPadre.DisplayMember = "nome";
+            colPadre.ValueMember = "codice";
+            colPadre.DataSource = attivita;
         }
 
         private void VisualizzaCategorieAttivita()
@@ -168,6 +184,7 @@ namespace TelerikWinFormGriglie
         private void gridCorpo_UserAddedRow(object sender, EventArgs e)
         {
             m_WF_MManage.NuovoRiga();
+            CaricaAttivitaPadre();
         }
 
         private void gridTestaCatego_UserAddedRow(object sender, EventArgs e)
@@ -235,11 +252,33 @@ namespace TelerikWinFormGriglie
             colCorpoObblig.HeaderText = "Obbligatoria";
             this.gridCorpoCatego.MasterTemplate.AutoGenerateColumns = false;
             this.gridCorpoCatego.MasterTemplate.Columns.AddRange(new GridViewDataColumn[] { colCorpoCategoria, colCorpoObblig });
+            GridViewTextBoxColumn colNome = new GridViewTextBoxColumn();
+            colNome.FieldName = "nome";
+            colNome.HeaderText = "Attività";
+            GridViewTextBoxColumn colDescrizione = new GridViewTextBoxColumn();
+            colDescrizione.FieldName = "descrAtt";
+            colDescrizione.HeaderText = "Descrizione";
             GridViewComboBoxColumn colGruppo = new GridViewComboBoxColumn();
             colGruppo.FieldName = "codGruppo";
             colGruppo.HeaderText = "Gruppo";
             colGruppo.Name = "codGruppo";
-            this.gridCorpo.MasterTemplate.Columns.Add(colGruppo);
+            GridViewDecimalColumn colGiorni = new GridViewDecimalColumn();
+            colGiorni.FieldName = "ggStima";
+            colGiorni.HeaderText = "Giorni";
+            GridViewComboBoxColumn colEmail = new GridViewComboBoxColumn();
+            colEmail.FieldName = "wmc_CodiceEmail";
+            colEmail.HeaderText = "Tipo e-mail";
+            colEmail.Name = "wmc_CodiceEmail";
+            GridViewComboBoxColumn colPadre = new GridViewComboBoxColumn();
+            colPadre.FieldName = "padreId";
+            colPadre.HeaderText = "Attività padre";
+            colPadre.Name = "padreId";
+            GridViewCheckBoxColumn colChiusura = new GridViewCheckBoxColumn();
+            colChiusura.FieldName = "flgChiusura";
+            colChiusura.HeaderText = "Chiusura";
+            this.gridCorpo.MasterTemplate.AutoGenerateColumns = false;
+            this.gridCorpo.MasterTemplate.AutoSizeColumnsMode = GridViewAutoSizeColumnsMode.Fill;
+            this.gridCorpo.MasterTemplate.Columns.AddRange(new GridViewDataColumn[] { colNome, colDescrizione, colGruppo, colGiorni, colEmail, colPadre, colChiusura });
             this.gridCorpo.CurrentRowChanged += (s, e) => this.VisualizzaCategorieAttivita();
             this.gridCorpo.UserAddedRow += (s, e) => this.gridCorpo_UserAddedRow(s, EventArgs.Empty);
             this.gridTesta.MasterTemplate.AllowAddNewRow = false;
@@ -249,6 +288,10 @@ namespace TelerikWinFormGriglie
             this.tlpGriglie.ColumnStyles.Add(new ColumnStyle(SizeType.Percent, 35F));
             this.tlpGriglie.RowStyles.Add(new RowStyle(SizeType.Percent, 30F));
             this.tlpGriglie.RowStyles.Add(new RowStyle(SizeType.Percent, 70F));
+            this.gridTesta.Name = "gridTesta";
+            this.gridTestaCatego.Name = "gridTestaCatego";
+            this.gridCorpo.Name = "gridCorpo";
+            this.gridCorpoCatego.Name = "gridCorpoCatego";
             foreach (RadGridView grid in new[] { this.gridTesta, this.gridTestaCatego, this.gridCorpo, this.gridCorpoCatego })
             {
                 grid.Dock = DockStyle.Fill;

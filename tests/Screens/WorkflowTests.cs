@@ -1,6 +1,8 @@
 using System;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
+using GestoreFramework;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
@@ -16,6 +18,7 @@ namespace Tests.Screens
             // le attivita' si aprono con ClsWF_Attivita_Funzionalita.GeneraPrimaAttivita solo con il modulo Flussi della licenza: qui c'e' gia'.
             Esegui("UPDATE Parametri SET CodGruppoSuperWF = 'RESPWF' WHERE id = 0"); // il gruppo dei responsabili dei flussi (l'utente non ne fa parte)
             Esegui("INSERT INTO WF_Email (wfe_CodiceEmail, Testo, Corpo) VALUES ('AVVISO', 'Attivita @wmc_codice_desc@', 'Da svolgere')");
+            Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (1, 'Contratti')"); // la categoria che un modello puo' fascicolare
             Esegui("INSERT INTO WF_Mod_Testa (wmt_Codice, wmt_Descrizione, wmt_flgBloccoFascCat, wmt_flgBloccoDoc, wmt_flgAbiliAttPers) VALUES (1, 'Approvazione pratiche', 'S', 'N', 'N')");
             Compito(10, 1, "Verifica documenti", 0, "N");
             Compito(20, 2, "Approvazione", 10, "S");
@@ -34,6 +37,8 @@ namespace Tests.Screens
     }
 
     /// <summary>
+    /// FrmWF_ModGestione: un modello si scrive nelle sue griglie (testata, categorie, attivita'), si salva, si riapre dalla lista,
+    /// si duplica e si elimina.
     /// FrmWF_Consolle: elenca le attivita' aperte dei gruppi dell'utente; chiusa un'attivita' (FrmWF_ConfermaAttivita, con la password
     /// dell'utente e una nota) si apre l'attivita' che segue nel flusso.
     /// </summary>
@@ -42,6 +47,88 @@ namespace Tests.Screens
     {
         private readonly DatabaseWorkflow db;
         public WorkflowTests(DatabaseWorkflow db) { this.db = db; }
+
+        /// <summary>Un tasto sulla griglia come lo preme l'utente (Giu' sulla riga nuova ne fa un record).</summary>
+        private static void Tasto(RadGridView grd, Keys tasto)
+        {
+            typeof(DataGridView).GetMethod("ProcessDataGridViewKey", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grd, new object[] { new KeyEventArgs(tasto) });
+            Application.DoEvents();
+        }
+
+        /// <summary>Un'attivita' scritta nella riga nuova delle attivita' e aggiunta con Giu'.</summary>
+        private static void Attivita(RadGridView corpo, string nome, string descrizione, int giorni, int padre, bool chiude)
+        {
+            Schermate.Scrivi(corpo, "nome", nome);
+            Schermate.Scrivi(corpo, "descrAtt", descrizione);
+            Schermate.Scrivi(corpo, "codGruppo", "ADMIN");
+            Schermate.Scrivi(corpo, "ggStima", giorni);
+            Schermate.Scrivi(corpo, "wmc_CodiceEmail", "AVVISO");
+            Schermate.Scrivi(corpo, "padreId", padre);
+            Schermate.Scrivi(corpo, "flgChiusura", chiude);
+            Tasto(corpo, Keys.Down);
+        }
+
+        [Fact]
+        public void ScriveUnModelloCheSiRiapreDallaLista()
+        {
+            string[] righe;
+            clsWF_MCorpo[] attivita;
+            using (FrmWF_ModGestione frm = Schermate.Apri<FrmWF_ModGestione>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView corpo = Finestre.Trova<RadGridView>(frm, "gridCorpo"), categorie = Finestre.Trova<RadGridView>(frm, "gridTestaCatego");
+                Schermate.Evento(frm, "btnNuovo_Click");
+                Schermate.Scrivi(Finestre.Trova<RadGridView>(frm, "gridTesta"), "Descrizione", "Contratti fornitori");
+                Schermate.Scrivi(categorie, "CodiceTp", 1);
+                Tasto(categorie, Keys.Down);
+                Attivita(corpo, "Verifica", "Verifica contratto", 3, 0, false);
+                Attivita(corpo, "", "Firma del responsabile", 1, ((clsWF_MCorpo)corpo.Rows[0].DataBoundItem).codice, true);
+
+                Schermate.Evento(frm, "btnSalva_Click"); // la seconda attivita' non ha nome
+                Assert.Contains("Nome attività obbligatorio!", Schermate.Messaggi());
+                Assert.Equal("0", db.Valore("SELECT COUNT(*) FROM WF_Mod_Testa WHERE wmt_Descrizione = 'Contratti fornitori'"));
+                corpo.Rows[1].IsCurrent = true;
+                Schermate.Scrivi(corpo, "nome", "Firma");
+                Schermate.Evento(frm, "btnSalva_Click");
+                Schermate.NessunMessaggio();
+
+                Finestre.Trova<RadDropDownList>(frm, "cbModelli").SelectedValue = int.Parse(db.Valore("SELECT wmt_Codice FROM WF_Mod_Testa WHERE wmt_Descrizione = 'Contratti fornitori'"));
+                Schermate.NessunMessaggio();
+                Assert.Equal(new[] { "1" }, Finestre.Valori(categorie, "CodiceTp"));
+                righe = corpo.Rows.Select(r => string.Join("/", new[] { "nome", "descrAtt", "codGruppo", "ggStima", "wmc_CodiceEmail", "flgChiusura" }.Select(c => r.Cells[c].Value))).ToArray();
+                attivita = corpo.Rows.Select(r => (clsWF_MCorpo)r.DataBoundItem).ToArray();
+            }
+
+            Assert.Equal(new[] { "Verifica/Verifica contratto/ADMIN/3/AVVISO/False", "Firma/Firma del responsabile/ADMIN/1/AVVISO/True" }, righe);
+            Assert.Equal(new[] { 0, attivita[0].codice }, attivita.Select(a => a.padreId));
+        }
+
+        [Fact]
+        public void DuplicaUnModelloEEliminaLaCopia()
+        {
+            db.Esegui("INSERT INTO WF_Mod_Testa (wmt_Codice, wmt_Descrizione, wmt_flgBloccoFascCat, wmt_flgBloccoDoc, wmt_flgAbiliAttPers) VALUES (50, 'Ordini', 'N', 'N', 'N')");
+            db.Esegui("INSERT INTO WF_Mod_Testa_Categorie (wmp_CodiceWmt, wmp_CodiceTp, wmp_flgObblig) VALUES (50, 1, 'N')");
+            db.Esegui("INSERT INTO WF_Mod_Corpo (wmc_codice, wmc_nRiga, wmc_CodiceWmt, wmc_nome, wmc_descrAtt, wmc_email, wmc_CodGruppo, wmc_flgChiusura, wmc_flgDocuFull, wmc_ggStima, " +
+                "wmc_padreId, wmc_flgCancPrevTask, wmc_flgAbiliNote, wmc_CodiceEmail, wmc_flgDistattivo) VALUES (500, 0, 50, 'Ricezione', '', '', 'ADMIN', 'N', 'N', 1, 0, 'N', 'N', 'AVVISO', 'N'), " +
+                "(501, 1, 50, 'Evasione', '', '', 'ADMIN', 'S', 'N', 1, 500, 'N', 'N', 'AVVISO', 'N')");
+            using (FrmWF_ModGestione frm = Schermate.Apri<FrmWF_ModGestione>())
+            {
+                RadDropDownList modelli = Finestre.Trova<RadDropDownList>(frm, "cbModelli");
+                modelli.SelectedValue = 50;
+                Schermate.Evento(frm, "btnDuplica_Click");
+                Schermate.NessunMessaggio();
+                string copia = db.Valore("SELECT MAX(wmt_Codice) FROM WF_Mod_Testa WHERE wmt_Descrizione = 'Ordini'");
+                Assert.NotEqual("50", copia);
+                Assert.Equal("Ricezione", db.Valore("SELECT p.wmc_nome FROM WF_Mod_Corpo f JOIN WF_Mod_Corpo p ON p.wmc_codice = f.wmc_padreId " +
+                    "WHERE f.wmc_CodiceWmt = @p0 AND f.wmc_nome = 'Evasione'", int.Parse(copia)));
+
+                modelli.SelectedValue = int.Parse(copia);
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnElimina_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+                Assert.Equal("0", db.Valore("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_CodiceWmt = @p0", int.Parse(copia)));
+            }
+            Assert.Equal("50", db.Valore("SELECT wmt_Codice FROM WF_Mod_Testa WHERE wmt_Descrizione = 'Ordini'"));
+        }
 
         [Fact]
         public void ChiudeUnAttivitaEApreQuellaCheSegue()
