@@ -48,7 +48,8 @@ namespace Telerik.WinControls.UI
     /// <summary>A horizontal menu in the controls' font: its items wrap onto further rows where the width ends, and it keeps to the top of its parent (docked Fill too).</summary>
     public class RadMenu : MenuStrip, ISupportInitialize
     {
-        public RadMenu() { Items = new RadItemOwnerCollection(() => base.Items); LayoutStyle = ToolStripLayoutStyle.Flow; Font = DefaultFont; }
+        /// <summary>Telerik's menu is a control that validates the box it takes the focus from (a MenuStrip does not).</summary>
+        public RadMenu() { Items = new RadItemOwnerCollection(() => base.Items); LayoutStyle = ToolStripLayoutStyle.Flow; Font = DefaultFont; CausesValidation = true; }
         public override DockStyle Dock { get => base.Dock; set => base.Dock = value == DockStyle.Fill ? DockStyle.Top : value; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();

@@ -71,5 +71,57 @@ namespace Tests.Screens
             Assert.Equal("Documenti completi", db.Valore("SELECT NotePerRespinta FROM WF_Attivita WHERE wmc_codice = 20"));
             Assert.Equal(new[] { "20" }, dopo);
         }
+
+        // FrmWF_TaskGestione: un task con gruppo e tipo e-mail scelti si salva, si riapre dall'elenco dei task e si elimina
+        [Fact]
+        public void SalvaRiapreEdEliminaUnTask()
+        {
+            string[] riaperto;
+            bool eliminato;
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                RadDropDownList task = Finestre.Trova<RadDropDownList>(frm, "cbTask");
+                RadDropDownList gruppo = Finestre.Trova<RadDropDownList>(frm, "cbGruppoUtenti"), mail = Finestre.Trova<RadDropDownList>(frm, "cbTipoMail");
+                Schermate.Evento(frm, "btnNuovo_Click");
+                Finestre.Trova<RadTextBox>(frm, "txtNome").Text = "Archiviazione";
+                Scegli(gruppo, "ADMIN");
+                Scegli(mail, "AVVISO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalva_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+
+                task.SelectedItem = task.FindItemExact("Archiviazione", true);
+                Application.DoEvents();
+                riaperto = new[] { Finestre.Trova<RadTextBox>(frm, "txtNome").Text, Convert.ToString(gruppo.SelectedValue), Convert.ToString(mail.SelectedValue) };
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnElimina_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+                eliminato = task.FindItemExact("Archiviazione", true) == null;
+            }
+
+            Assert.Equal(new[] { "Archiviazione", "ADMIN", "AVVISO" }, riaperto);
+            Assert.True(eliminato);
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_nome = 'Archiviazione'"));
+        }
+
+        [Fact]
+        public void RifiutaUnTaskSenzaGruppo()
+        {
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                Schermate.Evento(frm, "btnNuovo_Click");
+                Finestre.Trova<RadTextBox>(frm, "txtNome").Text = "Protocollo";
+                Scegli(Finestre.Trova<RadDropDownList>(frm, "cbTipoMail"), "AVVISO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalva_Click"), Finestre.Tasto("btnYes"));
+                Assert.Contains("Nessun gruppo utenti impostato!!", Schermate.Messaggi());
+            }
+
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_nome = 'Protocollo'"));
+        }
+
+        /// <summary>Sceglie la voce della tendina come l'utente: entra nella tendina e la sceglie (la schermata la lascia salvando).</summary>
+        private static void Scegli(RadDropDownList tendina, object valore)
+        {
+            tendina.Focus();
+            tendina.SelectedValue = valore;
+        }
     }
 }
