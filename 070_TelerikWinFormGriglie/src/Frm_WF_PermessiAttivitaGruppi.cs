@@ -1,4 +1,6 @@
 using GestoreFramework;
+using GestoreMessaggi;
+using Utility;
 
 namespace TelerikWinFormGriglie
 {
@@ -26,14 +28,11 @@ namespace TelerikWinFormGriglie
 
         protected override bool Salva()
         {
-            foreach (ClsWF_Attivita_Gruppi permesso in permessi)
-            {
-                if (ClsWF_Attivita_Gruppi.GetByPk(permesso.wmc_codice, permesso.CodGruppo) == null)
-                    permesso.Insert();
-                else
-                    permesso.Update();
-            }
-            return true;
+            string errore;
+            if (permessi.SaveCollection(codiceAttivita, out errore))
+                return true;
+            ClsGestioneMessaggi.GeneraErrore(this, GetChiamante(Name, "Salva"), errore, ClsStrutture.enumTipoErrore.Errore);
+            return false;
         }
     }
 }

@@ -117,6 +117,40 @@ namespace Tests.Screens
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_nome = 'Protocollo'"));
         }
 
+        // Frm_WF_PermessiAttivitaGruppi (Visibilita' del task): i permessi salvati per ADMIN si rileggono sotto il codice del task
+        [Fact]
+        public void SalvaIPermessiDeiGruppiSottoIlTask()
+        {
+            db.Esegui("INSERT INTO WF_Mod_Corpo (wmc_codice, wmc_nRiga, wmc_CodiceWmt, wmc_nome, wmc_descrAtt, wmc_email, wmc_CodGruppo, wmc_flgChiusura, wmc_flgDocuFull, wmc_ggStima, " +
+                "wmc_padreId, wmc_flgCancPrevTask, wmc_flgAbiliNote, wmc_CodiceEmail, wmc_flgDistattivo) VALUES (30, 30, -99999, 'Firma', 'Firma', '', 'ADMIN', 'N', 'N', 1, 0, 'N', 'N', 'AVVISO', 'N')");
+            string[] riletti = null;
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                RadDropDownList task = Finestre.Trova<RadDropDownList>(frm, "cbTask");
+                task.SelectedItem = task.FindItemExact("Firma", true);
+                Application.DoEvents();
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnViibilita_Click"), f =>
+                {
+                    if (!(f is Frm_WF_PermessiAttivitaGruppi)) return false;
+                    Finestre.Trova<RadGridView>(f, "grd").Rows.Single(r => (string)r.Cells["CodGruppo"].Value == "ADMIN").Cells["Permesso"].Value = true;
+                    Finestre.Trova<RadButton>(f, "btnSalva").PerformClick();
+                    return true;
+                });
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnViibilita_Click"), f =>
+                {
+                    if (!(f is Frm_WF_PermessiAttivitaGruppi)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    riletti = Finestre.Valori(grd, "wmc_codice").Zip(Finestre.Valori(grd, "Permesso"), (c, p) => c + "/" + p).ToArray();
+                    f.Close();
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal(new[] { "30/True" }, riletti);
+            Assert.Equal("S", db.Valore("SELECT Permesso FROM WF_Attivita_Gruppi WHERE wmc_codice = 30 AND CodGruppo = 'ADMIN'"));
+        }
+
         /// <summary>Sceglie la voce della tendina come l'utente: entra nella tendina e la sceglie (la schermata la lascia salvando).</summary>
         private static void Scegli(RadDropDownList tendina, object valore)
         {
