@@ -158,5 +158,91 @@ namespace Tests.Screens
             Assert.Equal("Documenti completi", db.Valore("SELECT NotePerRespinta FROM WF_Attivita WHERE wmc_codice = 20"));
             Assert.Equal(new[] { "20" }, dopo);
         }
+
+        // FrmWF_TaskGestione: un task con gruppo e tipo e-mail scelti si salva, si riapre dall'elenco dei task e si elimina
+        [Fact]
+        public void SalvaRiapreEdEliminaUnTask()
+        {
+            string[] riaperto;
+            bool eliminato;
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                RadDropDownList task = Finestre.Trova<RadDropDownList>(frm, "cbTask");
+                RadDropDownList gruppo = Finestre.Trova<RadDropDownList>(frm, "cbGruppoUtenti"), mail = Finestre.Trova<RadDropDownList>(frm, "cbTipoMail");
+                Schermate.Evento(frm, "btnNuovo_Click");
+                Finestre.Trova<RadTextBox>(frm, "txtNome").Text = "Archiviazione";
+                Scegli(gruppo, "ADMIN");
+                Scegli(mail, "AVVISO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalva_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+
+                task.SelectedItem = task.FindItemExact("Archiviazione", true);
+                Application.DoEvents();
+                riaperto = new[] { Finestre.Trova<RadTextBox>(frm, "txtNome").Text, Convert.ToString(gruppo.SelectedValue), Convert.ToString(mail.SelectedValue) };
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnElimina_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+                eliminato = task.FindItemExact("Archiviazione", true) == null;
+            }
+
+            Assert.Equal(new[] { "Archiviazione", "ADMIN", "AVVISO" }, riaperto);
+            Assert.True(eliminato);
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_nome = 'Archiviazione'"));
+        }
+
+        [Fact]
+        public void RifiutaUnTaskSenzaGruppo()
+        {
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                Schermate.Evento(frm, "btnNuovo_Click");
+                Finestre.Trova<RadTextBox>(frm, "txtNome").Text = "Protocollo";
+                Scegli(Finestre.Trova<RadDropDownList>(frm, "cbTipoMail"), "AVVISO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalva_Click"), Finestre.Tasto("btnYes"));
+                Assert.Contains("Nessun gruppo utenti impostato!!", Schermate.Messaggi());
+            }
+
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_nome = 'Protocollo'"));
+        }
+
+        // Frm_WF_PermessiAttivitaGruppi (Visibilita' del task): i permessi salvati per ADMIN si rileggono sotto il codice del task
+        [Fact]
+        public void SalvaIPermessiDeiGruppiSottoIlTask()
+        {
+            db.Esegui("INSERT INTO WF_Mod_Corpo (wmc_codice, wmc_nRiga, wmc_CodiceWmt, wmc_nome, wmc_descrAtt, wmc_email, wmc_CodGruppo, wmc_flgChiusura, wmc_flgDocuFull, wmc_ggStima, " +
+                "wmc_padreId, wmc_flgCancPrevTask, wmc_flgAbiliNote, wmc_CodiceEmail, wmc_flgDistattivo) VALUES (30, 30, -99999, 'Firma', 'Firma', '', 'ADMIN', 'N', 'N', 1, 0, 'N', 'N', 'AVVISO', 'N')");
+            string[] riletti = null;
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                RadDropDownList task = Finestre.Trova<RadDropDownList>(frm, "cbTask");
+                task.SelectedItem = task.FindItemExact("Firma", true);
+                Application.DoEvents();
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnViibilita_Click"), f =>
+                {
+                    if (!(f is Frm_WF_PermessiAttivitaGruppi)) return false;
+                    Finestre.Trova<RadGridView>(f, "grd").Rows.Single(r => (string)r.Cells["CodGruppo"].Value == "ADMIN").Cells["Permesso"].Value = true;
+                    Finestre.Trova<RadButton>(f, "btnSalva").PerformClick();
+                    return true;
+                });
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnViibilita_Click"), f =>
+                {
+                    if (!(f is Frm_WF_PermessiAttivitaGruppi)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    riletti = Finestre.Valori(grd, "wmc_codice").Zip(Finestre.Valori(grd, "Permesso"), (c, p) => c + "/" + p).ToArray();
+                    f.Close();
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal(new[] { "30/True" }, riletti);
+            Assert.Equal("S", db.Valore("SELECT Permesso FROM WF_Attivita_Gruppi WHERE wmc_codice = 30 AND CodGruppo = 'ADMIN'"));
+        }
+
+        /// <summary>Sceglie la voce della tendina come l'utente: entra nella tendina e la sceglie (la schermata la lascia salvando).</summary>
+        private static void Scegli(RadDropDownList tendina, object valore)
+        {
+            tendina.Focus();
+            tendina.SelectedValue = valore;
+        }
     }
 }
