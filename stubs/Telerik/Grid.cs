@@ -452,7 +452,8 @@ namespace Telerik.WinControls.UI
             set => g.AlternatingRowsDefaultCellStyle.BackColor = value ? Color.FromArgb(241, 245, 251) : Color.Empty;
         }
         public void BestFitColumns() => g.BestFitColumns();
-        public void Refresh() => g.Refresh();
+        /// <summary>Reads the records' values into the rows again and repaints, as Telerik's does.</summary>
+        public void Refresh() { g.ReadRows(); g.Refresh(); }
         // Grouping, header buttons and the like: kept, not shown.
         public SystemRowPosition AddNewRowPosition { get; set; }
         public bool ShowGroupedColumns { get; set; }
@@ -718,7 +719,8 @@ namespace Telerik.WinControls.UI
         IList items;
         PropertyDescriptorCollection props;
         IBindingList notifier;
-        bool syncing, bindQueued;
+        bool syncing, bindQueued, pushing;
+        CurrencyManager currency;
         int inEvent;
         DataGridViewRow newRow;
         bool allowAddNewRow = true, moving;
@@ -866,6 +868,7 @@ namespace Telerik.WinControls.UI
             props = items is ITypedList tl ? tl.GetItemProperties(null) : items == null ? null : TypeDescriptor.GetProperties(ElementType(items));
             notifier = items as IBindingList;
             if (notifier != null) notifier.ListChanged += OnListChanged;
+            HookCurrency();
             syncing = true;
             try
             {
@@ -909,6 +912,39 @@ namespace Telerik.WinControls.UI
             else base.OnSelectionChanged(e);
         }
         object Read(object item, DataGridViewColumn c) => string.IsNullOrEmpty(c.DataPropertyName) ? null : props?.Find(c.DataPropertyName, true)?.GetValue(item);
+        /// <summary>The current row is the current record of the source's CurrencyManager (a BindingSource's, or the list's in the
+        /// binding context), both ways, as in Telerik: moving to a row moves the source, moving the source moves to its row.</summary>
+        void HookCurrency()
+        {
+            if (currency != null) currency.PositionChanged -= OnPositionChanged;
+            currency = dataSource is ICurrencyManagerProvider p ? p.CurrencyManager
+                : (dataSource is IList || dataSource is IListSource) && BindingContext != null ? BindingContext[dataSource, DataMember] as CurrencyManager : null;
+            if (currency != null && currency.List != items) currency = null; // a manager of another list than the rows'
+            if (currency != null) currency.PositionChanged += OnPositionChanged;
+            ToCurrency(lastRowInfo);
+        }
+        void OnPositionChanged(object sender, EventArgs e)
+        {
+            if (syncing || pushing || currency.Position < 0 || currency.Position >= currency.Count) return;
+            var item = currency.List[currency.Position];
+            var row = Rows.FirstOrDefault(r => r.Item != null && r.Item.Equals(item));
+            if (row != null && !row.IsCurrent) CurrentRow = row;
+        }
+        void ToCurrency(GridViewRowInfo row)
+        {
+            int i = currency != null && row?.Item != null ? currency.List.IndexOf(row.Item) : -1;
+            if (i < 0 || i == currency.Position) return;
+            pushing = true;
+            try { currency.Position = i; }
+            finally { pushing = false; }
+        }
+        /// <summary>Reads every bound row's values from its record again.</summary>
+        internal void ReadRows()
+        {
+            syncing = true;
+            try { foreach (var r in Rows) if (r.Item != null) foreach (DataGridViewColumn c in base.Columns) if (!string.IsNullOrEmpty(c.DataPropertyName)) r.Row.Cells[c.Index].Value = Read(r.Item, c); }
+            finally { syncing = false; }
+        }
         void OnListChanged(object sender, ListChangedEventArgs e)
         {
             if (syncing) return;
@@ -1155,7 +1191,7 @@ namespace Telerik.WinControls.UI
         }
         /// <summary>The grid binds its rows itself (DataSource above), DataGridView's own binding is not used: a binding context made
         /// for the form later (the first time a drop-down asks for one, while its cell begins editing) must not end the edit and move the current cell.</summary>
-        protected override void OnBindingContextChanged(EventArgs e) { if (base.DataSource != null) base.OnBindingContextChanged(e); }
+        protected override void OnBindingContextChanged(EventArgs e) { HookCurrency(); if (base.DataSource != null) base.OnBindingContextChanged(e); }
         readonly HashSet<Control> hooked = new HashSet<Control>();
         protected override void OnEditingControlShowing(DataGridViewEditingControlShowingEventArgs e)
         {
@@ -1314,6 +1350,7 @@ namespace Telerik.WinControls.UI
             if (row == lastRowInfo || row == null && base.Rows.Count > 0) return;
             var old = lastRowInfo;
             lastRowInfo = row;
+            ToCurrency(row);
             Raise(() => CurrentRowChanged?.Invoke(this, new CurrentRowChangedEventArgs(old, row)));
         }
         protected override void OnCellMouseClick(DataGridViewCellMouseEventArgs e)

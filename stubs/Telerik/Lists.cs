@@ -188,6 +188,12 @@ namespace Telerik.WinControls.UI
         public event PositionChangingEventHandler SelectedIndexChanging;
         object ValueAt(int i) => i >= 0 && i < Items.Count ? Items[i].Value : null;
         protected override void OnSelectedValueChanged(EventArgs e) { if (!busy) base.OnSelectedValueChanged(e); }
+        /// <summary>A BindingSource's records read again (given a new list) show its current record, as Telerik's do (Mono's box shows none).</summary>
+        protected override void SetItemsCore(IList value)
+        {
+            base.SetItemsCore(value);
+            if (DataSource is BindingSource && DataManager != null && DataManager.Position >= 0 && DataManager.Position < Items.Count) SelectedIndex = DataManager.Position;
+        }
         /// <summary>Escape and Enter close the list and write nothing: their characters (WM_CHAR) do not reach Mono's box, which takes them for typing and drops the selection.</summary>
         protected override bool ProcessKeyPreview(ref Message m) => m.Msg == 0x102 && ((int)m.WParam == (int)Keys.Escape || (int)m.WParam == (int)Keys.Enter) || base.ProcessKeyPreview(ref m);
         protected override void OnSelectedIndexChanged(EventArgs e)
