@@ -16,6 +16,9 @@ namespace System.Data.SqlClient
         // Bracketed names that are no names: the schema dbo, the filegroup PRIMARY and column types ([nvarchar](50), [int], ...).
         static readonly Regex Bare = new Regex(@"^\[(?:dbo|PRIMARY|n?varchar|int|smallint|bigint|float|datetime|bit|decimal|numeric)\]$", Options);
 
+        // A column's type number (syscolumns.xtype, systypes.xtype): SQL Server's for char and varchar, one of its name's for the others.
+        const string XType = "CASE DATA_TYPE WHEN 'char' THEN 175 WHEN 'varchar' THEN 167 ELSE CRC32(DATA_TYPE) END";
+
         // T-SQL form -> MariaDB form.
         static readonly KeyValuePair<Regex, string>[] Rules =
         {
@@ -34,10 +37,18 @@ namespace System.Data.SqlClient
             // INFORMATION_SCHEMA of SQL Server shows the current database only; MariaDB's shows every database.
             Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+(?:AS\s+)?)(?!WHERE\b)(\w+)(\s+WHERE\s+)", "$1$2$3$4$3.TABLE_SCHEMA = DATABASE() AND "),
             Rule(@"\b(INFORMATION_SCHEMA\s*\.\s*(?:COLUMNS|TABLES))(\s+WHERE\s+)", "$1$2$1.TABLE_SCHEMA = DATABASE() AND "),
+            // sysobjects, syscolumns, systypes: SQL Server's catalog of the current database (tables U and views V, their columns with the
+            // length of a character type, the type names), read from INFORMATION_SCHEMA
+            Rule(@"(?<=\b(?:FROM|JOIN)\s+)sysobjects\b", "(SELECT TABLE_NAME AS name, TABLE_NAME AS id, CASE TABLE_TYPE WHEN 'VIEW' THEN 'V' ELSE 'U' END AS xtype FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA = DATABASE()) AS sysobjects"),
+            Rule(@"(?<=\b(?:FROM|JOIN)\s+)syscolumns\b", "(SELECT COLUMN_NAME AS name, TABLE_NAME AS id, " + XType + " AS xtype, CHARACTER_MAXIMUM_LENGTH AS length FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS syscolumns"),
+            Rule(@"(?<=\b(?:FROM|JOIN)\s+)systypes\b", "(SELECT DISTINCT " + XType + " AS xtype, DATA_TYPE AS name FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS systypes"),
+            Rule(@"\bAS\s+N?VARCHAR\s*(?=\))", "AS CHAR"),  // CAST(x AS varchar): MariaDB wants a length, or CHAR
             // CONSTRAINT_COLUMN_USAGE joined to TABLE_CONSTRAINTS by name: MariaDB has KEY_COLUMN_USAGE, and names its keys PRIMARY in every table.
             Rule(@"\bINFORMATION_SCHEMA\s*\.\s*CONSTRAINT_COLUMN_USAGE\s+(\w+)\s+ON\s+(\w+)\s*\.\s*CONSTRAINT_NAME\s*=\s*\1\s*\.\s*CONSTRAINT_NAME\b",
                 "INFORMATION_SCHEMA.KEY_COLUMN_USAGE $1 ON $2.CONSTRAINT_NAME = $1.CONSTRAINT_NAME AND $2.TABLE_SCHEMA = $1.TABLE_SCHEMA AND $2.TABLE_NAME = $1.TABLE_NAME AND $2.TABLE_SCHEMA = DATABASE()"),
             Rule(@"\bDELETE\s+(?!FROM\b)(?=(?:\w+|\u0002\d+\u0002)(?:\s*$|\s+(?!FROM\b)\w))", "DELETE FROM "), // DELETE Table WHERE ...
+            // UPDATE alias SET ... FROM table alias JOIN ...: MariaDB names the joined tables after UPDATE
+            Rule(@"\bUPDATE\s+(\w+)\s+SET\s+((?:(?!\bFROM\b)[^;])+?)\s+FROM\s+((?:\w+|\u0002\d+\u0002)\s+(?:AS\s+)?\1\b(?:(?!\bWHERE\b)[^;])*?)(?=\s+WHERE\b|\s*;|\s*$)", "UPDATE $3 SET $2"),
             Rule(@"^\s*;+", ""),                         // ;WITH ...: no empty statement before
             Rule(@"\bROW_NUMBER\b(?!\s*\()", "[row_number]"), // row_number as a name
             Rule(@"(?<=\bFROM\s+)RELEASE\b", "[Release]"),    // the table Release (a keyword of MariaDB)
