@@ -199,9 +199,11 @@ namespace Telerik.WinControls.UI
         DataGridViewColumnCollection Base => grid.BaseColumns;
         public int Count => Base.Count;
         public GridViewDataColumn this[int index] => (GridViewDataColumn)Base[index];
-        /// <summary>The column of that name, the case not counting (as in Telerik and .NET's DataGridView).</summary>
+        /// <summary>The column of that name, the case not counting (as in Telerik and .NET's DataGridView); else the column of that field
+        /// (Cat-Oggetti reads its column made as "Categoria" for the field CodCategoria as Cells["CodCategoria"]).</summary>
         public GridViewDataColumn this[string name] => Base.Contains(name) ? (GridViewDataColumn)Base[name]
-            : this.FirstOrDefault(c => string.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase));
+            : this.FirstOrDefault(c => string.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase))
+            ?? this.FirstOrDefault(c => string.Equals(c.FieldName, name, StringComparison.OrdinalIgnoreCase));
         public void Add(GridViewDataColumn column) { Name(column); Base.Add(column); }
         public void AddRange(params GridViewDataColumn[] columns) { foreach (var c in columns) Add(c); }
         public void Insert(int index, GridViewDataColumn column) { Name(column); Base.Insert(index, column); }
@@ -213,10 +215,10 @@ namespace Telerik.WinControls.UI
             for (int n = 1; Base.Contains(name); n++) name = column.FieldName + n;
             column.Name = name;
         }
-        public bool Remove(GridViewDataColumn column) { if (!Base.Contains(column)) return false; Base.Remove(column); return true; }
-        public bool Remove(string name) { if (!Base.Contains(name)) return false; Base.Remove(name); return true; }
+        public bool Remove(GridViewDataColumn column) { if (!Base.Contains(column)) return false; grid.LeaveColumn(column.Index); Base.Remove(column); return true; }
+        public bool Remove(string name) { if (!Base.Contains(name)) return false; grid.LeaveColumn(Base[name].Index); Base.Remove(name); return true; }
         public void RemoveAt(int index) => Base.RemoveAt(index);
-        public void Clear() => Base.Clear();
+        public void Clear() { grid.LeaveColumn(0); Base.Clear(); }
         public bool Contains(string name) => Base.Contains(name);
         public bool Contains(GridViewDataColumn column) => Base.Contains(column);
         public int IndexOf(string name) => Base.Contains(name) ? Base[name].Index : -1;
@@ -720,7 +722,7 @@ namespace Telerik.WinControls.UI
         IBindingList notifier;
         bool syncing, bindQueued;
         int inEvent;
-        DataGridViewRow newRow;
+        DataGridViewRow newRow, defaultsGiven; // the row for new records; the one that had its default values (values the code puts in first don't count)
         bool allowAddNewRow = true, moving;
         GridViewRowInfo lastRowInfo;
         BaseGridEditor editor;
@@ -773,6 +775,7 @@ namespace Telerik.WinControls.UI
             try { foreach (DataGridViewCell c in newRow.Cells) c.Value = null; newRow.ErrorText = ""; }
             finally { syncing = false; }
             Wrap(newRow).IsModified = false;
+            defaultsGiven = null;
         }
         /// <summary>Validation on leaving a row: a changed new row goes to UserAddingRow, then any row to RowValidating;
         /// if neither cancels, the new row becomes a record of the list and RowValidated follows.</summary>
@@ -787,8 +790,10 @@ namespace Telerik.WinControls.UI
                 if (u.Cancel) return false;
             }
             var a = new RowValidatingEventArgs(row);
+            bool queued = bindQueued;
             Raise(() => RowValidating?.Invoke(this, a));
             if (a.Cancel) return false;
+            if (r == newRow && !queued && bindQueued) return true; // the handler bound the grid anew: its rows replace the typed one, as in Telerik
             if (r == newRow)
             {
                 newRow = null;
@@ -857,9 +862,10 @@ namespace Telerik.WinControls.UI
             if (inEvent > 0 && IsHandleCreated)
             {
                 // Telerik allows a new binding from inside its events; DataGridView does not: do it right after.
-                if (!bindQueued) { bindQueued = true; BeginInvoke((Action)(() => { bindQueued = false; Bind(); })); }
+                if (!bindQueued) { bindQueued = true; BeginInvoke((Action)(() => { if (bindQueued) { bindQueued = false; Bind(); } })); }
                 return;
             }
+            bindQueued = false; // a binding done now stands for one still waiting
             if (notifier != null) notifier.ListChanged -= OnListChanged;
             items = dataSource is DataSet ds ? (string.IsNullOrEmpty(DataMember) ? ds.Tables[0] : ds.Tables[DataMember])?.DefaultView
                 : dataSource is IListSource ls ? ls.GetList() : dataSource as IList ?? (dataSource as IEnumerable)?.Cast<object>().ToList();
@@ -869,7 +875,7 @@ namespace Telerik.WinControls.UI
             syncing = true;
             try
             {
-                foreach (var c in Columns.Where(c => c.autoMade).ToList()) base.Columns.Remove(c);
+                foreach (var c in Columns.Where(c => c.autoMade).ToList()) { LeaveColumn(c.Index); base.Columns.Remove(c); }
                 if (AutoGenerateColumns && props != null)
                     foreach (PropertyDescriptor pd in props)
                         if (FindColumn(pd.Name) == null) base.Columns.Add(MakeColumn(pd));
@@ -988,6 +994,21 @@ namespace Telerik.WinControls.UI
             syncing = true;
             try { foreach (var r in Rows) if (r.Item != null) r.Row.Cells[e.Column.Index].Value = Read(r.Item, e.Column); }
             finally { syncing = false; }
+        }
+        /// <summary>Mono's DataGridView keeps the address of a current cell at or after a column taken out (and fails on it when it paints or
+        /// moves): the current cell goes first to a shown column before that one, in its row, or to none.</summary>
+        internal void LeaveColumn(int index)
+        {
+            var at = CurrentCellAddress;
+            if (at.X < index || at.Y < 0) return;
+            int before = base.Columns.Cast<DataGridViewColumn>().Where(c => c.Index < index && c.Visible).Select(c => c.Index).DefaultIfEmpty(-1).Max();
+            SetCurrentCellAddressCore(before, before < 0 ? -1 : at.Y, true, false, false);
+        }
+        /// <summary>With the last column DataGridView drops its rows; Mono leaves them its link and index, so the row for new records is let go here.</summary>
+        protected override void OnColumnRemoved(DataGridViewColumnEventArgs e)
+        {
+            base.OnColumnRemoved(e);
+            if (base.Columns.Count == 0) newRow = null;
         }
         /// <summary>Takes the column out and puts it back at the new index with its cells' values; the shown order follows the indexes.</summary>
         internal void MoveColumn(GridViewDataColumn c, int to)
@@ -1137,8 +1158,9 @@ namespace Telerik.WinControls.UI
         protected override void OnCellBeginEdit(DataGridViewCellCancelEventArgs e)
         {
             base.OnCellBeginEdit(e);
-            if (e.RowIndex == NewRowAt && !Wrap(newRow).IsModified && DefaultValuesNeeded != null)
+            if (e.RowIndex == NewRowAt && defaultsGiven != newRow && DefaultValuesNeeded != null)
             {
+                defaultsGiven = newRow;
                 syncing = true;
                 try { Raise(() => DefaultValuesNeeded(this, new GridViewRowEventArgs(Wrap(newRow)))); }
                 finally { syncing = false; }
