@@ -1,0 +1,180 @@
+using System;
+using System.Collections.Generic;
+using System.Linq;
+using System.Windows.Forms;
+using GestoreFramework;
+using Telerik.WinControls.UI;
+using TelerikWinFormGriglie;
+using Tests.Programmi;
+using Utility;
+using Xunit;
+
+namespace Tests.Screens
+{
+    /// <summary>
+    /// Il gestionale sullo stesso server (le sue tabelle nel database di prova): l'Arc Proc con gli operatori (OPERAT), le ditte
+    /// (tabanaz, con i campi che ne legge DB.tabanaz) e i fornitori (anagra); due connessioni salvate e i dati di licenza del cliente.
+    /// Business File ha la tabella di base Fornitori e una seconda ditta.
+    /// </summary>
+    public class DatabaseIntegrazione : DatabaseSchermate
+    {
+        public DatabaseIntegrazione() : base("bf_test_schermi_integrazione")
+        {
+            Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')");
+            Esegui("CREATE TABLE OPERAT (" + Colonne(typeof(global::DB.OPERAT), "Op") + ")");
+            Esegui("INSERT INTO OPERAT (OpNome) VALUES ('MARIO'), ('LUCIA')");
+            Esegui("CREATE TABLE tabanaz (codditt VARCHAR(12), " + Colonne(typeof(global::DB.tabanaz), "tb_") + ")");
+            Esegui("INSERT INTO tabanaz (codditt, tb_azrags1) VALUES ('ERP01', 'Ditta Uno spa'), ('ERP02', 'Ditta Due srl')");
+            Esegui("CREATE TABLE anagra (codditt VARCHAR(12) NOT NULL, an_conto INT NOT NULL, an_descr1 VARCHAR(50), an_pariva VARCHAR(20), PRIMARY KEY (codditt, an_conto))");
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "AZ1", Descrizione = "Azienda", Server = Server, Login = Utente, Password = Password,
+                DataBase = Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ARCP1", Descrizione = "Arc Proc", Server = Server, Login = Utente, Password = Password,
+                DataBase = Nome, IsArcProc = true, TipoDatabase = "SQLSERVER" }.Insert());
+            Esegui("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale, Schedulazione) VALUES (1, 'Fornitori', 'N', 'S', 'N')");
+            Esegui("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) " +
+                "VALUES (1, 1, 1, 'Codice', 'A', 20, 'S', '', 'S', 'S', 'S', 'N'), (1, 2, 2, 'Ragione sociale', 'A', 60, 'N', '', 'N', 'N', 'S', 'N')");
+            Esegui("CREATE TABLE [T_Fornitori] ([Codice] NVARCHAR(20) NOT NULL PRIMARY KEY, [Ragione sociale] NVARCHAR(60))");
+            Esegui("INSERT INTO Ditte (Codice, Descrizione) VALUES ('FILIALE', 'Filiale srl')");
+            // l'oggetto Fornitori del gestionale (dal pacchetto d'integrazione) e una categoria con il conto e la ragione sociale del fornitore
+            Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc, AmmetteArchAuto, AmmetteFascAuto, " +
+                "CampiSalvataggioDoc, AmmetteArchConBarcode, AmmetteRegistro) VALUES ('FORNITORI', 'Fornitori', 'S', 'anagra', 'N', 'N', 'N', 'N', 'N', 'codditt,an_conto', 'N', 'N')");
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = "Fatture fornitori";
+            categoria.CorpoCAT = new List<CorpoCategoria>
+            {
+                new CorpoCategoria(null) { Nome = "Conto", Descrizione = "Conto fornitore", Tipo = "N", Lunghezza = 9, Posizione = 1, Visibile = true, ValDefault = "0" },
+                new CorpoCategoria(null) { Nome = "Fornitore", Descrizione = "Ragione sociale", Tipo = "A", Lunghezza = 60, Posizione = 2, Visibile = true, ValDefault = "" }
+            };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), Schermate.Messaggi());
+        }
+
+        /// <summary>Le colonne che la classe del gestionale legge (le sue proprieta' col prefisso dato).</summary>
+        private static string Colonne(Type classe, string prefisso)
+        {
+            return string.Join(", ", classe.GetProperties().Where(p => p.Name.StartsWith(prefisso))
+                .Select(p => p.Name + " " + (p.PropertyType == typeof(string) ? "TEXT" : p.PropertyType == typeof(DateTime?) ? "DATETIME" : "DECIMAL(18,4)")));
+        }
+    }
+
+    /// <summary>
+    /// Le associazioni con il gestionale (barra Integrazione): tabella di base e campi con tabella e colonne del gestionale, elencate
+    /// dal suo catalogo; campi di una categoria con le colonne del gestionale; ditte; utenti con gli operatori dell'Arc Proc.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class IntegrazioneTests : IClassFixture<DatabaseIntegrazione>
+    {
+        private readonly DatabaseIntegrazione db;
+        public IntegrazioneTests(DatabaseIntegrazione db) { this.db = db; }
+
+        /// <summary>Sceglie nella tendina della cella la voce col testo dato (tabelle e colonne del gestionale: la voce e' il valore).</summary>
+        private static void Scegli(RadGridView grd, string colonna, string voce)
+        {
+            if (grd.IsInEditMode) grd.EndEdit();
+            Assert.True(grd.CurrentRow.Cells[colonna].BeginEdit(), colonna);
+            ComboBox tendina = (ComboBox)grd.EditingControl;
+            tendina.SelectedIndex = tendina.FindStringExact(voce);
+            Assert.True(tendina.SelectedIndex >= 0, voce);
+        }
+
+        [Fact]
+        public void AssociaUnaTabellaDiBaseAllaTabellaDelGestionale()
+        {
+            using (frm_AssociaTabelleBase frm = Schermate.Apri<frm_AssociaTabelleBase>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabBaseTabGestionale"), campi = Finestre.Trova<RadGridView>(frm, "grdCampi");
+                grd.Focus(); // Salva riga salva la griglia attiva
+                Schermate.Scrivi(grd, "DescrTabBaseCmb", 1);
+                Scegli(grd, "TabellaGestionaleCmb", "anagra");
+                Scegli(grd, "CampoCodiceDittaGestionaleCmb", "codditt");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaRiga_Click"), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+                Assert.Equal(new[] { "anagra" }, Finestre.Valori(grd, "TabellaGestionaleCmb"));
+
+                campi.Focus();
+                Schermate.Scrivi(campi, "DescrCampoTabBaseCmb", 1);
+                Scegli(campi, "CampoTabellaGestionaleCmb", "an_pariva");
+                campi.GridNavigator.SelectNextRow(1); // freccia giu': la riga scritta entra nella griglia
+                Schermate.Scrivi(campi, "DescrCampoTabBaseCmb", 2);
+                Scegli(campi, "CampoTabellaGestionaleCmb", "an_descr1");
+                campi.GridNavigator.SelectNextRow(1);
+                Schermate.Evento(frm, "btnSalvaRiga_Click");
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("anagra", db.Valore("SELECT TabellaGestionale FROM BUS_LinkTabBaseTabGestionale WHERE AziendaBusiness = 'AZ1' AND CodTabBase = 1"));
+            using (frm_AssociaTabelleBase frm = Schermate.Apri<frm_AssociaTabelleBase>())
+            {
+                Assert.Equal(new[] { "an_pariva", "an_descr1" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdCampi"), "CampoTabellaGestionale"));
+            }
+        }
+
+        [Fact]
+        public void AssociaICampiDiUnaCategoriaAlleColonneDelGestionale()
+        {
+            using (frm_AssociaCategorieLink frm = Schermate.Apri<frm_AssociaCategorieLink>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdCategorieOggetti"), campi = Finestre.Trova<RadGridView>(frm, "grdCampi");
+                Schermate.Scrivi(grd, "Categoria", 1);
+                Scegli(grd, "TabellaGestionale", "anagra");
+                Schermate.ConRisposte(() => grd.GridNavigator.SelectNextRow(1), Finestre.Tasto("btnYes"));
+                Schermate.NessunMessaggio();
+
+                Finestre.Seleziona(grd, "TabellaGestionale", "anagra");
+                Schermate.Scrivi(campi, "CodiceCampoBed", 1);
+                Scegli(campi, "NomeCampoBus", "an_conto");
+                campi.GridNavigator.SelectNextRow(1);
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("anagra", db.Valore("SELECT TabellaGestionale FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = 'AZ1' AND CodOggetto = 'FORNITORI'"));
+            Assert.Equal("an_conto", db.Valore("SELECT NomeCampoBus FROM BUS_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'FORNITORI' AND CodiceCampoBed = 1"));
+        }
+
+        [Fact]
+        public void AssociaDueDitteAlleDitteDelGestionale()
+        {
+            using (frm_AssociaDitte frm = Schermate.Apri<frm_AssociaDitte>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdBusDitte");
+                foreach (var coppia in new[] { new[] { DatabaseSchermate.Ditta, "ERP01" }, new[] { "FILIALE", "ERP02" } })
+                {
+                    Schermate.Evento(frm, "btnNuovaRiga_Click");
+                    Scegli(grd, "DittaBedCmb", coppia[0]);
+                    Scegli(grd, "DittaBusinessCmb", coppia[1]);
+                    grd.GridNavigator.SelectNextRow(1);
+                    Schermate.Evento(frm, "btnSalvaRiga_Click");
+                    Schermate.NessunMessaggio();
+                }
+
+                Assert.False(frm.IsDisposed);
+                Assert.Equal(new[] { "Ditta Uno spa", "Ditta Due srl" }, Finestre.Valori(grd, "DescrizioneDittaBusiness"));
+            }
+            Assert.Equal(2, db.Conta("SELECT COUNT(*) FROM BUS_Ditte WHERE AziendaBusiness = 'AZ1'"));
+            Assert.Equal("ERP02", db.Valore("SELECT DittaBusiness FROM BUS_Ditte WHERE AziendaBusiness = 'AZ1' AND DittaBed = 'FILIALE'"));
+        }
+
+        [Fact]
+        public void AssociaUnUtenteAUnOperatoreDelGestionale()
+        {
+            using (frm_AssociaUtenti frm = Schermate.Apri<frm_AssociaUtenti>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdBusUtenti");
+                Finestre.Trova<RadDropDownList>(frm, "cmbArcProc").SelectedValue = "ARCP1"; // l'Arc Proc scelto nella tendina
+                Scegli(grd, "UtenteBedCmb", DatabaseSchermate.Login);
+                Scegli(grd, "UtenteBusinessCmb", "MARIO");
+                grd.GridNavigator.SelectNextRow(1);
+                Schermate.Evento(frm, "btnSalvaRiga_Click");
+                Schermate.NessunMessaggio();
+                Assert.Equal(new[] { "MARIO" }, Finestre.Valori(grd, "UtenteBusiness"));
+            }
+            Assert.Equal("MARIO", db.Valore("SELECT UtenteBusiness FROM BUS_Utenti WHERE UtenteBed = @p0", DatabaseSchermate.Login));
+        }
+    }
+}
