@@ -946,10 +946,12 @@ namespace Telerik.WinControls.UI
             finally { pushing = false; }
         }
         /// <summary>Reads every bound row's values from its record again.</summary>
-        internal void ReadRows()
+        internal void ReadRows() { foreach (var r in Rows) if (r.Item != null) ReadRow(r); }
+        /// <summary>Reads a bound row's values from its record again.</summary>
+        void ReadRow(GridViewRowInfo row)
         {
             syncing = true;
-            try { foreach (var r in Rows) if (r.Item != null) foreach (DataGridViewColumn c in base.Columns) if (!string.IsNullOrEmpty(c.DataPropertyName)) r.Row.Cells[c.Index].Value = Read(r.Item, c); }
+            try { foreach (DataGridViewColumn c in base.Columns) if (!string.IsNullOrEmpty(c.DataPropertyName)) row.Row.Cells[c.Index].Value = Read(row.Item, c); }
             finally { syncing = false; }
         }
         void OnListChanged(object sender, ListChangedEventArgs e)
@@ -961,9 +963,7 @@ namespace Telerik.WinControls.UI
                 var row = Rows.FirstOrDefault(r => r.Item == item);
                 if (row != null)
                 {
-                    syncing = true;
-                    try { foreach (DataGridViewColumn c in base.Columns) if (!string.IsNullOrEmpty(c.DataPropertyName)) row.Row.Cells[c.Index].Value = Read(item, c); }
-                    finally { syncing = false; }
+                    ReadRow(row);
                     return;
                 }
             }
