@@ -655,8 +655,8 @@ namespace TelerikWinFormGriglie
                         libera.CodiceFlusso,libera.CodiceAttivita, 
                         libera.bForzaChiusura,
                         libera.sNote,
-                        out messaggioOk,
-                        out messaggioKo))
+                        out messaggioKo,
+                        out messaggioOk))
                     {
                         if (messaggioOk != string.Empty)
                         {

@@ -223,6 +223,35 @@ namespace Tests.Screens
             Assert.Equal("40", db.Valore("SELECT wmc_codice FROM WF_Attivita WHERE wmt_Codice = 2 AND codiceFascicolo = 1 AND Stato = 'A'"));
         }
 
+        [Fact]
+        public void IlNuovoFlussoRifiutatoMostraIlSuoMessaggio()
+        {
+            string messaggi, stato;
+            // un'attivita' dell'approvazione, il task che chiude il fascicolo: non passa a un altro flusso (E494)
+            db.Esegui("INSERT INTO WF_Attivita (IdAttivitaWorkFlow, CodiceDitta, wmt_Codice, codiceFascicolo, wmc_codice, dataCreazione, CodGruppoInCarico, UtenteApertura, Stato, wmc_CodicePadre) " +
+                "VALUES (9, @p0, 1, 3, 20, @p1, 'ADMIN', @p2, 'A', 10)", DatabaseSchermate.Ditta, DateTime.Now.AddHours(-9), DatabaseSchermate.Login);
+            try
+            {
+                using (FrmWF_Consolle frm = Schermate.Apri<FrmWF_Consolle>())
+                {
+                    Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grdConsolle"), "IdAttivitaWorkFlow", "9");
+                    Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSelezionaNuovoFlusso_Click"), f =>
+                    {
+                        if (!(f is Frm_WF_SelezionaNuovoFlusso)) return false;
+                        Finestre.Trova<RadTextBox>(f, "txtPassword").Text = DatabaseSchermate.Pwd;
+                        Schermate.Evento(f, "btnSalvaEsci_Click");
+                        return true;
+                    });
+                    messaggi = Schermate.Messaggi();
+                }
+                stato = db.Valore("SELECT Stato FROM WF_Attivita WHERE IdAttivitaWorkFlow = 9");
+            }
+            finally { db.Esegui("DELETE FROM WF_Attivita WHERE IdAttivitaWorkFlow = 9"); }
+
+            Assert.Contains("E494", messaggi);
+            Assert.Equal("A", stato);
+        }
+
         // FrmWF_TaskGestione: un task con gruppo e tipo e-mail scelti si salva, si riapre dall'elenco dei task e si elimina
         [Fact]
         public void SalvaRiapreEdEliminaUnTask()
