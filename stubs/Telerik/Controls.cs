@@ -30,6 +30,8 @@ namespace Telerik.WinControls.UI
 
     public class RadButton : Button, ISupportInitialize
     {
+        /// <summary>A see-through text colour (Telerik's designer sets Transparent) keeps the default: Telerik's themed button shows its text.</summary>
+        public override Color ForeColor { get => base.ForeColor; set => base.ForeColor = value.A < 255 ? DefaultForeColor : value; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }

@@ -175,7 +175,6 @@ namespace Telerik.WinControls.UI
         public RadListDataItem FindItemExact(string text, bool caseSensitive) =>
             Items.FirstOrDefault(i => string.Equals(i.Text, text, caseSensitive ? StringComparison.Ordinal : StringComparison.OrdinalIgnoreCase));
         // Telerik's look and helpers: kept, not applied.
-        public new AutoCompleteMode AutoCompleteMode { get; set; }
         public string AutoCompleteDisplayMember { get; set; }
         public string AutoCompleteValueMember { get; set; }
         public bool DropDownAnimationEnabled { get; set; }
@@ -198,6 +197,25 @@ namespace Telerik.WinControls.UI
         protected override bool ProcessKeyPreview(ref Message m) => m.Msg == 0x102 && ((int)m.WParam == (int)Keys.Escape || (int)m.WParam == (int)Keys.Enter) || base.ProcessKeyPreview(ref m);
         /// <summary>A click gives the box the keys, as in .NET (Mono's leaves them where a closed message box left them, on no control).</summary>
         protected override void OnMouseDown(MouseEventArgs e) { if (!Focused) Focus(); base.OnMouseDown(e); }
+        /// <summary>Telerik's completion (Append, SuggestAppend): the letters typed complete to the first item, in the list's order, that starts with them,
+        /// and that item is selected, the rest of its text marked so that the next letter replaces it; erasing completes nothing. The list of
+        /// suggestions is not shown. Mono's own completion stays off: it sorts the items and selects one only when the box is left.</summary>
+        public new AutoCompleteMode AutoCompleteMode { get; set; }
+        bool typed;
+        protected override void OnKeyPress(KeyPressEventArgs e) { typed = !char.IsControl(e.KeyChar); base.OnKeyPress(e); }
+        protected override void OnTextUpdate(EventArgs e)
+        {
+            base.OnTextUpdate(e);
+            bool append = typed && (AutoCompleteMode == AutoCompleteMode.Append || AutoCompleteMode == AutoCompleteMode.SuggestAppend);
+            typed = false;
+            string text = Text;
+            int i = append && text.Length > 0 ? Items.ToList().FindIndex(it => it.Text != null && it.Text.StartsWith(text, StringComparison.OrdinalIgnoreCase)) : -1;
+            if (i < 0) return;
+            SelectedIndex = i;
+            if (SelectedIndex != i) return; // kept by SelectedIndexChanging
+            if (Text != Items[i].Text) Text = Items[i].Text;
+            Select(text.Length, Text.Length - text.Length);
+        }
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             if (busy) return;
