@@ -1207,10 +1207,23 @@ namespace Telerik.WinControls.UI
             Raise(() => CellBeginEdit?.Invoke(this, a));
             e.Cancel = a.Cancel;
         }
-        /// <summary>Down or Enter in the row for new records commits the typed record, as in Telerik (DataGridView has no row below it to go to).</summary>
-        bool AddsNewRow(Keys keyData) => (keyData == Keys.Down || keyData == Keys.Enter) && CurrentRow is GridViewNewRowInfo && GridNavigator.SelectNextRow(1);
-        protected override bool ProcessDataGridViewKey(KeyEventArgs e) => AddsNewRow(e.KeyData) || base.ProcessDataGridViewKey(e);
-        protected override bool ProcessDialogKey(Keys keyData) => AddsNewRow(keyData) || base.ProcessDialogKey(keyData);
+        /// <summary>Down or Enter in the row for new records commits the typed record, as in Telerik (DataGridView has no row below it to go to);
+        /// so does Tab in its last cell, where Telerik moves on (Mono's DataGridView drops the current cell when only hidden columns follow).</summary>
+        bool AddsNewRow(Keys keyData) => (keyData == Keys.Down || keyData == Keys.Enter || keyData == Keys.Tab && InLastCell) && CurrentRow is GridViewNewRowInfo && GridNavigator.SelectNextRow(1);
+        bool InLastCell => CurrentCell != null && !base.Columns.Cast<DataGridViewColumn>().Any(c => c.Visible && c.DisplayIndex > CurrentCell.OwningColumn.DisplayIndex);
+        /// <summary>Down, Up and Enter while a drop-down's list is open are the list's, as in Telerik: they move the choice, Enter closes the list
+        /// on it. Mono's grid keeps the focus then, hands each key to the editor and acts on it itself after (Enter finds the list closed already).</summary>
+        bool ListKey(Keys keyData) => (keyData == Keys.Down || keyData == Keys.Up || keyData == Keys.Enter) && (listOpen || EditingControl is ComboBox cb && cb.DroppedDown);
+        bool listOpen;
+        protected override bool ProcessKeyEventArgs(ref Message m)
+        {
+            bool was = listOpen;
+            listOpen = EditingControl is ComboBox cb && cb.DroppedDown;
+            try { return base.ProcessKeyEventArgs(ref m); }
+            finally { listOpen = was; }
+        }
+        protected override bool ProcessDataGridViewKey(KeyEventArgs e) => ListKey(e.KeyData) || AddsNewRow(e.KeyData) || base.ProcessDataGridViewKey(e);
+        protected override bool ProcessDialogKey(Keys keyData) => !ListKey(keyData) && (AddsNewRow(keyData) || base.ProcessDialogKey(keyData));
         /// <summary>Leaving the grid (focus to another control) commits a typed new row, as in Telerik.</summary>
         protected override void OnLeave(EventArgs e)
         {

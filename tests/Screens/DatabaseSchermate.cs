@@ -81,6 +81,16 @@ namespace Tests.Screens
             else grd.EditingControl.Text = Convert.ToString(valore);
         }
 
+        /// <summary>Un tasto premuto sul controllo che ha il fuoco, per la strada del messaggio di Mono (prima come tasto di dialogo,
+        /// poi al controllo: una griglia lo passa anche al suo editor).</summary>
+        public static void Tasto(Control c, Keys tasto)
+        {
+            Message m = Message.Create(c.Handle, 0x100, (IntPtr)tasto, IntPtr.Zero); // WM_KEYDOWN
+            if (!c.PreProcessMessage(ref m))
+                typeof(Control).GetMethod("ProcessKeyMessage", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(c, new object[] { m });
+            Application.DoEvents();
+        }
+
         /// <summary>Finestre.ConRisposte, con l'errore di una risposta (che il ciclo dei messaggi nasconde) dato dal test.</summary>
         public static void ConRisposte(Action azione, params Func<Form, bool>[] risposte)
         {

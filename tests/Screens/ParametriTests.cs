@@ -77,6 +77,26 @@ namespace Tests.Screens
             Assert.Equal("Numero di protocollo|A|20", db.Valore("SELECT CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) FROM Metadato WHERE Nome = 'Protocollo'"));
         }
 
+        /// <summary>Nella riga nuova, la tendina del tipo aperta: Giu' tre volte e Invio scelgono "Data", un altro Invio salva la riga.</summary>
+        [Fact]
+        public void SceglieIlTipoConITastiNellaTendinaAperta()
+        {
+            using (Frm_Metadato frm = Schermate.Apri<Frm_Metadato>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "Nome", "Scadenza");
+                Schermate.Scrivi(grd, "Descrizione", "Data di scadenza");
+                grd.EndEdit();
+                Assert.True(grd.CurrentRow.Cells["cmbTipo"].BeginEdit());
+                ((ComboBox)grd.EditingControl).DroppedDown = true; // aperta con il mouse: il fuoco resta alla griglia
+                foreach (Keys tasto in new[] { Keys.Down, Keys.Down, Keys.Down, Keys.Enter, Keys.Enter }) Schermate.Tasto(grd, tasto);
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("Data di scadenza|D|10", db.Valore("SELECT CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) FROM Metadato WHERE Nome = 'Scadenza'"));
+        }
+
         [Fact]
         public void FormatoFogliSiApreSuUnaTabellaVuota()
         {

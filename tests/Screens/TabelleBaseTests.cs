@@ -104,6 +104,30 @@ namespace Tests.Screens
             Assert.Equal("Bianchi spa", db.Valore("SELECT [Ragione sociale] FROM [T_Clienti] WHERE Codice = 'C002' AND CodiceDitta = @p0", DatabaseSchermate.Ditta));
         }
 
+        /// <summary>Righe lasciate con Tab dopo l'ultima cella (le colonne di sistema nascoste la seguono), poi Salva riga: tutte salvate.</summary>
+        [Fact]
+        public void SalvaLeRigheLasciateConTab()
+        {
+            NuovaTabella("Agenti");
+            using (frm_AlimentaTabellaBase frm = Schermate.Apri<frm_AlimentaTabellaBase>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "cmbTabBase").SelectedValue = Convert.ToInt32(db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Agenti'"));
+                Application.DoEvents();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabellaBase");
+                foreach (string codice in new[] { "A001", "A002", "A003" })
+                {
+                    Schermate.Evento(frm, "btnNuovaRiga_Click");
+                    Schermate.Scrivi(grd, "Codice", codice);
+                    Schermate.Scrivi(grd, "Ragione sociale", "Agente " + codice);
+                    Schermate.Tasto(grd.EditingControl, Keys.Tab);
+                    Schermate.Evento(frm, "btnSalvaRiga_Click");
+                }
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza);
+            }
+
+            Assert.Equal("A001,A002,A003", db.Valore("SELECT GROUP_CONCAT(Codice ORDER BY Codice) FROM [T_Agenti] WHERE [Ragione sociale] = CONCAT('Agente ', Codice)"));
+        }
+
         /// <summary>Strumenti (Frm_TabelleBaseExcel): il modello Excel di una tabella di base, compilato con due righe, le importa.</summary>
         [Fact]
         public void ImportaInUnaTabellaDiBaseIlModelloExcelCompilato()
