@@ -13,6 +13,7 @@ namespace BusinessFile
         {
             Application.EnableVisualStyles();
             Application.SetCompatibleTextRenderingDefault(false);
+            AppDomain.CurrentDomain.ProcessExit += (s, e) => GestoreFramework.ClsGDPR_Log.InsertLogChiudi(Utility.ClsStrutture.enumTipoProvenienzaLog.BF);
 
             ClsComune.mdiPrincipale = new FrmMenu(null);
             try

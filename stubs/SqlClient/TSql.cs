@@ -25,6 +25,9 @@ namespace System.Data.SqlClient
             Rule(@"\bGETDATE\s*\(\s*\)", "NOW()"),
             Rule(@"\bISNULL\s*\(", "IFNULL("),
             Rule(@"\bLEN\s*\(", "CHAR_LENGTH("),
+            // ISNUMERIC(x): 1 where x reads as a number (blanks, sign, digits, decimal point, exponent e or d), else 0. SQL Server's also takes
+            // currency signs and thousands commas; the jobs ask ISNUMERIC(code + 'e0') = 1 (a plain number), which this answers alike
+            Rule(@"\bISNUMERIC\s*(\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))", "($1 REGEXP '^[[:space:]]*[-+]?([0-9]+[.]?[0-9]*|[.][0-9]+)([eEdD][-+]?[0-9]+)?[[:space:]]*$$')"),
             Rule(@"(?<=[^\s;(])\s*(?=SELECT\s+(?:@@IDENTITY\b|SCOPE_IDENTITY\s*\())", "; "), // INSERT ... VALUES (...) SELECT @@IDENTITY: two statements
             Rule(@"\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "LAST_INSERT_ID()"),
             // CONVERT(type, x) without a style: CAST(x AS type)
@@ -42,7 +45,10 @@ namespace System.Data.SqlClient
             Rule(@"(?<=\b(?:FROM|JOIN)\s+)sysobjects\b", "(SELECT TABLE_NAME AS name, TABLE_NAME AS id, CASE TABLE_TYPE WHEN 'VIEW' THEN 'V' ELSE 'U' END AS xtype FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA = DATABASE()) AS sysobjects"),
             Rule(@"(?<=\b(?:FROM|JOIN)\s+)syscolumns\b", "(SELECT COLUMN_NAME AS name, TABLE_NAME AS id, " + XType + " AS xtype, CHARACTER_MAXIMUM_LENGTH AS length FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS syscolumns"),
             Rule(@"(?<=\b(?:FROM|JOIN)\s+)systypes\b", "(SELECT DISTINCT " + XType + " AS xtype, DATA_TYPE AS name FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS systypes"),
+            // SELECT OBJECT_ID('name'): the table's id (its name, as sysobjects' id above) where it is in the current database, else NULL
+            Rule(@"^\s*SELECT\s+OBJECT_ID\s*\(\s*N?(\u0001\d+\u0001)\s*\)\s*$", "SELECT (SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = $1)"),
             Rule(@"\bAS\s+N?VARCHAR\s*(?=\))", "AS CHAR"),  // CAST(x AS varchar): MariaDB wants a length, or CHAR
+            Rule(@"\bAS\s+SMALLINT\s*(?=\))", "AS SIGNED"), // CAST(x AS smallint): MariaDB casts to SIGNED (an integer)
             // CONSTRAINT_COLUMN_USAGE joined to TABLE_CONSTRAINTS by name: MariaDB has KEY_COLUMN_USAGE, and names its keys PRIMARY in every table.
             Rule(@"\bINFORMATION_SCHEMA\s*\.\s*CONSTRAINT_COLUMN_USAGE\s+(\w+)\s+ON\s+(\w+)\s*\.\s*CONSTRAINT_NAME\s*=\s*\1\s*\.\s*CONSTRAINT_NAME\b",
                 "INFORMATION_SCHEMA.KEY_COLUMN_USAGE $1 ON $2.CONSTRAINT_NAME = $1.CONSTRAINT_NAME AND $2.TABLE_SCHEMA = $1.TABLE_SCHEMA AND $2.TABLE_NAME = $1.TABLE_NAME AND $2.TABLE_SCHEMA = DATABASE()"),

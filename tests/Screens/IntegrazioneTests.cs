@@ -1,5 +1,6 @@
 using System;
 using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using GestoreFramework;
@@ -175,6 +176,60 @@ namespace Tests.Screens
                 Assert.Equal(new[] { "MARIO" }, Finestre.Valori(grd, "UtenteBusiness"));
             }
             Assert.Equal("MARIO", db.Valore("SELECT UtenteBusiness FROM BUS_Utenti WHERE UtenteBed = @p0", DatabaseSchermate.Login));
+        }
+
+        /// <summary>"Aggiorna Business" (Frm_ConnessioneGestionale) sull'azienda AZ1: applica il file della cartella AggBusiness e copia i codici FE
+        /// di Business File (FE_*) nelle mappature del gestionale (HHNTSPJ_FE_Map_*, fatte come Tests.VB/TabelleErp.vb); "Solo simulazione" non scrive.</summary>
+        [Fact]
+        public void AggiornaBusinessApplicaIlFileECopiaLeMappatureFE()
+        {
+            db.Esegui("CREATE TABLE tabciva (tb_codciva SMALLINT NOT NULL PRIMARY KEY, tb_desciva VARCHAR(40))");
+            db.Esegui("INSERT INTO tabciva VALUES (300, 'Esente')");
+            db.Esegui("CREATE TABLE tabpaga (codditt VARCHAR(12), tb_codpaga SMALLINT, tb_despaga VARCHAR(40), tb_tippaga SMALLINT)");
+            db.Esegui("INSERT INTO tabpaga VALUES ('ERP01', 7, 'Bonifico', 5)");
+            db.Esegui("CREATE TABLE HHNTSPJ_FE_Map_Natura (ID_CodiceIva SMALLINT NOT NULL PRIMARY KEY, Natura VARCHAR(4))");
+            db.Esegui("CREATE TABLE HHNTSPJ_FE_Map_ModalitaPagamento (ID_TipoPagamento SMALLINT NOT NULL, ID_CodicePagamento SMALLINT NOT NULL, ModalitaPagamento VARCHAR(4))");
+            db.Esegui("CREATE TABLE FE_Natura (CodGestionale NVARCHAR(10), CodFE NVARCHAR(4))");
+            db.Esegui("INSERT INTO FE_Natura VALUES ('300', 'N4'), ('N.D.', 'N2')"); // un codice non numerico resta fuori
+            db.Esegui("CREATE TABLE FE_ModalitaPagamento (CodGestionale NVARCHAR(10), CodFE NVARCHAR(4))");
+            db.Esegui("INSERT INTO FE_ModalitaPagamento VALUES ('7', 'MP05')");
+            foreach (string[] t in new[] { new[] { "TipiRitenuta", "TipoRitenuta", "TipoRitenuta" }, new[] { "TipiCassa", "TipoCassa", "TipoCassa" },
+                new[] { "CondizioniPagamento", "CondizionePagamento", "CondizioniPagamento" }, new[] { "CausaliPagamento", "CausalePagamento", "CausalePagamento" } })
+            {
+                db.Esegui("CREATE TABLE HHNTSPJ_FE_Map_" + t[0] + " (Codice VARCHAR(4) NOT NULL PRIMARY KEY, " + t[1] + " VARCHAR(4))");
+                db.Esegui("CREATE TABLE FE_" + t[2] + " (CodGestionale NVARCHAR(10), CodFE NVARCHAR(4))");
+                db.Esegui("INSERT INTO FE_" + t[2] + " VALUES ('X1', 'Z1')");
+            }
+            db.Esegui("CREATE TABLE HHNTSPJ_FE_Map_TipiDocumento (Codice VARCHAR(4) NOT NULL PRIMARY KEY, TipoDocumento VARCHAR(4))");
+            db.Esegui("INSERT INTO FE_TipoDocumento (Serie, CodFE) VALUES ('A', 'TD01')");
+            string cartella = Path.Combine(ClsFramework.PATH_APPLICAZIONE, "AggBusiness");
+            Directory.CreateDirectory(cartella);
+            File.WriteAllText(Path.Combine(cartella, "AggBusiness_001.xml"),
+                "<Aggiornamenti><Query ordine=\"1\"><Text>UPDATE tabpaga SET tb_despaga = 'Bonifico bancario' WHERE tb_codpaga = 7</Text></Query></Aggiornamenti>");
+            try
+            {
+                using (Frm_ConnessioneGestionale frm = Schermate.Apri<Frm_ConnessioneGestionale>())
+                {
+                    Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grdDatabaseBusiness"), "AziendaBusiness", "AZ1");
+                    foreach (bool simulazione in new[] { true, false })
+                    {
+                        Schermate.ConRisposte(() => Schermate.Evento(frm, "btnAggiornaBusiness_Click"), f =>
+                        {
+                            Finestre.Trova<RadCheckBox>(f, "chkSimulazione").Checked = simulazione;
+                            f.AcceptButton.PerformClick(); // Conferma
+                            return true;
+                        });
+                        Assert.Equal(simulazione ? 0 : 1, db.Conta("SELECT COUNT(*) FROM tabpaga WHERE tb_despaga = 'Bonifico bancario'"));
+                        Assert.Equal(simulazione ? 0 : 7, new[] { "Natura", "ModalitaPagamento", "TipiRitenuta", "TipiCassa", "CondizioniPagamento", "CausaliPagamento",
+                            "TipiDocumento" }.Sum(m => db.Conta("SELECT COUNT(*) FROM HHNTSPJ_FE_Map_" + m)));
+                        // riuscito (Messaggio234); Salva avverte che il database di prova non ha il nome dell'azienda AZ1
+                        Assert.Equal("Attenzione nome database business e nome azienda  devono coincidere.\nMessaggio234", Schermate.Messaggi().Trim().Replace("\r", ""));
+                    }
+                }
+            }
+            finally { Directory.Delete(cartella, true); }
+            Assert.Equal("N4", db.Valore("SELECT Natura FROM HHNTSPJ_FE_Map_Natura WHERE ID_CodiceIva = 300"));
+            Assert.Equal("5|7|MP05", db.Valore("SELECT CONCAT(ID_TipoPagamento, '|', ID_CodicePagamento, '|', ModalitaPagamento) FROM HHNTSPJ_FE_Map_ModalitaPagamento"));
         }
     }
 }
