@@ -91,13 +91,16 @@ namespace Telerik.WinControls.UI
         bool IRadListOwner.IsSelected(int index) => isSel(index);
         void IRadListOwner.Select(int index, bool selected) => sel(index, selected);
 
-        /// <summary>An item added to a bound list shows its own text beside the bound rows: the list then holds the views of its rows and the item, unbound.</summary>
+        /// <summary>An item added to a bound list shows its own text beside the bound rows: the list then holds the views of its rows and the item, unbound,
+        /// with the rows that were selected still selected, as Telerik's keeps them.</summary>
         void Unbind()
         {
             if (ctl.DataSource == null) return;
             var views = this.ToList();
+            var chosen = Enumerable.Range(0, views.Count).Where(isSel).ToList();
             ctl.DataSource = null;
             foreach (var v in views) { v.boundIndex = -1; list.Add(v); }
+            foreach (int i in chosen) sel(i, true);
         }
         public void Add(T item) { Unbind(); list.Add(item); item.owner = this; item.boundIndex = -1; if (item.SelectedFlag) sel(list.IndexOf(item), true); }
         public void Add(string text) => Add(new T { Text = text });
@@ -198,6 +201,25 @@ namespace Telerik.WinControls.UI
         protected override bool ProcessKeyPreview(ref Message m) => m.Msg == 0x102 && ((int)m.WParam == (int)Keys.Escape || (int)m.WParam == (int)Keys.Enter) || base.ProcessKeyPreview(ref m);
         /// <summary>A click gives the box the keys, as in .NET (Mono's leaves them where a closed message box left them, on no control).</summary>
         protected override void OnMouseDown(MouseEventArgs e) { if (!Focused) Focus(); base.OnMouseDown(e); }
+        /// <summary>A bound SelectedValue goes back to its field once the selection changed, as in .NET; Mono's binding writes it at each
+        /// validation, nothing chosen as DBNull, which a text field refuses: the validation fails and the focus and the form stay.
+        /// A list still showing its field's value (nothing chosen for a value not in the list) writes nothing.</summary>
+        protected override void OnValidating(CancelEventArgs e)
+        {
+            var kept = DataBindings.Cast<Binding>().Where(b => b.PropertyName == "SelectedValue" && b.DataSourceUpdateMode == DataSourceUpdateMode.OnValidation && ShowsField(b)).ToList();
+            foreach (var b in kept) b.DataSourceUpdateMode = DataSourceUpdateMode.Never;
+            try { base.OnValidating(e); }
+            finally { foreach (var b in kept) b.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation; }
+        }
+        bool ShowsField(Binding b)
+        {
+            var m = b.BindingManagerBase;
+            if (m == null || m.Position < 0 || m.Current == null) return false;
+            var p = TypeDescriptor.GetProperties(m.Current).Find(b.BindingMemberInfo.BindingField, true);
+            if (p == null) return false;
+            object v = p.GetValue(m.Current);
+            return Items.ToList().FindIndex(i => Equals(i.Value, v)) == SelectedIndex;
+        }
         protected override void OnSelectedIndexChanged(EventArgs e)
         {
             if (busy) return;

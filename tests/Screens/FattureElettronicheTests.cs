@@ -1,5 +1,6 @@
 using System;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
@@ -74,6 +75,31 @@ namespace Tests.Screens
             }
 
             Assert.Equal(new[] { "Ricevuta di consegna", "Notifica di esito" }, notifiche.OrderByDescending(n => n.StartsWith("Ricevuta")).ToArray());
+        }
+
+        // frm_DittaImprontaInformaticaGestione (Nuova riga della lista): salvata con il tipo soggetto scelto e il sesso vuoto, Esci la chiude
+        [Fact]
+        public void EsceDallaDittaImprontaConIlSessoVuoto()
+        {
+            using (frm_DitteImprontaInformatica elenco = Schermate.Apri<frm_DitteImprontaInformatica>())
+            {
+                Schermate.Evento(elenco, "btnNuovaRiga_Click");
+                frm_DittaImprontaInformaticaGestione frm = Application.OpenForms.OfType<frm_DittaImprontaInformaticaGestione>().Single();
+                Func<string, Control> campo = nome => (Control)frm.GetType().GetField(nome, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(frm);
+                campo("txtCodice").Focus();
+                campo("txtCodice").Text = "ACME";
+                campo("txtDescrizione").Focus();
+                campo("txtDescrizione").Text = "Acme srl";
+                campo("ddlTitContab_TipoSoggetto").Focus();
+                ((RadDropDownList)campo("ddlTitContab_TipoSoggetto")).SelectedValue = "F";
+                campo("ddlTitContab_Sesso").Focus();
+                Schermate.Evento(frm, "btnSalva_Click");
+                Schermate.Evento(frm, "btnEsci_Click");
+                Assert.True(frm.IsDisposed);
+            }
+
+            Assert.Equal("F", db.Valore("SELECT TitContab_TipoSoggetto FROM AS_ImprontaInf_AnagrafiDitte WHERE Codice = 'ACME'"));
+            Assert.Equal("", db.Valore("SELECT TitContab_Sesso FROM AS_ImprontaInf_AnagrafiDitte WHERE Codice = 'ACME'"));
         }
     }
 }
