@@ -1262,15 +1262,24 @@ namespace Telerik.WinControls.UI
             if (row == null) return;
             row.IsModified = true;
             WriteBack(row, base.Columns[e.ColumnIndex]);
-            Raise(() => CellValueChanged?.Invoke(this, new GridViewCellEventArgs(row, ColAt(e.ColumnIndex), null)));
+            Raise(() => CellValueChanged?.Invoke(row.Cells[e.ColumnIndex], new GridViewCellEventArgs(row, ColAt(e.ColumnIndex), null))); // Telerik's sender is the cell
         }
+        DataGridViewCell clickWrote; // the check box whose value the CellClick handler changed: its toggle does not follow
+        /// <summary>CellClick comes on the press, before a check box toggles, so its handler sees the value before the click; a value the
+        /// handler writes into the clicked box stands, as in Telerik (Mono's box would toggle it again from there).</summary>
         protected override void OnCellClick(DataGridViewCellEventArgs e)
         {
             base.OnCellClick(e);
-            if (e.RowIndex >= 0) Raise(() => CellClick?.Invoke(this, new GridViewCellEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), null)));
+            clickWrote = null;
+            if (e.RowIndex < 0) return;
+            var cell = e.ColumnIndex >= 0 ? base.Rows[e.RowIndex].Cells[e.ColumnIndex] as DataGridViewCheckBoxCell : null;
+            object before = cell?.Value;
+            Raise(() => CellClick?.Invoke(this, new GridViewCellEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), null)));
+            if (cell != null && !Equals(cell.Value, before)) clickWrote = cell;
         }
         protected override void OnCellContentClick(DataGridViewCellEventArgs e)
         {
+            if (clickWrote != null && e.RowIndex == clickWrote.RowIndex && e.ColumnIndex == clickWrote.ColumnIndex) { clickWrote = null; return; }
             base.OnCellContentClick(e);
             if (e.RowIndex >= 0 && CurrentCell is DataGridViewCheckBoxCell ck && ck.RowIndex == e.RowIndex && ck.ColumnIndex == e.ColumnIndex)
                 EditorValueChanged(((IDataGridViewEditingCell)ck).EditingCellFormattedValue);

@@ -33,6 +33,14 @@ namespace Telerik.WinControls.UI
         public bool IsChecked { get => MenuHost.Checked; set => MenuHost.Checked = value; }
         public Image DropDownHeaderImage { get; set; }
         public RadDirection PopupDirection { get; set; }
+        /// <summary>A click that closed the item's form (Esci, given a child item by its designer) closes the drop-down that the press opened,
+        /// as Telerik's popups go with their form; Mono would leave it open and paint it with its owner gone (NullReferenceException).</summary>
+        protected override void OnClick(EventArgs e)
+        {
+            base.OnClick(e);
+            var strip = MenuHost.GetCurrentParent();
+            if (MenuHost.HasDropDownItems && MenuHost.DropDown.Visible && (strip == null || strip.IsDisposed || !strip.Visible)) MenuHost.HideDropDown();
+        }
     }
 
     public class RadMenuSeparatorItem : RadMenuItemBase

@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Linq;
+using System.Reflection;
 using System.Windows.Forms;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
@@ -140,6 +141,48 @@ namespace Tests.Screens
             Assert.Contains("Contratti", categorie);
             Assert.Equal("S", db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
             Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
+        }
+
+        /// <summary>Il clic dell'utente su una casella della riga corrente: la pressione (CellClick), poi il clic sulla casella che la spunta o la toglie.</summary>
+        private static void Clic(RadGridView grd, string colonna)
+        {
+            grd.CurrentColumn = grd.Columns[colonna];
+            var cella = new DataGridViewCellEventArgs(grd.CurrentCell.ColumnIndex, grd.CurrentCell.RowIndex);
+            foreach (string evento in new[] { "OnCellClick", "OnCellContentClick" })
+                typeof(DataGridView).GetMethod(evento, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grd, new object[] { cella });
+        }
+
+        [Fact]
+        public void LaScritturaELaLetturaTolteAlGruppoRestanoTolte()
+        {
+            db.Esegui("INSERT INTO Gruppi_Anagrafe (CodGruppo, DescrizioneEstesa, flagAmministratore) VALUES ('TECNICO', 'Ufficio tecnico', 'N')");
+            NuovaCategoria("Perizie", "Perito", "A", 40);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Perizie'");
+            bool? scritturaSenzaLettura = null;
+            using (Frm_Gruppo frm = Schermate.Apri<Frm_Gruppo>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grd"), "CodGruppo", "TECNICO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnDirittiCategoria_Click"), f =>
+                {
+                    if (!(f is Frm_DirittiGruppo)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    Finestre.Seleziona(grd, "DescrizioneOggetto", "Perizie");
+                    Clic(grd, "Scrittura");                  // spunta anche la lettura
+                    Schermate.Evento(f, "rdmSave_Click");
+                    Clic(grd, "Lettura");                    // toglie anche la scrittura
+                    Schermate.Evento(f, "rdmSave_Click");
+                    scritturaSenzaLettura = (bool)grd.CurrentRow.Cells["Scrittura"].Value;
+                    Clic(grd, "Scrittura");
+                    Schermate.Evento(f, "rdmSave_Click");
+                    Clic(grd, "Scrittura");                  // la toglie: la lettura resta
+                    Schermate.Evento(f, "rdmSaveQuit_Click");
+                    return true;
+                });
+            }
+
+            Assert.False(scritturaSenzaLettura);
+            Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'TECNICO'", codice));
+            Assert.Equal("N", db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'TECNICO'", codice));
         }
 
         [Fact]

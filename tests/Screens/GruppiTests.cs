@@ -109,5 +109,17 @@ namespace Tests.Screens
                 Assert.Contains(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.AMMINISTRATORE_NON_SI_PUO_MODIFICARE), Schermate.Messaggi());
             }
         }
+
+        [Fact]
+        public void EsciChiudeLaSchermataSenzaLasciareApertoIlMenuDellaVoce()
+        {
+            Frm_Gruppo frm = Schermate.Apri<Frm_Gruppo>();
+            var esci = (ToolStripMenuItem)Finestre.Trova<MenuStrip>(frm, "radMenuMetadato").Items["btnEsci"];
+            esci.ShowDropDown(); // la pressione apre il menu della voce (il designer le ha dato una voce figlia)
+            esci.PerformClick();
+
+            Assert.True(frm.IsDisposed);
+            Assert.False(esci.DropDown.Visible); // aperto, Mono lo disegnerebbe senza la voce e chiuderebbe il programma
+        }
     }
 }
