@@ -168,12 +168,11 @@ namespace Tests.Screens
                     RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
                     Finestre.Seleziona(grd, "DescrizioneOggetto", "Perizie");
                     Clic(grd, "Scrittura");                  // spunta anche la lettura
-                    Schermate.Evento(f, "rdmSave_Click");
-                    Clic(grd, "Lettura");                    // toglie anche la scrittura
-                    Schermate.Evento(f, "rdmSave_Click");
+                    Clic(grd, "Lettura");                    // toglie anche la scrittura, lasciata la cella
+                    grd.EndEdit();
                     scritturaSenzaLettura = (bool)grd.CurrentRow.Cells["Scrittura"].Value;
                     Clic(grd, "Scrittura");
-                    Schermate.Evento(f, "rdmSave_Click");
+                    grd.EndEdit();
                     Clic(grd, "Scrittura");                  // la toglie: la lettura resta
                     Schermate.Evento(f, "rdmSaveQuit_Click");
                     return true;
