@@ -219,7 +219,9 @@ namespace Telerik.WinControls.UI
         public bool Remove(string name) { if (!Base.Contains(name)) return false; grid.LeaveColumn(Base[name].Index); Base.Remove(name); return true; }
         public void RemoveAt(int index) => Base.RemoveAt(index);
         public void Clear() { grid.LeaveColumn(0); Base.Clear(); }
-        public bool Contains(string name) => Base.Contains(name);
+        /// <summary>Whether the indexer finds a column by that name (or field): frm_DiffAssociaCategorieLink asks for "TipologiaOggetto",
+        /// the field of its column made as "Tipologia Oggetto", before it reads the cell.</summary>
+        public bool Contains(string name) => this[name] != null;
         public bool Contains(GridViewDataColumn column) => Base.Contains(column);
         public int IndexOf(string name) => Base.Contains(name) ? Base[name].Index : -1;
         public int IndexOf(GridViewDataColumn column) => column.DataGridView == grid ? column.Index : -1;

@@ -231,6 +231,54 @@ namespace Tests.Sdk
             }
         }
 
+        /// <summary>Mappatura gestionale: il collegamento di un oggetto con i tipi documento (tipo V) si salva con SALVA RIGA e si rivede riaprendo.</summary>
+        [Fact]
+        public void CollegamentoDiUnOggettoConTipiSiSalvaColSuoTipo()
+        {
+            database.EntraDopoIlLogin();
+            ClsFramework.AziendaBusiness = DatabaseSdk.AziendaBus; // l'azienda di Business e' il gestionale in questo database
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = DatabaseSdk.AziendaBus, Descrizione = "Gestionale", Server = DatabaseSdk.Server, Login = DatabaseSdk.UtenteDb,
+                Password = DatabaseSdk.PasswordDb, DataBase = database.NomeDb, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            CollegamentoDifferitoTests.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')"); // il codice cliente che cifra le connessioni
+            CollegamentoDifferitoTests.Esegui("CREATE TABLE IF NOT EXISTS erp_doc ([codditt] NVARCHAR(12), [tm_tipork] NVARCHAR(1), [tm_numdoc] INT)");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('ERPDOC', 'Documenti', 'S', 'erp_doc', 'S', 'N', 'S')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('ERPDOC', 'V', 'DDT', 'DDT di vendita')");
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = "DocumentiGestionale";
+            categoria.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria(null) { Nome = "Numero", Descrizione = "Numero", Tipo = "A", Lunghezza = 10, Posizione = 1, Visibile = true, ValDefault = "" } };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<global::GestoreFramework.ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+            int codCategoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "DocumentiGestionale").Codice.Value;
+            try
+            {
+                using (frm_DiffAssociaCategorieLink frm = Apri<frm_DiffAssociaCategorieLink>())
+                {
+                    RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdCategorieOggetti");
+                    grd.Focus(); // SALVA RIGA salva la griglia attiva
+                    grd.CurrentRow = grd.MasterView.TableAddNewRow; // un clic sulla riga nuova
+                    Tests.Screens.Schermate.Scrivi(grd, "Categoria", codCategoria);
+                    Tests.Screens.Schermate.Scrivi(grd, "Tipologia Oggetto", "V");
+                    grd.EndEdit();
+                    Tests.Screens.Schermate.Evento(frm, "radMenuItem3_Click"); // SALVA RIGA
+                }
+                Assert.Empty(DatabaseSdk.Errori());
+                Assert.Equal("V", TnetSql.ExecuteReader("SELECT TipologiaOggetto FROM DIFF_LinkOggettiCategorie WHERE CodOggetto = 'ERPDOC'").Rows.Cast<DataRow>().Single()[0]);
+                using (frm_DiffAssociaCategorieLink frm = Apri<frm_DiffAssociaCategorieLink>())
+                    Assert.Equal(new[] { "V" }, Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdCategorieOggetti"), "TipologiaOggetto"));
+            }
+            finally
+            {
+                // le altre prove della classe hanno il loro oggetto, nessuna connessione e nessun dato di licenza
+                CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_LinkOggettiCategorie WHERE CodOggetto = 'ERPDOC'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_CodificaInternaOggetti WHERE CodOggetto = 'ERPDOC'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Oggetti WHERE Codice = 'ERPDOC'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Connessioni");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM KEY_DatiLicenza");
+            }
+        }
+
         /// <summary>TorroTia.exe (il suo Main): il login rifiutato (nessuna licenza) chiude il menu gia' nel caricamento e il programma finisce.</summary>
         [Fact]
         public void TorroTiaDopoIlLoginRifiutatoFinisce()
