@@ -1308,6 +1308,14 @@ namespace Telerik.WinControls.UI
             if (e.Row == newRow) e.Cancel = true;
             else if (!e.Cancel) RemoveItem(Wrap(e.Row));
         }
+        /// <summary>Esc in the row for new records, with no cell open, drops the typed row, as in Telerik (an open cell's Esc only ends its
+        /// edit, as before). The link screens send it after saving the typed row themselves, so that leaving the row does not save it again.</summary>
+        protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
+        {
+            if (keyData != Keys.Escape || IsCurrentCellInEditMode || !(CurrentRow is GridViewNewRowInfo nuova)) return base.ProcessCmdKey(ref msg, keyData);
+            nuova.CancelAddNewRow();
+            return true;
+        }
         protected override void OnSorted(EventArgs e)
         {
             base.OnSorted(e);
