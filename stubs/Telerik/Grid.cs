@@ -219,7 +219,9 @@ namespace Telerik.WinControls.UI
         public bool Remove(string name) { if (!Base.Contains(name)) return false; grid.LeaveColumn(Base[name].Index); Base.Remove(name); return true; }
         public void RemoveAt(int index) => Base.RemoveAt(index);
         public void Clear() { grid.LeaveColumn(0); Base.Clear(); }
-        public bool Contains(string name) => Base.Contains(name);
+        /// <summary>Whether the indexer finds a column by that name (or field): frm_DiffAssociaCategorieLink asks for "TipologiaOggetto",
+        /// the field of its column made as "Tipologia Oggetto", before it reads the cell.</summary>
+        public bool Contains(string name) => this[name] != null;
         public bool Contains(GridViewDataColumn column) => Base.Contains(column);
         public int IndexOf(string name) => Base.Contains(name) ? Base[name].Index : -1;
         public int IndexOf(GridViewDataColumn column) => column.DataGridView == grid ? column.Index : -1;
@@ -1327,6 +1329,14 @@ namespace Telerik.WinControls.UI
             base.OnUserDeletingRow(e);
             if (e.Row == newRow) e.Cancel = true;
             else if (!e.Cancel) RemoveItem(Wrap(e.Row));
+        }
+        /// <summary>Esc in the row for new records, with no cell open, drops the typed row, as in Telerik (an open cell's Esc only ends its
+        /// edit, as before). The link screens send it after saving the typed row themselves, so that leaving the row does not save it again.</summary>
+        protected override bool ProcessCmdKey(ref Message msg, Keys keyData)
+        {
+            if (keyData != Keys.Escape || IsCurrentCellInEditMode || !(CurrentRow is GridViewNewRowInfo nuova)) return base.ProcessCmdKey(ref msg, keyData);
+            nuova.CancelAddNewRow();
+            return true;
         }
         protected override void OnSorted(EventArgs e)
         {
