@@ -221,13 +221,17 @@ namespace Telerik.WinControls.UI
         }
         /// <summary>A bound SelectedValue goes back to its field once the selection changed, as in .NET; Mono's binding writes it at each
         /// validation, nothing chosen as DBNull, which a text field refuses: the validation fails and the focus and the form stay.
-        /// A list still showing its field's value (nothing chosen for a value not in the list) writes nothing.</summary>
+        /// A list still showing its field's value (nothing chosen for a value not in the list) writes nothing; nothing chosen otherwise
+        /// writes "" into a text field, as .NET's binding (formatting off) converts a null SelectedValue, and the screen's checks refuse it.</summary>
         protected override void OnValidating(CancelEventArgs e)
         {
             var kept = DataBindings.Cast<Binding>().Where(b => b.PropertyName == "SelectedValue" && b.DataSourceUpdateMode == DataSourceUpdateMode.OnValidation && ShowsField(b)).ToList();
+            var bound = DataBindings.Cast<Binding>().Where(b => b.PropertyName == "SelectedValue").ToList();
+            ConvertEventHandler none = (s, a) => { if (SelectedValue == null && a.DesiredType == typeof(string)) a.Value = ""; };
             foreach (var b in kept) b.DataSourceUpdateMode = DataSourceUpdateMode.Never;
+            foreach (var b in bound) b.Parse += none;
             try { base.OnValidating(e); }
-            finally { foreach (var b in kept) b.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation; }
+            finally { foreach (var b in kept) b.DataSourceUpdateMode = DataSourceUpdateMode.OnValidation; foreach (var b in bound) b.Parse -= none; }
         }
         bool ShowsField(Binding b)
         {

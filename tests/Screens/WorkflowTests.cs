@@ -297,6 +297,30 @@ namespace Tests.Screens
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM WF_Mod_Corpo WHERE wmc_nome = 'Senza gruppo'"));
         }
 
+        // lettere che non trovano un gruppo scritte sopra quello scelto: Salva da' il rifiuto della schermata, Ripristina ed ESCI la chiudono
+        [Fact]
+        public void RifiutaUnGruppoScrittoCheNonEsiste()
+        {
+            db.Esegui("INSERT INTO WF_Mod_Corpo (wmc_codice, wmc_nRiga, wmc_CodiceWmt, wmc_nome, wmc_descrAtt, wmc_email, wmc_CodGruppo, wmc_flgChiusura, wmc_flgDocuFull, wmc_ggStima, " +
+                "wmc_padreId, wmc_flgCancPrevTask, wmc_flgAbiliNote, wmc_CodiceEmail, wmc_flgDistattivo) VALUES (70, 70, -99999, 'Revisione', 'Revisione', '', 'ADMIN', 'N', 'N', 1, 0, 'N', 'N', 'AVVISO', 'N')");
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                RadDropDownList task = Finestre.Trova<RadDropDownList>(frm, "cbTask"), gruppo = Finestre.Trova<RadDropDownList>(frm, "cbGruppoUtenti");
+                task.SelectedItem = task.FindItemExact("Revisione", true);
+                Application.DoEvents();
+                gruppo.Focus();
+                gruppo.SelectedIndex = -1; // le lettere che non trovano una voce: nessuna voce scelta
+                gruppo.Text = "Xyz";
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalva_Click"), Finestre.Tasto("btnYes"));
+                Assert.Contains("Nessun gruppo utenti impostato!!", Schermate.Messaggi());
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnRipristina_Click"), Finestre.Tasto("btnYes"));
+                Schermate.Evento(frm, "btnEsci_Click");
+                Assert.False(frm.Visible);
+            }
+
+            Assert.Equal("ADMIN", db.Valore("SELECT wmc_CodGruppo FROM WF_Mod_Corpo WHERE wmc_codice = 70"));
+        }
+
         // Frm_WF_PermessiAttivitaGruppi (Visibilita' del task): i permessi salvati per ADMIN si rileggono sotto il codice del task
         [Fact]
         public void SalvaIPermessiDeiGruppiSottoIlTask()
