@@ -1280,17 +1280,21 @@ namespace Telerik.WinControls.UI
             Raise(() => CellValueChanged?.Invoke(row.Cells[e.ColumnIndex], new GridViewCellEventArgs(row, ColAt(e.ColumnIndex), null))); // Telerik's sender is the cell
         }
         DataGridViewCell clickWrote; // the check box whose value the CellClick handler changed: its toggle does not follow
+        bool spaceKey; // Mono's grid raises CellClick for Space on a check box; Telerik's CellClick is the mouse's
+        protected override void OnKeyDown(KeyEventArgs e) { spaceKey = e.KeyCode == Keys.Space; try { base.OnKeyDown(e); } finally { spaceKey = false; } }
         /// <summary>CellClick comes on the press, before a check box toggles, so its handler sees the value before the click; a value the
-        /// handler writes into the clicked box stands, as in Telerik (Mono's box would toggle it again from there).</summary>
+        /// handler writes into the clicked box stands, as in Telerik (Mono's box would toggle it again from there, and an open box
+        /// would commit its own value on leaving).</summary>
         protected override void OnCellClick(DataGridViewCellEventArgs e)
         {
             base.OnCellClick(e);
             clickWrote = null;
-            if (e.RowIndex < 0) return;
+            if (e.RowIndex < 0 || spaceKey) return;
             var cell = e.ColumnIndex >= 0 ? base.Rows[e.RowIndex].Cells[e.ColumnIndex] as DataGridViewCheckBoxCell : null;
             object before = cell?.Value;
             Raise(() => CellClick?.Invoke(this, new GridViewCellEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), null)));
             if (cell != null && !Equals(cell.Value, before)) clickWrote = cell;
+            if (clickWrote != null && cell.IsInEditMode) cell.EditingCellFormattedValue = Equals(cell.Value, true);
         }
         protected override void OnCellContentClick(DataGridViewCellEventArgs e)
         {

@@ -143,13 +143,59 @@ namespace Tests.Screens
             Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
         }
 
-        /// <summary>Il clic dell'utente su una casella della riga corrente: la pressione (CellClick), poi il clic sulla casella che la spunta o la toglie.</summary>
+        /// <summary>Il clic dell'utente su una casella della riga corrente, al suo centro: la pressione (chiude la cella aperta, CellClick),
+        /// il rilascio e il clic sulla casella che la spunta o la toglie.</summary>
         private static void Clic(RadGridView grd, string colonna)
         {
-            grd.CurrentColumn = grd.Columns[colonna];
-            var cella = new DataGridViewCellEventArgs(grd.CurrentCell.ColumnIndex, grd.CurrentCell.RowIndex);
-            foreach (string evento in new[] { "OnCellClick", "OnCellContentClick" })
-                typeof(DataGridView).GetMethod(evento, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grd, new object[] { cella });
+            var r = grd.GetCellDisplayRectangle(grd.Columns[colonna].Index, grd.CurrentRow.Index, false);
+            var mouse = new MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width / 2, r.Y + r.Height / 2, 0);
+            foreach (string evento in new[] { "OnMouseDown", "OnMouseUp", "OnMouseClick" })
+                typeof(DataGridView).GetMethod(evento, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grd, new object[] { mouse });
+        }
+
+        /// <summary>Lo spazio premuto sulla cella corrente: il tasto, poi il suo carattere (KeyPress).</summary>
+        private static void Spazio(RadGridView grd)
+        {
+            Schermate.Tasto(grd, Keys.Space);
+            Message m = Message.Create(grd.Handle, 0x102, (IntPtr)' ', IntPtr.Zero); // WM_CHAR
+            typeof(Control).GetMethod("ProcessKeyMessage", BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grd, new object[] { m });
+        }
+
+        [Fact]
+        public void LaScritturaSpuntataEToltaNellaStessaCellaOConLoSpazioRestaTolta()
+        {
+            db.Esegui("INSERT INTO Gruppi_Anagrafe (CodGruppo, DescrizioneEstesa, flagAmministratore) VALUES ('ARCHIVIO', 'Archivio', 'N')");
+            NuovaCategoria("Verbali", "Seduta", "A", 40);
+            NuovaCategoria("Delibere", "Organo", "A", 40);
+            bool letturaConLoSpazio = false;
+            using (Frm_Gruppo frm = Schermate.Apri<Frm_Gruppo>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grd"), "CodGruppo", "ARCHIVIO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnDirittiCategoria_Click"), f =>
+                {
+                    if (!(f is Frm_DirittiGruppo)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    Finestre.Seleziona(grd, "DescrizioneOggetto", "Verbali");
+                    Clic(grd, "Scrittura");
+                    Clic(grd, "Scrittura");                  // tolta senza lasciare la cella
+                    Finestre.Seleziona(grd, "DescrizioneOggetto", "Delibere");
+                    grd.CurrentColumn = grd.Columns["Scrittura"];
+                    Spazio(grd);                             // spunta anche la lettura
+                    grd.EndEdit();
+                    letturaConLoSpazio = (bool)grd.CurrentRow.Cells["Lettura"].Value;
+                    Spazio(grd);                             // toglie la scrittura spuntata
+                    Schermate.Evento(f, "rdmSaveQuit_Click");
+                    return true;
+                });
+            }
+
+            Assert.True(letturaConLoSpazio);
+            foreach (string categoria in new[] { "Verbali", "Delibere" })
+            {
+                string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = @p0", categoria);
+                Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'ARCHIVIO'", codice));
+                Assert.Equal(categoria + " N", categoria + " " + db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'ARCHIVIO'", codice));
+            }
         }
 
         [Fact]
