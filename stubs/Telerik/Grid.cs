@@ -909,7 +909,10 @@ namespace Telerik.WinControls.UI
             if (SortDescriptors.Count > 0) ApplySort();
             if (FilterDescriptors.Count > 0) ApplyFilter();
             var rows = ChildRows;
-            if (rows.Count > 0) CurrentRow = rows[Math.Min(current, rows.Count - 1)];
+            // the current row is set back with no validation: no row was left (Telerik validates none on a change of the list)
+            moving = true;
+            try { if (rows.Count > 0) CurrentRow = rows[Math.Min(current, rows.Count - 1)]; }
+            finally { moving = false; }
             CheckCurrentRow();
             if (selectionMissed) { selectionMissed = false; base.OnSelectionChanged(EventArgs.Empty); }
         }
