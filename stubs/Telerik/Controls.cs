@@ -69,10 +69,25 @@ namespace Telerik.WinControls.UI
         public RadTextBoxItem TextBoxItem { get; }
     }
 
+    /// <summary>A binding taken out of a bound control's DataBindings writes nothing more, into its object or the control, as in .NET
+    /// (Mono's stays hooked to both: a text box bound to each new record in turn wrote into every earlier one).</summary>
+    static class RemovedBindings
+    {
+        internal static void Unhook(Control c) => c.DataBindings.CollectionChanging += (s, e) =>
+        {
+            if (e.Action == CollectionChangeAction.Add) return;
+            foreach (var b in e.Element is Binding one ? new[] { one } : c.DataBindings.Cast<Binding>().ToArray())
+            {
+                b.DataSourceUpdateMode = DataSourceUpdateMode.Never;
+                b.ControlUpdateMode = ControlUpdateMode.Never;
+            }
+        };
+    }
+
     public class RadTextBoxBase : TextBox, ISupportInitialize
     {
         string last = "";
-        public RadTextBoxBase() { TextBoxElement = new RadTextBoxElement(this); SetStyle(ControlStyles.SupportsTransparentBackColor, true); }
+        public RadTextBoxBase() { TextBoxElement = new RadTextBoxElement(this); SetStyle(ControlStyles.SupportsTransparentBackColor, true); RemovedBindings.Unhook(this); }
         /// <summary>A see-through text colour (Telerik's designer sets Transparent) keeps the default: Telerik's box shows its text.</summary>
         public override Color ForeColor { get => base.ForeColor; set => base.ForeColor = value.A < 255 ? DefaultForeColor : value; }
         public string ThemeName { get; set; }
@@ -124,6 +139,7 @@ namespace Telerik.WinControls.UI
 
     public class RadCheckBox : CheckBox, ISupportInitialize
     {
+        public RadCheckBox() { RemovedBindings.Unhook(this); }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }

@@ -139,6 +139,7 @@ namespace Telerik.WinControls.UI
         {
             Items = new RadListDataItemCollection(this, base.Items, i => SelectedIndex == i, (i, b) => { if (b) SelectedIndex = i; else if (SelectedIndex == i) SelectedIndex = -1; });
             DropDownListElement = new RadDropDownListElement(this);
+            RemovedBindings.Unhook(this);
         }
         /// <summary>A see-through colour (Telerik's designer sets Transparent) keeps the default; the box inside cannot show it.</summary>
         public override Color BackColor { get => base.BackColor; set => base.BackColor = value.A < 255 ? Color.Empty : value; }

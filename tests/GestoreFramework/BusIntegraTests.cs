@@ -1,7 +1,11 @@
 using System;
 using System.Collections.Generic;
 using System.IO;
+using System.Linq;
+using System.Windows.Forms;
 using GestoreFramework;
+using Telerik.WinControls.UI;
+using Tests.Programmi;
 using Tests.Screens;
 using Xunit;
 
@@ -56,6 +60,63 @@ namespace Tests.GestoreFramework
                 Assert.Equal("Versione non compatibile.", Assert.Single(integrazioni).Dettaglio.Trim());
             }
             finally { Directory.Delete(erp, true); }
+        }
+
+        /// <summary>
+        /// Le connessioni di LorneLin (frmImpostazioniConnessioni): tre Arc Proc scritte e confermate una dopo l'altra, poi ciascuna aperta
+        /// con un click sulla sua riga mostra i suoi dati, le altre restano com'erano; Elimina -> Si' e Nuovo senza messaggi.
+        /// </summary>
+        [Fact]
+        public void TreConnessioniSalvateSiApronoCiascunaConISuoiDati()
+        {
+            db.Esegui("CREATE TABLE IF NOT EXISTS OPERAT (opnome VARCHAR(20))"); // l'Arc Proc del gestionale
+            string[] codici = { "CONN1", "CONN2", "CONN3" };
+            try
+            {
+                using (var frm = Schermate.Apri<LorneLin.frmImpostazioniConnessioni>())
+                {
+                    RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdDatabase");
+                    Func<string, Control> campo = nome => Finestre.Trova<Control>(frm, nome);
+                    Action<string, object> scrivi = (nome, valore) =>
+                    {
+                        campo(nome).Focus();
+                        if (campo(nome) is RadDropDownList tendina) tendina.SelectedValue = valore; else campo(nome).Text = (string)valore;
+                    };
+                    foreach (string codice in codici)
+                    {
+                        Schermate.Evento(frm, "btnNuovo_Click");
+                        scrivi("ddlTipoConnesssione", "ARCP ROC");
+                        scrivi("txtCodice", codice);
+                        scrivi("txtDescrizione", "Arc Proc " + codice);
+                        scrivi("txtServer", DatabaseSchermate.Server);
+                        scrivi("txtDataBase", db.Nome);
+                        scrivi("ddltipoAutenticazione", "SQLSERVER");
+                        scrivi("txtUserName", DatabaseSchermate.Utente);
+                        scrivi("txtPassword", DatabaseSchermate.Password);
+                        scrivi("txtPathAgg", Path.GetTempPath());
+                        scrivi("txtPathRpt", Path.GetTempPath());
+                        Schermate.Evento(frm, "btnConferma_Click");
+                    }
+                    foreach (string codice in codici)
+                    {
+                        Finestre.Seleziona(grd, "AziendaBusiness", codice);
+                        Assert.Equal(codice + "/Arc Proc " + codice, campo("txtCodice").Text + "/" + campo("txtDescrizione").Text);
+                    }
+                    Assert.Equal(codici.Select(c => c + "/Arc Proc " + c), grd.Rows.Select(r => r.Cells["AziendaBusiness"].Value + "/" + r.Cells["Descrizione"].Value).Where(r => r.StartsWith("CONN")));
+                    Finestre.Seleziona(grd, "AziendaBusiness", "CONN2");
+                    Schermate.ConRisposte(() => Schermate.Evento(frm, "btnCancella_Click"), Finestre.Tasto("btnYes"));
+                    Schermate.Evento(frm, "btnNuovo_Click");
+                    Schermate.NessunMessaggio();
+                }
+
+                // quella aperta per ultima e' eliminata, le altre salvate con i loro dati
+                Assert.Equal(new[] { "Arc Proc CONN1", "", "Arc Proc CONN3" }, codici.Select(c => db.Valore("SELECT Descrizione FROM BUS_Connessioni WHERE AziendaBusiness = @p0", c)));
+            }
+            finally
+            {
+                db.Esegui("DELETE FROM BUS_Connessioni WHERE AziendaBusiness LIKE @p0", "CONN_");
+                db.Esegui("DROP TABLE OPERAT");
+            }
         }
     }
 }
