@@ -73,16 +73,23 @@ namespace Telerik.WinControls.UI
 
     public class GridViewDataColumn : GridViewColumn
     {
-        public GridViewDataColumn() : this(new DataGridViewTextBoxCell()) { }
+        public GridViewDataColumn() : this(new TextCell()) { }
         protected GridViewDataColumn(DataGridViewCell template) : base(template) { }
         /// <summary>A column of the named field (its name and header too).</summary>
         protected GridViewDataColumn(DataGridViewCell template, string fieldName) : base(template) { Name = FieldName = HeaderText = fieldName; }
+        /// <summary>An editor left empty on a cell with no value: the cell keeps none, as in Telerik (Mono's grid writes the editor's "" into it on leaving).</summary>
+        internal static bool NoValueGiven(DataGridViewCell cell, object formattedValue) => formattedValue as string == "" && (cell.Value == null || cell.Value is DBNull);
+        internal sealed class TextCell : DataGridViewTextBoxCell
+        {
+            public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter) =>
+                NoValueGiven(this, formattedValue) ? Value : base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
+        }
     }
 
     public class GridViewTextBoxColumn : GridViewDataColumn
     {
         public GridViewTextBoxColumn() { }
-        public GridViewTextBoxColumn(string fieldName) : base(new DataGridViewTextBoxCell(), fieldName) { }
+        public GridViewTextBoxColumn(string fieldName) : base(new TextCell(), fieldName) { }
         public int MaxLength { get => ((DataGridViewTextBoxCell)CellTemplate).MaxInputLength; set => ((DataGridViewTextBoxCell)CellTemplate).MaxInputLength = value <= 0 ? 32767 : value; }
         public bool Multiline { get; set; }
         public bool AcceptsReturn { get; set; }
@@ -120,7 +127,7 @@ namespace Telerik.WinControls.UI
         sealed class ComboCell : DataGridViewComboBoxCell
         {
             public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter) =>
-                OwningColumn is GridViewComboBoxColumn c && c.TryGetValueOf(formattedValue as string, out var v) ? v
+                NoValueGiven(this, formattedValue) ? Value : OwningColumn is GridViewComboBoxColumn c && c.TryGetValueOf(formattedValue as string, out var v) ? v
                 : base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
             /// <summary>A cell with no value opens its editor on no item, as in Telerik (binding the list selects its first item).</summary>
             public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
@@ -508,10 +515,15 @@ namespace Telerik.WinControls.UI
         public bool SelectFirstRow() => Go(0);
         public bool SelectLastRow() => Go(g.ChildRows.Count - 1);
         /// <summary>Down from the row for new records commits the typed record, which goes last among the records, and the (empty)
-        /// row for new records stays current, as in Telerik; from a record, the next row.</summary>
+        /// row for new records stays current, as in Telerik; a refused record stays typed, the cursor where the handler put it; from a record, the next row.</summary>
         public bool SelectNextRow(int step)
         {
-            if (g.CurrentRow is GridViewNewRowInfo nuova) { nuova.EndAddNewRow(); return Go(Rows.Count - 1); }
+            if (g.CurrentRow is GridViewNewRowInfo nuova)
+            {
+                if (g.EndEdit() && g.ValidateRow(nuova.Row)) Go(Rows.Count - 1);
+                else (g.EditingControl ?? g).Focus(); // Mono gives the focus back to no control after the handler's message box
+                return true;
+            }
             return Go(Here + step);
         }
         public bool SelectNextRow(int step, bool shift, bool control) => SelectNextRow(step);

@@ -97,6 +97,37 @@ namespace Tests.Screens
             Assert.Equal("Data di scadenza|D|10", db.Valore("SELECT CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) FROM Metadato WHERE Nome = 'Scadenza'"));
         }
 
+        /// <summary>Righe nuove rifiutate con Invio (alfanumerica senza lunghezza, poi senza tipo): solo il messaggio della schermata,
+        /// la riga resta com'e' scritta e, corretta li' (anche lasciando prima la cella aperta dalla schermata), si salva con Invio.</summary>
+        [Fact]
+        public void SalvaIMetadatiRifiutatiECorrettiNellaRiga()
+        {
+            using (Frm_Metadato frm = Schermate.Apri<Frm_Metadato>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "Nome", "NOTE");
+                Schermate.Scrivi(grd, "Descrizione", "Note");
+                Schermate.Scrivi(grd, "cmbTipo", "A");
+                Schermate.Tasto(grd, Keys.Enter);
+                Assert.Equal("Colonna Lunghezza: " + ClsMessaggi.ALFANUMERICO_LENGHT_NOT_NULL, Schermate.Messaggi().Trim());
+                Assert.Equal("Lunghezza", grd.CurrentColumn.Name);
+                Schermate.Scrivi(grd, "Lunghezza", 50);
+                Schermate.Tasto(grd, Keys.Enter);
+
+                Schermate.Scrivi(grd, "Nome", "PROTO");
+                Schermate.Scrivi(grd, "Descrizione", "Protocolo");
+                Schermate.Tasto(grd, Keys.Enter);
+                Assert.Equal("Colonna cmbTipo: E' obbligatorio inserire un valore.", Schermate.Messaggi().Trim());
+                Schermate.Scrivi(grd, "Descrizione", "Protocollo");
+                Schermate.Scrivi(grd, "cmbTipo", "D");
+                Schermate.Tasto(grd, Keys.Enter);
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("Note|A|50,Protocollo|D|10", db.Valore("SELECT GROUP_CONCAT(CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) ORDER BY Nome) FROM Metadato WHERE Nome IN ('NOTE', 'PROTO')"));
+        }
+
         [Fact]
         public void FormatoFogliSiApreSuUnaTabellaVuota()
         {
