@@ -944,7 +944,8 @@ namespace Telerik.WinControls.UI
             int i = currency != null && row?.Item != null ? currency.List.IndexOf(row.Item) : -1;
             if (i < 0 || i == currency.Position) return;
             pushing = true;
-            try { currency.Position = i; }
+            // Mono's manager ends the edit of its record first, failing when its position is past the end of a list that tells no removals (.NET skips it)
+            try { if (currency.Position >= currency.Count) currency.Refresh(); currency.Position = i; }
             finally { pushing = false; }
         }
         /// <summary>Reads every bound row's values from its record again.</summary>

@@ -93,6 +93,31 @@ namespace Tests.Screens
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM Ditte WHERE Codice = 'CHIUSA'"));
         }
 
+        /// <summary>L'ultima riga eliminata: la griglia, data di nuovo la stessa lista, mostra le altre ditte senza errori.</summary>
+        [Fact]
+        public void EliminaLaDittaDellUltimaRiga()
+        {
+            DittaDiProva("ZZ_ULTIMA");
+            using (Frm_Ditte frm = Schermate.Apri<Frm_Ditte>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Finestre.Seleziona(grd, "Codice", "ZZ_ULTIMA");
+                Assert.Equal(grd.Rows.Count - 1, grd.CurrentRow.Index);
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnEliminaRiga_Click"), Finestre.Tasto("btnYes"), f =>
+                {
+                    if (!(f is Frm_RichiediPassword)) return false;
+                    Finestre.Trova<RadTextBox>(f, "txtPassword").Text = DatabaseSchermate.Pwd;
+                    Finestre.Trova<RadButton>(f, "btnConferma").PerformClick();
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+                Assert.Contains(DatabaseSchermate.Ditta, Finestre.Valori(grd, "Codice"));
+                Assert.DoesNotContain("ZZ_ULTIMA", Finestre.Valori(grd, "Codice"));
+            }
+
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM Ditte WHERE Codice = 'ZZ_ULTIMA'"));
+        }
+
         [Fact]
         public void NonEliminaLaDittaInUso()
         {
