@@ -795,9 +795,9 @@ namespace Telerik.WinControls.UI
             }
             var a = new RowValidatingEventArgs(row);
             bool queued = bindQueued;
-            Raise(() => RowValidating?.Invoke(this, a));
+            RowValidating?.Invoke(this, a); // a binding the handler does is done at once, as in Telerik: what it then sets on the new columns stands
             if (a.Cancel) return false;
-            if (r == newRow && !queued && bindQueued) return true; // the handler bound the grid anew: its rows replace the typed one, as in Telerik
+            if (r.DataGridView != this || r == newRow && !queued && bindQueued) return true; // the handler bound the grid anew: its rows replace this one, as in Telerik
             if (r == newRow)
             {
                 newRow = null;
@@ -1389,7 +1389,8 @@ namespace Telerik.WinControls.UI
                         Raise(() => CurrentRowChanging(this, a));
                         if (a.Cancel) return false;
                     }
-                    if (!ValidateRow(base.Rows[from])) return false;
+                    var left = base.Rows[from];
+                    if (!ValidateRow(left) || left.DataGridView != this) return false; // rows bound anew: the current row is where the binding put it
                 }
                 finally { moving = false; }
             }

@@ -128,6 +128,30 @@ namespace Tests.Screens
             Assert.Equal("A001,A002,A003", db.Valore("SELECT GROUP_CONCAT(Codice ORDER BY Codice) FROM [T_Agenti] WHERE [Ragione sociale] = CONCAT('Agente ', Codice)"));
         }
 
+        /// <summary>Righe lasciate ciascuna con Tab dopo l'ultima cella: salvate, e le colonne di sistema (CodiceDitta, Importato) restano nascoste.</summary>
+        [Fact]
+        public void LeColonneDiSistemaRestanoNascosteDopoIlSalvataggio()
+        {
+            NuovaTabella("Fornitori esteri");
+            using (frm_AlimentaTabellaBase frm = Schermate.Apri<frm_AlimentaTabellaBase>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "cmbTabBase").SelectedValue = Convert.ToInt32(db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Fornitori esteri'"));
+                Application.DoEvents();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabellaBase");
+                foreach (string codice in new[] { "F001", "F002", "F003" })
+                {
+                    Schermate.Evento(frm, "btnNuovaRiga_Click");
+                    Schermate.Scrivi(grd, "Codice", codice);
+                    Schermate.Scrivi(grd, "Ragione sociale", "Fornitore " + codice);
+                    Schermate.Tasto(grd.EditingControl, Keys.Tab);
+                    Assert.Equal(new[] { "Codice", "Ragione sociale" }, grd.Columns.Where(c => c.IsVisible).Select(c => c.FieldName));
+                }
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza);
+            }
+
+            Assert.Equal("F001,F002,F003", db.Valore("SELECT GROUP_CONCAT(Codice ORDER BY Codice) FROM [T_Fornitori esteri] WHERE [Ragione sociale] = CONCAT('Fornitore ', Codice)"));
+        }
+
         /// <summary>Strumenti (Frm_TabelleBaseExcel): il modello Excel di una tabella di base, compilato con due righe, le importa.</summary>
         [Fact]
         public void ImportaInUnaTabellaDiBaseIlModelloExcelCompilato()
