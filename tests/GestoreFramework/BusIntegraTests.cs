@@ -103,14 +103,14 @@ namespace Tests.GestoreFramework
                         Assert.Equal(codice + "/Arc Proc " + codice, campo("txtCodice").Text + "/" + campo("txtDescrizione").Text);
                     }
                     Assert.Equal(codici.Select(c => c + "/Arc Proc " + c), grd.Rows.Select(r => r.Cells["AziendaBusiness"].Value + "/" + r.Cells["Descrizione"].Value).Where(r => r.StartsWith("CONN")));
-                    Finestre.Seleziona(grd, "AziendaBusiness", "CONN2");
+                    Finestre.Seleziona(grd, "AziendaBusiness", "CONN3");
                     Schermate.ConRisposte(() => Schermate.Evento(frm, "btnCancella_Click"), Finestre.Tasto("btnYes"));
                     Schermate.Evento(frm, "btnNuovo_Click");
                     Schermate.NessunMessaggio();
                 }
 
                 // quella aperta per ultima e' eliminata, le altre salvate con i loro dati
-                Assert.Equal(new[] { "Arc Proc CONN1", "", "Arc Proc CONN3" }, codici.Select(c => db.Valore("SELECT Descrizione FROM BUS_Connessioni WHERE AziendaBusiness = @p0", c)));
+                Assert.Equal(new[] { "Arc Proc CONN1", "Arc Proc CONN2", "" }, codici.Select(c => db.Valore("SELECT Descrizione FROM BUS_Connessioni WHERE AziendaBusiness = @p0", c)));
             }
             finally
             {
