@@ -124,6 +124,8 @@ namespace Telerik.WinControls.UI
 
     public class RadCheckBox : CheckBox, ISupportInitialize
     {
+        /// <summary>Sized to its text as Telerik's is; a designer's AutoSize = false still stands.</summary>
+        public RadCheckBox() { AutoSize = true; }
         public string ThemeName { get; set; }
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
