@@ -226,8 +226,8 @@ namespace Telerik.WinControls.UI
         /// writes "" into a text field, as .NET's binding (formatting off) converts a null SelectedValue, and the screen's checks refuse it.</summary>
         protected override void OnValidating(CancelEventArgs e)
         {
-            var kept = DataBindings.Cast<Binding>().Where(b => b.PropertyName == "SelectedValue" && b.DataSourceUpdateMode == DataSourceUpdateMode.OnValidation && ShowsField(b)).ToList();
             var bound = DataBindings.Cast<Binding>().Where(b => b.PropertyName == "SelectedValue").ToList();
+            var kept = bound.Where(b => b.DataSourceUpdateMode == DataSourceUpdateMode.OnValidation && ShowsField(b)).ToList();
             ConvertEventHandler none = (s, a) => { if (SelectedValue == null && a.DesiredType == typeof(string)) a.Value = ""; };
             foreach (var b in kept) b.DataSourceUpdateMode = DataSourceUpdateMode.Never;
             foreach (var b in bound) b.Parse += none;
