@@ -308,7 +308,7 @@ namespace Telerik.WinControls.UI
         public object Value
         {
             get => Cell != null ? Cell.Value : RowInfo.Loose != null && RowInfo.Loose.TryGetValue(key, out var v) ? v : null;
-            set { if (Cell != null) Cell.Value = value; else if (RowInfo.Loose != null) RowInfo.Loose[key] = value; }
+            set { if (Cell != null) { if (!Equals(Cell.Value, value)) Cell.Value = value; } else if (RowInfo.Loose != null) RowInfo.Loose[key] = value; } // an equal value is not written: Mono's cell tells of a change then too, Telerik's does not
         }
         public bool ReadOnly { get => Cell?.ReadOnly ?? false; set { if (Cell != null) Cell.ReadOnly = value; } }
         public bool IsSelected { get => Cell?.Selected ?? false; set { if (Cell != null) Cell.Selected = value; } }

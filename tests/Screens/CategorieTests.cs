@@ -230,6 +230,42 @@ namespace Tests.Screens
             Assert.Equal("N", db.Valore("SELECT Scrittura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'TECNICO'", codice));
         }
 
+        /// <summary>Mappatura barcode (Frm_MappaturaBarcode) della categoria: una riga Costante (che toglie il campo della categoria) e una
+        /// Attributo, ciascuna lasciata con Giu', salvate con la categoria senza errori.</summary>
+        [Fact]
+        public void UnaMappaturaBarcodeConUnaCostanteSiSalva()
+        {
+            NuovaCategoria("Etichette", "Lotto", "A", 20);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Etichette'");
+            using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
+            {
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnModificaCategoria_Click"), Finestre.Tasto("btnOK"));
+                Finestre.Trova<RadDropDownList>(frm, "cmbCategoria").SelectedValue = int.Parse(codice);
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnMappaturaBarcode_Click"), f =>
+                {
+                    if (!(f is Frm_MappaturaBarcode)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    Schermate.Evento(f, "btnNuovaMappatura_Click");
+                    Finestre.Trova<RadTextBox>(f, "txtDescrizioneMappaturaBarcode").Text = "Etichetta";
+                    grd.CurrentRow = grd.MasterView.TableAddNewRow; // un clic sulla riga nuova
+                    Schermate.Scrivi(grd, "cmbTipo", "C");
+                    Schermate.Scrivi(grd, "Valore", "ETI");
+                    Schermate.Tasto(grd.EditingControl, Keys.Down);
+                    Schermate.Scrivi(grd, "cmbTipo", "A");
+                    Schermate.Scrivi(grd, "cmbCodCampo", 1);
+                    Schermate.Scrivi(grd, "Inizio", 3);
+                    Schermate.Scrivi(grd, "Lunghezza", 5);
+                    Schermate.Tasto(grd.EditingControl, Keys.Down);
+                    Schermate.Evento(f, "btnSalvaEsci_Click");
+                    return true;
+                });
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaModifica_Click"), Finestre.Tasto("btnYes"), PasswordUtente());
+                Schermate.NessunMessaggio("BarcodeMappaturaSalva: Etichetta", "SALVATAGGIO_AVVENUTO_CON_SUCCESSO"); // nessun errore
+            }
+
+            Assert.Equal("C 0 ETI,A 1 3", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', TipoDato, CodCampo, Valore, Inizio) ORDER BY Progressivo) FROM Barcode_MappaturaCorpo WHERE CodCategoria = @p0", codice));
+        }
+
         [Fact]
         public void IlFiltroMostraIDocumentiSenzaAnteprima()
         {
