@@ -1226,8 +1226,10 @@ namespace Telerik.WinControls.UI
             e.Cancel = a.Cancel;
         }
         /// <summary>Down or Enter in the row for new records commits the typed record, as in Telerik (DataGridView has no row below it to go to);
-        /// so does Tab in its last cell, where Telerik moves on (Mono's DataGridView drops the current cell when only hidden columns follow).</summary>
-        bool AddsNewRow(Keys keyData) => (keyData == Keys.Down || keyData == Keys.Enter || keyData == Keys.Tab && InLastCell) && CurrentRow is GridViewNewRowInfo && GridNavigator.SelectNextRow(1);
+        /// Tab in a row's last cell goes on to the next row's first cell, validating (or committing) the row left, as Telerik does (Mono's DataGridView
+        /// drops the current cell when only hidden columns follow); from the last row with no row for new records it stays DataGridView's.</summary>
+        bool AddsNewRow(Keys keyData) => ((keyData == Keys.Down || keyData == Keys.Enter) && CurrentRow is GridViewNewRowInfo
+            || keyData == Keys.Tab && InLastCell && (NewRowAt >= 0 || CurrentRow != ChildRows.LastOrDefault())) && GridNavigator.SelectNextRow(1);
         bool InLastCell => CurrentCell != null && !base.Columns.Cast<DataGridViewColumn>().Any(c => c.Visible && c.DisplayIndex > CurrentCell.OwningColumn.DisplayIndex);
         /// <summary>Down, Up and Enter while a drop-down's list is open are the list's, as in Telerik: they move the choice, Enter closes the list
         /// on it. Mono's grid keeps the focus then, hands each key to the editor and acts on it itself after (Enter finds the list closed already).</summary>

@@ -152,6 +152,34 @@ namespace Tests.Screens
             Assert.Equal("F001,F002,F003", db.Valore("SELECT GROUP_CONCAT(Codice ORDER BY Codice) FROM [T_Fornitori esteri] WHERE [Ragione sociale] = CONCAT('Fornitore ', Codice)"));
         }
 
+        /// <summary>Una riga gia' salvata, cambiata e lasciata con Tab dall'ultima cella visibile: salvata, il cursore nel Codice della riga dopo.</summary>
+        [Fact]
+        public void SalvaLaModificaLasciataConTab()
+        {
+            NuovaTabella("Corrieri");
+            using (frm_AlimentaTabellaBase frm = Schermate.Apri<frm_AlimentaTabellaBase>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "cmbTabBase").SelectedValue = Convert.ToInt32(db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Corrieri'"));
+                Application.DoEvents();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabellaBase");
+                foreach (string codice in new[] { "K001", "K002" })
+                {
+                    Schermate.Evento(frm, "btnNuovaRiga_Click");
+                    Schermate.Scrivi(grd, "Codice", codice);
+                    Schermate.Scrivi(grd, "Ragione sociale", "Corriere " + codice);
+                    Schermate.Tasto(grd.EditingControl, Keys.Tab);
+                }
+                grd.CurrentRow = grd.Rows[0];
+                Schermate.Scrivi(grd, "Ragione sociale", "Corriere veloce");
+                Schermate.Tasto(grd.EditingControl, Keys.Tab);
+                Assert.Equal("K002", grd.CurrentRow?.Cells["Codice"].Value);
+                Assert.Equal("Codice", grd.CurrentColumn.FieldName);
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza);
+            }
+
+            Assert.Equal("Corriere veloce", db.Valore("SELECT [Ragione sociale] FROM [T_Corrieri] WHERE Codice = 'K001'"));
+        }
+
         /// <summary>Strumenti (Frm_TabelleBaseExcel): il modello Excel di una tabella di base, compilato con due righe, le importa.</summary>
         [Fact]
         public void ImportaInUnaTabellaDiBaseIlModelloExcelCompilato()
