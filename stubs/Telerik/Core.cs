@@ -38,12 +38,12 @@ namespace Telerik.WinControls
         protected virtual ToolStripItem CreateHost() => new ToolStripLabel();
         internal virtual IEnumerable<ToolStripItem> Hosts { get { yield return Host; } }
 
-        public virtual string Text { get => Host.Text; set => Host.Text = value; }
+        public virtual string Text { get => tipShown ? "" : Host.Text; set { tipShown = false; Host.Text = value; ApplyDisplay(); } }
         public string Name { get => Host.Name; set => Host.Name = value; }
         public object Tag { get => Host.Tag; set => Host.Tag = value; }
         public Image Image { get => Host.Image; set { Host.Image = value; ApplyDisplay(); } }
         public virtual bool Enabled { get => Host.Enabled; set => Host.Enabled = value; }
-        public string ToolTipText { get => Host.ToolTipText; set => Host.ToolTipText = value; }
+        public string ToolTipText { get => Host.ToolTipText; set { Host.ToolTipText = value; ApplyDisplay(); } }
         public string AccessibleName { get => Host.AccessibleName; set => Host.AccessibleName = value; }
         public string AccessibleDescription { get => Host.AccessibleDescription; set => Host.AccessibleDescription = value; }
         public AccessibleRole AccessibleRole { get => Host.AccessibleRole; set => Host.AccessibleRole = value; }
@@ -63,7 +63,9 @@ namespace Telerik.WinControls
             set { foreach (var h in Hosts) h.Available = value == ElementVisibility.Visible; }
         }
         DisplayStyle? displayStyle;
-        /// <summary>How the item shows; an image-only item whose image is missing shows its text instead.</summary>
+        bool tipShown;
+        /// <summary>How the item shows; an image-only item whose image is missing shows its text instead,
+        /// and an item (not a box) with neither text nor image shows its tooltip (its Text stays empty).</summary>
         public DisplayStyle DisplayStyle
         {
             get => displayStyle ?? (DisplayStyle)(int)Host.DisplayStyle;
@@ -73,6 +75,9 @@ namespace Telerik.WinControls
         {
             if (displayStyle != null)
                 Host.DisplayStyle = displayStyle == DisplayStyle.Image && Host.Image == null ? ToolStripItemDisplayStyle.Text : (ToolStripItemDisplayStyle)(int)displayStyle.Value;
+            bool tip = string.IsNullOrEmpty(tipShown ? "" : Host.Text) && Host.Image == null && !string.IsNullOrEmpty(Host.ToolTipText) && !(Host is ToolStripControlHost);
+            if (tip || tipShown) Host.Text = tip ? Host.ToolTipText : "";
+            tipShown = tip;
         }
         public event EventHandler Click;
         public event MouseEventHandler MouseDown;
