@@ -104,7 +104,7 @@ namespace Telerik.WinControls.UI
         CheckBox Box => (CheckBox)((ToolStripControlHost)Host).Control;
         protected override ToolStripItem CreateHost()
         {
-            var box = new RadCheckBox { AutoSize = true, BackColor = Color.Transparent };
+            var box = new RadCheckBox { AutoSize = true };
             box.ToggleStateChanged += (s, a) => ToggleStateChanged?.Invoke(this, a);
             return new ToolStripControlHost(box);
         }
