@@ -64,6 +64,25 @@ namespace Telerik.WinControls.UI
         void ISupportInitialize.BeginInit() { }
         void ISupportInitialize.EndInit() { }
         public new RadItemOwnerCollection Items { get; }
+        (int Absolute, int Maximum)? designed;
+        /// <summary>Its height holds its rows whenever it lays out, as Telerik's menu grows to hold them, and what lies below makes room:
+        /// the parent docks its controls again even where its screen left its layout suspended, and a split panel sized for one row
+        /// (AbsoluteSize and MaximumSize, kept as designed) takes the height of the rows.</summary>
+        protected override void OnLayout(LayoutEventArgs e)
+        {
+            base.OnLayout(e);
+            if (Parent == null || !Parent.IsHandleCreated) return;
+            int rows = GetPreferredSize(new Size(Width, 0)).Height;
+            if (rows != Height) Parent.LayoutEngine.Layout(Parent, new LayoutEventArgs(this, "Bounds"));
+            if (!(Parent is SplitPanel p) || p.Parent == null) return;
+            var info = p.SizeInfo;
+            designed = designed ?? (info.AbsoluteSize.Height, info.MaximumSize.Height);
+            int absolute = Math.Max(designed.Value.Absolute, rows), maximum = designed.Value.Maximum > 0 ? Math.Max(designed.Value.Maximum, rows) : 0;
+            if (absolute == info.AbsoluteSize.Height && maximum == info.MaximumSize.Height) return;
+            info.AbsoluteSize = new Size(info.AbsoluteSize.Width, absolute);
+            info.MaximumSize = new Size(info.MaximumSize.Width, maximum);
+            p.Parent.PerformLayout();
+        }
     }
 
     public class RadDropDownMenu : ContextMenuStrip
