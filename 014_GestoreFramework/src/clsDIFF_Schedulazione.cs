@@ -248,6 +248,7 @@ namespace GestoreFramework
                         cc.AddCommand(bfu.GetUpdateCommand());
 
                     TnetSql.ExecuteTransaction(cc);
+                    clsDiffSche.id = bfu.Id;
                     isChange = false;
                     return true;
                 }

@@ -140,7 +140,10 @@ namespace Telerik.WinControls.UI
             Items = new RadListDataItemCollection(this, base.Items, i => SelectedIndex == i, (i, b) => { if (b) SelectedIndex = i; else if (SelectedIndex == i) SelectedIndex = -1; });
             DropDownListElement = new RadDropDownListElement(this);
             RemovedBindings.Unhook(this);
+            FormattingEnabled = true;
         }
+        /// <summary>An item whose display field is null shows empty, as in Telerik (Mono's list shows its ToString(), the class name).</summary>
+        protected override void OnFormat(ListControlConvertEventArgs e) { if (FilterItemOnProperty(e.ListItem, DisplayMember) == null) e.Value = ""; base.OnFormat(e); }
         /// <summary>A see-through colour (Telerik's designer sets Transparent) keeps the default; the box inside cannot show it.</summary>
         public override Color BackColor { get => base.BackColor; set => base.BackColor = value.A < 255 ? Color.Empty : value; }
         public string ThemeName { get; set; }

@@ -335,6 +335,17 @@ namespace Tests.Sdk
         }
 
         [Fact]
+        public void LaNuovaSchedulazioneSalvataDiNuovoSiAggiorna()
+        {
+            // SALVA e la domanda della ricarica che segue salvano la stessa schedulazione nuova: la seconda volta la aggiorna
+            clsDIFF_Schedulazione nuova = new clsDIFF_Schedulazione().setDIFF_Schedulazione_New();
+            Assert.True(nuova.setDIFF_Schedulazione_Save(nuova));
+            nuova.CodFine = "70";
+            Assert.True(nuova.setDIFF_Schedulazione_Save(nuova));
+            Assert.Equal(new object[] { 1, "70" }, TnetSql.ExecuteReader("SELECT Id, codFine FROM DIFF_Schedulazione").Rows.Cast<DataRow>().Single().ItemArray);
+        }
+
+        [Fact]
         public void EliminaLUltimaSchedulazioneERestaAperta()
         {
             CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES " +
