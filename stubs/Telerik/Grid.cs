@@ -129,12 +129,17 @@ namespace Telerik.WinControls.UI
             public override object ParseFormattedValue(object formattedValue, DataGridViewCellStyle cellStyle, TypeConverter formattedValueTypeConverter, TypeConverter valueTypeConverter) =>
                 NoValueGiven(this, formattedValue) ? Value : OwningColumn is GridViewComboBoxColumn c && c.TryGetValueOf(formattedValue as string, out var v) ? v
                 : base.ParseFormattedValue(formattedValue, cellStyle, formattedValueTypeConverter, valueTypeConverter);
-            /// <summary>A cell with no value opens its editor on no item, as in Telerik (binding the list selects its first item).</summary>
+            /// <summary>The editor opens on the cell's own item, or on no item for a cell with no value, as in Telerik (Mono's cell binds the list,
+            /// which selects the item at the list's position, shared by the column's editors; no item moves that position to the first item, and
+            /// the editor with it, where it stood elsewhere).</summary>
             public override void InitializeEditingControl(int rowIndex, object initialFormattedValue, DataGridViewCellStyle dataGridViewCellStyle)
             {
                 base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
                 var value = GetValue(rowIndex);
-                if (value == null || value is DBNull) ((ComboBox)DataGridView.EditingControl).SelectedIndex = -1;
+                var editor = (ComboBox)DataGridView.EditingControl;
+                if (value == null || value is DBNull) { editor.SelectedIndex = -1; editor.SelectedIndex = -1; }
+                else if (editor.ValueMember != "") editor.SelectedValue = value;
+                else editor.SelectedIndex = editor.FindStringExact(Convert.ToString(value)); // a list with no ValueMember: the cell holds the item's text
             }
         }
         IEnumerable<DataGridViewComboBoxCell> Cells()
