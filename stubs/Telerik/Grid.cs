@@ -134,7 +134,9 @@ namespace Telerik.WinControls.UI
             {
                 base.InitializeEditingControl(rowIndex, initialFormattedValue, dataGridViewCellStyle);
                 var value = GetValue(rowIndex);
-                if (value == null || value is DBNull) ((ComboBox)DataGridView.EditingControl).SelectedIndex = -1;
+                // twice: the editor goes from cell to cell, and Mono's list manager takes -1 for its first record, so the first -1 moves it
+                // from the last choice to the first item, which the editor then shows; the second finds it there and the editor stays on no item
+                if (value == null || value is DBNull) { var cb = (ComboBox)DataGridView.EditingControl; cb.SelectedIndex = -1; cb.SelectedIndex = -1; }
             }
         }
         IEnumerable<DataGridViewComboBoxCell> Cells()
