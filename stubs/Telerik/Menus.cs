@@ -123,7 +123,7 @@ namespace Telerik.WinControls.UI
         CheckBox Box => (CheckBox)((ToolStripControlHost)Host).Control;
         protected override ToolStripItem CreateHost()
         {
-            var box = new RadCheckBox { AutoSize = true };
+            var box = new RadCheckBox();
             box.ToggleStateChanged += (s, a) => ToggleStateChanged?.Invoke(this, a);
             return new ToolStripControlHost(box);
         }
