@@ -454,7 +454,7 @@ namespace TelerikWinFormGriglie
                     mappaturacorrente.TestaMappaBarcode.Descrizione = txtDescrizioneMappaturaBarcode.Text;
                 }
                 mappaturacorrente.TestaMappaBarcode.CodCategoria = iCodiceCategoriaSel;
-                if (bIsNuovaMappatura)
+                if (bIsNuovaMappatura && !this.clsMappaturaBarcode.Contains(mappaturacorrente)) // una sola volta, anche dopo un rifiuto
                 {
                     this.lst_TestaBarcode.Add(mappaturacorrente.TestaMappaBarcode);
                     this.clsMappaturaBarcode.Add(mappaturacorrente);

@@ -267,6 +267,50 @@ namespace Tests.Screens
         }
 
         [Fact]
+        public void UnaMappaturaBarcodeRifiutataECorrettaSiSalvaUnaVolta()
+        {
+            NuovaCategoria("Cartellini", "Lotto", "A", 20, "Reparto", "A", 10);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Cartellini'");
+            string[] offerte = null;
+            using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
+            {
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnModificaCategoria_Click"), Finestre.Tasto("btnOK"));
+                Finestre.Trova<RadDropDownList>(frm, "cmbCategoria").SelectedValue = int.Parse(codice);
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnMappaturaBarcode_Click"), f =>
+                {
+                    if (!(f is Frm_MappaturaBarcode)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    Schermate.Evento(f, "btnNuovaMappatura_Click");
+                    Finestre.Trova<RadTextBox>(f, "txtDescrizioneMappaturaBarcode").Text = "Mappa quattro";
+                    grd.CurrentRow = grd.MasterView.TableAddNewRow;
+                    for (int inizio = 1; inizio <= 4; inizio += 3) // due righe sullo stesso campo
+                    {
+                        Schermate.Scrivi(grd, "cmbTipo", "A");
+                        Schermate.Scrivi(grd, "cmbCodCampo", 1);
+                        Schermate.Scrivi(grd, "Inizio", inizio);
+                        Schermate.Scrivi(grd, "Lunghezza", 3);
+                        Schermate.Tasto(grd.EditingControl, Keys.Down);
+                    }
+                    Schermate.Evento(f, "btnSalva_Click");
+                    Assert.Contains("Risulta un campo duplicato nella mappatura barcode", Schermate.Messaggi());
+                    grd.CurrentRow = grd.Rows[1];
+                    Schermate.Scrivi(grd, "cmbCodCampo", 2); // il campo corretto
+                    Schermate.Evento(f, "btnSalva_Click");
+                    Schermate.NessunMessaggio("BarcodeMappaturaSalva: Mappa quattro");
+                    Schermate.Evento(f, "btnModificaMappaturaEsistente_Click");
+                    offerte = Finestre.Trova<RadDropDownList>(f, "cmbTestaMappatura").Items.Select(i => i.Text).ToArray();
+                    Schermate.Evento(f, "btnEsci_Click");
+                    return true;
+                });
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaModifica_Click"), Finestre.Tasto("btnYes"), PasswordUtente());
+                Schermate.NessunMessaggio("SALVATAGGIO_AVVENUTO_CON_SUCCESSO");
+            }
+
+            Assert.Equal(new[] { "Mappa quattro" }, offerte);
+            Assert.Equal("Mappa quattro 2", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', t.Descrizione, (SELECT COUNT(*) FROM Barcode_MappaturaCorpo c WHERE c.CodiceTestaMappatura = t.Codice))) FROM Barcode_MappaturaTesta t WHERE t.CodCategoria = @p0", codice));
+        }
+
+        [Fact]
         public void IlFiltroMostraIDocumentiSenzaAnteprima()
         {
             NuovaCategoria("Preventivi", "Cliente", "A", 40);
