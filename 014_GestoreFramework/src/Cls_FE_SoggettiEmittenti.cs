@@ -108,8 +108,10 @@ namespace GestoreFramework
             GetChiamante(NomeClasse, NomeFunzione);
             try
             {
-                if (ValorizzaRecord().Insert() != -1)
+                int id = ValorizzaRecord().Insert();
+                if (id != -1)
                 {
+                    idSoggettoEmittente = id;
                     return true;
                 }
                 else

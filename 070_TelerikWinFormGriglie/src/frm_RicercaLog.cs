@@ -149,7 +149,7 @@ namespace TelerikWinFormGriglie
             cmbNomePc.SelectedValue = "*";
             cmbNomeProgramma.SelectedValue = "*";
             cmbEvento.SelectedValue = "*";
-            cmbCategorie.SelectedValue = "-1";
+            cmbCategorie.SelectedValue = -1;
             cmbUtente.SelectedValue = "*";
             cmbDitta.SelectedValue = "*";
             ddlOperatore1DocData.SelectedIndex = 0;

@@ -101,5 +101,33 @@ namespace Tests.Screens
             Assert.Equal("F", db.Valore("SELECT TitContab_TipoSoggetto FROM AS_ImprontaInf_AnagrafiDitte WHERE Codice = 'ACME'"));
             Assert.Equal("", db.Valore("SELECT TitContab_Sesso FROM AS_ImprontaInf_AnagrafiDitte WHERE Codice = 'ACME'"));
         }
+
+        // frm_FE_SoggettiEmittenti: un soggetto aggiunto e salvato si cambia, un altro aggiunto e salvato si elimina, senza riaprire
+        [Fact]
+        public void CambiaEdEliminaISoggettiAggiuntiNellaSessione()
+        {
+            db.Esegui("INSERT INTO FE_Campi_Import (FE_Codice_Campo, Descizione, TipoCampo) VALUES (1, 'Numero serie', 'A')");
+            using (frm_FE_SoggettiEmittenti frm = Schermate.Apri<frm_FE_SoggettiEmittenti>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "ddlSoggettoEmittente", "TS");
+                Schermate.Scrivi(grd, "PartitaIva", "12345678901");
+                Schermate.Scrivi(grd, "ddlCodiceCampo", 1);
+                Schermate.Evento(frm, "btnSalva_Click");
+                Finestre.Seleziona(grd, "PartitaIva", "12345678901");
+                Schermate.Scrivi(grd, "PartitaIva", "99999999999");
+                Schermate.Evento(frm, "btnSalva_Click");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "ddlSoggettoEmittente", "CP");
+                Schermate.Scrivi(grd, "ddlCodiceCampo", 1);
+                Schermate.Evento(frm, "btnSalva_Click");
+                Finestre.Seleziona(grd, "ddlSoggettoEmittente", "CP");
+                Schermate.Evento(frm, "btnElimina_Click");
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("TS 99999999999", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', SoggettoEmittente, PartitaIva)) FROM FE_SoggettiEmittenti"));
+        }
     }
 }

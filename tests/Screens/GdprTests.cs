@@ -71,5 +71,22 @@ namespace Tests.Screens
                 Schermate.NessunMessaggio();
             }
         }
+
+        // Reset Filtri rimette "*" in ogni filtro; Trova dopo di lui elenca tutto il log
+        [Fact]
+        public void DopoResetFiltriTrovaElencaTuttoIlLog()
+        {
+            string[] filtri = { "cmbDitta", "cmbEvento", "cmbNomePc", "cmbNomeProgramma", "cmbUtente", "cmbCategorie", "cmbIdMacchina" };
+            using (frm_RicercaLog frm = Schermate.Apri<frm_RicercaLog>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "cmbCategorie").SelectedValue = 1;
+                Finestre.Trova<RadDropDownList>(frm, "cmbNomePc").SelectedValue = "PC1";
+                Schermate.Evento(frm, "btnResetFiltri_Click");
+                Assert.Equal(filtri.Select(f => "*"), filtri.Select(f => Finestre.Trova<RadDropDownList>(frm, f).Text));
+                Schermate.Evento(frm, "btnTrova_Click");
+                Assert.Equal(db.Valore("SELECT COUNT(*) FROM GDPR_Log"), Finestre.Trova<RadGridView>(frm, "grdLog").Rows.Count.ToString());
+                Schermate.NessunMessaggio();
+            }
+        }
     }
 }
