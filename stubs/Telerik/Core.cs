@@ -38,7 +38,7 @@ namespace Telerik.WinControls
         protected virtual ToolStripItem CreateHost() => new ToolStripLabel();
         internal virtual IEnumerable<ToolStripItem> Hosts { get { yield return Host; } }
 
-        public virtual string Text { get => tipShown ? "" : Host.Text; set { tipShown = false; Host.Text = value; ApplyDisplay(); } }
+        public virtual string Text { get => tipShown ? text : Host.Text; set { tipShown = false; Host.Text = value; ApplyDisplay(); } }
         public string Name { get => Host.Name; set => Host.Name = value; }
         public object Tag { get => Host.Tag; set => Host.Tag = value; }
         public Image Image { get => Host.Image; set { Host.Image = value; ApplyDisplay(); } }
@@ -64,20 +64,23 @@ namespace Telerik.WinControls
         }
         DisplayStyle? displayStyle;
         bool tipShown;
-        /// <summary>How the item shows; an image-only item whose image is missing shows its text instead,
-        /// and an item (not a box) with neither text nor image shows its tooltip (its Text stays empty).</summary>
+        string text;
+        /// <summary>How the item shows; an item (not a box) whose image is missing shows its tooltip where Telerik draws it by its image
+        /// alone (ImageOnly) or it has no text, else its text (its Text stays its own).</summary>
         public DisplayStyle DisplayStyle
         {
             get => displayStyle ?? (DisplayStyle)(int)Host.DisplayStyle;
             set { displayStyle = value; ApplyDisplay(); }
         }
+        internal virtual bool ImageOnly => displayStyle == DisplayStyle.Image;
         void ApplyDisplay()
         {
             if (displayStyle != null)
                 Host.DisplayStyle = displayStyle == DisplayStyle.Image && Host.Image == null ? ToolStripItemDisplayStyle.Text : (ToolStripItemDisplayStyle)(int)displayStyle.Value;
-            bool tip = string.IsNullOrEmpty(tipShown ? "" : Host.Text) && Host.Image == null && !string.IsNullOrEmpty(Host.ToolTipText) && !(Host is ToolStripControlHost);
-            if (tip || tipShown) Host.Text = tip ? Host.ToolTipText : "";
-            tipShown = tip;
+            string own = tipShown ? text : Host.Text;
+            bool tip = (string.IsNullOrEmpty(own) || ImageOnly) && Host.Image == null && !string.IsNullOrEmpty(Host.ToolTipText) && !(Host is ToolStripControlHost);
+            if (tip || tipShown) Host.Text = tip ? Host.ToolTipText : own;
+            tipShown = tip; text = own;
         }
         public event EventHandler Click;
         public event MouseEventHandler MouseDown;
@@ -100,7 +103,8 @@ namespace Telerik.WinControls
         public bool TextWrap { get; set; }
         public bool ClipText { get; set; }
         public bool FlipText { get; set; }
-        public bool DrawText { get; set; }
+        bool drawText;
+        public bool DrawText { get => drawText; set { drawText = value; ApplyDisplay(); } }
         public bool DrawBorder { get; set; }
         public RadAutoSizeMode AutoSizeMode { get; set; }
         public RadFitToSizeMode FitToSizeMode { get; set; }

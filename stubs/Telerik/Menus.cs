@@ -216,6 +216,7 @@ namespace Telerik.WinControls.UI
     public class CommandBarButton : RadCommandBarBaseItem
     {
         protected override ToolStripItem CreateHost() => new ToolStripButton();
+        internal override bool ImageOnly => base.ImageOnly || !DrawText; // Telerik draws its text only where DrawText is set
     }
 
     public class CommandBarLabel : RadCommandBarBaseItem { }
