@@ -125,7 +125,13 @@ namespace Telerik.WinControls.UI
         {
             var box = new RadCheckBox();
             box.ToggleStateChanged += (s, a) => ToggleStateChanged?.Invoke(this, a);
-            return new ToolStripControlHost(box);
+            return new Sized(box);
+        }
+        /// <summary>Its box takes the item's size (its caption's, in the strip's font), as in .NET; Mono's host keeps the box at CheckBox's default 104 px and cuts the caption.</summary>
+        class Sized : ToolStripControlHost
+        {
+            public Sized(Control c) : base(c) { }
+            protected override void OnBoundsChanged() { Control.Size = Size; base.OnBoundsChanged(); }
         }
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }
         public bool IsChecked { get => Checked; set => Checked = value; }
@@ -218,7 +224,8 @@ namespace Telerik.WinControls.UI
         protected override ToolStripItem CreateHost() => new ToolStripButton();
     }
 
-    public class CommandBarLabel : RadCommandBarBaseItem { }
+    /// <summary>Sized to its caption: a designer's AutoSize = false keeps Bounds laid out for Telerik's narrower font (kept, not applied).</summary>
+    public class CommandBarLabel : RadCommandBarBaseItem { public new bool AutoSize { get; set; } }
 
     public class CommandBarSeparator : RadCommandBarBaseItem
     {
@@ -229,7 +236,7 @@ namespace Telerik.WinControls.UI
     {
         protected override ToolStripItem CreateHost()
         {
-            var t = new ToolStripTextBox();
+            var t = new Box();
             t.KeyPress += (s, e) => KeyPress?.Invoke(this, e);
             t.TextChanged += (s, e) => TextChanged?.Invoke(this, e);
             return t;
@@ -237,6 +244,11 @@ namespace Telerik.WinControls.UI
         public event KeyPressEventHandler KeyPress;
         public event EventHandler TextChanged;
         public Size DefaultSize { get; set; }
+        /// <summary>Keeps its box's width, as .NET's and Telerik's do; Mono's follows its text (none when empty) and shrinks its box to it for good.</summary>
+        class Box : ToolStripTextBox
+        {
+            public override Size GetPreferredSize(Size constrainingSize) => new Size(TextBox.Width, base.GetPreferredSize(constrainingSize).Height);
+        }
     }
 
     public class CommandBarDropDownList : RadCommandBarBaseItem
