@@ -912,6 +912,7 @@ namespace Telerik.WinControls.UI
         void Reload()
         {
             int current = base.CurrentRow != null && base.CurrentRow != newRow ? base.CurrentRow.Index : 0;
+            bool onNewRow = base.CurrentRow != null && base.CurrentRow == newRow;
             syncing = true;
             try
             {
@@ -926,9 +927,10 @@ namespace Telerik.WinControls.UI
             if (SortDescriptors.Count > 0) ApplySort();
             if (FilterDescriptors.Count > 0) ApplyFilter();
             var rows = ChildRows;
-            // the current row is set back with no validation: no row was left (Telerik validates none on a change of the list)
+            // the current row is set back with no validation: no row was left (Telerik validates none on a change of the list); with no
+            // data row, none: DataGridView makes the row for new records current as it is added, in Telerik a user goes to it
             moving = true;
-            try { if (rows.Count > 0) CurrentRow = rows[Math.Min(current, rows.Count - 1)]; }
+            try { if (rows.Count > 0) CurrentRow = rows[Math.Min(current, rows.Count - 1)]; else if (!onNewRow) CurrentRow = null; }
             finally { moving = false; }
             CheckCurrentRow();
             if (selectionMissed) { selectionMissed = false; base.OnSelectionChanged(EventArgs.Empty); }
