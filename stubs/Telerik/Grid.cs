@@ -888,6 +888,8 @@ namespace Telerik.WinControls.UI
                 return;
             }
             bindQueued = false; // a binding done now stands for one still waiting
+            // a cell whose value was refused, still being edited, drops its edit, as its rows go: Mono's DataGridView would validate it again at each column and row taken out, and fail on the cell left behind
+            if (IsCurrentCellInEditMode && CurrentCell == refused) CancelEdit();
             if (notifier != null) notifier.ListChanged -= OnListChanged;
             items = dataSource is DataSet ds ? (string.IsNullOrEmpty(DataMember) ? ds.Tables[0] : ds.Tables[DataMember])?.DefaultView
                 : dataSource is IListSource ls ? ls.GetList() : dataSource as IList ?? (dataSource as IEnumerable)?.Cast<object>().ToList();
@@ -1302,6 +1304,7 @@ namespace Telerik.WinControls.UI
             WriteBack(row, base.Columns[e.ColumnIndex]);
             Raise(() => CellValueChanged?.Invoke(row.Cells[e.ColumnIndex], new GridViewCellEventArgs(row, ColAt(e.ColumnIndex), null))); // Telerik's sender is the cell
         }
+        DataGridViewCell refused; // the cell whose value CellValidating refused last
         DataGridViewCell clickWrote; // the check box whose value the CellClick handler changed: its toggle does not follow
         bool spaceKey; // Mono's grid raises CellClick for Space on a check box; Telerik's CellClick is the mouse's
         protected override void OnKeyDown(KeyEventArgs e) { spaceKey = e.KeyCode == Keys.Space; try { base.OnKeyDown(e); } finally { spaceKey = false; } }
@@ -1344,6 +1347,7 @@ namespace Telerik.WinControls.UI
             var a = new CellValidatingEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), value, cell.Value, ActiveEditor);
             Raise(() => CellValidating(this, a));
             e.Cancel = a.Cancel;
+            refused = a.Cancel ? cell : null;
         }
         protected override void OnCellValidated(DataGridViewCellEventArgs e)
         {
