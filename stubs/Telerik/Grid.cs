@@ -407,7 +407,7 @@ namespace Telerik.WinControls.UI
         {
             if (row?.Row == null || row.Row.Index < 0 || row is GridViewNewRowInfo) return;
             grid.RemoveItem(row);
-            Base.Remove(row.Row);
+            grid.RemoveRow(row.Row);
         }
         public void RemoveAt(int index) => Remove(this[index]);
         public void Clear() { if (grid.DataSource == null) Base.Clear(); }
@@ -1063,6 +1063,18 @@ namespace Telerik.WinControls.UI
             if (at.X < index || at.Y < 0) return;
             int before = base.Columns.Cast<DataGridViewColumn>().Where(c => c.Index < index && c.Visible).Select(c => c.Index).DefaultIfEmpty(-1).Max();
             SetCurrentCellAddressCore(before, before < 0 ? -1 : at.Y, true, false, false);
+        }
+        /// <summary>Takes the row out. Mono's DataGridView moves the current cell off it as a user's move, through the validation of the row and of
+        /// its open cell, and keeps it there when they refuse (the cell then belongs to no grid, and fails when the grid loses the focus or paints);
+        /// it leaves the cell's address on the index it had. Here the row goes with no validation (its open cell is ended, or dropped when refused),
+        /// and the address follows the current cell.</summary>
+        internal void RemoveRow(DataGridViewRow row)
+        {
+            if (row == base.CurrentRow && !EndEdit()) CancelEdit();
+            moving = true;
+            try { base.Rows.Remove(row); }
+            finally { moving = false; }
+            if (CurrentCell != null) base.SetCurrentCellAddressCore(CurrentCell.ColumnIndex, CurrentCell.RowIndex, false, false, false);
         }
         /// <summary>With the last column DataGridView drops its rows; Mono leaves them its link and index, so the row for new records is let go here.</summary>
         protected override void OnColumnRemoved(DataGridViewColumnEventArgs e)
