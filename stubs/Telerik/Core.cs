@@ -49,7 +49,7 @@ namespace Telerik.WinControls
         public AccessibleRole AccessibleRole { get => Host.AccessibleRole; set => Host.AccessibleRole = value; }
         public Font Font { get => Host.Font; set => Host.Font = value; }
         public Color ForeColor { get => Host.ForeColor; set => Host.ForeColor = value; }
-        public Color BackColor { get => Host.BackColor; set => Host.BackColor = value; }
+        public virtual Color BackColor { get => Host.BackColor; set => Host.BackColor = value; }
         public bool AutoSize { get => Host.AutoSize; set => Host.AutoSize = value; }
         public Padding Margin { get => Host.Margin; set => Host.Margin = value; }
         public Padding Padding { get => Host.Padding; set => Host.Padding = value; }
@@ -190,6 +190,11 @@ namespace Telerik.WinControls.Primitives
 {
     public class FillPrimitive : RadElement
     {
+        readonly RadElement owner;
+        public FillPrimitive() { }
+        /// <summary>The fill of an element shown by a host: it paints that host.</summary>
+        internal FillPrimitive(RadElement owner) { this.owner = owner; }
+        protected override ToolStripItem CreateHost() => owner?.Host ?? base.CreateHost();
         public Color BackColor2 { get; set; }
         public Color BackColor3 { get; set; }
         public Color BackColor4 { get; set; }

@@ -104,7 +104,9 @@ namespace Telerik.WinControls.UI
 
     public class RadButtonElement : RadButtonItem
     {
-        public FillPrimitive ButtonFillElement { get; } = new FillPrimitive();
+        /// <summary>The fill that Telerik paints the button with: its BackColor is the button's.</summary>
+        public FillPrimitive ButtonFillElement { get; }
+        public RadButtonElement() { ButtonFillElement = new FillPrimitive(this); }
         public bool ShowBorder { get; set; }
     }
 
@@ -369,14 +371,40 @@ namespace Telerik.WinControls.UI
         public Color RightShadowOuterColor2 { get; set; }
     }
 
-    /// <summary>A group of a ribbon tab: its items followed by a separator (its host) in the tab's strip.</summary>
+    /// <summary>A group of a ribbon tab as Telerik draws it: its items in a strip of their own and its caption (its Text) under them,
+    /// in one box (its host) in the tab's strip, as wide as the wider of the two; an item shown or hidden widens or narrows it there.</summary>
     public class RadRibbonBarGroup : RadItem
     {
-        public RadRibbonBarGroup() { Items = new RadItemOwnerCollection(() => Host.Owner?.Items, () => Host); }
-        protected override ToolStripItem CreateHost() => new ToolStripSeparator();
-        internal override IEnumerable<ToolStripItem> Hosts => Items.SelectMany(i => i.Hosts).Concat(new[] { Host });
+        readonly ToolStrip strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.Fill, BackColor = Color.Transparent };
+        readonly Label caption = new Label { Dock = DockStyle.Bottom, TextAlign = ContentAlignment.MiddleCenter };
+        public RadRibbonBarGroup() { Items = new RadItemOwnerCollection(() => strip.Items); }
+        protected override ToolStripItem CreateHost() => new GroupHost(this);
+        public override string Text { get => caption.Text; set => caption.Text = value; }
+        /// <summary>Shown or hidden with its box (Mono's Available would leave the box as it was).</summary>
+        public override ElementVisibility Visibility { get => base.Visibility; set => Host.Visible = value == ElementVisibility.Visible; }
+        /// <summary>Telerik paints a group with its GroupFill: its own BackColor is kept, not drawn.</summary>
+        public override Color BackColor { get; set; }
         public RadItemOwnerCollection Items { get; }
         public FillPrimitive GroupFill { get; } = new FillPrimitive();
+        /// <summary>Its box, kept in the tab's strip (not moved to its overflow menu) and as large as the host's bounds (Mono's host would keep the box's own size, centred in them).</summary>
+        class GroupHost : ToolStripControlHost
+        {
+            readonly RadRibbonBarGroup group;
+            public GroupHost(RadRibbonBarGroup group) : base(new Panel { BackColor = Color.Transparent })
+            {
+                this.group = group;
+                Overflow = ToolStripItemOverflow.Never;
+                Control.Controls.Add(group.strip);
+                Control.Controls.Add(group.caption);
+                int width = 0;
+                group.strip.Layout += (s, e) => { if (width != (width = GetPreferredSize(Size.Empty).Width)) Owner?.PerformLayout(); };
+            }
+            public override Size GetPreferredSize(Size constrainingSize) =>
+                new Size(Math.Max(group.strip.PreferredSize.Width, group.caption.PreferredWidth), base.GetPreferredSize(constrainingSize).Height);
+            protected override void OnBoundsChanged() { Control.Size = Size; base.OnBoundsChanged(); }
+            /// <summary>Not the box's: Mono's would make the box's window before the box is in the strip, and a box hidden then would never reach it.</summary>
+            protected override AccessibleObject CreateAccessibilityInstance() => new ToolStripItemAccessibleObject(this);
+        }
     }
 
     public class RadRibbonBarBackstageView : Panel, ISupportInitialize
