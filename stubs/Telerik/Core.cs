@@ -137,11 +137,10 @@ namespace Telerik.WinControls
     public class RadItemOwnerCollection : RadElementCollection<RadItem>
     {
         readonly Func<ToolStripItemCollection> target;
-        readonly Func<ToolStripItem> before;
         public RadItem this[string name] => this.FirstOrDefault(i => i.Name == name);
-        internal RadItemOwnerCollection(Func<ToolStripItemCollection> target, Func<ToolStripItem> before = null)
+        internal RadItemOwnerCollection(Func<ToolStripItemCollection> target)
         {
-            this.target = target; this.before = before;
+            this.target = target;
             Added = Attach;
             Removed = i => { foreach (var h in i.Hosts) h.Owner?.Items.Remove(h); };
         }
@@ -149,11 +148,7 @@ namespace Telerik.WinControls
         {
             var t = target();
             if (t == null) return;
-            foreach (var h in item.Hosts)
-            {
-                var b = before?.Invoke();
-                if (b != null && t.Contains(b)) t.Insert(t.IndexOf(b), h); else t.Add(h);
-            }
+            foreach (var h in item.Hosts) t.Add(h);
         }
     }
 

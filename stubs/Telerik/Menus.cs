@@ -127,13 +127,7 @@ namespace Telerik.WinControls.UI
         {
             var box = new RadCheckBox();
             box.ToggleStateChanged += (s, a) => ToggleStateChanged?.Invoke(this, a);
-            return new Sized(box);
-        }
-        /// <summary>Its box takes the item's size (its caption's, in the strip's font), as in .NET; Mono's host keeps the box at CheckBox's default 104 px and cuts the caption.</summary>
-        class Sized : ToolStripControlHost
-        {
-            public Sized(Control c) : base(c) { }
-            protected override void OnBoundsChanged() { Control.Size = Size; base.OnBoundsChanged(); }
+            return new SizedControlHost(box); // its box takes the item's size (its caption's, in the strip's font)
         }
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }
         public bool IsChecked { get => Checked; set => Checked = value; }
@@ -399,8 +393,8 @@ namespace Telerik.WinControls.UI
         public override Color BackColor { get; set; }
         public RadItemOwnerCollection Items { get; }
         public FillPrimitive GroupFill { get; } = new FillPrimitive();
-        /// <summary>Its box, kept in the tab's strip (not moved to its overflow menu) and as large as the host's bounds (Mono's host would keep the box's own size, centred in them).</summary>
-        class GroupHost : ToolStripControlHost
+        /// <summary>Its box, kept in the tab's strip (not moved to its overflow menu).</summary>
+        class GroupHost : SizedControlHost
         {
             readonly RadRibbonBarGroup group;
             public GroupHost(RadRibbonBarGroup group) : base(new Panel { BackColor = Color.Transparent })
@@ -414,10 +408,16 @@ namespace Telerik.WinControls.UI
             }
             public override Size GetPreferredSize(Size constrainingSize) =>
                 new Size(Math.Max(group.strip.PreferredSize.Width, group.caption.PreferredWidth), base.GetPreferredSize(constrainingSize).Height);
-            protected override void OnBoundsChanged() { Control.Size = Size; base.OnBoundsChanged(); }
             /// <summary>Not the box's: Mono's would make the box's window before the box is in the strip, and a box hidden then would never reach it.</summary>
             protected override AccessibleObject CreateAccessibilityInstance() => new ToolStripItemAccessibleObject(this);
         }
+    }
+
+    /// <summary>A host whose control takes the host's bounds, as in .NET; Mono's keeps the control's own size, centred in them.</summary>
+    class SizedControlHost : ToolStripControlHost
+    {
+        public SizedControlHost(Control control) : base(control) { }
+        protected override void OnBoundsChanged() { Control.Size = Size; base.OnBoundsChanged(); }
     }
 
     public class RadRibbonBarBackstageView : Panel, ISupportInitialize
