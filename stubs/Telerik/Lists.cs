@@ -225,7 +225,8 @@ namespace Telerik.WinControls.UI
         }
         /// <summary>A bound SelectedValue goes back to its field once the selection changed, as in .NET; Mono's binding writes it at each
         /// validation, nothing chosen as DBNull, which a text field refuses: the validation fails and the focus and the form stay.
-        /// A list still showing its field's value (nothing chosen for a value not in the list) writes nothing; nothing chosen otherwise
+        /// A list still showing its field's value (nothing chosen for a value not in the list) writes nothing, nor does one whose rows'
+        /// position has no record left (its list emptied behind the BindingSource): no current record is read; nothing chosen otherwise
         /// writes "" into a text field, as .NET's binding (formatting off) converts a null SelectedValue, and the screen's checks refuse it.</summary>
         protected override void OnValidating(CancelEventArgs e)
         {
@@ -240,6 +241,7 @@ namespace Telerik.WinControls.UI
         bool ShowsField(Binding b)
         {
             var m = b.BindingManagerBase;
+            if (m != null && m.Position >= m.Count) return true; // no record there: nothing to write
             if (m == null || m.Position < 0 || m.Current == null) return false;
             var p = TypeDescriptor.GetProperties(m.Current).Find(b.BindingMemberInfo.BindingField, true);
             if (p == null) return false;
