@@ -1245,6 +1245,7 @@ namespace Telerik.WinControls.UI
             var a = new GridViewCellCancelEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), null);
             Raise(() => CellBeginEdit?.Invoke(this, a));
             e.Cancel = a.Cancel;
+            edited = base.Rows[e.RowIndex].Cells[e.ColumnIndex]; editedValue = edited.Value;
         }
         /// <summary>Down or Enter in the row for new records commits the typed record, as in Telerik (DataGridView has no row below it to go to);
         /// Tab in a row's last cell goes on to the next row's first cell, validating (or committing) the row left, as Telerik does (Mono's DataGridView
@@ -1308,12 +1309,19 @@ namespace Telerik.WinControls.UI
             var ed = editor; editor = null;
             Raise(() => CellEndEdit?.Invoke(this, new GridViewCellEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), ed)));
         }
+        DataGridViewCell edited; object editedValue; // the cell whose edit began last, and its value as the editor opened (or as last told changed)
+        /// <summary>A changed value marks its row modified, goes to the record and raises CellValueChanged. An editor left on the value it
+        /// opened on changes nothing, as in Telerik, which compares the editor's value with the cell's (Mono's grid writes the editor's value
+        /// back on leaving, a new object, and tells of a change whenever it is not the same reference).</summary>
         protected override void OnCellValueChanged(DataGridViewCellEventArgs e)
         {
             base.OnCellValueChanged(e);
             if (syncing || e.RowIndex < 0 || e.ColumnIndex < 0) return;
             var row = RowAt(e.RowIndex);
             if (row == null) return;
+            var cell = base.Rows[e.RowIndex].Cells[e.ColumnIndex];
+            if (cell == edited && cell.IsInEditMode && Equals(cell.Value, editedValue)) return;
+            if (cell == edited) editedValue = cell.Value;
             row.IsModified = true;
             WriteBack(row, base.Columns[e.ColumnIndex]);
             Raise(() => CellValueChanged?.Invoke(row.Cells[e.ColumnIndex], new GridViewCellEventArgs(row, ColAt(e.ColumnIndex), null))); // Telerik's sender is the cell
