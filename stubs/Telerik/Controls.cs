@@ -342,10 +342,23 @@ namespace Telerik.WinControls.UI
         void ISupportInitialize.EndInit() { }
         public SplitPanelSizeInfo SizeInfo { get; } = new SplitPanelSizeInfo();
         public bool Collapsed { get => !Visible; set => Visible = !value; }
+        (int Minimum, int Maximum)? designed;
+        /// <summary>A menu or command bar that it holds, sized for one row, takes the height of the rows it wraps onto (Telerik's grow to hold them):
+        /// its MinimumSize and MaximumSize, kept as designed and back when the rows fit again, rise to the rows, and its container lays it out again.</summary>
+        internal void Hold(int rows)
+        {
+            if (!IsHandleCreated || Parent == null) return;
+            designed = designed ?? (SizeInfo.MinimumSize.Height, SizeInfo.MaximumSize.Height);
+            int minimum = Math.Max(designed.Value.Minimum, rows), maximum = designed.Value.Maximum > 0 ? Math.Max(designed.Value.Maximum, rows) : 0;
+            if (minimum == SizeInfo.MinimumSize.Height && maximum == SizeInfo.MaximumSize.Height) return;
+            SizeInfo.MinimumSize = new Size(SizeInfo.MinimumSize.Width, minimum);
+            SizeInfo.MaximumSize = new Size(SizeInfo.MaximumSize.Width, maximum);
+            Parent.PerformLayout();
+        }
     }
 
     /// <summary>Lays its split panels side by side (Vertical) or one above the other (Horizontal),
-    /// absolute or capped panels at their size, the others sharing the rest as they were drawn.</summary>
+    /// absolute or capped panels at their size (not under their MinimumSize), the others sharing the rest as they were drawn.</summary>
     public class RadSplitContainer : Panel, ISupportInitialize
     {
         Orientation orientation = Orientation.Vertical;
@@ -375,7 +388,7 @@ namespace Telerik.WinControls.UI
                 var si = Info(parts[i]);
                 if (si.Weight == 0) si.Weight = Math.Max(1, Along(parts[i].Size));
                 if (si.SizeMode == SplitPanelSizeMode.Absolute) size[i] = Math.Min(Math.Max(Along(si.AbsoluteSize), Along(si.MinimumSize)), Along(si.MaximumSize) > 0 ? Along(si.MaximumSize) : int.MaxValue);
-                else if (Along(si.MaximumSize) > 0) size[i] = Math.Min(si.Weight, Along(si.MaximumSize));
+                else if (Along(si.MaximumSize) > 0) size[i] = Math.Min(Math.Max(si.Weight, Along(si.MinimumSize)), Along(si.MaximumSize));
                 else { size[i] = -1; weights += si.Weight; continue; }
                 rest -= size[i];
             }

@@ -64,24 +64,16 @@ namespace Telerik.WinControls.UI
         void ISupportInitialize.BeginInit() { }
         void ISupportInitialize.EndInit() { }
         public new RadItemOwnerCollection Items { get; }
-        (int Absolute, int Maximum)? designed;
         /// <summary>Its height holds its rows whenever it lays out, as Telerik's menu grows to hold them, and what lies below makes room:
         /// the parent docks its controls again even where its screen left its layout suspended, and a split panel sized for one row
-        /// (AbsoluteSize and MaximumSize, kept as designed) takes the height of the rows.</summary>
+        /// takes the height of the rows (SplitPanel.Hold).</summary>
         protected override void OnLayout(LayoutEventArgs e)
         {
             base.OnLayout(e);
             if (Parent == null || !Parent.IsHandleCreated) return;
             int rows = GetPreferredSize(new Size(Width, 0)).Height;
             if (rows != Height) Parent.LayoutEngine.Layout(Parent, new LayoutEventArgs(this, "Bounds"));
-            if (!(Parent is SplitPanel p) || p.Parent == null) return;
-            var info = p.SizeInfo;
-            designed = designed ?? (info.AbsoluteSize.Height, info.MaximumSize.Height);
-            int absolute = Math.Max(designed.Value.Absolute, rows), maximum = designed.Value.Maximum > 0 ? Math.Max(designed.Value.Maximum, rows) : 0;
-            if (absolute == info.AbsoluteSize.Height && maximum == info.MaximumSize.Height) return;
-            info.AbsoluteSize = new Size(info.AbsoluteSize.Width, absolute);
-            info.MaximumSize = new Size(info.MaximumSize.Width, maximum);
-            p.Parent.PerformLayout();
+            (Parent as SplitPanel)?.Hold(rows);
         }
     }
 
@@ -153,12 +145,14 @@ namespace Telerik.WinControls.UI
     // ---- Command bar: rows of strips, each strip a ToolStrip in a flow panel. ----
 
     /// <summary>Its rows of tool strips, at the height of its rows whatever its Dock: docked Fill it keeps to the top of its parent,
-    /// and its strips wrap onto further rows where Telerik's would overflow, so its siblings fill the space below it.</summary>
+    /// and its strips wrap onto further rows where Telerik's would overflow, so its siblings fill the space below it
+    /// and a split panel sized for one row takes the height of the rows once they wrap, as a wrapped menu's does (SplitPanel.Hold).</summary>
     public class RadCommandBar : FlowLayoutPanel, ISupportInitialize
     {
         bool fill;
         public override DockStyle Dock { get => base.Dock; set { fill = value == DockStyle.Fill; base.Dock = fill ? DockStyle.Top : value; } }
         protected override void OnHandleCreated(EventArgs e) { base.OnHandleCreated(e); if (fill) SendToBack(); }
+        protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); (Parent as SplitPanel)?.Hold(Controls.Cast<Control>().Any(c => c.Visible && c.Top > 0) ? GetPreferredSize(new Size(Width, 0)).Height : 0); }
         public RadCommandBar()
         {
             AutoSizeMode = AutoSizeMode.GrowAndShrink;
