@@ -1271,6 +1271,14 @@ namespace Telerik.WinControls.UI
             base.OnLeave(e);
             if (CurrentRow is GridViewNewRowInfo nuova && nuova.IsModified) nuova.EndAddNewRow();
         }
+        /// <summary>An editor taken out while it has the focus (its edit dropped by Esc or RemoveRow, or ended) gives the focus back to the grid,
+        /// which keeps the keyboard as Telerik's does: Mono's DataGridView disposes the editor and gives the focus to no control, which keys
+        /// and clicks then don't reach.</summary>
+        protected override void OnControlRemoved(ControlEventArgs e)
+        {
+            base.OnControlRemoved(e);
+            if (e.Control.ContainsFocus) Focus();
+        }
         /// <summary>The grid binds its rows itself (DataSource above), DataGridView's own binding is not used: a binding context made
         /// for the form later (the first time a drop-down asks for one, while its cell begins editing) must not end the edit and move the current cell.</summary>
         protected override void OnBindingContextChanged(EventArgs e) { HookCurrency(); if (base.DataSource != null) base.OnBindingContextChanged(e); }
