@@ -191,10 +191,16 @@ namespace Telerik.WinControls.UI
         public RadElementCollection<CommandBarStripElement> Strips { get; }
     }
 
+    /// <summary>A strip of its row, as wide as its items but no wider than its bar: the items that do not fit go into its overflow button
+    /// (shown only then), as Telerik's; one whose OverflowButton is collapsed keeps its items' width.</summary>
     public class CommandBarStripElement : RadElement
     {
-        internal readonly ToolStrip Strip = new ToolStrip { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.None, AutoSize = true };
-        public CommandBarStripElement() { Items = new RadItemOwnerCollection(() => Strip.Items); }
+        internal readonly ToolStrip Strip;
+        public CommandBarStripElement()
+        {
+            Strip = new BarStrip(this) { GripStyle = ToolStripGripStyle.Hidden, Dock = DockStyle.None, AutoSize = true };
+            Items = new RadItemOwnerCollection(() => Strip.Items);
+        }
         public RadItemOwnerCollection Items { get; }
         public override string Text { get => Strip.Text; set => Strip.Text = value; }
         public override bool Enabled { get => Strip.Enabled; set => Strip.Enabled = value; }
@@ -207,6 +213,21 @@ namespace Telerik.WinControls.UI
         public bool EnableDragging { get; set; }
         public bool EnableFloating { get; set; }
         public object FloatingForm { get; set; }
+        class BarStrip : ToolStrip
+        {
+            readonly CommandBarStripElement element;
+            public BarStrip(CommandBarStripElement element)
+            {
+                this.element = element;
+                OverflowButton.DropDown.ItemClicked += (s, e) => OverflowButton.HideDropDown(); // closed before the command runs: Mono's stays open over its dialog or its closed form
+            }
+            public override Size GetPreferredSize(Size proposedSize)
+            {
+                var size = base.GetPreferredSize(proposedSize);
+                if (Parent == null || element.OverflowButton.Visibility != ElementVisibility.Visible) return size;
+                return new Size(Math.Min(size.Width, Parent.DisplayRectangle.Width - Margin.Horizontal), size.Height);
+            }
+        }
     }
 
     public class RadCommandBarBaseItem : RadItem
