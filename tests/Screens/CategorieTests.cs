@@ -237,6 +237,26 @@ namespace Tests.Screens
         {
             NuovaCategoria("Etichette", "Lotto", "A", 20);
             string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Etichette'");
+            NuovaMappaturaBarcode(codice, "Etichetta", (f, grd) =>
+            {
+                Schermate.Scrivi(grd, "cmbTipo", "C");
+                Schermate.Scrivi(grd, "Valore", "ETI");
+                Schermate.Tasto(grd.EditingControl, Keys.Down);
+                Schermate.Scrivi(grd, "cmbTipo", "A");
+                Schermate.Scrivi(grd, "cmbCodCampo", 1);
+                Schermate.Scrivi(grd, "Inizio", 3);
+                Schermate.Scrivi(grd, "Lunghezza", 5);
+                Schermate.Tasto(grd.EditingControl, Keys.Down);
+                Schermate.Evento(f, "btnSalvaEsci_Click");
+            }, "BarcodeMappaturaSalva: Etichetta", "SALVATAGGIO_AVVENUTO_CON_SUCCESSO"); // nessun errore
+
+            Assert.Equal("C 0 ETI,A 1 3", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', TipoDato, CodCampo, Valore, Inizio) ORDER BY Progressivo) FROM Barcode_MappaturaCorpo WHERE CodCategoria = @p0", codice));
+        }
+
+        /// <summary>Frm_Categorie in modifica sulla categoria: in Mappatura barcode una mappatura nuova con la descrizione, un clic sulla
+        /// sua riga nuova, poi le righe e i comandi della prova; infine Salva modifica (Si', password) senza altri messaggi che gli ammessi.</summary>
+        private void NuovaMappaturaBarcode(string codice, string descrizione, Action<Form, RadGridView> righe, params string[] ammessi)
+        {
             using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
             {
                 Schermate.ConRisposte(() => Schermate.Evento(frm, "btnModificaCategoria_Click"), Finestre.Tasto("btnOK"));
@@ -246,24 +266,14 @@ namespace Tests.Screens
                     if (!(f is Frm_MappaturaBarcode)) return false;
                     RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
                     Schermate.Evento(f, "btnNuovaMappatura_Click");
-                    Finestre.Trova<RadTextBox>(f, "txtDescrizioneMappaturaBarcode").Text = "Etichetta";
-                    grd.CurrentRow = grd.MasterView.TableAddNewRow; // un clic sulla riga nuova
-                    Schermate.Scrivi(grd, "cmbTipo", "C");
-                    Schermate.Scrivi(grd, "Valore", "ETI");
-                    Schermate.Tasto(grd.EditingControl, Keys.Down);
-                    Schermate.Scrivi(grd, "cmbTipo", "A");
-                    Schermate.Scrivi(grd, "cmbCodCampo", 1);
-                    Schermate.Scrivi(grd, "Inizio", 3);
-                    Schermate.Scrivi(grd, "Lunghezza", 5);
-                    Schermate.Tasto(grd.EditingControl, Keys.Down);
-                    Schermate.Evento(f, "btnSalvaEsci_Click");
+                    Finestre.Trova<RadTextBox>(f, "txtDescrizioneMappaturaBarcode").Text = descrizione;
+                    grd.CurrentRow = grd.MasterView.TableAddNewRow;
+                    righe(f, grd);
                     return true;
                 });
                 Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaModifica_Click"), Finestre.Tasto("btnYes"), PasswordUtente());
-                Schermate.NessunMessaggio("BarcodeMappaturaSalva: Etichetta", "SALVATAGGIO_AVVENUTO_CON_SUCCESSO"); // nessun errore
+                Schermate.NessunMessaggio(ammessi);
             }
-
-            Assert.Equal("C 0 ETI,A 1 3", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', TipoDato, CodCampo, Valore, Inizio) ORDER BY Progressivo) FROM Barcode_MappaturaCorpo WHERE CodCategoria = @p0", codice));
         }
 
         [Fact]
@@ -272,39 +282,26 @@ namespace Tests.Screens
             NuovaCategoria("Cartellini", "Lotto", "A", 20, "Reparto", "A", 10);
             string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Cartellini'");
             string[] offerte = null;
-            using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
+            NuovaMappaturaBarcode(codice, "Mappa quattro", (f, grd) =>
             {
-                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnModificaCategoria_Click"), Finestre.Tasto("btnOK"));
-                Finestre.Trova<RadDropDownList>(frm, "cmbCategoria").SelectedValue = int.Parse(codice);
-                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnMappaturaBarcode_Click"), f =>
+                for (int inizio = 1; inizio <= 4; inizio += 3) // due righe sullo stesso campo
                 {
-                    if (!(f is Frm_MappaturaBarcode)) return false;
-                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
-                    Schermate.Evento(f, "btnNuovaMappatura_Click");
-                    Finestre.Trova<RadTextBox>(f, "txtDescrizioneMappaturaBarcode").Text = "Mappa quattro";
-                    grd.CurrentRow = grd.MasterView.TableAddNewRow;
-                    for (int inizio = 1; inizio <= 4; inizio += 3) // due righe sullo stesso campo
-                    {
-                        Schermate.Scrivi(grd, "cmbTipo", "A");
-                        Schermate.Scrivi(grd, "cmbCodCampo", 1);
-                        Schermate.Scrivi(grd, "Inizio", inizio);
-                        Schermate.Scrivi(grd, "Lunghezza", 3);
-                        Schermate.Tasto(grd.EditingControl, Keys.Down);
-                    }
-                    Schermate.Evento(f, "btnSalva_Click");
-                    Assert.Contains("Risulta un campo duplicato nella mappatura barcode", Schermate.Messaggi());
-                    grd.CurrentRow = grd.Rows[1];
-                    Schermate.Scrivi(grd, "cmbCodCampo", 2); // il campo corretto
-                    Schermate.Evento(f, "btnSalva_Click");
-                    Schermate.NessunMessaggio("BarcodeMappaturaSalva: Mappa quattro");
-                    Schermate.Evento(f, "btnModificaMappaturaEsistente_Click");
-                    offerte = Finestre.Trova<RadDropDownList>(f, "cmbTestaMappatura").Items.Select(i => i.Text).ToArray();
-                    Schermate.Evento(f, "btnEsci_Click");
-                    return true;
-                });
-                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnSalvaModifica_Click"), Finestre.Tasto("btnYes"), PasswordUtente());
-                Schermate.NessunMessaggio("SALVATAGGIO_AVVENUTO_CON_SUCCESSO");
-            }
+                    Schermate.Scrivi(grd, "cmbTipo", "A");
+                    Schermate.Scrivi(grd, "cmbCodCampo", 1);
+                    Schermate.Scrivi(grd, "Inizio", inizio);
+                    Schermate.Scrivi(grd, "Lunghezza", 3);
+                    Schermate.Tasto(grd.EditingControl, Keys.Down);
+                }
+                Schermate.Evento(f, "btnSalva_Click");
+                Assert.Contains("Risulta un campo duplicato nella mappatura barcode", Schermate.Messaggi());
+                grd.CurrentRow = grd.Rows[1];
+                Schermate.Scrivi(grd, "cmbCodCampo", 2); // il campo corretto
+                Schermate.Evento(f, "btnSalva_Click");
+                Schermate.NessunMessaggio("BarcodeMappaturaSalva: Mappa quattro");
+                Schermate.Evento(f, "btnModificaMappaturaEsistente_Click");
+                offerte = Finestre.Trova<RadDropDownList>(f, "cmbTestaMappatura").Items.Select(i => i.Text).ToArray();
+                Schermate.Evento(f, "btnEsci_Click");
+            }, "SALVATAGGIO_AVVENUTO_CON_SUCCESSO");
 
             Assert.Equal(new[] { "Mappa quattro" }, offerte);
             Assert.Equal("Mappa quattro 2", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', t.Descrizione, (SELECT COUNT(*) FROM Barcode_MappaturaCorpo c WHERE c.CodiceTestaMappatura = t.Codice))) FROM Barcode_MappaturaTesta t WHERE t.CodCategoria = @p0", codice));
