@@ -1280,6 +1280,8 @@ namespace Telerik.WinControls.UI
             base.OnControlRemoved(e);
             if (e.Control.ContainsFocus) Focus();
         }
+        /// <summary>A click gives the grid the focus, so what is typed next reaches it (Mono gives none where its form has lost it, as after a message box).</summary>
+        protected override void OnMouseDown(MouseEventArgs e) { if (!ContainsFocus) Focus(); base.OnMouseDown(e); }
         /// <summary>The grid binds its rows itself (DataSource above), DataGridView's own binding is not used: a binding context made
         /// for the form later (the first time a drop-down asks for one, while its cell begins editing) must not end the edit and move the current cell.</summary>
         protected override void OnBindingContextChanged(EventArgs e) { HookCurrency(); if (base.DataSource != null) base.OnBindingContextChanged(e); }
