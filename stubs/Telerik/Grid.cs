@@ -410,7 +410,12 @@ namespace Telerik.WinControls.UI
             grid.RemoveRow(row.Row);
         }
         public void RemoveAt(int index) => Remove(this[index]);
-        public void Clear() { if (grid.DataSource == null) Base.Clear(); }
+        /// <summary>Removes all the rows; a bound grid's records go from its list too, one by one as with Remove.</summary>
+        public void Clear()
+        {
+            if (grid.DataSource == null) Base.Clear();
+            else foreach (var row in this.ToList()) Remove(row);
+        }
         public int IndexOf(GridViewRowInfo row) => row?.Index ?? -1;
         public bool Contains(GridViewRowInfo row) => IndexOf(row) >= 0;
         public IEnumerator<GridViewRowInfo> GetEnumerator()
