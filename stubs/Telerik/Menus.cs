@@ -215,6 +215,14 @@ namespace Telerik.WinControls.UI
                 this.element = element;
                 OverflowButton.DropDown.ItemClicked += (s, e) => OverflowButton.HideDropDown(); // closed before the command runs: Mono's stays open over its dialog or its closed form
             }
+            /// <summary>Lays itself out for an item shown or hidden that it does not hold itself, as .NET lays out an item's owner: Mono lays out
+            /// only its current parent, none before a layout placed it (the item got no place, the overflow button stayed hidden) or the overflow
+            /// menu (the overflow button stayed, empty).</summary>
+            protected override void OnItemAdded(ToolStripItemEventArgs e)
+            {
+                base.OnItemAdded(e);
+                e.Item.AvailableChanged += (s, a) => { if (e.Item.GetCurrentParent() != this) PerformLayout(); };
+            }
             public override Size GetPreferredSize(Size proposedSize)
             {
                 var size = base.GetPreferredSize(proposedSize);
