@@ -2241,7 +2241,7 @@ INSERT INTO [Ditte] ([Codice], [Descrizione]) VALUES ('DEFAULT', 'DEFAULT')
 GO
 INSERT INTO [Gruppi_Anagrafe] ([CodGruppo], [DescrizioneEstesa], [flagAmministratore]) VALUES ('ADMIN', 'Amministratori', 'S')
 GO
-INSERT INTO [Utenti] ([Login], [Password], [Disattivo], [ObbligoCambioPwd]) VALUES ('Admin', 'xGfFeZMZaHrUzitpQ82+aHj3u7No2j17dQXYXuthZOk=', 'N', 'N')
+INSERT INTO [Utenti] ([Login], [Password], [CartellaSorgente], [CartellaScollegati], [CartellaReindicizzati], [CartellaModificati], [Barcode_CartellaBase], [Barcode_CartellaInputSpezzamento], [Barcode_CartellaInputArchDiretta], [CartellaEstratti], [Disattivo], [ObbligoCambioPwd]) VALUES ('Admin', 'xGfFeZMZaHrUzitpQ82+aHj3u7No2j17dQXYXuthZOk=', '', '', '', '', '', '', '', '', 'N', 'N')
 GO
 INSERT INTO [Gruppi_AssociazioneUtenti] ([CodGruppo], [Utente]) VALUES ('ADMIN', 'Admin')
 GO
