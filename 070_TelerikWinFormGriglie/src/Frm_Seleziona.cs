@@ -10,7 +10,7 @@ using UtilityInterfaccia;
 namespace TelerikWinFormGriglie
 {
     /// <summary>
-    /// Selezione di un elemento (utente, gruppo, azienda business, categoria) secondo la provenienza
+    /// Selezione di un elemento (utente, gruppo, azienda business, tipologia dell'oggetto) secondo la provenienza
     /// </summary>
     public class Frm_Seleziona : TelerikBase
     {
@@ -120,9 +120,10 @@ namespace TelerikWinFormGriglie
                                 elenco.Add(new Elemento { Codice = c.AziendaBusiness, Descrizione = c.Descrizione });
                         break;
                     case ClsStrutture.enumProvenienzaFormSeleziona.ASSOCIAZIONE_CATEGORIAOGGETTO:
-                        Text = "Seleziona categoria";
-                        foreach (TestaCategoria t in ClsCategoria.GetTestateOrderBy("Descrizione"))
-                            elenco.Add(new Elemento { Codice = t.Codice.ToString(), Descrizione = t.Descrizione });
+                        Text = "Seleziona tipologia oggetto";
+                        foreach (ClsBus_CodificaInternaOggetti t in ClsBus_CodificaInternaOggetti.GetByCodOggetto(codiceOggetto))
+                            elenco.Add(new Elemento { Codice = t.TipologiaOggetto, Descrizione = t.DescrizioneEstesa });
+                        txtSerie.Text = txtRegistro.Text = "*";
                         break;
                 }
                 lblSerie.Visible = txtSerie.Visible = lblRegistro.Visible = txtRegistro.Visible = bCategoria;
