@@ -796,6 +796,8 @@ namespace DB
             
             strValore1Formattato = tipoFiltro.GetFormatoParametroByOperatore(filtro.Valore);
             strValore2Formattato = tipoFiltro.GetFormatoParametroByOperatore(filtro.Valore2);
+            if (filtro.Operatore.ToLower().Trim().Equals("in"))
+                strValore1Formattato = strValore1Formattato.Replace("'(", "(").Replace(")'", ")");
             if (filtro.Operatore.ToLower().Trim().Equals("in") && !strValore1Formattato.Contains("("))
             {
                 strValore1Formattato = "(" + strValore1Formattato + ")";

@@ -185,4 +185,48 @@ namespace Tests.Screens
             }
         }
     }
+
+    /// <summary>
+    /// Filtra dopo una ricerca testuale: il visualizzatore passa al filtro dei documenti (frmFiltroDinamico) i documenti trovati come
+    /// filtro "IdCampo IN (...)", che segue quelli della ditta e dell'ultima revisione.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class VisualizzatoreFiltraTests : IClassFixture<DatabaseVisualizzatore>
+    {
+        private readonly DatabaseVisualizzatore db;
+        public VisualizzatoreFiltraTests(DatabaseVisualizzatore db)
+        {
+            this.db = db;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
+        }
+
+        private static T Campo<T>(object oggetto, string nome)
+        {
+            return (T)oggetto.GetType().GetField(nome, BindingFlags.Instance | BindingFlags.NonPublic).GetValue(oggetto);
+        }
+
+        [Fact]
+        public void FiltraDopoUnaRicercaTestuale()
+        {
+            // altri due documenti sullo stesso file: la ricerca di "Rossi" ne trova due su tre
+            string inserisci = "INSERT INTO [P_Contratti firmati] (Cliente, IdCampo, PathFile, CodiceDitta) SELECT @p0, @p1, PathFile, CodiceDitta FROM [P_Contratti firmati] WHERE IdCampo = 1";
+            db.Esegui(inserisci, "Rossi Srl", 2);
+            db.Esegui(inserisci, "Bianchi", 3);
+            frm_Visualizzatore frm = VisualizzatoreTests.Mostra(db.Categoria);
+            try
+            {
+                Campo<CommandBarHostItem>(frm, "chkFiltroAllCategorie").HostedItem = new RadCheckBoxElement(); // come il costruttore dopo la registrazione
+                Campo<CommandBarTextBox>(frm, "txtFiltroCategorie").Text = "Rossi";
+                Campo<CommandBarButton>(frm, "btnFiltraCategorie").PerformClick();
+                Campo<CommandBarButton>(frm, "btnFiltraDocumenti").PerformClick();
+
+                RadGridView grd = Finestre.Trova<RadGridView>(Application.OpenForms.OfType<frmFiltroDinamico>().Single(), "grd");
+                Assert.Equal(new[] { "Rossi", "Rossi Srl" }, Finestre.Valori(grd, "Cliente"));
+            }
+            finally
+            {
+                frm.Close();
+            }
+        }
+    }
 }
