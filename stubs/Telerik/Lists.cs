@@ -263,8 +263,9 @@ namespace Telerik.WinControls.UI
                 if (a.Cancel) return;
             }
             last = now;
-            // no selection on a bound list stays none (Mono's list would move its rows' position back to the first row)
-            if (now >= 0 || DataSource == null) base.OnSelectedIndexChanged(e);
+            // no selection on a bound list stays none (Mono's list would move its rows' position back to the first row); nor does Mono's list
+            // move a position left past the end of a plain list that shrank unseen: it would read the row there to leave it and fail (.NET's passes it by)
+            if ((now >= 0 || DataSource == null) && !(DataManager?.Position >= DataManager?.Count)) base.OnSelectedIndexChanged(e);
             SelectedIndexChanged?.Invoke(this, new PositionChangedEventArgs(now));
             var v = SelectedValue;
             if (!Equals(old, v)) SelectedValueChanged?.Invoke(this, new ValueChangedEventArgs(old, v));
