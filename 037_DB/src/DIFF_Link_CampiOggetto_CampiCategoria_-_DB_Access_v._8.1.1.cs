@@ -306,7 +306,7 @@ cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
 _BranotorColl.AddCommand(cmd1);
 
-cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro) SELECT @AziendaBusinessDestinazione, CodOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = @AziendaBusinessOrigine AND CodOggetto = @CodOggetto");
+cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro) SELECT @AziendaBusinessDestinazione, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = @AziendaBusinessOrigine AND CodOggetto = @CodOggetto");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
@@ -346,7 +346,7 @@ cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDest
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
 _BranotorColl.AddCommand(cmd1);
 
-cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) SELECT @AziendaBusinessDestinazione, CodOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessOrigine");
+cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) SELECT @AziendaBusinessDestinazione, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessOrigine");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
 _BranotorColl.AddCommand(cmd1);

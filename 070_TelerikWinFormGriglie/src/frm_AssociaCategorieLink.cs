@@ -709,7 +709,7 @@ namespace TelerikWinFormGriglie
                 int Num = rowDaEliminare.Count;
                 string Msg = "Sei sicuro di voler eliminare le " + Num + " righe selezionate? ";
 
-                if (Num > 0 && (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, Msg) == ClsGestioneMessaggi.DialogResultBF.Yes))
+                if (Num > 0 && (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, Msg) == ClsGestioneMessaggi.DialogResultBF.OK))
                 {
                     foreach (GridViewRowInfo riga in rowDaEliminare)
                     {
@@ -741,7 +741,7 @@ namespace TelerikWinFormGriglie
                 int NumRighe = rowDaEliminare.Count;
                 string Msg = "Sei sicuro di voler eliminare le " + NumRighe + " righe campi selezionate? ";
 
-                if (NumRighe > 0 && (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, Msg) == ClsGestioneMessaggi.DialogResultBF.Yes))
+                if (NumRighe > 0 && (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, Msg) == ClsGestioneMessaggi.DialogResultBF.OK))
                 {
                     foreach (GridViewRowInfo riga in rowDaEliminare)
                     {
@@ -1186,7 +1186,7 @@ namespace TelerikWinFormGriglie
                     if (sCodice != string.Empty)
                     {
                         string sMessaggio = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.CONFERMA_DUPLICAZIONE_ASSOCIAZIONE_OGGETTO_AZIENDE, cmbOggettiBusiness.SelectedItem.Text);
-                        if (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, sMessaggio) == ClsGestioneMessaggi.DialogResultBF.Yes)
+                        if (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, sMessaggio) == ClsGestioneMessaggi.DialogResultBF.OK)
                         {
                             frmPadre.itemPartenza = sAziendeBusinessPartenza;//Imposto l'azienda di partenza
                             if (!ClsTestaAssociazioneCategoriaGestionale.DuplicaAssociazioniOggettoAziende(sAziendeBusinessPartenza, sCodice, cmbOggettiBusiness.SelectedValue.ToString()))
@@ -1236,7 +1236,7 @@ namespace TelerikWinFormGriglie
                     if (sCodice != string.Empty)
                     {
                         string sMessaggio = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.CONFERMA_DUPLICAZIONE_ASSOCIAZIONE_OGGETTO_AZIENDE, cmbOggettiBusiness.SelectedItem.Text);
-                        if (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, sMessaggio) == ClsGestioneMessaggi.DialogResultBF.Yes)
+                        if (clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.ELIMINA_RIGA_SEG_MSG, sMessaggio) == ClsGestioneMessaggi.DialogResultBF.OK)
                         {
                             if (!ClsTestaAssociazioneCategoriaGestionale.DuplicaAssociazioneTraAziende(sAziendeBusinessPartenza, sCodice))
                             {

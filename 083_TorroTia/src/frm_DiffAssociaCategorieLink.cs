@@ -1112,7 +1112,7 @@ namespace TorroTia
                     string itemSelezionato = string.Empty;
                     frm.ShowDialog();
                     itemSelezionato = frm.itemSelezionato;
-                    if (itemSelezionato != string.Empty && clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.Err067, new string[] { cmbOggettiBusiness.SelectedItem.Text }) == ClsGestioneMessaggi.DialogResultBF.Yes)
+                    if (itemSelezionato != string.Empty && clsMessaggioCustom.showOptionOKCancel(clsErrori.enumTipoErrore.Err067, new string[] { cmbOggettiBusiness.SelectedItem.Text }) == ClsGestioneMessaggi.DialogResultBF.OK)
                     {
                         if (ClsDIFF_LinkOggettiCategorie.DuplicaAssociazioneTraAziende(itemPartenza, itemSelezionato) == false)
                         {

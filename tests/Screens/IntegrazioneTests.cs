@@ -136,6 +136,90 @@ namespace Tests.Screens
             Assert.Equal("an_conto", db.Valore("SELECT NomeCampoBus FROM BUS_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'FORNITORI' AND CodiceCampoBed = 1"));
         }
 
+        /// <summary>Risposta a Frm_Seleziona: sceglie l'azienda e conferma.</summary>
+        internal static Func<Form, bool> Azienda(string azienda)
+        {
+            return f =>
+            {
+                if (!(f is Frm_Seleziona)) return false;
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(f, "grd"), "Codice", azienda);
+                Finestre.Trova<RadButton>(f, "btnConferma").PerformClick();
+                return true;
+            };
+        }
+
+        /// <summary>L'oggetto Clienti (con serie) collegato in AZ1 alla categoria per la serie * (coi campi 1 e 2) e per la serie A; la prova gira sulla schermata aperta su di lui.</summary>
+        private void ConClienti(Action<frm_AssociaCategorieLink> prova)
+        {
+            db.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc, AmmetteArchAuto, AmmetteFascAuto, " +
+                "CampiSalvataggioDoc, AmmetteArchConBarcode, AmmetteRegistro) VALUES ('CLIENTI', 'Clienti', 'S', 'anagra', 'N', 'S', 'N', 'N', 'N', 'codditt,an_conto', 'N', 'N')");
+            db.Esegui("INSERT INTO BUS_LinkOggettiCategorie (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, Serie, Registro, FiltroWhere, TabellaGestionale) " +
+                "VALUES ('AZ1', 'CLIENTI', 0, 1, '*', '*', '', 'anagra'), ('AZ1', 'CLIENTI', 0, 1, 'A', '*', '', 'anagra')");
+            db.Esegui("INSERT INTO BUS_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) " +
+                "VALUES ('AZ1', 'CLIENTI', 0, 1, 'an_conto', 1, '*', '*'), ('AZ1', 'CLIENTI', 0, 1, 'an_descr1', 2, '*', '*')");
+            try
+            {
+                using (frm_AssociaCategorieLink frm = Schermate.Apri<frm_AssociaCategorieLink>())
+                {
+                    Finestre.Trova<RadDropDownList>(frm, "cmbOggettiBusiness").SelectedValue = "CLIENTI";
+                    Application.DoEvents();
+                    prova(frm);
+                }
+            }
+            finally
+            {
+                db.Esegui("DELETE FROM BUS_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'CLIENTI'");
+                db.Esegui("DELETE FROM BUS_LinkOggettiCategorie WHERE CodOggetto = 'CLIENTI'");
+                db.Esegui("DELETE FROM BUS_Oggetti WHERE Codice = 'CLIENTI'");
+            }
+        }
+
+        [Fact]
+        public void EliminaRigaConOkTogliLaRigaSceltaConAnnullaLaTiene()
+        {
+            ConClienti(frm =>
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdCategorieOggetti"), campi = Finestre.Trova<RadGridView>(frm, "grdCampi");
+                foreach (var caso in new[] { Tuple.Create(campi, "CodiceCampoBed", "2", "1"), Tuple.Create(grd, "Serie", "A", "*") })
+                {
+                    caso.Item1.Focus(); // Elimina riga lavora sulla griglia attiva
+                    Finestre.Seleziona(caso.Item1, caso.Item2, caso.Item3);
+                    Schermate.ConRisposte(() => Schermate.Evento(frm, "radEliminaRiga_Click"), Finestre.Tasto("btnCancel"));
+                    Assert.Equal(new[] { caso.Item4, caso.Item3 }, Finestre.Valori(caso.Item1, caso.Item2).OrderBy(v => v));
+                    Schermate.ConRisposte(() => Schermate.Evento(frm, "radEliminaRiga_Click"), Finestre.Tasto("btnOK"));
+                    Assert.Equal(new[] { caso.Item4 }, Finestre.Valori(caso.Item1, caso.Item2));
+                }
+                Schermate.NessunMessaggio();
+                Assert.Equal("1", db.Valore("SELECT GROUP_CONCAT(CodiceCampoBed) FROM BUS_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'CLIENTI'"));
+                Assert.Equal("*", db.Valore("SELECT GROUP_CONCAT(Serie) FROM BUS_LinkOggettiCategorie WHERE CodOggetto = 'CLIENTI'"));
+            });
+        }
+
+        [Fact]
+        public void DuplicaTraAziendeConOkCopiaLeAssociazioniConAnnullaNessuna()
+        {
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "AZ2", Descrizione = "Seconda azienda", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            try
+            {
+                ConClienti(frm =>
+                {
+                    // l'oggetto corrente, poi tutti gli oggetti: Annulla non copia, OK copia in AZ2 i collegamenti e i campi di Clienti
+                    foreach (string voce in new[] { "radDuplicaAssociazioniOggettiTraAziende_Click", "radbtnDuplicaImpostazTuttiOggettiTraAziende_Click" })
+                    {
+                        Schermate.ConRisposte(() => Schermate.Evento(frm, voce), Azienda("AZ2"), Finestre.Tasto("btnCancel"));
+                        Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = 'AZ2'"));
+                        Schermate.ConRisposte(() => Schermate.Evento(frm, voce), Azienda("AZ2"), Finestre.Tasto("btnOK"));
+                        Assert.Equal("*,A", db.Valore("SELECT GROUP_CONCAT(Serie ORDER BY Serie) FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = 'AZ2' AND CodOggetto = 'CLIENTI'"));
+                        Assert.Equal("an_conto,an_descr1", db.Valore("SELECT GROUP_CONCAT(NomeCampoBus ORDER BY CodiceCampoBed) FROM BUS_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = 'AZ2' AND CodOggetto = 'CLIENTI'"));
+                        db.Esegui("DELETE FROM BUS_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = 'AZ2'");
+                        db.Esegui("DELETE FROM BUS_LinkOggettiCategorie WHERE AziendaBusiness = 'AZ2'");
+                    }
+                });
+            }
+            finally { db.Esegui("DELETE FROM BUS_Connessioni WHERE AziendaBusiness = 'AZ2'"); }
+        }
+
         [Fact]
         public void AssociaDueDitteAlleDitteDelGestionale()
         {

@@ -279,6 +279,49 @@ namespace Tests.Sdk
             }
         }
 
+        /// <summary>Le copie tra aziende (l'oggetto corrente con Sì, tutti gli oggetti con OK) fanno nella seconda azienda i collegamenti
+        /// dell'oggetto e i loro campi, ciascuno col suo tipo; No e Annulla non copiano.</summary>
+        [Fact]
+        public void DuplicaTraAziendeCopiaICollegamentiColLoroTipo()
+        {
+            database.EntraDopoIlLogin();
+            ClsFramework.AziendaBusiness = DatabaseSdk.AziendaBus;
+            CollegamentoDifferitoTests.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')"); // il codice cliente che cifra le connessioni
+            foreach (string azienda in new[] { DatabaseSdk.AziendaBus, "AZIENDA2" })
+                Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = azienda, Descrizione = "Gestionale", Server = DatabaseSdk.Server, Login = DatabaseSdk.UtenteDb,
+                    Password = DatabaseSdk.PasswordDb, DataBase = database.NomeDb, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('ERPCOPIA', 'Documenti', 'S', 'erp_copia', 'S', 'N', 'S')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('ERPCOPIA', 'V', 'DDT', 'DDT di vendita'), ('ERPCOPIA', 'A', 'DDA', 'DDT di acquisto')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro) VALUES (@p0, 'ERPCOPIA', 'V', 1, '*', '*'), (@p0, 'ERPCOPIA', 'A', 1, '*', '*')", DatabaseSdk.AziendaBus);
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) " +
+                "VALUES (@p0, 'ERPCOPIA', 'V', 1, 'tm_numdoc', 1, '*', '*'), (@p0, 'ERPCOPIA', 'A', 1, 'tm_numdoc', 1, '*', '*')", DatabaseSdk.AziendaBus);
+            Func<string, string> copiati = tabella => Convert.ToString(TnetSql.ExecuteScalar(new SqlCommand("SELECT GROUP_CONCAT(TipologiaOggetto ORDER BY TipologiaOggetto) FROM " + tabella + " WHERE AziendaBusiness = 'AZIENDA2' AND CodOggetto = 'ERPCOPIA'")));
+            try
+            {
+                using (frm_DiffAssociaCategorieLink frm = Apri<frm_DiffAssociaCategorieLink>())
+                {
+                    foreach (var voce in new[] { Tuple.Create("radDuplicaAssociazioniOggettiTraAziende_Click", "btnYes", "btnNo"), Tuple.Create("radbtnDuplicaImpostazTuttiOggettiTraAziende_Click", "btnOK", "btnCancel") })
+                    {
+                        Finestre.ConRisposte(() => Tests.Screens.Schermate.Evento(frm, voce.Item1), Tests.Screens.IntegrazioneTests.Azienda("AZIENDA2"), Finestre.Tasto(voce.Item3));
+                        Assert.Equal("", copiati("DIFF_LinkOggettiCategorie"));
+                        Finestre.ConRisposte(() => Tests.Screens.Schermate.Evento(frm, voce.Item1), Tests.Screens.IntegrazioneTests.Azienda("AZIENDA2"), Finestre.Tasto(voce.Item2));
+                        Assert.Equal(new[] { "A,V", "A,V" }, new[] { copiati("DIFF_LinkOggettiCategorie"), copiati("DIFF_Link_CampiOggetto_CampiCategoria") });
+                        CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = 'AZIENDA2'");
+                        CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_LinkOggettiCategorie WHERE AziendaBusiness = 'AZIENDA2'");
+                    }
+                }
+            }
+            finally
+            {
+                CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'ERPCOPIA'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_LinkOggettiCategorie WHERE CodOggetto = 'ERPCOPIA'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_CodificaInternaOggetti WHERE CodOggetto = 'ERPCOPIA'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Oggetti WHERE Codice = 'ERPCOPIA'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Connessioni");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM KEY_DatiLicenza");
+            }
+        }
+
         /// <summary>TorroTia.exe (il suo Main): il login rifiutato (nessuna licenza) chiude il menu gia' nel caricamento e il programma finisce.</summary>
         [Fact]
         public void TorroTiaDopoIlLoginRifiutatoFinisce()
