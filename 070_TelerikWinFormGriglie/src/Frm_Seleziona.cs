@@ -26,8 +26,8 @@ namespace TelerikWinFormGriglie
         public string codGruppoSelezionato = null;
         /// <summary>Elemento di partenza, escluso dall'elenco</summary>
         public string itemPartenza = string.Empty;
-        /// <summary>Elemento scelto; null se la selezione è annullata</summary>
-        public string itemSelezionato = null;
+        /// <summary>Elemento scelto; vuoto se la selezione è annullata</summary>
+        public string itemSelezionato = string.Empty;
         public string codiceOggetto = string.Empty;
         public int codiceCategoria = 0;
         public string serie = string.Empty;
