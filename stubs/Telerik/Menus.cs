@@ -155,6 +155,7 @@ namespace Telerik.WinControls.UI
         protected override void OnLayout(LayoutEventArgs e) { base.OnLayout(e); (Parent as SplitPanel)?.Hold(Controls.Cast<Control>().Any(c => c.Visible && c.Top > 0) ? GetPreferredSize(new Size(Width, 0)).Height : 0); }
         public RadCommandBar()
         {
+            AutoSize = true; // as Telerik's, where a screen's designer does not set it (frm_Visualizzatore): its rows would lie under what follows
             AutoSizeMode = AutoSizeMode.GrowAndShrink;
             Rows = new RadElementCollection<CommandBarRowElement>
             {
