@@ -24,6 +24,21 @@ namespace Telerik.WinControls.UI
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
         void ISupportInitialize.EndInit() { }
+        Control focusedBefore;
+        static Control FocusedIn(Control c) => c.Focused ? c : c.Controls.Cast<Control>().Where(x => x.ContainsFocus).Select(FocusedIn).FirstOrDefault();
+        /// <summary>Shown modally, the form gives the focus back on closing to the control of the form below that had it, as .NET does
+        /// (Mono, with no window manager to activate that form again, leaves no control focused, and what is typed next reaches nothing).</summary>
+        protected override void OnLoad(EventArgs e)
+        {
+            if (Modal) focusedBefore = Application.OpenForms.Cast<Form>().Where(f => f != this && f.ContainsFocus).Select(FocusedIn).FirstOrDefault(c => c != null);
+            base.OnLoad(e);
+        }
+        protected override void OnFormClosed(FormClosedEventArgs e)
+        {
+            base.OnFormClosed(e);
+            if (focusedBefore != null && focusedBefore.CanFocus) focusedBefore.Focus();
+            focusedBefore = null;
+        }
     }
 
     public class RadRibbonForm : RadForm { }
