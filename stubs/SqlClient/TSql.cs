@@ -55,6 +55,8 @@ namespace System.Data.SqlClient
             Rule(@"\bDELETE\s+(?!FROM\b)(?=(?:\w+|\u0002\d+\u0002)(?:\s*$|\s+(?!FROM\b)\w))", "DELETE FROM "), // DELETE Table WHERE ...
             // UPDATE alias SET ... FROM table alias JOIN ...: MariaDB names the joined tables after UPDATE
             Rule(@"\bUPDATE\s+(\w+)\s+SET\s+((?:(?!\bFROM\b)[^;])+?)\s+FROM\s+((?:\w+|\u0002\d+\u0002)\s+(?:AS\s+)?\1\b(?:(?!\bWHERE\b)[^;])*?)(?=\s+WHERE\b|\s*;|\s*$)", "UPDATE $3 SET $2"),
+            // UPDATE [table] SET [col] = ... FROM [table] JOIN ...: the same, the column set named with its table (MariaDB would find it in both)
+            Rule(@"\bUPDATE\s+(\u0002\d+\u0002)\s+SET\s+(\u0002\d+\u0002\s*=(?:(?!\bFROM\b)[^;])+?)\s+FROM\s+(\u0002\d+\u0002\s+(?:INNER\s+)?JOIN\b(?:(?!\bWHERE\b)[^;])*?)(?=\s+WHERE\b|\s*;|\s*$)", "UPDATE $3 SET $1.$2"),
             Rule(@"^\s*;+", ""),                         // ;WITH ...: no empty statement before
             Rule(@"\bROW_NUMBER\b(?!\s*\()", "[row_number]"), // row_number as a name
             Rule(@"(?<=\bFROM\s+)RELEASE\b", "[Release]"),    // the table Release (a keyword of MariaDB)
@@ -218,8 +220,10 @@ namespace System.Data.SqlClient
                     else if (c == ';' && depth == 0) break;
                 }
                 while (end > 0 && char.IsWhiteSpace(text[end - 1])) end--;
-                if (!percent) text = text.Insert(end, " LIMIT " + n);
-                text = text.Substring(0, m.Index) + "SELECT" + m.Groups[1].Value + " " + text.Substring(m.Index + m.Length);
+                // IN (SELECT ... LIMIT n): MariaDB takes the limited SELECT as a derived table
+                bool inList = !percent && Regex.IsMatch(text.Substring(0, m.Index), @"\bIN\s*\(\s*$", Options);
+                if (!percent) text = text.Insert(end, " LIMIT " + n + (inList ? ") AS [top]" : ""));
+                text = text.Substring(0, m.Index) + (inList ? "SELECT * FROM (SELECT" : "SELECT") + m.Groups[1].Value + " " + text.Substring(m.Index + m.Length);
             }
             return text;
         }

@@ -20,7 +20,8 @@ namespace Tests.DB
 
     /// <summary>
     /// Le classi DB sulle tabelle dell'archivio: l'Insert che restituisce l'identita' del record nuovo
-    /// ("INSERT ... VALUES (...) SELECT @@IDENTITY") e l'eliminazione di un campo di una tabella di base.
+    /// ("INSERT ... VALUES (...) SELECT @@IDENTITY"), l'eliminazione di un documento, che rende ultima la sua revisione precedente,
+    /// e l'eliminazione di un campo di una tabella di base.
     /// </summary>
     [Collection("Accessodb.ini")]
     public class EntitaDinamicheTests : IClassFixture<DatabaseEntitaDinamiche>
@@ -33,6 +34,21 @@ namespace Tests.DB
         {
             int id = new FE_Consolle_Notifiche { ID_Record = 1, CodiceCategoria = 1, ChiaveRecordCategoria = 1, Tipo = "S", SyncroPec = "N" }.Insert();
             Assert.Equal("S", FE_Consolle_Notifiche.GetByPk(id).Tipo);
+        }
+
+        [Fact]
+        public void EliminaIlDocumentoERipristinaLaRevisionePrecedente()
+        {
+            // il documento 3 e' l'ultima revisione dei documenti 1 e 2, il 4 un altro documento
+            db.Esegui("CREATE TABLE [P_Contratti] ([IdCampo] INT NOT NULL PRIMARY KEY, [CodiceDitta] NVARCHAR(10), [Padre Revisione] INT, [Numero Revisione] INT, [Ultima Revisione] NVARCHAR(1))");
+            db.Esegui("INSERT INTO [P_Contratti] VALUES (1, 'D1', 1, 0, 'N'), (2, 'D1', 1, 1, 'N'), (3, 'D1', 1, 2, 'S'), (4, 'D1', 4, 0, 'S')");
+
+            // come ClsDocumento.CancellaRecord per l'Elimina del visualizzatore
+            string errore;
+            Assert.True(EntityDinamica.EseguiCancellazioneDocumento(true, "admin", "D1", "Contratti", 1, 3, -1, out errore), errore);
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM [P_Contratti] WHERE [IdCampo] = 3"));
+            Assert.Equal(2, db.Conta("SELECT COUNT(*) FROM [P_Contratti] WHERE [Ultima Revisione] = 'S' AND [IdCampo] IN (2, 4)"));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [P_Contratti] WHERE [Ultima Revisione] = 'N' AND [IdCampo] = 1"));
         }
 
         [Fact]
