@@ -1238,9 +1238,11 @@ namespace TelerikWinFormGriglie
         }
 
         #endregion
-        /// <summary>Agganciato dal designer: il valore della cella cambia nell'editor</summary>
+        /// <summary>Spuntato o tolto Associato: la riga entra o esce dalle associazioni che Elabora salva</summary>
         private void grd_ValueChanged(object sender, EventArgs e)
         {
+            if (grdCtlFiltro.ActiveEditor is RadCheckBoxEditor)
+                SelezionaDeselezioneAssociazione(Convert.ToBoolean(grdCtlFiltro.ActiveEditor.Value), grdCtlFiltro.CurrentRow);
         }
     }
 }
