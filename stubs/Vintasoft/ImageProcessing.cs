@@ -45,7 +45,8 @@ namespace Vintasoft.Imaging.ImageProcessing
         protected override Bitmap Elabora(Bitmap sorgente)
         {
             Bitmap tela = new Bitmap(larghezza, altezza);
-            tela.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+            if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) // a page without resolution keeps the new bitmap's
+                tela.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
             using (Graphics g = Graphics.FromImage(tela))
             {
                 g.Clear(CanvasColor);
@@ -76,7 +77,8 @@ namespace Vintasoft.Imaging.ImageProcessing.Transforms
             if (normale % 90 == 0)
             {
                 Bitmap copia = new Bitmap(sorgente);
-                copia.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+                if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) // a page without resolution keeps the new bitmap's
+                    copia.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
                 copia.RotateFlip(normale == 90 ? RotateFlipType.Rotate90FlipNone : normale == 180 ? RotateFlipType.Rotate180FlipNone :
                                  normale == 270 ? RotateFlipType.Rotate270FlipNone : RotateFlipType.RotateNoneFlipNone);
                 return copia;
@@ -85,7 +87,8 @@ namespace Vintasoft.Imaging.ImageProcessing.Transforms
             double cos = Math.Abs(Math.Cos(radianti)), sin = Math.Abs(Math.Sin(radianti));
             int w = (int)Math.Ceiling(sorgente.Width * cos + sorgente.Height * sin), h = (int)Math.Ceiling(sorgente.Width * sin + sorgente.Height * cos);
             Bitmap ruotata = new Bitmap(w, h);
-            ruotata.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+            if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) // a page without resolution keeps the new bitmap's
+                ruotata.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
             using (Graphics g = Graphics.FromImage(ruotata))
             {
                 g.Clear(sfondo);
