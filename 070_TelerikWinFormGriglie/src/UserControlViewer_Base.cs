@@ -176,10 +176,7 @@ namespace TelerikWinFormGriglie
                 string nuovoFile = Path.Combine(documento.GetPath_APPOGGIO(), nomeFile);
                 imageViewer.Images.SaveSync(nuovoFile, encoder);
                 documento.LoadStreamFromfile(nuovoFile, false);
-                if (documento.IdDocumento == 0)
-                    documento.PathCompletoFile = nuovoFile;
-                else
-                    documento.PathCompletoFileDowload = nuovoFile;
+                documento.PathCompletoFileDowload = nuovoFile;
                 DocumentIsChanged = false;
             }
             catch (Exception ex)

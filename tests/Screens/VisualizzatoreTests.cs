@@ -56,7 +56,7 @@ namespace Tests.Screens
             Assert.True(doc.SalvaDocumento(), Schermate.Messaggi());
         }
 
-        private static byte[] Pdf()
+        internal static byte[] Pdf()
         {
             PdfDocumentBuilder pdf = new PdfDocumentBuilder();
             PdfDocumentBuilder.AddedFont font = pdf.AddStandard14Font(Standard14Font.Helvetica);
@@ -152,6 +152,48 @@ namespace Tests.Screens
                 Assert.Equal("1", Finestre.Trova<RadTextBox>(frm, "txtIdDocumentoCorrente").Text);
                 Assert.Equal(" \\ 1", Finestre.Trova<RadLabel>(frm, "lblTotDocumenti").Text);
                 Assert.Contains("Rossi", Finestre.Trova<Control>(frm, "pnlCampi").Controls.OfType<TextBox>().Select(t => t.Text));
+            }
+            finally
+            {
+                frm.Close();
+            }
+        }
+    }
+
+    /// <summary>
+    /// L'indicizzazione (frm_Visualizzatore in inserimento, dietro la registrazione della licenza di imaging): il file della cartella
+    /// sorgente dell'utente con una pagina tolta e' archiviato con quella pagina in meno, e lascia la cartella.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class IndicizzazioneTests : IClassFixture<DatabaseVisualizzatore>
+    {
+        private readonly DatabaseVisualizzatore db;
+        public IndicizzazioneTests(DatabaseVisualizzatore db) { this.db = db; }
+
+        [Fact]
+        public void UnaPaginaTolta()
+        {
+            string sorgente = Directory.CreateDirectory(Path.Combine(db.Archivio, "Sorgente")).FullName, file = Path.Combine(sorgente, "Ordine_Verdi.pdf");
+            File.WriteAllBytes(file, DatabaseVisualizzatore.Pdf());
+            db.Esegui("UPDATE Utenti SET CartellaSorgente = @p0 WHERE Login = @p1", sorgente, DatabaseSchermate.Login);
+            db.Esegui("INSERT INTO TipiFileGestiti (CodGruppo, Estensione, Descrizione) VALUES ('ADMIN', '.pdf', 'PDF')");
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
+            Schermate.Messaggi();
+            frm_Visualizzatore frm = new frm_Visualizzatore(true);
+            try
+            {
+                foreach (string passo in new[] { "LodDimensioniMiniature", "InitializeComponent" })
+                    typeof(frm_Visualizzatore).GetMethod(passo, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(frm, null);
+                frm.Show();
+                Finestre.Trova<RadDropDownList>(frm, "cmbCambiaCategoria").SelectedValue = db.Categoria;
+                Application.DoEvents();
+                UserControlViewer_Base pagine = Finestre.Trova<UserControlViewer_Base>(frm, "ucVisualizzatore");
+                ((ToolStripButton)typeof(UserControlViewer_Base).GetField("btnRimuoviPagina", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(pagine)).PerformClick();
+                ((CommandBarButton)typeof(frm_Visualizzatore).GetField("btnSalva", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(frm)).PerformClick();
+                ClsDocumento doc = ClsDocumento.GetDocumentoById(db.Categoria, 2, false);
+                Assert.True(doc != null, Schermate.Messaggi());
+                Assert.Equal("1", doc.ValoriCorpo.Single(v => v.CorpoCat.Nome == "Numero pagine").Valore);
+                Assert.False(File.Exists(file));
             }
             finally
             {
