@@ -85,6 +85,7 @@ namespace System.Data.SqlClient
 
         // SELECT [DISTINCT] TOP n / TOP (n): becomes LIMIT n at the end of that SELECT.
         static readonly Regex Top = new Regex(@"\bSELECT(\s+(?:DISTINCT|ALL))?\s+TOP\s*(?:\(\s*(?<n>[^()]+?)\s*\)|(?<n>\d+|@\w+))(?<pct>\s+PERCENT)?\s+", Options);
+        static readonly Regex Union = new Regex(@"\G\bUNION\b", Options);
 
         // A table looked for in sys.objects by OBJECT_ID(N'[dbo].[name]') and type U: MariaDB lists its tables in INFORMATION_SCHEMA.TABLES.
         static readonly Regex SysObjectsTable = new Regex(@"\bsys\s*\.\s*objects\s+WHERE\s+object_id\s*=\s*OBJECT_ID\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\[\]]+)\]?'\s*\)\s*AND\s+type\s+IN\s*\(\s*N?'U'\s*\)", Options);
@@ -210,7 +211,7 @@ namespace System.Data.SqlClient
                 string n = m.Groups["n"].Value;
                 bool percent = m.Groups["pct"].Success;
                 if (percent && n != "100") continue;
-                // The end of this SELECT: the ')' that closes it, a ';', or the end of the text.
+                // The end of this SELECT: the ')' that closes it, a ';', a UNION, or the end of the text.
                 int end = m.Index + m.Length, depth = 0;
                 for (; end < text.Length; end++)
                 {
@@ -218,12 +219,15 @@ namespace System.Data.SqlClient
                     if (c == '(') depth++;
                     else if (c == ')' && depth-- == 0) break;
                     else if (c == ';' && depth == 0) break;
+                    else if (depth == 0 && Union.IsMatch(text, end)) break;
                 }
                 while (end > 0 && char.IsWhiteSpace(text[end - 1])) end--;
                 // IN (SELECT ... LIMIT n): MariaDB takes the limited SELECT as a derived table
                 bool inList = !percent && Regex.IsMatch(text.Substring(0, m.Index), @"\bIN\s*\(\s*$", Options);
-                if (!percent) text = text.Insert(end, " LIMIT " + n + (inList ? ") AS [top]" : ""));
-                text = text.Substring(0, m.Index) + (inList ? "SELECT * FROM (SELECT" : "SELECT") + m.Groups[1].Value + " " + text.Substring(m.Index + m.Length);
+                // SELECT TOP n ... UNION SELECT TOP n ...: each branch its own, in parentheses: (SELECT ... LIMIT n) UNION (SELECT ... LIMIT n)
+                bool union = !percent && (Union.IsMatch(text.Substring(end).TrimStart()) || Regex.IsMatch(text.Substring(0, m.Index), @"\bUNION(?:\s+ALL)?\s*$", Options));
+                if (!percent) text = text.Insert(end, " LIMIT " + n + (inList ? ") AS [top]" : union ? ")" : ""));
+                text = text.Substring(0, m.Index) + (inList ? "SELECT * FROM (SELECT" : union ? "(SELECT" : "SELECT") + m.Groups[1].Value + " " + text.Substring(m.Index + m.Length);
             }
             return text;
         }
