@@ -5,6 +5,7 @@ using System.Text;
 using System.Xml.Linq;
 using System.Xml.Serialization;
 using FattElettr_1_2;
+using GestoreFramework;
 using Utility;
 using Xunit;
 
@@ -224,6 +225,27 @@ namespace Tests.FatturaPA
             finally
             {
                 File.Delete(file);
+            }
+        }
+
+        // Stampa anteprima: Cls_FE_GestioneNotifiche.StampaHtml scrive la fattura in HTML col foglio di stile XSL/ della sua versione
+        [Fact]
+        public void StampaHtmlScriveNumeroETotaleDellaFattura()
+        {
+            string cartella = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()), html = cartella, errore = "";
+            string file = Path.Combine(Directory.CreateDirectory(cartella).FullName, "IT01234567890_00015.xml");
+            File.WriteAllText(file, "<p:FatturaElettronica versione=\"FPR12\" xmlns:p=\"" + NS + "\"><FatturaElettronicaHeader><DatiTrasmissione><FormatoTrasmissione>FPR12</FormatoTrasmissione></DatiTrasmissione></FatturaElettronicaHeader>" +
+                "<FatturaElettronicaBody><DatiGenerali><DatiGeneraliDocumento><TipoDocumento>TD01</TipoDocumento><Data>2024-03-05</Data><Numero>FT/15</Numero><ImportoTotaleDocumento>122.00</ImportoTotaleDocumento></DatiGeneraliDocumento></DatiGenerali></FatturaElettronicaBody></p:FatturaElettronica>");
+            try
+            {
+                Assert.True(Cls_FE_GestioneNotifiche.StampaHtml(file, "IT01234567890_00015.xml", ref html, ref errore, false, 0, 0), errore);
+                string testo = File.ReadAllText(html);
+                Assert.Contains("FT/15", testo);
+                Assert.Contains("122.00", testo);
+            }
+            finally
+            {
+                Directory.Delete(cartella, true);
             }
         }
     }
