@@ -76,8 +76,8 @@ namespace Tests.Sdk
     {
         private const string Impronta = "IMPRFEGW", PartitaIva = "01234567890", UtenteApi = "apiditta", PasswordApi = "Segreta.1", Password = "Gateway.7";
         private const string NS = "http://ivaservizi.agenziaentrate.gov.it/docs/xsd/fatture/v1.2";
-        private readonly string configurazione, radice, fogliStile;
-        private readonly bool radiceEsisteva, fogliStileEsisteva, visualizzaMessaggio = ClsGestioneMessaggi.VisualizzaMessaggio;
+        private readonly string configurazione, radice;
+        private readonly bool radiceEsisteva, visualizzaMessaggio = ClsGestioneMessaggi.VisualizzaMessaggio;
         private readonly byte[] configurazionePrecedente;
 
         public FEGatewayTests(DatabaseSdk database) : base(database)
@@ -88,10 +88,8 @@ namespace Tests.Sdk
             string cartellaProgramma = Path.GetDirectoryName(Assembly.GetEntryAssembly().Location);
             configurazione = Path.Combine(cartellaProgramma, "ElreVan_Gui.xml");
             radice = Path.Combine(cartellaProgramma, "VELTADEX_FE_Gateway");
-            fogliStile = Path.Combine(ClsFramework.PathApplicazione, "XSL");
             if (File.Exists(configurazione)) configurazionePrecedente = File.ReadAllBytes(configurazione);
             radiceEsisteva = Directory.Exists(radice);
-            fogliStileEsisteva = Directory.Exists(fogliStile);
 
             if (ClsFE_Parametri.GetByPk(Impronta) != null) return;
             // La password dell'utente come la salva Business File (cifrata); in ElreVan_Gui.xml va il suo hash SHA-512.
@@ -119,7 +117,6 @@ namespace Tests.Sdk
             if (configurazionePrecedente != null) File.WriteAllBytes(configurazione, configurazionePrecedente);
             else File.Delete(configurazione);
             if (!radiceEsisteva && Directory.Exists(radice)) Directory.Delete(radice, true);
-            if (!fogliStileEsisteva && Directory.Exists(fogliStile)) Directory.Delete(fogliStile, true);
         }
 
         /// <summary>Le impostazioni di ElreVan_Gui.xml: utente e ditta di Business File, provider DocEasy (2).</summary>
@@ -164,21 +161,6 @@ namespace Tests.Sdk
                             new XElement("PrezzoUnitario", "100.00"), new XElement("PrezzoTotale", "100.00"), new XElement("AliquotaIVA", "22.00")),
                         new XElement("DatiRiepilogo", new XElement("AliquotaIVA", "22.00"), new XElement("ImponibileImporto", "100.00"), new XElement("Imposta", "22.00")))));
             return Encoding.UTF8.GetBytes(new XDeclaration("1.0", "UTF-8", null) + Environment.NewLine + fattura);
-        }
-
-        /// <summary>Il foglio di stile della fattura che l'installazione mette nella cartella XSL (qui uno minimo: fornitore, numero, totale).</summary>
-        private void FoglioDiStile()
-        {
-            Directory.CreateDirectory(fogliStile);
-            string foglio = Path.Combine(fogliStile, "fatturapa_v1.2.xsl");
-            if (File.Exists(foglio)) return;
-            File.WriteAllText(foglio,
-                "<xsl:stylesheet version=\"1.0\" xmlns:xsl=\"http://www.w3.org/1999/XSL/Transform\">" +
-                "<xsl:template match=\"/\"><html><body>" +
-                "<p><xsl:value-of select=\"//CedentePrestatore//Denominazione\"/></p>" +
-                "<p><xsl:value-of select=\"//DatiGeneraliDocumento/Numero\"/></p>" +
-                "<p><xsl:value-of select=\"//DatiGeneraliDocumento/ImportoTotaleDocumento\"/></p>" +
-                "</body></html></xsl:template></xsl:stylesheet>");
         }
 
         private static XElement FatturaNelLog(string radice, string nome)
@@ -229,7 +211,6 @@ namespace Tests.Sdk
         public void DopoIlLoginLeFattureRicevuteSiScaricanoDaDocEasyESiRegistrano()
         {
             database.EntraDopoIlLogin();
-            FoglioDiStile();
             using (var docEasy = new WebServices.DocEasyApi(UtenteApi, PasswordApi))
             {
                 ClsParametri parametri = ClsParametri.GetRecordParametri();
