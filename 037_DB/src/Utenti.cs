@@ -57,6 +57,7 @@ namespace DB
 		public Utenti()
 		{
 			_IsNew=true;
+			_Disattivo="N";
 		}
 		#endregion
 		#region Get DALL'ALL'ONE...

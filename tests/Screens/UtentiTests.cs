@@ -5,6 +5,7 @@ using GestoreFramework;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
+using Utility;
 using Xunit;
 
 namespace Tests.Screens
@@ -91,6 +92,23 @@ namespace Tests.Screens
 
             Assert.Equal(Cifrata("Nuova.Pwd2"), db.Valore("SELECT Password FROM Utenti WHERE Login = 'lbianchi'"));
             Assert.Equal("S", db.Valore("SELECT ObbligoCambioPwd FROM Utenti WHERE Login = 'lbianchi'"));
+        }
+
+        /// <summary>"Import utenti" (ClsOperat) fa l'utente ANNA dall'operatore dell'Arc Proc: entra con il suo nome e deve cambiare la password.</summary>
+        [Fact]
+        public void UnOperatoreImportatoDalGestionaleEntraEDeveCambiareLaPassword()
+        {
+            db.Esegui("CREATE TABLE OPERAT (OpNome VARCHAR(20))");
+            db.Esegui("INSERT INTO OPERAT (OpNome) VALUES ('ANNA')");
+            db.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')");
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ARCP1", Descrizione = "Arc Proc", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsArcProc = true, TipoDatabase = "SQLSERVER" }.Insert());
+            Assert.True(new ClsOperat().ImportUtenti("ARCP1", DatabaseSchermate.Login, "ADMIN"));
+
+            bool amministratore, cambioPassword = false;
+            Assert.True(ClsSecurity.ValidaLoginBusinessFile("ANNA", "ANNA", DatabaseSchermate.Ditta, out amministratore, true, true, false,
+                ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref cambioPassword), Schermate.Messaggi());
+            Assert.True(cambioPassword);
         }
     }
 }
