@@ -9,11 +9,12 @@ namespace Tests.Security
 {
     public class DatabaseLogin : DatabaseDiProva
     {
-        public const string Login = "login_prova", Pwd = "Login.Prova1", Ditta = "DEFAULT";
+        public const string Login = "login_prova", Pwd = "Login.Prova1", Ditta = "DEFAULT", Cambio = "cambio_prova";
 
         public DatabaseLogin() : base("bf_test_login")
         {
             InserisciAmministratore(Login, Pwd);
+            InserisciAmministratore(Cambio, Pwd);
         }
     }
 
@@ -58,6 +59,19 @@ namespace Tests.Security
         {
             Assert.False(Valida(DatabaseLogin.Pwd));
             Assert.DoesNotContain("Combinazione Utente/Password Errata", ClsGestioneMessaggi.GettMessaggiArray(true));
+        }
+
+        /// <summary>Cambio password (frm_cambioPassword): la vecchia sbagliata non cambia nulla; con quella giusta il login accetta la nuova.</summary>
+        [Fact]
+        public void LaPasswordCambiataConLaVecchiaGiustaEAccettataDalLogin()
+        {
+            string prima = global::DB.Utenti.GetByPk(DatabaseLogin.Cambio).Password;
+            Assert.False(ClsSecurity.ChangePassword(DatabaseLogin.Cambio, "Sbagliata.1", "Nuova.Prova2"));
+            Assert.Equal(prima, global::DB.Utenti.GetByPk(DatabaseLogin.Cambio).Password);
+            Assert.True(ClsSecurity.ChangePassword(DatabaseLogin.Cambio, DatabaseLogin.Pwd, "Nuova.Prova2"));
+            bool valido, scaduta = false, forte = false, obbligo = false;
+            ClsSecurity.ValidaLogin(DatabaseLogin.Cambio, "Nuova.Prova2", out valido, true, ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref scaduta, ref forte, ref obbligo);
+            Assert.True(valido, ClsGestioneMessaggi.GettMessaggiArray(true));
         }
     }
 }
