@@ -200,6 +200,8 @@ namespace Telerik.WinControls.UI
             base.SetItemsCore(value);
             if (DataSource is BindingSource && DataManager != null && DataManager.Position >= 0 && DataManager.Position < Items.Count) SelectedIndex = DataManager.Position;
         }
+        /// <summary>A list bound before it is put, hidden, on a form already shown has its rows, as Telerik's (Mono's reads them only if it is created there).</summary>
+        protected override void OnParentChanged(EventArgs e) { base.OnParentChanged(e); if (DataSource != null && DataManager == null) OnBindingContextChanged(e); }
         /// <summary>Escape and Enter close the list and write nothing: their characters (WM_CHAR) do not reach Mono's box, which takes them for typing and drops the selection.</summary>
         protected override bool ProcessKeyPreview(ref Message m) => m.Msg == 0x102 && ((int)m.WParam == (int)Keys.Escape || (int)m.WParam == (int)Keys.Enter) || base.ProcessKeyPreview(ref m);
         /// <summary>A click gives the box the keys, as in .NET (Mono's leaves them where a closed message box left them, on no control).</summary>
