@@ -30,6 +30,8 @@ namespace System.Data.SqlClient
             Rule(@"\bISNUMERIC\s*(\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))", "($1 REGEXP '^[[:space:]]*[-+]?([0-9]+[.]?[0-9]*|[.][0-9]+)([eEdD][-+]?[0-9]+)?[[:space:]]*$$')"),
             Rule(@"(?<=[^\s;(])\s*(?=SELECT\s+(?:@@IDENTITY\b|SCOPE_IDENTITY\s*\())", "; "), // INSERT ... VALUES (...) SELECT @@IDENTITY: two statements
             Rule(@"\bSCOPE_IDENTITY\s*\(\s*\)|@@IDENTITY\b", "LAST_INSERT_ID()"),
+            // CONVERT(datetime, CONVERT(varchar(10), x, 101)): x as mm/dd/yyyy text read back, so the day of x at midnight
+            Rule(@"\bCONVERT\s*\(\s*DATETIME\s*,\s*CONVERT\s*\(\s*VARCHAR\s*\(\s*10\s*\)\s*,\s*((?:[^(),]|\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))+?)\s*,\s*101\s*\)\s*\)", "CAST(DATE($1) AS DATETIME)"),
             // CONVERT(type, x) without a style: CAST(x AS type)
             Rule(@"\bCONVERT\s*\(\s*(\w+(?:\s*\(\s*\w+\s*\))?)\s*,\s*((?:[^(),]|\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))+?)\s*\)", "CAST($2 AS $1)"),
             Rule(@"\bWITH\s*\(\s*NOLOCK\s*\)", ""),
