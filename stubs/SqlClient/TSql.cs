@@ -215,19 +215,20 @@ namespace System.Data.SqlClient
                 if (percent && n != "100") continue;
                 // The end of this SELECT: the ')' that closes it, a ';', a UNION, or the end of the text.
                 int end = m.Index + m.Length, depth = 0;
+                bool union = false;
                 for (; end < text.Length; end++)
                 {
                     char c = text[end];
                     if (c == '(') depth++;
                     else if (c == ')' && depth-- == 0) break;
                     else if (c == ';' && depth == 0) break;
-                    else if (depth == 0 && Union.IsMatch(text, end)) break;
+                    else if (depth == 0 && Union.IsMatch(text, end)) { union = true; break; }
                 }
                 while (end > 0 && char.IsWhiteSpace(text[end - 1])) end--;
                 // IN (SELECT ... LIMIT n): MariaDB takes the limited SELECT as a derived table
                 bool inList = !percent && Regex.IsMatch(text.Substring(0, m.Index), @"\bIN\s*\(\s*$", Options);
                 // SELECT TOP n ... UNION SELECT TOP n ...: each branch its own, in parentheses: (SELECT ... LIMIT n) UNION (SELECT ... LIMIT n)
-                bool union = !percent && (Union.IsMatch(text.Substring(end).TrimStart()) || Regex.IsMatch(text.Substring(0, m.Index), @"\bUNION(?:\s+ALL)?\s*$", Options));
+                union = !percent && (union || Regex.IsMatch(text.Substring(0, m.Index), @"\bUNION(?:\s+ALL)?\s*$", Options));
                 if (!percent) text = text.Insert(end, " LIMIT " + n + (inList ? ") AS [top]" : union ? ")" : ""));
                 text = text.Substring(0, m.Index) + (inList ? "SELECT * FROM (SELECT" : union ? "(SELECT" : "SELECT") + m.Groups[1].Value + " " + text.Substring(m.Index + m.Length);
             }

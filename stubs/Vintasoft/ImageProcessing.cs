@@ -45,8 +45,7 @@ namespace Vintasoft.Imaging.ImageProcessing
         protected override Bitmap Elabora(Bitmap sorgente)
         {
             Bitmap tela = new Bitmap(larghezza, altezza);
-            if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) // una pagina senza risoluzione (0 dpi, che libgdiplus rifiuta) tiene quella della bitmap nuova
-                tela.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+            VintasoftImage.CopiaRisoluzione(sorgente, tela);
             using (Graphics g = Graphics.FromImage(tela))
             {
                 g.Clear(CanvasColor);
@@ -77,8 +76,7 @@ namespace Vintasoft.Imaging.ImageProcessing.Transforms
             if (normale % 90 == 0)
             {
                 Bitmap copia = new Bitmap(sorgente);
-                if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) // una pagina senza risoluzione (0 dpi, che libgdiplus rifiuta) tiene quella della bitmap nuova
-                    copia.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+                VintasoftImage.CopiaRisoluzione(sorgente, copia);
                 copia.RotateFlip(normale == 90 ? RotateFlipType.Rotate90FlipNone : normale == 180 ? RotateFlipType.Rotate180FlipNone :
                                  normale == 270 ? RotateFlipType.Rotate270FlipNone : RotateFlipType.RotateNoneFlipNone);
                 return copia;
@@ -87,8 +85,7 @@ namespace Vintasoft.Imaging.ImageProcessing.Transforms
             double cos = Math.Abs(Math.Cos(radianti)), sin = Math.Abs(Math.Sin(radianti));
             int w = (int)Math.Ceiling(sorgente.Width * cos + sorgente.Height * sin), h = (int)Math.Ceiling(sorgente.Width * sin + sorgente.Height * cos);
             Bitmap ruotata = new Bitmap(w, h);
-            if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) // una pagina senza risoluzione (0 dpi, che libgdiplus rifiuta) tiene quella della bitmap nuova
-                ruotata.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+            VintasoftImage.CopiaRisoluzione(sorgente, ruotata);
             using (Graphics g = Graphics.FromImage(ruotata))
             {
                 g.Clear(sfondo);

@@ -37,6 +37,12 @@ namespace Vintasoft.Imaging
             return new VintasoftImage(new Bitmap(Bitmap)) { SourceInfo = SourceInfo, Tag = Tag };
         }
 
+        /// <summary>La risoluzione della sorgente sulla copia, se ne ha una: una pagina senza (0 dpi, che libgdiplus rifiuta) lascia alla copia la sua.</summary>
+        internal static void CopiaRisoluzione(Image sorgente, Bitmap copia)
+        {
+            if (sorgente.HorizontalResolution > 0 && sorgente.VerticalResolution > 0) copia.SetResolution(sorgente.HorizontalResolution, sorgente.VerticalResolution);
+        }
+
         public void ConvertToRGB()
         {
             Bitmap rgb = new Bitmap(Width, Height, PixelFormat.Format24bppRgb);
@@ -233,8 +239,7 @@ namespace Vintasoft.Imaging
                     {
                         immagine.SelectActiveFrame(dimensione, i);
                         Bitmap pagina = new Bitmap(immagine);
-                        if (immagine.HorizontalResolution > 0 && immagine.VerticalResolution > 0) // a file without resolution tags keeps the page's
-                            pagina.SetResolution(immagine.HorizontalResolution, immagine.VerticalResolution);
+                        VintasoftImage.CopiaRisoluzione(immagine, pagina);
                         VintasoftImage frame = new VintasoftImage(pagina) { SourceInfo = new ImageSourceInfo(filename, i) };
                         Aggancia(frame);
                         base.Add(frame);
