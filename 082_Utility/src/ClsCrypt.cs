@@ -5,7 +5,8 @@ using System.Text;
 
 namespace Utility
 {
-    // Testi cifrati: Base64(IV + AES-256-CBC), IV preso dal testo stesso (la stessa password da' lo stesso testo).
+    // Testi cifrati: Base64(IV + AES-256-CBC), IV preso dal testo stesso (la stessa password da' lo stesso testo);
+    // Decrypt apre un testo solo se il suo IV e' quello che Crypta da' al testo in chiaro con la stessa chiave.
     // Crypta, Decrypt e GetPasswordDecrypt(testo) hanno una chiave propria: la forma precedente (Converita 1), che ClsGDPR_Helper.ConvertiPwd converte.
     // GetPasswordEncrypt/GetPasswordDecrypt con il login (password degli utenti) usano la chiave di GestoreFramework.ClsEncryptionSecurity,
     // lo SHA-256 del codice di VELTADEX_Utility_Cript.ClsHelperCripty.GetKey (che Utility non raggiunge): i testi che il login confronta.
@@ -74,8 +75,11 @@ namespace Utility
                 if (dati.Length <= LunghezzaIV || (dati.Length - LunghezzaIV) % 16 != 0) return false;
                 using (Aes aes = Aes.Create())
                 using (ICryptoTransform dec = aes.CreateDecryptor(chiave, dati.Take(LunghezzaIV).ToArray()))
+                using (HMACSHA256 hmac = new HMACSHA256(chiave))
                 {
-                    testo = Encoding.UTF8.GetString(dec.TransformFinalBlock(dati, LunghezzaIV, dati.Length - LunghezzaIV));
+                    byte[] chiaro = dec.TransformFinalBlock(dati, LunghezzaIV, dati.Length - LunghezzaIV);
+                    if (!hmac.ComputeHash(chiaro).Take(LunghezzaIV).SequenceEqual(dati.Take(LunghezzaIV))) return false;
+                    testo = Encoding.UTF8.GetString(chiaro);
                 }
                 return true;
             }

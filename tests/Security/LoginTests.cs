@@ -26,7 +26,9 @@ namespace Tests.Security
     [Collection("Accessodb.ini")]
     public class LoginTests : IClassFixture<DatabaseLogin>, IDisposable
     {
-        public LoginTests(DatabaseLogin db) { ClsGestioneMessaggi.SetMessaggiArray(true); }
+        private readonly DatabaseLogin db;
+
+        public LoginTests(DatabaseLogin db) { this.db = db; ClsGestioneMessaggi.SetMessaggiArray(true); }
 
         public void Dispose() { ClsGestioneMessaggi.GettMessaggiArray(true); }
 
@@ -72,6 +74,32 @@ namespace Tests.Security
             bool valido, scaduta = false, forte = false, obbligo = false;
             ClsSecurity.ValidaLogin(DatabaseLogin.Cambio, "Nuova.Prova2", out valido, true, ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref scaduta, ref forte, ref obbligo);
             Assert.True(valido, ClsGestioneMessaggi.GettMessaggiArray(true));
+        }
+
+        /// <summary>
+        /// "Cripta password" di AggiornaDataBaseBF (ClsGDPR_Helper.ConvertiPwd): la password nella forma precedente (ClsCrypt.Crypta) e'
+        /// convertita e il login l'accetta; quella gia' nella forma del login resta com'e', anche se la chiave precedente ne apriva il testo (Pwd.289).
+        /// </summary>
+        [Fact]
+        public void CriptaPasswordConverteSoloLaFormaPrecedente()
+        {
+            string precedente = "", risultato = "", errore = "";
+            db.InserisciAmministratore("ugo_prova", "Pwd.289");
+            db.InserisciAmministratore("vecchio_prova", "Pwd.290");
+            Assert.True(ClsCrypt.Crypta("Pwd.290", ref precedente, false));
+            db.Esegui("UPDATE Utenti SET Password = @p0 WHERE Login = 'vecchio_prova'", precedente);
+            string ugo = global::DB.Utenti.GetByPk("ugo_prova").Password;
+
+            Assert.True(ClsGDPR_Helper.ConvertiPwd(ref risultato, ref errore), errore);
+
+            Assert.Equal("Password convertite: 1", risultato);
+            Assert.Equal(ugo, global::DB.Utenti.GetByPk("ugo_prova").Password);
+            foreach (string[] utente in new[] { new[] { "ugo_prova", "Pwd.289" }, new[] { "vecchio_prova", "Pwd.290" } })
+            {
+                bool valido, scaduta = false, forte = false, obbligo = false;
+                ClsSecurity.ValidaLogin(utente[0], utente[1], out valido, true, ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, ref scaduta, ref forte, ref obbligo);
+                Assert.True(valido, utente[0] + ClsGestioneMessaggi.GettMessaggiArray(true));
+            }
         }
     }
 }
