@@ -8,6 +8,7 @@ using System.Drawing;
 using System.Globalization;
 using System.IO;
 using System.Linq;
+using System.Reflection;
 using System.Runtime.CompilerServices;
 using System.Text.RegularExpressions;
 using System.Windows.Forms;
@@ -778,6 +779,7 @@ namespace Telerik.WinControls.UI
             EditorManager = new GridViewEditManager(this);
             SortDescriptors.Changed = ApplySort;
             FilterDescriptors.Changed = ApplyFilter;
+            HorizontalScrollBar.Scroll += (s, e) => ShowColumns(false);
         }
 
         internal DataGridViewColumnCollection BaseColumns => base.Columns;
@@ -1304,6 +1306,31 @@ namespace Telerik.WinControls.UI
         }
         /// <summary>A click gives the grid the focus, so what is typed next reaches it (Mono gives none where its form has lost it, as after a message box).</summary>
         protected override void OnMouseDown(MouseEventArgs e) { if (!ContainsFocus) Focus(); base.OnMouseDown(e); }
+        /// <summary>With hidden columns, Mono's DataGridView takes the first column shown at a scroll offset by adding up the widths of all columns,
+        /// hidden ones too, while its scroll bar spans the shown ones only: scrolled to the end it stopped short of the last columns. Here the first
+        /// column is the first shown one not cut at the offset, no further than the one from which the rest fits (the end shows the last whole)
+        /// and, where Mono moved its first column itself to the current cell (keys, clicks), no further than the current cell's; a resize, where
+        /// Mono takes the scroll bar's value again, gets the same. Mono sets its first column nowhere else: its field is set here. Grids with no
+        /// hidden column are left to Mono.</summary>
+        void ShowColumns(bool keepCurrent)
+        {
+            var shown = base.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).ToList();
+            if (shown.Count == base.Columns.Count) return;
+            int left = 0, rest = shown.Sum(c => c.Width), room = ClientSize.Width - (RowHeadersVisible ? RowHeadersWidth : 0) - (VerticalScrollBar.Visible ? VerticalScrollBar.Width : 0);
+            var first = shown.FirstOrDefault(c =>
+            {
+                bool here = left >= HorizontalScrollingOffset || rest <= room || keepCurrent && c.Index == CurrentCellAddress.X;
+                left += c.Width; rest -= c.Width;
+                return here;
+            }) ?? shown.LastOrDefault();
+            if (first == null) return;
+            firstColumn.SetValue(this, firstShown = first.DisplayIndex);
+            Invalidate();
+        }
+        static readonly FieldInfo firstColumn = typeof(DataGridView).GetField("first_col_index", BindingFlags.Instance | BindingFlags.NonPublic);
+        int firstShown;
+        protected override void OnScroll(ScrollEventArgs e) { if ((int)firstColumn.GetValue(this) != firstShown) ShowColumns(true); base.OnScroll(e); }
+        protected override void OnResize(EventArgs e) { base.OnResize(e); ShowColumns(false); }
         /// <summary>The grid binds its rows itself (DataSource above), DataGridView's own binding is not used: a binding context made
         /// for the form later (the first time a drop-down asks for one, while its cell begins editing) must not end the edit and move the current cell.</summary>
         protected override void OnBindingContextChanged(EventArgs e) { HookCurrency(); if (base.DataSource != null) base.OnBindingContextChanged(e); }
