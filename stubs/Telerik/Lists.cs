@@ -158,6 +158,12 @@ namespace Telerik.WinControls.UI
             get => base.DataSource;
             set => base.DataSource = value is IEnumerable e && !(value is IList) && !(value is IListSource) && !(value is string) ? e.Cast<object>().ToList() : value;
         }
+        /// <summary>A text that names no item selects none and is shown, as in Telerik (Mono's box shows it over the item still chosen).</summary>
+        public override string Text
+        {
+            get => base.Text;
+            set { if (value != null && SelectedIndex >= 0 && FindStringExact(value) < 0) SelectedIndex = -1; base.Text = value; }
+        }
         public new RadDropDownStyle DropDownStyle
         {
             get => base.DropDownStyle == ComboBoxStyle.DropDownList ? RadDropDownStyle.DropDownList : RadDropDownStyle.DropDown;
