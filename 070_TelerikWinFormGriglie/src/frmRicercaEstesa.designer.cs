@@ -1031,6 +1031,7 @@ namespace TelerikWinFormGriglie
                             ddlRicerche.SelectedValue = ricercaCorrente.IdTestataRicerca;
                             if (!String.IsNullOrEmpty(ddlRicerche.SelectedValue.ToString()))
                                 LoadRicerca(Convert.ToInt32(ddlRicerche.SelectedValue));
+                            bAttivaCaricamento = true;
                             return;
                         }
                         else
