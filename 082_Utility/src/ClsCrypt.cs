@@ -49,11 +49,7 @@ namespace Utility
         {
             if (testo == null) return false;
             byte[] dati = Encoding.UTF8.GetBytes(testo);
-            byte[] iv;
-            using (HMACSHA256 hmac = new HMACSHA256(chiave))
-            {
-                iv = hmac.ComputeHash(dati).Take(LunghezzaIV).ToArray();
-            }
+            byte[] iv = GetIV(dati, chiave);
             using (Aes aes = Aes.Create())
             using (ICryptoTransform enc = aes.CreateEncryptor(chiave, iv))
             {
@@ -75,10 +71,9 @@ namespace Utility
                 if (dati.Length <= LunghezzaIV || (dati.Length - LunghezzaIV) % 16 != 0) return false;
                 using (Aes aes = Aes.Create())
                 using (ICryptoTransform dec = aes.CreateDecryptor(chiave, dati.Take(LunghezzaIV).ToArray()))
-                using (HMACSHA256 hmac = new HMACSHA256(chiave))
                 {
                     byte[] chiaro = dec.TransformFinalBlock(dati, LunghezzaIV, dati.Length - LunghezzaIV);
-                    if (!hmac.ComputeHash(chiaro).Take(LunghezzaIV).SequenceEqual(dati.Take(LunghezzaIV))) return false;
+                    if (!GetIV(chiaro, chiave).SequenceEqual(dati.Take(LunghezzaIV))) return false;
                     testo = Encoding.UTF8.GetString(chiaro);
                 }
                 return true;
@@ -90,6 +85,15 @@ namespace Utility
             catch (CryptographicException)
             {
                 return false;
+            }
+        }
+
+        // L'IV di un testo: l'HMAC del testo in chiaro con la chiave.
+        private static byte[] GetIV(byte[] chiaro, byte[] chiave)
+        {
+            using (HMACSHA256 hmac = new HMACSHA256(chiave))
+            {
+                return hmac.ComputeHash(chiaro).Take(LunghezzaIV).ToArray();
             }
         }
 
