@@ -480,7 +480,7 @@ namespace ZalvoLia
             string fileXmlNotifica = null, pathExtractZip = string.Empty;
             try
             {
-                Random rnd = new Random();
+                Random rnd = new Random(Guid.NewGuid().GetHashCode());
                 if (!File.Exists(fileXml))
                 {
                     strErrori = "File " + fileXml + " non esistente/raggiungibile";
@@ -830,7 +830,7 @@ namespace ZalvoLia
                     dati.tipo = notificaEsito.Esito == EsitoCommittente_Type.EC01 ? DatiNotificheSdi.TipoNotifica.ACCETTAZIONE_FATTURA_ATTIVA : DatiNotificheSdi.TipoNotifica.RIFIUTO_FATTURA_ATTIVA;
                     dati.idSdi = notificaEsito.IdentificativoSdI;
                     dati.descrizione = notificaEsito.Descrizione;
-                    dati.nomeFileFattura = fileXmlNotifica.Substring(0, fileXmlNotifica.ToUpper().IndexOf("_EC_"));
+                    dati.nomeFileFattura = Path.GetFileName(fileXmlNotifica).Substring(0, Path.GetFileName(fileXmlNotifica).ToUpper().IndexOf("_EC_"));
                 }
                 else
                 {
