@@ -1755,6 +1755,7 @@ namespace BusinessFile
             this.ribbonTab1.IsSelected = true;
             this.ribbonTab1.Items.AddRange(new Telerik.WinControls.RadItem[] {
             this.radRibbonBarGroupFatturaElettronica});
+            this.rbnTabFatturaElettronica.Items.Add(this.radRibbonBarGroupFatturaElettronica);
             this.ribbonTab1.Name = "ribbonTab1";
             this.ribbonTab1.Text = "Fattura Elettronica";
             this.ribbonTab1.ToolTipText = "Fattura Elettronica";
