@@ -435,9 +435,17 @@ namespace IntegrazioneBusinessFile
         private void bw_ElaboraCompleted(object sender,
                                          System.ComponentModel.RunWorkerCompletedEventArgs e)
         {
-            if (msgForm != null)
+            Form form = msgForm;
+            if (form != null)
             {
-                msgForm.Close();
+                if (form.InvokeRequired)
+                {
+                    form.BeginInvoke(new MethodInvoker(form.Close));
+                }
+                else
+                {
+                    form.Close();
+                }
             }
         }
 
