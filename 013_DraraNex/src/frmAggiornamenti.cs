@@ -443,7 +443,7 @@ namespace DraraNex
                     FileInfo[] FilesUpd = directoryUpd.GetFiles("*.*");
                     for (int i = 0; i < FilesUpd.Length; i++)
                     {                        
-                        if (IsFileLocked(string.Format("{0}\\{1}",directoryUpd, FilesUpd[i].Name)))
+                        if (IsFileLocked(string.Format("{0}\\{1}",directoryUpd, FilesUpd[i].Name), FileAccess.Read))
                         {
                             System.Windows.Forms.MessageBox.Show(string.Format("Il file e/o componente {0} risulta bloccato da un'altro applicativo nel percorso di Aggiornamento. Chiudere la procedura interessata ed effettuare nuovamente l'aggiornamento", FilesUpd[i].Name), "Business File");                            
                             return false;
@@ -456,7 +456,7 @@ namespace DraraNex
 
                     for (int i = 0; i < FilesUpd.Length; i++)
                     {
-                        if (IsFileLocked(string.Format("{0}\\{1}",nonIngluseUiDir, FilesUpd[i].Name)))
+                        if (IsFileLocked(string.Format("{0}\\{1}",nonIngluseUiDir, FilesUpd[i].Name), FileAccess.ReadWrite))
                         {
                             System.Windows.Forms.MessageBox.Show(string.Format("Il file e/o componente {0} risulta bloccato da un'altro applicativo nel percorso Locale. Chiudere la procedura interessata ed effettuare nuovamente l'aggiornamento", FilesUpd[i].Name),"Business File");                            
                             return false;
@@ -564,11 +564,11 @@ namespace DraraNex
         //
         // Verifica se il file è bloccato...
         //
-        private Boolean IsFileLocked(string path)
+        private Boolean IsFileLocked(string path, FileAccess accesso)
         {
             try
             {
-                using (File.Open(path, FileMode.Open)) { }
+                using (File.Open(path, FileMode.Open, accesso, FileShare.None)) { }
             }
             catch (IOException ex)
             {
@@ -643,7 +643,7 @@ namespace DraraNex
                                 svc_fe.Stop();
                                 gatewayScvLive = true;
 
-                                while (svc_fe.Status == ServiceControllerStatus.Running)
+                                while (svc_fe.Status != ServiceControllerStatus.Stopped)
                                 {
                                     System.Threading.Thread.Sleep(1000);
                                     svc_fe.Refresh();
