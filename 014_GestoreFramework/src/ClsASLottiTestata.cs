@@ -1405,13 +1405,13 @@ namespace GestoreFramework
 
                                             elencoDocCopiati.Add(new Utility.Documento((int)itemNot.CodiceCategoria, (int)itemNot.ChiaveRecordCategoria, nomeFile, ""));
 
-                                            doc.TrovaImprontaFile(pathFileNotif, out errore);
+                                            object itemNotifica = doc.TrovaImprontaFile(pathFileNotif, out errore);
                                             if (errore != string.Empty)
                                             {
                                                 return false;
                                             }
 
-                                            string heximprontaNotifica = BitConverter.ToString((byte[])item).Replace("-", "").Replace(" ", "");
+                                            string heximprontaNotifica = BitConverter.ToString((byte[])itemNotifica).Replace("-", "").Replace(" ", "");
 
 
                                             documentoINNotifica.Impronta_SHA256 = heximprontaNotifica;
