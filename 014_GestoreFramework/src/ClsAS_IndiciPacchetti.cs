@@ -453,8 +453,7 @@ namespace GestoreFramework
 
                 _indice.Tipo = _Tipo.ToString();
              
-                _indice.Insert(ref error);
-                return true;
+                return _indice.Insert(ref error);
             }
             catch (Exception ex)
             {
