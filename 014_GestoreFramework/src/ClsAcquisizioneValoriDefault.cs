@@ -77,7 +77,9 @@ namespace GestoreFramework
 
             try
             {
-                return ValorizzaRecordByDB().Insert();
+                int esito = ValorizzaRecordByDB().Insert();
+                if (esito > 0) IsNew = false;
+                return esito;
             }
             catch (Exception ex)
             {
@@ -94,7 +96,12 @@ namespace GestoreFramework
             try
             {
                 DB.Acquisizione_ValoriDefault data = ValorizzaRecordByDB();
-                if (IsNew) return data.Insert();
+                if (IsNew)
+                {
+                    int esito = data.Insert();
+                    if (esito > 0) IsNew = false;
+                    return esito;
+                }
                 return data.Update();
             }
             catch (Exception ex)
