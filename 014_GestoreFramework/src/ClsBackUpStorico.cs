@@ -655,6 +655,7 @@ namespace GestoreFramework
                         {
                             log += "Errore in fase di storicizzazione delle categorie. Err:" + err + Environment.NewLine;
                             classeGestDB.ResetDbBackUp();
+                            return false;
                         }
                     }
                 }
@@ -670,9 +671,10 @@ namespace GestoreFramework
                         if (!DB.BackUpStorico.BackUpNotifiche(IdCategorie, ClsFramework.CodiceDitta, idDocIn, this.CartellaBackupIndicizzati, this.CategoriaCancellaRecord, this.CodiceBackUp, ref lstIdLotto, out err, ref log))
                         {
                             log += "Errore in fase di storicizzazione delle notifiche . Err:" + err + Environment.NewLine;
+                            classeGestDB.ResetDbBackUp();
                             return false;
                         }
-                        this.ElencoCodiciCategorie += "," + IdCategorie;
+                        this.ElencoCodiciCategorie += ";" + IdCategorie;
                     }
                 }
                 if (this.CategoriaCancellaRecord)
@@ -734,6 +736,7 @@ namespace GestoreFramework
                 if(codBackUpDaDb.Trim().ToLower() == "" || codBackUpDaDb.Trim().ToLower() != this.CodiceBackUp.Trim().ToLower())
                 {
                     log += string.Format("Attenzione il databse selezionato non è coerente con il codice bachk up impostato, codice back up: '" + this.CodiceBackUp + "'");
+                    classeGestDB.ResetDbBackUp();
                     return false;
                 }
                 if (string.IsNullOrEmpty(this.ElencoCodiciCategorie))
