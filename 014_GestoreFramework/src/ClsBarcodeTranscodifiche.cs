@@ -133,7 +133,7 @@ namespace GestoreFramework
                     }
                     
                     //Se ho effettuato operazioni segnalo il fatto (mi torna utile in qualche altra funzione)
-                    if (collection.Count > 0)
+                    if (partialStringBarcode_Output != partialStringBarcode_Input)
                     {
                         bSostituzioniEffettuate = true;
                     }
