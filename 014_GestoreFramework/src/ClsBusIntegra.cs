@@ -256,6 +256,7 @@ namespace GestoreFramework
                         {
                             descrizionePasso = Utility.clsErrori.GetErrorDescription(Utility.clsErrori.enumTipoErrore.ERRORES1642, integrazioneBF.ArcProc, integrazioneBF.PathAgg, ultimoErroreAggiornamento);
                             strErrore = strErrore + descrizionePasso + Environment.NewLine;
+                            bErroreDurantePhaseAggiornamento = true;
                             DB.LOG_ATTIVITA_BUSINESSFILE.LogAttivita(ClsFramework.CodiceDitta, ClsFramework.Login, DB.LOG_TIPO_OPERAZIONE.OPERAZIONE_BEGIN, descrizionePasso, "", DB.LOG_TIPO_OPERAZIONE.SEZIONE_INTEGRAZIONEBF.ToString(), ref id_Fine_log, ref errore);
                         }
                         else
