@@ -727,7 +727,8 @@ namespace GestoreFramework
                 {
                     foreach (CorpoCategoria c in _corpoCategoria)
                     {
-                        codiciGruppi.Add(Convert.ToInt32(c.CodGruppo));
+                        if (c.CodTabella == iCodiceTabellaBase && c.CodGruppo != null)
+                            codiciGruppi.Add(Convert.ToInt32(c.CodGruppo));
                     }
 
                     foreach (int cod in codiciGruppi.Distinct())
@@ -2612,10 +2613,16 @@ namespace GestoreFramework
                                     uniciGruppoTabella.Add(gruppo);
                             }
                             else
+                            {
                                 ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messErrore, "Il codice gruppo deve essere valorizzato quando il campo categorie è associato ad una tabella di base.", ClsStrutture.enumTipoErrore.erroreGenerico);
+                                return false;
+                            }
                         }
                         else
+                        {
                             ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messErrore, "La tabella di base con il codice :" + c.CodTabella + " non esiste nel database.", ClsStrutture.enumTipoErrore.erroreGenerico);
+                            return false;
+                        }
                     }
                 }
             }
@@ -2627,7 +2634,10 @@ namespace GestoreFramework
                     if (c.CodTabella == gruppo.CodTabella)
                     {
                         if (c.CodCampo == null || c.CodCampo == 0)
+                        {
                             ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messErrore, "Il codice campo per la tabella con codice:" + c.CodTabella + "è nullo o 0.", ClsStrutture.enumTipoErrore.erroreGenerico);
+                            return false;
+                        }
                         else
                         {
                             if (CorpoTabellaBase.GetByPK(Convert.ToInt32(c.CodTabella), Convert.ToInt32(c.CodCampo)) != null)
@@ -2636,12 +2646,18 @@ namespace GestoreFramework
                                     chiavePrimariaPresente = true;
                             }
                             else
+                            {
                                 ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messErrore, "Il codice campo: " + c.CodCampo + "per la tabella base Codice:" + c.CodTabella + " non esiste.", ClsStrutture.enumTipoErrore.erroreGenerico);
+                                return false;
+                            }
                         }
                     }
                 }
                 if (!chiavePrimariaPresente)
+                {
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messErrore, "Nella categoria " + _testaCategoria.Descrizione + " per il gruppo " + gruppo.CodGruppo + " non è stato inserito il campo chiave primaria della tabella di base con codice " + gruppo.CodTabella + ".", ClsStrutture.enumTipoErrore.erroreGenerico);
+                    return false;
+                }
             }
 
             string stringaNomiInDuplicato = string.Empty;
@@ -3254,7 +3270,10 @@ namespace GestoreFramework
                     return false;
                 }
                 if (CategoriaPossiedeRecordInLottiConStato(Convert.ToInt32(TestataCAT.Codice), ClsStrutture.enumStatoLotto.aperto, ClsFramework.CodiceDitta) && !bCancellareLottiAperti)
+                {
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore, messaggioErrore, "ATTENZIONE: la categoria che si intende cancellare possiede dei record collegati a lotti aperti.", ClsStrutture.enumTipoErrore.dataNonValida);
+                    return false;
+                }
 
                 if (new ClsSecurity(senderPerGestore).IsModuloPresenteSuLic(ClsStrutture.enumModuli.ArchiviazioneBarcode))
                 {
@@ -3867,7 +3886,7 @@ namespace GestoreFramework
                 string thumbPath = "";
                 if(extension.ToLower()==".pdf")
                 {
-                    thumbPath = pathFileArchiviato.Replace(".pdf", "_thumb.jpg");
+                    thumbPath = pathFileArchiviato.Substring(0, pathFileArchiviato.Length - extension.Length) + "_thumb.jpg";
                 }
                 else if(extension.ToLower()==".tga")
                 {
