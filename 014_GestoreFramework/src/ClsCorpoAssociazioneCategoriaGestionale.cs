@@ -352,7 +352,7 @@ namespace GestoreFramework
                     else
                     {
                         GestoreFiles.ClsGestoreFiles.CustomLog("WARNING: Non è stato associato il campo " + Riga["Descrizione"].ToString() + " della tabella di " + ClsFramework.TipoProgramma + "; tale campo è obbligatorio e pertanto è consigliato che venga associato ad un qualche campo della tabella del gestionale. Tuttavia non associare tale campo non impedirà il corretto funzionamento della procedura di integrazione", false);
-                        return false;
+                        continue;
                     }
                 }
                 return true;
