@@ -236,6 +236,7 @@ namespace GestoreFramework
                 ditta._IsNew = ditteDB.IsNew;
                 ditta._Serie = ditteDB.Serie;
                 ditta._TipologiaOggetto = ditteDB.TipologiaOggetto;
+                ditta._Registro = ditteDB.Registro;
                 return ditta;
             }
             catch (Exception e)
