@@ -402,7 +402,7 @@ namespace GestoreFramework
                 }
                 else
                 {
-                    return true;
+                    return false;
                 }
                 return res;
             }

@@ -118,6 +118,31 @@ namespace Tests.Screens
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM Ditte WHERE Codice = 'ZZ_ULTIMA'"));
         }
 
+        /// <summary>Una ditta con un lotto chiuso non si elimina: resta nella griglia, con il motivo.</summary>
+        [Fact]
+        public void NonEliminaUnaDittaConLottiChiusi()
+        {
+            DittaDiProva("CONLOTTO");
+            if (db.Conta("SELECT COUNT(*) FROM AS_Lotti_Testata WHERE CodiceDitta = 'CONLOTTO'") == 0)
+                db.Esegui("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, Stato) VALUES (9001, 'CONLOTTO', 'C')");
+            using (Frm_Ditte frm = Schermate.Apri<Frm_Ditte>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Finestre.Seleziona(grd, "Codice", "CONLOTTO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnEliminaRiga_Click"), Finestre.Tasto("btnYes"), f =>
+                {
+                    if (!(f is Frm_RichiediPassword)) return false;
+                    Finestre.Trova<RadTextBox>(f, "txtPassword").Text = DatabaseSchermate.Pwd;
+                    Finestre.Trova<RadButton>(f, "btnConferma").PerformClick();
+                    return true;
+                });
+                Assert.Contains("La ditta possiede dei lotti chiusi. Cancellazione non possibile.", Schermate.Messaggi());
+                Assert.Contains("CONLOTTO", Finestre.Valori(grd, "Codice"));
+            }
+
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM Ditte WHERE Codice = 'CONLOTTO'"));
+        }
+
         [Fact]
         public void NonEliminaLaDittaInUso()
         {
