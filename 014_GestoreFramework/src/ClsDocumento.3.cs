@@ -83,11 +83,11 @@ namespace GestoreFramework
                         CorpoCategoria corpoCategoria = entCategoriaCorpo.CorpoCAT.Find(c => c.NumCampo == corpoMappatura.CodCampo);
                         //se il campo nella categoria è più piccolo del campo del barcode significa che non posso inserire questo 
                         //barcode in quella categoria
-                        if (corpoCategoria.Lunghezza < corpoMappatura.Lunghezza)
+                        if (corpoCategoria.Tipo != "V" && corpoCategoria.Lunghezza < corpoMappatura.Lunghezza)
                         {
                             if (bVisualizzaMsg)
                                 ClsGestioneMessaggi.GeneraErrore(senderStatico, Chiamante, clsErrori.enumTipoErrore.MESS_BARCODE_CORPO_ATTRIBUTO_NON_VALIDO, Utility.ClsStrutture.enumTipoErrore.clsExc, corpoCategoria.Descrizione, corpoCategoria.Lunghezza.ToString(), corpoMappatura.Lunghezza.ToString());
-                            continue;
+                            return false;
                         }
 
                         try
@@ -135,6 +135,10 @@ namespace GestoreFramework
                             this.ValoriCorpo.Find(c => c.CorpoCat.NumCampo == corpoMappatura.CodCampo).Valore = valore;
                         }
                     }
+                }
+                else
+                {
+                    return false;
                 }
                 return true;
             }
