@@ -550,7 +550,12 @@ namespace GestoreFramework
                             docFis.MantieniFileOriginale = true;
                         if (GestisciRevisioni)
                             docFis.MantieniFileOriginale = true;
-                        docFis.SalvaDocumento(bAssociazioneDifferita, FromFE);
+                        if (!docFis.SalvaDocumento(bAssociazioneDifferita, FromFE, out strMsg))
+                        {
+                            nuovoValore.Valore = "S";
+                            DB.EntityDinamica.UpdateTabDinamica(Convert.ToInt32(this.IdCategoria), ClsDocumento.GetListValoriCorpoCategoria(list), filtri);
+                            return false;
+                        }
 
                         pathCompletoFileDowload = nomeFileOrig;
                         if (StreamDoc != null)
