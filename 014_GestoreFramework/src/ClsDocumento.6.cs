@@ -465,6 +465,7 @@ namespace GestoreFramework
 				if ((isFE && !FromFE) || isPecFE_Passiva)
 				{
 					GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, clsErrori.enumTipoErrore.IMPOSSIBILE_CANCELLARE_DOCUMENTO_DA_FE, ClsStrutture.enumTipoErrore.ERRORE);
+					GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = type;
 					return false;
 				}
 
@@ -515,7 +516,8 @@ namespace GestoreFramework
 
 								for (int i = 0; i < lstDoc.Count; i++)
 								{
-									if (!GetDocumentoById(Convert.ToInt32(idCategoria), lstDoc[i], false).CancellaDocumento(false))
+									ClsDocumento docRev = GetDocumentoById(Convert.ToInt32(idCategoria), lstDoc[i], false);
+									if (!(FromFE ? docRev.CancellaDocumentoByFE(false) : docRev.CancellaDocumento(false)))
 									{
 										GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, clsErrori.enumTipoErrore.ERRORE_DURANTE_CANCELLAZIONE_DEI_DOCUMENTI_PRECEDENTI, ClsStrutture.enumTipoErrore.WARNING);
 										GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = type;
@@ -545,6 +547,7 @@ namespace GestoreFramework
 			catch (Exception ex)
 			{
 				GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, chiamante, ex.ToString(), ClsStrutture.enumTipoErrore.ERRORE);
+				GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = type;
 				return false;
 			}
 		}
