@@ -785,6 +785,7 @@ namespace GestoreFramework
                         sFileFirmatoDaCopiare = sPathRelativoFilefirmato + sNomeFile + strEstensionefile;
                         if (!GestoreFiles.ClsGestoreFiles.EsistenzaFile(sFileFirmatoDaCopiare, true))
                         {
+                            strEstensionefile = "";
                             sFileFirmatoDaCopiare = sPathRelativoFilefirmato + sNomeFile;
                             if (!GestoreFiles.ClsGestoreFiles.EsistenzaFile(sFileFirmatoDaCopiare, true))
                             {
