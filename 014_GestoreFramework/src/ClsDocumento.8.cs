@@ -149,7 +149,7 @@ namespace GestoreFramework
                     foreach (ValoriCorpoDocumento val in doc.ValoriCorpo)
                     {
                         if (table.Columns.Contains(val.CorpoCat.Descrizione))
-                            riga[val.CorpoCat.Descrizione] = val.Valore;
+                            riga[val.CorpoCat.Descrizione] = string.IsNullOrEmpty(val.Valore) && table.Columns[val.CorpoCat.Descrizione].DataType != typeof(string) ? (object)DBNull.Value : val.Valore;
                     }
                     table.Rows.Add(riga);
 
@@ -780,7 +780,7 @@ namespace GestoreFramework
                             {
 
 
-                                Uri uri = System.IO.Packaging.PackUriHelper.CreatePartUri(new Uri(pathAssoluto, UriKind.Relative));
+                                Uri uri = System.IO.Packaging.PackUriHelper.CreatePartUri(new Uri(System.IO.Path.GetFileName(pathAssoluto), UriKind.Relative));
 
 
                                 if (package.PartExists(uri))
