@@ -616,7 +616,7 @@ namespace GestoreFramework
                     {
                         DateTime.TryParse(nodoData.InnerText.ToString(), out dtData);
                     }
-                    XmlNode nodoCodiceFiscale = root.SelectSingleNode("FatturaElettronicaHeader/CedentePrestatore/DatiAnagrafici/CodiceFiscale");
+                    XmlNode nodoCodiceFiscale = root.SelectSingleNode("FatturaElettronicaHeader/CessionarioCommittente/DatiAnagrafici/CodiceFiscale");
                     if (nodoCodiceFiscale != null)
                     {
                         string temp = nodoCodiceFiscale.InnerText;
