@@ -411,6 +411,12 @@ namespace GestoreFramework
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, varErr, "File precedentemente firmato", ClsStrutture.enumTipoErrore.ERRORE);
                         bFirmaEffettuata = false;
+                        if (!string.IsNullOrEmpty(pathFileSmartCardLocale) && ClsGestoreFiles.EsistenzaFile(pathFileDaFirmare))
+                        {
+                            ClsGestoreFiles.CopiaFile(pathFileDaFirmare, pathFileSmartCardRemoto, TipoImpersonator.Locale_Remoto);
+                            ClsGestoreFiles.DeleteFile(pathFileDaFirmare);
+                            pathFileDaFirmare = pathFileSmartCardRemoto;
+                        }
                         pathFileSmartCardLocale = "";
                     }
                 }
