@@ -220,7 +220,7 @@ namespace GestoreFramework
 			try
 			{
                 TnetSqlCommandCollection tsqlc = new TnetSqlCommandCollection();
-                if (ControlliPreliminariFunzioniSDK(this.lstInfoSalvataggio))
+                if (ControlliPreliminariFunzioniSDK(lstInfoSalvataggio))
                 {
                     System.Data.SqlClient.SqlCommand cmd = InsertAssociaChiaviOggettoSDK(this.IdCategoria, this.IdDocumento, lstInfoSalvataggio,
                                                                                             bDaArchiviazioneAutomatica, bDaAssociazioneDifferita, bDaArchiviazioneTramiteBarcode);
@@ -361,7 +361,7 @@ namespace GestoreFramework
                                         "([Id],CodiceCategoria,ChiaveRecordCategoria,DaArchiviazioneAutomatica,DaAssociazioneDifferita,DaArchiviazioneConBarcode," + stringaDettaglioNomiCampiFinale+")" +
                                         " SELECT " + iProgressivoID + "," +
                                         codCategoria + "," + chiaveRecord + ",'" + stringaDaArchAutomatica+"','"+stringaDaAssocDiff+"','"+stringaDaBarCode+"'," +stringaDettaglioDaValoriFinale;
-                            sql = stringaaCmd;    
+                            sql = sql + stringaaCmd + ";";    
                         }
                         return true;
                     }
@@ -485,7 +485,7 @@ namespace GestoreFramework
                 {
                     if (bConsideraCodiceDittaEAzienda || !item.Key.Equals("codditt")) 
                     {
-                        if (!item.Key.Equals("AziendaBusiness") && (bPerGestionale || !item.Key.Equals("AziendaBusiness")))
+                        if (bConsideraCodiceDittaEAzienda || !item.Key.Equals("AziendaBusiness") || !bPerGestionale)
                         {
                             if (tipo == ClsStrutture.enumTipoStringaDaValori.Insert)
                             {
