@@ -579,8 +579,8 @@ namespace GestoreFramework
 
                                 if(GestoreFiles.ClsGestoreFiles.CopiaFile(fileXmlToInvioFE, pathTempDitteDaImportare, TipoImpersonator.BFTicket))
                                 {
-                                    doc.SetNomeFile(nomeFileDaTalvetor);
-                                    doc.NomeOrigineFile = nomeFileDaTalvetor;
+                                    doc.SetNomeFile(filerinominato);
+                                    doc.NomeOrigineFile = filerinominato;
                                     doc.PathCompletoFile = pathTempDitteDaImportare;
                                     doc.PathCompletoFileDowload = pathTempDitteDaImportare;
                                 }
@@ -934,7 +934,7 @@ namespace GestoreFramework
             bool bCanc = false;
             if (this.StatoCodice != null)
             {
-                if (this.StatoCodice.Trim().ToUpper() != "ARC")
+                if (this.StatoCodice.Trim().ToUpper() != "ARC" && this.StatoCodice.Trim().ToUpper() != "FIR")
                 {
                     bCanc = true;
                 }
@@ -947,7 +947,7 @@ namespace GestoreFramework
             { 
                 return Delete(false, false, ref strError);
             }
-            else if (this.StatoCodice.Trim().ToUpper() != "FIR")
+            else if (this.StatoCodice.Trim().ToUpper() == "FIR")
             {
                 int? ChiaveRecordCategoria = this.ChiaveRecordCategoria;
                 int? CodiceCategoria = this.CodiceCategoria;
