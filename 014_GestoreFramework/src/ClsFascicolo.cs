@@ -441,7 +441,7 @@ namespace GestoreFramework
                     }
 
                     // in modo da prendere tutti i documenti da copiare se il workflow non ha il blocco fasciolo
-                    bEsito = ImportFascicolo(lstCat, codFasc, idFascicoloDestinazione, IsDuplica, bIsCategorieImportate, out msgErrore);
+                    bEsito = ImportFascicolo(lstCat, codFasc, idFascicoloDestinazione, IsDuplica, bIsCategorieImportate, out strErr);
                 }
             }
             catch (Exception ex)
@@ -458,10 +458,10 @@ namespace GestoreFramework
         public static bool ImportFascicolo(List<Categoria> lstCategorieDImportare, int icodFasc, int IdFascicoloDestinazione, bool bDuplica, bool IsTutteCategorie, out string strErrore)
         {
             strErrore = "";
+            enumMessaggeType TipoMessaggio = GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio;
 
             try
             {
-                enumMessaggeType TipoMessaggio = GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio;
                 GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = enumMessaggeType.Mute;
                 GestoreMessaggi.ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
 
@@ -540,7 +540,7 @@ namespace GestoreFramework
 
                                                 // passo per tutte le chiavi andando a verificare che siano uguali in tutto
                                                 foreach (KeyValuePair<string, string> item11 in tempCampiValore_Destiazione)
-                                                    if (tempCampiValore.Keys.Contains(item11.Key) == false)
+                                                    if (tempCampiValore.Keys.Contains(item11.Key) == false || tempCampiValore[item11.Key] != item11.Value)
                                                     {
                                                         IdenticatoBid = false;  //differenza di bid
                                                         break;
@@ -636,6 +636,7 @@ namespace GestoreFramework
             catch (Exception ex)
             {
                 strErrore = " Attenzione errore in fase di import. Err: " + ex.Message;
+                GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = TipoMessaggio;
                 return false;
             }
         }
