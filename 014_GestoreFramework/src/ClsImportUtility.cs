@@ -113,6 +113,11 @@ namespace GestoreFramework
                                 XmlNode xCodTrasmittente = root.SelectSingleNode("FatturaElettronicaHeader/DatiTrasmissione/IdTrasmittente/IdCodice");
                                 XmlNode xPaeseTrasmittente = root.SelectSingleNode("FatturaElettronicaHeader/DatiTrasmissione/IdTrasmittente/IdPaese");
                                 XmlNode xPrognotivoInvio = root.SelectSingleNode("FatturaElettronicaHeader/DatiTrasmissione/ProgressivoInvio");
+                                if (xCodTrasmittente == null || xPaeseTrasmittente == null || xPrognotivoInvio == null)
+                                {
+                                    logElaborazione += "ATTENZIONE dati di trasmissione mancanti nel file. Il file non è stato importato" + Environment.NewLine;
+                                    continue;
+                                }
                                 string sNomeFile = xPaeseTrasmittente.InnerText.ToString() + xCodTrasmittente.InnerText.ToString() + "_" + xPrognotivoInvio.InnerText.ToString() + ".xml.p7m";
                                 sNomeFile = System.IO.Path.Combine(DirXML, sNomeFile);
                                 string sCartellaDestinazione = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(sNomeFile));
