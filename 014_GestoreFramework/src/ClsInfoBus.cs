@@ -565,7 +565,7 @@ namespace GestoreFramework
                     }
                     else
                     {
-                        ListaValoriPrincipaleControllati = appo;
+                        ListaValoriPrincipaleControllati = new Dictionary<string, string>(appo, appo.Comparer);
                     }
                     if (!bConsideraCodiceDittaEAzienda)
                     {
