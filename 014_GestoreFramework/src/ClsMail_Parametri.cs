@@ -156,7 +156,8 @@ namespace GestoreFramework
             }
             objDB.CodiceDitta = CodiceDitta;
             objDB.ProtocolloSmtp = ProtocolloSmtp;
-            objDB.Converita = Converita;
+            if (objDB.Converita != 2)
+                objDB.Converita = Converita;
             return objDB;
         }
 
