@@ -112,7 +112,7 @@ namespace GestoreFramework
                                 {
                                     return x.CorpoCat.NumCampo == itemnot.NumCampo;
                                 });
-                                if (corpoTrovatoLokk.Valore == corpoTrovato.Valore)
+                                if (corpoTrovatoLokk != null && corpoTrovatoLokk.Valore == corpoTrovato.Valore)
                                 {
                                     daMandare = false;
                                 }
