@@ -198,6 +198,7 @@ namespace GestoreFramework
                             PdA.FileIndiceLottoOriginale = new PdDPdAFileIndiceLottoOriginale();
                             PdA.FileIndiceLottoOriginale.PathFile = Path.GetFileName(PathIndiceLottoOriginale);
                             string Destinazione = Path.Combine(PathAppoggio, Path.GetFileName(PathIndiceLottoOriginale));
+                            Errore = string.Empty;
                             GestoreFiles.ClsGestoreFiles.CopiaFile(PathIndiceLottoOriginale, Destinazione);
                             if (Errore != string.Empty)
                                 return false;
