@@ -459,8 +459,8 @@ namespace GestoreFramework
 
                 agentName.RemoveAll();
                 NameAndSurname obj_NameAndSurName = new NameAndSurname();
-                obj_NameAndSurName.FirstName = RespConserv_Cognome;
-                obj_NameAndSurName.LastName = RespConserv_Nome;
+                obj_NameAndSurName.FirstName = RespConserv_Nome;
+                obj_NameAndSurName.LastName = RespConserv_Cognome;
 
                 string serializedCntr = "";
                 b_ret = SerializizerObjectToString(obj_NameAndSurName, typeof(NameAndSurname), ref serializedCntr, ref error);
