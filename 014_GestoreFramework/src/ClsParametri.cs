@@ -1234,6 +1234,7 @@ namespace GestoreFramework
                             stringaMetodoPrivato,
                             "La cartella " + _PathBaseFileIndicizzati + " non esiste ",
                             ClsStrutture.enumTipoErrore.errorCompleto);
+                        return false;
                     }
 
                 }
@@ -1392,7 +1393,7 @@ namespace GestoreFramework
             string stringaMetodoPrivato = Cls_Base.GetChiamante(NomeClasse, metodo);
             try
             {
-                if ((_PathBaseFileIndicizzati.Equals(string.Empty)) && (oldPathFileIndicizzati.Equals(string.Empty)))
+                if ((_PathBaseFileIndicizzati.Equals(string.Empty)) && (!oldPathFileIndicizzati.Equals(string.Empty)))
                 {
                     ClsGestioneMessaggi.GeneraErrore(senderPerGestore,
                         stringaMetodoPrivato,
