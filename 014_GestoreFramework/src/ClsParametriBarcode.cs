@@ -155,11 +155,11 @@ namespace GestoreFramework
 			string Chiamante = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 			try
 			{
-				ValidazionePercentualeTolleranza(this.PercentualeTolleranza);
-                ValidaCategoria(this.CodCategoriaArchiviazioneBarcodeGenerici);
-                ValidaProgressivoBarcodeGenerico(ProgressivoBarcodeGenerico);
+				bool valido = ValidazionePercentualeTolleranza(this.PercentualeTolleranza);
+                valido = ValidaCategoria(this.CodCategoriaArchiviazioneBarcodeGenerici) && valido;
+                valido = ValidaProgressivoBarcodeGenerico(ProgressivoBarcodeGenerico) && valido;
                 focus = string.Empty;
-				return true;
+				return valido;
 			}
 			catch (Exception ex)
 			{
@@ -229,6 +229,7 @@ namespace GestoreFramework
                 {
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, Chiamante,
                             "Immettere un valore compreso tra 0 e 100 nel campo percentuale tolleranza", ClsStrutture.enumTipoErrore.grave);
+                    return false;
                 }
                 return true;
             }

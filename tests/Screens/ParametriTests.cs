@@ -59,6 +59,20 @@ namespace Tests.Screens
         }
 
         [Fact]
+        public void UnaPercentualeDiTolleranzaOltreCentoNonSiSalva()
+        {
+            using (Frm_ParametriBarcode frm = Schermate.Apri<Frm_ParametriBarcode>())
+            {
+                Schermate.NessunMessaggio();
+                Finestre.Trova<RadMaskedEditBox>(frm, "txtPercentualeTolleranzaMinima").Text = "150";
+                Schermate.Evento(frm, "btnSalva_Click");
+                Assert.Contains("compreso tra 0 e 100", Schermate.Messaggi());
+            }
+
+            Assert.NotEqual("150", db.Valore("SELECT PercentualeTolleranza FROM Barcode_Parametri WHERE id = 1"));
+        }
+
+        [Fact]
         public void SalvaUnMetadatoNuovo()
         {
             using (Frm_Metadato frm = Schermate.Apri<Frm_Metadato>())
