@@ -217,7 +217,7 @@ namespace GestoreFramework
                     if (lcc != null)
                     {
                         CorpoCategoria cc = lcc.Find(x => x.NumCampo == numCampo);
-                        if (cc.Tipo != "D")
+                        if (cc == null || cc.Tipo != "D")
                         {
                             err = "Il tipo del campo selezionato non è di tipo data.";
                             return (false);
