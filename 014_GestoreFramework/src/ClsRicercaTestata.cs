@@ -167,7 +167,10 @@ namespace GestoreFramework
                 }
 
                 RicercaTestata rTestata = this.ValorizzaRecordByDB();
-                this.AggiornaCollezioneFiltri(rTestata);
+                if (!this.AggiornaCollezioneFiltri(rTestata))
+                {
+                    return -1;
+                }
 
                 return rTestata.Update();
             }
