@@ -67,6 +67,7 @@ namespace GestoreFramework
             IsElaborazioneNotificheAttive = true;
 
             List<ClsFE_Parametri> ListParametriDitteImp;
+            string errElab = null;
 
             bool res = true;
             bool isConnesso = false;
@@ -105,13 +106,18 @@ namespace GestoreFramework
                             };
 
                             if (CollNotificheAttive.Count > 0)
-                                ElaboraRecord(oImpInf, CollNotificheAttive, null, worker, e, out err);
+                            {
+                                if (!ElaboraRecord(oImpInf, CollNotificheAttive, null, worker, e, out err))
+                                    errElab = err;
+                            }
                             else
                                 GestException("Non ci sono record da elaborare", ClsStrutture.enumTipoErrore.Informazione);
                         }
                     }
                 }
             }
+            if (string.IsNullOrEmpty(err))
+                err = errElab;
             return string.IsNullOrEmpty(err);
         }
 
@@ -185,6 +191,7 @@ namespace GestoreFramework
             ListParametri = new List<ClsFE_Parametri>();
             ClsDitte _clsDitte = new ClsDitte();
             ClsFE_Parametri par = new ClsFE_Parametri();
+            ClsFE_Parametri parIniziale = par;
             try
             {
                 ClsDitte.Ditte_Collection DitteCollection = _clsDitte.GetAllCollection();
@@ -229,7 +236,7 @@ namespace GestoreFramework
             }
             finally
             {
-                par.Dispose(true);
+                parIniziale.Dispose(true);
                 _clsDitte.Dispose(true);
             }
             return false;
@@ -259,6 +266,7 @@ namespace GestoreFramework
 
             DataTable dtNotifiche = new DataTable();
             ClsImpInf oImpInf = new ClsImpInf();
+            string errElab = null;
             ImapWrapper imapWrapper = null;
 
             bool res = true;
@@ -327,6 +335,8 @@ namespace GestoreFramework
                                     }
                                 }
                             }
+                            else
+                                errElab = err;
                         }
                     }
                 }
@@ -344,6 +354,8 @@ namespace GestoreFramework
                 dtNotifiche.Dispose();
                 oImpInf = null;
             }
+            if (string.IsNullOrEmpty(err))
+                err = errElab;
             return string.IsNullOrEmpty(err);
         }
 
@@ -822,7 +834,11 @@ namespace GestoreFramework
                                 if (tipoNotifica == GestorePEC.TipoNotifica.SDI)
                                     notifiche.notificheSdi.Add((DatiNotificheSdi)oNotifica);
 
-                                if (!ClsFE_Consolle_Notifiche_Passive.AggiornaNotifica(notifiche.notificheSdi[0], ref err))
+                                if (notifiche.notificheSdi.Count == 0)
+                                {
+                                    ScriviLog("--> La notifica uIdNotifica: " + u_IdNotifica + " non è di tipo SDI, nessun aggiornamento in Business File");
+                                }
+                                else if (!ClsFE_Consolle_Notifiche_Passive.AggiornaNotifica(notifiche.notificheSdi[0], ref err))
                                 {
                                     ScriviLog("--> KO. Aggiornamento della notifica uIdNotifica: " + u_IdNotifica + " in Business File ha generato un errore in fase di archiviazione. Err: " + err);
                                 }
