@@ -140,28 +140,30 @@ namespace GestoreFramework
             string nomeEccezione = Cls_Base.GetChiamante(ClsTabcena.NomeClasse, nomeMetodo);
             try
             {
+                if (db == null)
+                    return null;
                 return new ClsTabcena
                 {
 
                     codditt = db.codditt,
-                    tb_codcena = db.tb_codcena.Value,
+                    tb_codcena = db.tb_codcena.GetValueOrDefault(),
                     tb_descena = db.tb_descena,
                     tb_nomresp = db.tb_nomresp,
                     tb_tipcena = db.tb_tipcena,
-                    tb_codsett = db.tb_codsett.Value,
+                    tb_codsett = db.tb_codsett.GetValueOrDefault(),
                     tb_tipripa = db.tb_tipripa,
-                    tb_contoripa = db.tb_contoripa.Value,
+                    tb_contoripa = db.tb_contoripa.GetValueOrDefault(),
                     tb_origripa = db.tb_origripa,
                     tb_artfam = db.tb_artfam,
-                    tb_mastroripa = db.tb_mastroripa.Value,
-                    tb_coddivi = db.tb_coddivi.Value,
-                    tb_nteste = db.tb_nteste.Value,
-                    tb_nmq = db.tb_nmq.Value,
-                    tb_naltro = db.tb_naltro.Value,
-                    tb_codstab = db.tb_codstab.Value,
+                    tb_mastroripa = db.tb_mastroripa.GetValueOrDefault(),
+                    tb_coddivi = db.tb_coddivi.GetValueOrDefault(),
+                    tb_nteste = db.tb_nteste.GetValueOrDefault(),
+                    tb_nmq = db.tb_nmq.GetValueOrDefault(),
+                    tb_naltro = db.tb_naltro.GetValueOrDefault(),
+                    tb_codstab = db.tb_codstab.GetValueOrDefault(),
                     tb_coddica = db.tb_coddica,
                     tb_coddicv = db.tb_coddicv,
-                    tb_codtcdc = db.tb_codtcdc.Value
+                    tb_codtcdc = db.tb_codtcdc.GetValueOrDefault()
                 };
             }
             catch (Exception ex)
