@@ -1820,7 +1820,7 @@ namespace GestoreFramework
 
                 if (this.GetLunghezza(colonnaCorrente, codiceTabellaBase) != -1)
                 {
-                    if (colonnaCorrente.ValorePerAlimenta != null && colonnaCorrente.ValorePerAlimenta.ToString().Length > this.GetLunghezza(colonnaCorrente, codiceTabellaBase))
+                    if (colonnaCorrente.ValorePerAlimenta != null && colonnaCorrente.Tipo != "V" && colonnaCorrente.ValorePerAlimenta.ToString().Length > this.GetLunghezza(colonnaCorrente, codiceTabellaBase))
                     {
                         ClsGestioneMessaggi.GeneraErrore(senderPerGestore, Chiamante, colonnaCorrente.Nome + "- La lunghezza massima consentita è errata.", ClsStrutture.enumTipoErrore.GeneraErrore);
                         return false;

@@ -42,6 +42,17 @@ namespace Tests.GestoreFramework
             Assert.Equal("1", db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Fornitori'"));
             Assert.Equal("'N'", db.Valore("SELECT COLUMN_DEFAULT FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Fornitori' AND column_name = 'Importato'"));
         }
+
+        /// <summary>frm_AlimentaTabellaBase, modifica di una riga: il valore di una colonna numerica con virgola (tipo V) passa la validazione.</summary>
+        [Fact]
+        public void LaModificaDiUnaRigaConUnaColonnaConLaVirgola()
+        {
+            db.Esegui("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) " +
+                "VALUES (90, 1, 1, 'Prezzo', 'V', 0, 'N', '', 'N', 'N', 'S', 'N')");
+
+            CorpoTabellaBase prezzo = ClsTabellaBase.ValorizzaImpostazioniColonna(90, 12.5m, "Prezzo");
+            Assert.True(new ClsTabellaBase().ValidaModificaRigaTabellaBase(prezzo, 90), ClsGestioneMessaggi.GettMessaggiArray(true));
+        }
     }
 
     public class DatabaseAlimentaTabelleBase : DatabaseSchermate
