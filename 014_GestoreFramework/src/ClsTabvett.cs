@@ -90,7 +90,7 @@ namespace GestoreFramework
                     tb_ntelef = db.tb_ntelef,
                     tb_nfax = db.tb_nfax,
                     tb_vettemail = db.tb_vettemail,
-                    tb_codforn = db.tb_codforn.Value,
+                    tb_codforn = db.tb_codforn.GetValueOrDefault(),
                     tb_iscralb = db.tb_iscralb
                 };
             }
