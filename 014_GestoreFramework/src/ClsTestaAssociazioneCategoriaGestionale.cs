@@ -1397,7 +1397,11 @@ namespace GestoreFramework
                     associazione.Registro = registro;
                     associazione.FiltroWhere = sfiltroWhere;
                     associazione.wmt_Codice = wmt_Codice;
-                    associazione.Insert();
+                    if (associazione.Insert() == 0)
+                    {
+                        progressivoReturned = result;
+                        return false;
+                    }
                 }
                 catch (Exception ex)
                 {
