@@ -147,8 +147,8 @@ namespace GestoreFramework
                 }
                 else
                 {
-                    msgErrore = "Nessun record trovato nel database del gestionale tramite i dati letti da barcode";
-                    return false;
+                    codDest = 0;
+                    return true;
                 }
             }
 
