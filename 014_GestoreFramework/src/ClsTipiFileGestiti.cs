@@ -117,6 +117,7 @@ namespace GestoreFramework
                 {
                     res = false;
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(ClsTipiFileGestiti.senderStatico, Chiamante, clsErrori.enumTipoErrore.base473, enumTipoErrore.Informazione, codGruppo);
+                    return res;
                 }
 
                 DB.TipiFileGestiti_Collection collDB = DB.TipiFileGestiti.GetByGruppo(codGruppo);
