@@ -90,10 +90,12 @@ namespace GestoreFramework
 
 				// Valorizzo la testa del tipo documento
 				testaTipoDocumento = GetTestataDB(operazione);
+				if (testaTipoDocumento == null)
+					return false;
 
                 lstCorpoTipoDocumento = GetListaCorpoByTipoDocumento();
 
-				return true;
+				return lstCorpoTipoDocumento != null;
 			}
 			catch (Exception ex)
             {
@@ -272,6 +274,7 @@ namespace GestoreFramework
                         CodCampoObbligatorietaAlternativa = t.CodCampoObbligatorietaAlternativa,
                         AttributoDocEasy = t.AttributoDocEasy,
                         AttributoConservazione = t.AttributoConservazione,
+                        AmmettiSpazio = t.AmmettiSpazio == "S" ? true : false,
                         Tipo = t.Tipo
                     };
                 }
@@ -444,9 +447,10 @@ namespace GestoreFramework
 
                 if (GetLunghezza(colonnaCorrente, codiceTabellaBase) != -1)
                 {
-                    if (colonnaCorrente.ValorePerAlimenta != null && colonnaCorrente.ValorePerAlimenta.ToString().Length > GetLunghezza(colonnaCorrente, codiceTabellaBase))
+                    if (colonnaCorrente.ValorePerAlimenta != null && colonnaCorrente.Tipo != "V" && colonnaCorrente.ValorePerAlimenta.ToString().Length > GetLunghezza(colonnaCorrente, codiceTabellaBase))
                     {
                         GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, strMetodoChiamante, "La lunghezza massima consentita è errata.", Utility.ClsStrutture.enumTipoErrore.ERRORE1);
+                        return false;
                     }
                 }
                 else
