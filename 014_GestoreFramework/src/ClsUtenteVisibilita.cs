@@ -556,6 +556,20 @@ namespace GestoreFramework
             sErrore = "";
             try
             {
+                bool datiValidi = true;
+                foreach (ClsUtenteVisibilita t in ListaVisibilita)
+                {
+                    String mess = "";
+                    t.CodCategoria = CodCategoria;
+                    if (!t.ValidaDati(out mess))
+                    {
+                        datiValidi = false;
+                        sErrore += mess;
+                    }
+                }
+                if (!datiValidi)
+                    return false;
+
                 DB.UtenteVisibilita_Collection cVisibilita = DB.UtenteVisibilita.GetByCategoria(CodCategoria);
 
                 if (cVisibilita != null)
