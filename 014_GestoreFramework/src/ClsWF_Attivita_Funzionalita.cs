@@ -519,6 +519,8 @@ namespace GestoreFramework
                 catch (Exception ex)
                 {
                     errEmail += ex.ToString() + Environment.NewLine;
+                    Errore = errEmail;
+                    return false;
                 }
 
                 return true;
@@ -903,6 +905,7 @@ namespace GestoreFramework
                         return false;
                     }
 
+                    if (ListaCategorieFlusso != null)
                     foreach (clsWF_MTesta_Categorie item in ListaCategorieFlusso)
                     {
                         if (item.flgObblig)

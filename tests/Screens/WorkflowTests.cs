@@ -355,6 +355,43 @@ namespace Tests.Screens
             Assert.Equal("S", db.Valore("SELECT Permesso FROM WF_Attivita_Gruppi WHERE wmc_codice = 60 AND CodGruppo = 'ADMIN'"));
         }
 
+        // l'approvazione chiude il fascicolo: il flusso 1 blocca le categorie dei fascicoli e non ne ha, la chiusura passa
+        [Fact]
+        public void ChiudeLUltimaAttivitaDiUnFlussoSenzaCategorie()
+        {
+            string stato, completo;
+            db.Esegui("INSERT INTO Fascicoli_Testa (Codice, CodiceDitta, Descrizione, UtenteCreatore, Automatico, Temporaneo, DataApertura, idWorkFlow, Blocco, Completo) " +
+                "VALUES (4, @p0, 'Pratica Neri', @p1, 'N', 'N', @p2, 1, 'N', 'N')", DatabaseSchermate.Ditta, DatabaseSchermate.Login, DateTime.Today);
+            db.Esegui("INSERT INTO WF_Attivita (IdAttivitaWorkFlow, CodiceDitta, wmt_Codice, codiceFascicolo, wmc_codice, dataCreazione, CodGruppoInCarico, UtenteApertura, Stato, wmc_CodicePadre) " +
+                "VALUES (8, @p0, 1, 4, 20, @p1, 'ADMIN', @p2, 'A', 10)", DatabaseSchermate.Ditta, DateTime.Now.AddHours(-8), DatabaseSchermate.Login);
+            try
+            {
+                using (FrmWF_Consolle frm = Schermate.Apri<FrmWF_Consolle>())
+                {
+                    Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grdConsolle"), "IdAttivitaWorkFlow", "8");
+                    Schermate.ConRisposte(() => Schermate.Evento(frm, "cmdChiudiAttivita_Click"), f =>
+                    {
+                        if (!(f is FrmWF_ConfermaAttivita)) return false;
+                        Finestre.Trova<RadTextBox>(f, "txtPassword").Text = DatabaseSchermate.Pwd;
+                        Finestre.Trova<Control>(f, "txtNote").Text = "Approvata";
+                        Finestre.Trova<RadButton>(f, "btnConferma").PerformClick();
+                        return true;
+                    });
+                    Schermate.Messaggi(); // l'esito della chiusura
+                }
+                stato = db.Valore("SELECT Stato FROM WF_Attivita WHERE IdAttivitaWorkFlow = 8");
+                completo = db.Valore("SELECT Completo FROM Fascicoli_Testa WHERE Codice = 4");
+            }
+            finally
+            {
+                db.Esegui("DELETE FROM WF_Attivita WHERE codiceFascicolo = 4");
+                db.Esegui("DELETE FROM Fascicoli_Testa WHERE Codice = 4");
+            }
+
+            Assert.Equal("C", stato);
+            Assert.Equal("S", completo);
+        }
+
         /// <summary>Sceglie la voce della tendina come l'utente: entra nella tendina e la sceglie (la schermata la lascia salvando).</summary>
         private static void Scegli(RadDropDownList tendina, object valore)
         {
