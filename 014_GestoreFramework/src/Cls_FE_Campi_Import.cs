@@ -85,6 +85,7 @@ namespace GestoreFramework
                 Descizione = Descizione,
                 FE_Codice_Campo = FE_Codice_Campo,
                 XPathNavigator = XPathNavigator,
+                TipoCampo = TipoCampo,
                 LunghezzaCampo = LunghezzaCampo,
                 Separatore = Separatore,
                 IndiceSeparatore = IndiceSeparatore
