@@ -72,7 +72,7 @@ namespace GestoreFramework
                 {
                     ClsFiltroGenerico FiltroCategoria = new ClsFiltroGenerico();
                     FiltroCategoria.NomeFiltro = CorpoCategoriaAttributo.Nome;
-                    if (FiltroCategoria.Operatore == "=")
+                    if (impostazioni.categoria.TipoFiltro == "=")
                         FiltroCategoria.Operatore = " IN ";
                     else
                         FiltroCategoria.Operatore = impostazioni.categoria.TipoFiltro;
@@ -99,7 +99,7 @@ namespace GestoreFramework
                     FiltroTB.NomeFiltro = CampoTabellaBase.Nome;
                     string form = "";
 
-                    if (FiltroTB.Operatore == "=")
+                    if (impostazioni.tabellaBase.TipoFiltro == "=" && impostazioni.tabellaBase.valori.Length > 1)
                     {
                         FiltroTB.Operatore = " IN ";
                         form = "'";
@@ -121,7 +121,7 @@ namespace GestoreFramework
                             impostazioni.tabellaBase.valori[i] = " CONVERT(DATETIME, " + form + impostazioni.tabellaBase.valori[i] + form + ", 102)";
                         }
                     }
-                    if (FiltroTB.Operatore == "=")
+                    if (FiltroTB.Operatore == " IN ")
                     {
                         FiltroTB.Valore = "(" + string.Join(" , ", impostazioni.tabellaBase.valori) + ")";
                     }
@@ -189,6 +189,7 @@ namespace GestoreFramework
                 ClsCategoria categoria = new ClsCategoria(null);
                 categoria.ValorizzaClasseCategoriaByCodice(impostazioni.categoria.codice);
                 System.Data.DataTable dt = categoria.GetRecordCategoria(false, 0, Filtri);
+                bool esito = true;
                 if (dt != null && dt.Rows.Count > 0)
                 {
                     foreach (System.Data.DataRow row in dt.Rows)
@@ -225,6 +226,7 @@ namespace GestoreFramework
                             if (!Documento.DowloadFile(PathCompletoDocDaSalvare))
                             {
                                 Log += "Attenzione documento non scaricato. Id:'" + Documento.IdDocumento.Value.ToString() + "'" + System.Environment.NewLine;
+                                esito = false;
                             }
                         }
                     }
@@ -234,7 +236,7 @@ namespace GestoreFramework
                 {
                     Log += "Nessun documento trovato per la ricerca impostata." + System.Environment.NewLine;
                 }
-                return true;
+                return esito;
             }
             catch (Exception Err)
             {
