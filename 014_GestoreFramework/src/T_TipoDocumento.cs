@@ -763,7 +763,7 @@ namespace GestoreFramework
                 if (this == null) return null;
                 return new AS_TipiDocumento_Corpo()
                 {
-                    CampoControlloProgrLottoPrecedenti = CampoRottura ? "S" : "N",
+                    CampoControlloProgrLottoPrecedenti = CampoControlloProgrLottoPrecedenti ? "S" : "N",
                     CampoRottura = CampoRottura ? "S" : "N",
                     CodCampo = CodCampo,
                     Lunghezza = Lunghezza,
