@@ -617,6 +617,8 @@ namespace GestoreFramework
 
                 }
                 int i = testaFascicolo.Insert();
+                if (i == 0)
+                    return 0;
                 //Inserimento  dei diritti
                 InsertDiritti(idWorkFlow);
                 if (!Temporaneo && idWorkFlow != null)
