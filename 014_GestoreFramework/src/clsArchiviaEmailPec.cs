@@ -23,6 +23,10 @@ namespace GestoreFramework
             {
                 return false;
             }
+            catch (ArgumentException ex)
+            {
+                return false;
+            }
         }
 
         public static bool RetrieveMailByImap(int imapPort, string imapAddress, string userName, string password, string mailbox, int ProtocolloSmtp,
@@ -253,7 +257,7 @@ namespace GestoreFramework
                                     my_documento.SalvaDocumento();
 
                                     string ris = ClsGestioneMessaggi.GettMessaggiArray(true);
-                                    if (esito)
+                                    if (string.IsNullOrWhiteSpace(ris))
                                     {
                                         strLog += clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.InfoSalvatoEmaiDaPec, new string[] { mittente.indirizzoMittente, mittente.mailbox, email.LocalDate.ToString(), email.FromAddress }) + Environment.NewLine;
                                         if (File.Exists(nomeFile)) File.Delete(nomeFile);
