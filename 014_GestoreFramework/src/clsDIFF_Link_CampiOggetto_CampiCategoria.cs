@@ -78,6 +78,8 @@ namespace GestoreFramework
                     new clsDIFF_Link_CampiOggetto_CampiCategoria_Collection();
                 foreach (DB.DIFF_Link_CampiOggetto_CampiCategoria diffLinkCampiOggettoCampiCategoria in Coll)
                 {
+                    if (Registro != null && diffLinkCampiOggettoCampiCategoria.Registro != Registro)
+                        continue;
                     clsDIFF_Link_CampiOggetto_CampiCategoria clsDiffLinkCampiOggettoCampiCategoria =
                         new clsDIFF_Link_CampiOggetto_CampiCategoria();
                     clsDiffLinkCampiOggettoCampiCategoria.AziendaBusiness =
