@@ -179,6 +179,7 @@ namespace GestoreFramework
                     DittaBusiness = this._DittaBusiness,
                     Esito = this._esito,
                     Note = this._note,
+                    TipoElab = this._tipoElab,
                     Utente = this._utente
                 };
             
