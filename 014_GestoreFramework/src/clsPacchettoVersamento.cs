@@ -186,6 +186,7 @@ namespace GestoreFramework
             lotto.PDA_DataCreazione = objRapportoDiVersamento.DatiGenerali.DataVersamento;
             lotto.PDV_Destinatario_CodFiscale = objAanafrafe.RespConserv_CodFiscale;
 
+            lotto.PDA_ResponsabileConservazione_Nome = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Name;
             lotto.PDA_ResponsabileConservazione_Nome = objAanafrafe.RespConserv_Nome + " " + objAanafrafe.RespConserv_Cognome;
             if (objAanafrafe.RespConserv_TipoSoggetto != "F")
                 lotto.PDA_ResponsabileConservazione_Nome = objAanafrafe.RespConserv_Denominazione;
@@ -194,7 +195,6 @@ namespace GestoreFramework
             lotto.PDA_Stato = StatoPacchettoVersato.PacchettoArchiviato.ToString();
             lotto.PDA_ProduttoreSoftware = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Producer;
             lotto.PDA_VersioneSoftware = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Version;
-            lotto.PDA_ResponsabileConservazione_Nome = objRapportoDiVersamento.DatiGenerali.CreatingApplication.Name;
             lotto.PDA_utente = ClsFramework.Login;
 
             lotto.PDA_PDA_ResponsabileConservazione_CodFiscale = objRapportoDiVersamento.DatiGenerali.Firma.CodFiscale.ToString();
@@ -526,8 +526,8 @@ namespace GestoreFramework
                     ag.type = sincro.AgentType.person;
                     ag.role = sincro.AgentRole.PreservationManager;
 
-                    objNameAndSurname.FirstName = objAanafrafe.TitContab_Cognome;
-                    objNameAndSurname.LastName = objAanafrafe.TitContab_Nome;
+                    objNameAndSurname.FirstName = objAanafrafe.TitContab_Nome;
+                    objNameAndSurname.LastName = objAanafrafe.TitContab_Cognome;
 
 
                     agname.Item = objNameAndSurname;
