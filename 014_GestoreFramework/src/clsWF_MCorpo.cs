@@ -352,11 +352,11 @@ namespace GestoreFramework
                 rVal.CodiceWmt = db.wmc_CodiceWmt ?? 0;
                 rVal.descrAtt = db.wmc_descrAtt;
                 rVal.email = db.wmc_email;
-                rVal.flgAbiliNote = db.wmc_flgAbiliNote[0] == 'S';
-                rVal.flgCancPrevTask = db.wmc_flgCancPrevTask[0] == 'S';
-                rVal.flgDistattivo = db.wmc_flgDistattivo[0] == 'S';
-                rVal.flgChiusura = db.wmc_flgChiusura[0] == 'S';
-                rVal.flgDocuFull = db.wmc_flgDocuFull[0] == 'S';
+                rVal.flgAbiliNote = !string.IsNullOrEmpty(db.wmc_flgAbiliNote) && db.wmc_flgAbiliNote[0] == 'S';
+                rVal.flgCancPrevTask = !string.IsNullOrEmpty(db.wmc_flgCancPrevTask) && db.wmc_flgCancPrevTask[0] == 'S';
+                rVal.flgDistattivo = !string.IsNullOrEmpty(db.wmc_flgDistattivo) && db.wmc_flgDistattivo[0] == 'S';
+                rVal.flgChiusura = !string.IsNullOrEmpty(db.wmc_flgChiusura) && db.wmc_flgChiusura[0] == 'S';
+                rVal.flgDocuFull = !string.IsNullOrEmpty(db.wmc_flgDocuFull) && db.wmc_flgDocuFull[0] == 'S';
                 rVal.ggStima = db.wmc_ggStima ?? 0;
                 rVal.nRiga = db.wmc_nRiga ?? 0;
                 rVal.padreId = db.wmc_padreId ?? 0;

@@ -392,6 +392,45 @@ namespace Tests.Screens
             Assert.Equal("S", completo);
         }
 
+        // un modello nuovo che blocca le categorie dei fascicoli, e percio' non ne ha, si salva
+        [Fact]
+        public void SalvaUnModelloCheBloccaLeCategorieSenzaCategorie()
+        {
+            using (FrmWF_ModGestione frm = Schermate.Apri<FrmWF_ModGestione>())
+            {
+                Schermate.NessunMessaggio();
+                RadGridView testa = Finestre.Trova<RadGridView>(frm, "gridTesta");
+                Schermate.Evento(frm, "btnNuovo_Click");
+                Schermate.Scrivi(testa, "Descrizione", "Protocolli");
+                Schermate.Scrivi(testa, "flgBloccoFascCat", true);
+                Attivita(Finestre.Trova<RadGridView>(frm, "gridCorpo"), "Registrazione", "Registrazione del protocollo", 1, 0, true);
+                Schermate.Evento(frm, "btnSalva_Click");
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("S", db.Valore("SELECT wmt_flgBloccoFascCat FROM WF_Mod_Testa WHERE wmt_Descrizione = 'Protocolli'"));
+            Assert.Equal("Registrazione", db.Valore("SELECT c.wmc_nome FROM WF_Mod_Corpo c JOIN WF_Mod_Testa t ON t.wmt_Codice = c.wmc_CodiceWmt WHERE t.wmt_Descrizione = 'Protocolli'"));
+        }
+
+        // FrmWF_TaskGestione: un task con i flag facoltativi vuoti si riapre dall'elenco dei task
+        [Fact]
+        public void RiapreUnTaskConIFlagFacoltativiVuoti()
+        {
+            string[] riaperto;
+            db.Esegui("INSERT INTO WF_Mod_Corpo (wmc_codice, wmc_nRiga, wmc_CodiceWmt, wmc_nome, wmc_descrAtt, wmc_email, wmc_CodGruppo, wmc_flgChiusura, wmc_flgDocuFull, wmc_ggStima, " +
+                "wmc_padreId, wmc_flgCancPrevTask, wmc_flgAbiliNote, wmc_CodiceEmail, wmc_flgDistattivo) VALUES (80, 80, -99999, 'Reclamo', 'Risposta al reclamo', '', 'ADMIN', 'N', 'N', 2, 0, '', '', 'AVVISO', '')");
+            using (FrmWF_TaskGestione frm = Schermate.Apri<FrmWF_TaskGestione>())
+            {
+                RadDropDownList task = Finestre.Trova<RadDropDownList>(frm, "cbTask");
+                task.SelectedItem = task.FindItemExact("Reclamo", true);
+                Application.DoEvents();
+                Schermate.NessunMessaggio();
+                riaperto = new[] { Finestre.Trova<RadTextBox>(frm, "txtNome").Text, Finestre.Trova<RadTextBox>(frm, "txtDescAtt").Text };
+            }
+
+            Assert.Equal(new[] { "Reclamo", "Risposta al reclamo" }, riaperto);
+        }
+
         /// <summary>Sceglie la voce della tendina come l'utente: entra nella tendina e la sceglie (la schermata la lascia salvando).</summary>
         private static void Scegli(RadDropDownList tendina, object valore)
         {
