@@ -358,7 +358,7 @@ namespace GestoreFramework
 
         public bool Salva(bool bDelete)
         {
-            if (ocol_T_Cat!= null && ocol_T_Cat.Count == 0)
+            if (ocol_T_Cat!= null && ocol_T_Cat.Count == 0 && (ocol_Testa == null || ocol_Testa.Count == 0 || !ocol_Testa[ocol_Testa.Count - 1].flgBloccoFascCat))
             {
                 ClsGestioneMessaggi.GeneraErrore(senderStatico, "testPreSalvaRiga", clsErrori.enumTipoErrore.vuotoFascCat, ClsStrutture.enumTipoErrore.Visualizza);
                 return false;
