@@ -1840,7 +1840,7 @@ namespace GestoreFramework
                 {
                     if (objImpersonator.bUtenteValido)
                     {
-                        objDigitalSign.P7xSaveToFile(handleP7k, pathFileFirmato_Assoluto);
+                        objDigitalSign.P7kSaveToFile(handleP7k, pathFileFirmato_Assoluto);
                     }
                 }
             }
