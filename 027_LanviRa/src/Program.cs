@@ -67,8 +67,11 @@ namespace LanviRa
                 }
 
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                Environment.ExitCode = 1;
+                GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = Utility.ClsStrutture.enumMessaggeType.ERRORE;
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore("", "", "\n" + ex.ToString(), Utility.ClsStrutture.enumTipoErrore.BLOCCANTE);
                 GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = vecchioTipoErrore;
             }
         }
