@@ -57,7 +57,7 @@ namespace GestoreFiles
 
                             ConvertTiffToPdf(file, out byteImage, 72);
                             byteImage = new MemoryStream(ImageToByteArray(Image.FromStream(byteImage)));
-                            bRet = SalvaFileByPathAssoluto(byteImage, pathFile.Replace(".pdf", "_thumb.jpg"), true, false);
+                            bRet = SalvaFileByPathAssoluto(byteImage, pathFile.Substring(0, pathFile.Length - estensione.Length) + "_thumb.jpg", true, false);
                         }
                         break;
                     case ".jpg":
@@ -69,7 +69,7 @@ namespace GestoreFiles
                     case ".tiff":
                     case ".tga":
                         byteImage = new MemoryStream(ImageToByteArray(Image.FromStream(file)));
-                        bRet = SalvaFileByPathAssoluto(byteImage, pathFile.Replace(estensione, "_thumb" + estensione), true, false);
+                        bRet = SalvaFileByPathAssoluto(byteImage, pathFile.Substring(0, pathFile.Length - estensione.Length) + "_thumb" + estensione, true, false);
                         break;
                 }
             }
@@ -2267,7 +2267,8 @@ namespace GestoreFiles
 
                 try
                 {
-                    ClsGestoreFiles.MoveFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator, CheckCriptafile);
+                    if (!ClsGestoreFiles.MoveFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator, CheckCriptafile))
+                        throw new IOException("Spostamento file non riuscito: " + fileDaCopiare);
                     ClsGestoreFiles.EliminaThumbnail(fileDaCopiare, bImpSorgente);
                 }
                 catch (Exception)
@@ -2902,7 +2903,8 @@ namespace GestoreFiles
 
                 try
                 {
-                    ClsGestoreFiles.CopiaFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator);
+                    if (!ClsGestoreFiles.CopiaFile(fileDaCopiare, pathFileDestinazione, _tipoImpersonator))
+                        return false;
                 }
                 catch (Exception)
                 {
@@ -3378,7 +3380,7 @@ namespace GestoreFiles
 				}
 				if (!bImpersonator || !ClsFramework.SicurezzaAbilitata)
 				{
-                    using (Stream file = System.IO.File.OpenWrite(pathassoluto))
+                    using (Stream file = System.IO.File.Create(pathassoluto))
                     {
                         CopyStream(stream, file);
                     }
@@ -3388,7 +3390,7 @@ namespace GestoreFiles
 					Impersonator imp = new Impersonator();
 					if (imp.bUtenteValido)
 					{
-						using (Stream file = System.IO.File.OpenWrite(pathassoluto))
+						using (Stream file = System.IO.File.Create(pathassoluto))
 						{
 							CopyStream(stream, file);
 						}

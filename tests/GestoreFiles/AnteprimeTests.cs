@@ -88,6 +88,19 @@ namespace Tests.GestoreFiles
         }
 
         [Fact]
+        public void LAnteprimaDiUnaImmagineConLEstensioneMaiuscolaNonSovrascriveIlDocumento()
+        {
+            byte[] contenuto = Immagine(ImageFormat.Jpeg);
+            string file = Scrivi("FOTO.JPG", contenuto);
+
+            // come SalvaFile: il contenuto appena salvato, in memoria
+            Assert.True(ClsGestoreFiles.GeneraThumbnail(new MemoryStream(contenuto), file));
+
+            Assert.Equal(contenuto, File.ReadAllBytes(file));
+            Assert.True(File.Exists(Path.Combine(cartella, "FOTO_thumb.jpg")));
+        }
+
+        [Fact]
         public void AnteprimaDellaPrimaPaginaDiUnPdf()
         {
             string file = Scrivi("contratto.pdf", Pdf());

@@ -63,6 +63,24 @@ namespace Tests.GestoreFiles
         }
 
         [Fact]
+        public void SeLoSpostamentoFallisceLaDestinazionePrecedenteResta()
+        {
+            string destinazione = NuovoFile("destinazione.txt", "contenuto vecchio");
+
+            Assert.False(ClsGestoreFiles.DeleteCopiaFile(Path.Combine(cartella, "assente.txt"), destinazione, TipoImpersonator.NativoProgramma));
+            Assert.Equal("contenuto vecchio", File.ReadAllText(destinazione));
+        }
+
+        [Fact]
+        public void SalvaUnFilePiuCortoSopraUnoPiuLungo()
+        {
+            string file = NuovoFile("documento.txt", "un contenuto vecchio e piu' lungo");
+
+            Assert.True(ClsGestoreFiles.SalvaFileByPathAssoluto(new MemoryStream(System.Text.Encoding.UTF8.GetBytes("nuovo")), file, false, false));
+            Assert.Equal("nuovo", File.ReadAllText(file));
+        }
+
+        [Fact]
         public void SpostaUnFileInUnaCartella()
         {
             string sorgente = NuovoFile("da_spostare.txt", "dati");
