@@ -264,19 +264,19 @@ namespace UtilityInterfaccia
                         return;
                         }
 
-                    for (int j = e.ContextMenu.Items.Count - 1; j > 0; j--)
+                    for (int j = e.ContextMenu.Items.Count - 1; j >= 0; j--)
                         {
                         if (e.ContextMenu.Items[j].Text.Trim().ToLower() == "paste".Trim().ToLower())
                             {
                             e.ContextMenu.Items.Remove(e.ContextMenu.Items[j]);
                             }
                         //
-                        if (e.ContextMenu.Items[j].Text.Trim().ToLower() == "clear value".Trim().ToLower())
+                        else if (e.ContextMenu.Items[j].Text.Trim().ToLower() == "clear value".Trim().ToLower())
                             {
                             e.ContextMenu.Items.Remove(e.ContextMenu.Items[j]);
                             }
                         //
-                        if (e.ContextMenu.Items[j].Text.Trim().ToLower() == "edit".Trim().ToLower())
+                        else if (e.ContextMenu.Items[j].Text.Trim().ToLower() == "edit".Trim().ToLower())
                             {
                             e.ContextMenu.Items.Remove(e.ContextMenu.Items[j]);
                             }
