@@ -388,6 +388,7 @@ namespace TorleLio
             catch (Exception ex)
             {
                 msgErrore = ex.ToString();
+                ScriviLogErroriStartBatch(logErrori + msgErrore);
                 return false; //INTERROMPE 
             }
         }
