@@ -459,6 +459,7 @@ namespace DB
             if (IsNew)
             {
                 Insert();
+                IsNew = false;
                 return;
             }
             Update();
@@ -583,7 +584,7 @@ namespace DB
 "  select  @numgg= isnull( NumGGAvviso,90) from RALVENIA_Parametri" +
 "  SELECT        AS_Lotti_Testata.CodDescrittivo" +
 "  FROM            AS_Lotti_Testata" +
-"  WHERE        (CodiceDitta = '" + (CodiceDitta ?? "").Replace("'", "''") + "') AND (PDA_Stato <> '') AND (DATEDIFF(YEAR, ISNULL(DataUltimaVerificaIntegrita, PDA_DataCreazione) - @numgg, GETDATE()) >=@numAnni)");
+"  WHERE        (CodiceDitta = '" + (CodiceDitta ?? "").Replace("'", "''") + "') AND (PDA_Stato <> '') AND (DATEADD(YEAR, @numAnni, ISNULL(DataUltimaVerificaIntegrita, PDA_DataCreazione) - @numgg) <= GETDATE())");
 
 
             if (dt != null && dt.Rows.Count > 0)
