@@ -301,7 +301,7 @@ namespace DB
             Verifica();
             SqlCommand cmd = new SqlCommand();
             AddParameters(cmd);
-            cmd.CommandText = "UPDATE AS_CampiCategorie SET " +
+            cmd.CommandText = "UPDATE AS_CampiCategorie SET CodCategoria = @CodCategoria" +
              " WHERE CodCategoria = @CodCategoria AND CodCampoCategoria = @CodCampoCategoria AND CodCampoTipoDocumento = @CodCampoTipoDocumento";
             return (cmd);
         }
