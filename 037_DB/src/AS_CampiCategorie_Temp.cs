@@ -436,7 +436,7 @@ namespace DB
         // Accetta solo nomi di colonna, virgole, spazi e ASC/DESC nella clausola ORDER BY
         private static void VerificaOrdinamento(string ColsOrder)
         {
-            if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\s,\.\[\]]*$"))
+            if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase))
             {
                 throw new ArgumentException("Ordinamento non valido: " + ColsOrder, "ColsOrder");
             }
@@ -813,6 +813,7 @@ namespace DB
             if (IsNew)
             {
                 Insert();
+                IsNew = false;
             }
             else
             {
