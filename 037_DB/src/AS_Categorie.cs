@@ -382,7 +382,7 @@ namespace DB
         /// </summary>
         public static AS_Categorie_Collection GetCollegateALottiApertiOChiusiByCodDocumento(object par_CodTipoDocumento)
         {
-            SqlCommand cmd = new SqlCommand("SELECT AS_Categorie.* FROM AS_Categorie  JOIN AS_Lotti_Testata  ON AS_Categorie.CodTipoDocumento = AS_Lotti_Testata.TipoDocumento   AND AS_Categorie.CodClasseRaggruppamento = AS_Lotti_Testata.ClasseRaggruppamento WHERE CodTipoDocumento=@CodTipoDocumento AND (AS_Lotti_Testata.Stato='A' OR AS_Lotti_Testata.Stato='C')");
+            SqlCommand cmd = new SqlCommand("SELECT AS_Categorie.* FROM AS_Categorie WHERE AS_Categorie.CodTipoDocumento=@CodTipoDocumento AND EXISTS (SELECT 1 FROM AS_Lotti_Testata WHERE AS_Categorie.CodTipoDocumento = AS_Lotti_Testata.TipoDocumento   AND AS_Categorie.CodClasseRaggruppamento = AS_Lotti_Testata.ClasseRaggruppamento AND (AS_Lotti_Testata.Stato='A' OR AS_Lotti_Testata.Stato='C'))");
             SqlParameter prmCodTipoDocumento = new SqlParameter("@CodTipoDocumento", par_CodTipoDocumento); prmCodTipoDocumento.SqlDbType = System.Data.SqlDbType.Int; cmd.Parameters.Add(prmCodTipoDocumento);
             return GetByDataReader(cmd);
         }
