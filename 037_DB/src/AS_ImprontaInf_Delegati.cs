@@ -837,7 +837,8 @@ namespace DB
 		{
 			if (this.IsNew)
 			{
-				this.Insert();
+				this.Id = this.Insert();
+				this.IsNew = false;
 			}
 			else
 			{
