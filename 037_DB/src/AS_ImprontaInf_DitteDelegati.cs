@@ -247,7 +247,7 @@ namespace DB
 			Verifica();
 			SqlCommand cmd = new SqlCommand();
 			AddParameters(cmd);
-			cmd.CommandText = "UPDATE AS_ImprontaInf_DitteDelegati SET " + " WHERE IdDelegato = @IdDelegato AND CodiceAnagrafeDittaImprInf = @CodiceAnagrafeDittaImprInf";
+			cmd.CommandText = "UPDATE AS_ImprontaInf_DitteDelegati SET CodiceAnagrafeDittaImprInf = @CodiceAnagrafeDittaImprInf" + " WHERE IdDelegato = @IdDelegato AND CodiceAnagrafeDittaImprInf = @CodiceAnagrafeDittaImprInf";
 			return cmd;
 		}	
 		public int Update()
