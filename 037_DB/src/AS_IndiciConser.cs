@@ -457,6 +457,7 @@ namespace DB
 			if (IsNew)
 			{
 				Insert();
+				IsNew = false;
 			}
 			else
 			{
