@@ -355,7 +355,7 @@ namespace DB
         }
         public void Save()
         {
-            if (IsNew) { Insert(); return; }
+            if (IsNew) { Insert(); _IsNew = false; return; }
             Update();
         }
         public SqlCommand GetSaveCommand()
@@ -374,7 +374,7 @@ namespace DB
             if (!String.IsNullOrEmpty(_ClasseRaggruppamento) && _ClasseRaggruppamento.Length > 15) { throw new Exception("Campo ClasseRaggruppamento: la lunghezza eccede i 15 caratteri consentiti"); }
             if (!String.IsNullOrEmpty(_Esito) && _Esito.Length > 100) { throw new Exception("Campo Esito: la lunghezza eccede i 100 caratteri consentiti"); }
             if (!String.IsNullOrEmpty(_CodiceAnagraficaDittaImprontaInf) && _CodiceAnagraficaDittaImprontaInf.Length > 20) { throw new Exception("Campo CodiceAnagraficaDittaImprontaInf: la lunghezza eccede i 20 caratteri consentiti"); }
-            if (!String.IsNullOrEmpty(_FileXml) && _FileXml.Length > 0) { throw new Exception("Campo FileXml: la lunghezza eccede i 0 caratteri consentiti"); }
+            if (!String.IsNullOrEmpty(_FileXml) && GetLength("FileXml") > 0 && _FileXml.Length > GetLength("FileXml")) { throw new Exception("Campo FileXml: la lunghezza eccede i 0 caratteri consentiti"); }
             if (!String.IsNullOrEmpty(_Motivazione) && _Motivazione.Length > 1000) { throw new Exception("Campo Motivazione: la lunghezza eccede i 1000 caratteri consentiti"); }
         }
 
