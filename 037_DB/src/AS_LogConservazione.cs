@@ -406,7 +406,10 @@ namespace DB
         public int Insert()
             {
             SqlCommand command = this.GetInsertCommand();
-            return Convert.ToInt32(TnetSql.ExecuteScalar(command).ToString());
+            int newId = Convert.ToInt32(TnetSql.ExecuteScalar(command).ToString());
+            _LogConservazioneID = newId;
+            _IsNew = false;
+            return newId;
             }
 
         public SqlCommand GetUpdateCommand()
