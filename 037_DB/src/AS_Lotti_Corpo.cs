@@ -465,6 +465,7 @@ namespace DB
             if (IsNew)
                 {
                 Insert();
+                IsNew = false;
                 }
             else
                 {
