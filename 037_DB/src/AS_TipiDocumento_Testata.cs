@@ -599,7 +599,7 @@ namespace DB
             }
             else
             {
-                return dt1.Rows[0].Field<string>(0).ToString().ToLower().Trim() == "S".ToLower();
+                return (dt1.Rows[0].Field<string>(0) ?? "").ToString().ToLower().Trim() == "S".ToLower();
             }
 
         }
@@ -616,7 +616,7 @@ namespace DB
         public static int GetProgressivo()
         {
             return Convert.ToInt32(TnetSql.ExecuteReader(
-            "SELECT MAX(Codice) AS massimo FROM  [AS_TipiDocumento_Testata]").Rows[0].Field<int>(0).ToString()) + 1;
+            "SELECT MAX(Codice) AS massimo FROM  [AS_TipiDocumento_Testata]").Rows[0].Field<int?>(0).GetValueOrDefault().ToString()) + 1;
         }
         public int DeleteCascate()
         {
