@@ -262,7 +262,7 @@ return null;
 
 			SqlCommand cmd = new SqlCommand();
 			AddParameters(cmd);
-			cmd.CommandText = "UPDATE AS_VisibilitaVerificatore SET "+ " WHERE CodiceTipoDocumento = @CodiceTipoDocumento AND Anno = @Anno";
+			cmd.CommandText = "UPDATE AS_VisibilitaVerificatore SET CodiceTipoDocumento = @CodiceTipoDocumento, Anno = @Anno"+ " WHERE CodiceTipoDocumento = @CodiceTipoDocumento AND Anno = @Anno";
 			return cmd;
 		}
 
