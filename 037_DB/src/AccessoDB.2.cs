@@ -1295,7 +1295,7 @@ namespace DB
                  new {
                      codice_campo = dr["CodCampoCategoria"],
                      descrizione = dr["Descrizione"]
-                 }).ToDictionary(kvp => (int)kvp.codice_campo, kvp => (string)kvp.descrizione);
+                 }).ToDictionary(kvp => (int)kvp.codice_campo, kvp => kvp.descrizione as string);
 
             return dizionarioRitorno;
 
