@@ -752,11 +752,17 @@ default: return -1;
      public static bool GetProgressivoBarcodeGenerico(ref int progressivo)
      {
 
-        Barcode_Parametri Parm = GetByPk(1);
-        
-        progressivo = (Parm.ProgressivoBarcodeGenerico.Value + 1 ) % 999999999;
-        Parm.ProgressivoBarcodeGenerico = progressivo;
-        Parm.Update();
+        using (SqlConnection cn = new SqlConnection(TnetSql.ConnectionString))
+        using (SqlCommand cmd = new SqlCommand("UPDATE Barcode_Parametri SET ProgressivoBarcodeGenerico = (ProgressivoBarcodeGenerico + 1) % 999999999 WHERE id = 1; SELECT ProgressivoBarcodeGenerico FROM Barcode_Parametri WHERE id = 1", cn))
+        {
+            cn.Open();
+            using (SqlTransaction tr = cn.BeginTransaction())
+            {
+                cmd.Transaction = tr;
+                progressivo = (int)cmd.ExecuteScalar();
+                tr.Commit();
+            }
+        }
         return true;
      }
 
