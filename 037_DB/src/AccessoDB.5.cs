@@ -651,7 +651,7 @@ namespace DB
             SqlCommand cmd = new SqlCommand();
             AddParameters(cmd);
             cmd.CommandText = "UPDATE XMLGest_MappaturaTagFiltri_Categorie SET " +
-                " WHERE CodCategoria = @CodCategoria";
+                "CodCategoria = @CodCategoria WHERE CodCategoria = @CodCategoria";
             return cmd;
         }
 
