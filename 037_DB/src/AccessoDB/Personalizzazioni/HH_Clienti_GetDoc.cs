@@ -2,6 +2,7 @@ using System;
 
 using System.Data;
 using System.Data.SqlClient;
+using System.Globalization;
 using System.Text.RegularExpressions;
 
 
@@ -24,7 +25,7 @@ namespace AccessoDB.Personalizzazioni
                 " [" + campoAnno + "] AS Anno, [" + campoSerie + "] AS Serie, [" + campoNumero + "] AS Numero " +
                 " FROM [" + nomeTabella + "] " +
                 " WHERE [" + campoCodCliente + "] IN (" + SqlLiteralList(listaClienti) + ") " +
-                " AND [" + campoData + "] BETWEEN CONVERT(datetime,'" + daData.ToShortDateString() + "',103) AND CONVERT(datetime,'" + aData.ToShortDateString() + "',103) " +
+                " AND [" + campoData + "] BETWEEN CONVERT(datetime,'" + daData.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) + "',103) AND CONVERT(datetime,'" + aData.ToString("dd/MM/yyyy", CultureInfo.InvariantCulture) + "',103) " +
                 " AND " + campoCodiceDitta + "='" + (CodiceDitta ?? "").Replace("'", "''") + "'"
                 );
 
