@@ -14,7 +14,7 @@ namespace DB
         public As_CategorieDocumentiCorpo_Query()
         {
             this.select = "SELECT * FROM (SELECT " + sqlSelect + "  FROM " + sqlSelectJoin + ") AS As_CategorieDocumentiCorpo";
-            this.selectTop1 = "SELECT " + sqlSelect + "  FROM (SELECT Top 1  " + sqlSelect + "  FROM " + sqlSelectJoin + ") AS As_CategorieDocumentiCorpo";
+            this.selectTop1 = "SELECT * FROM (SELECT Top 1  " + sqlSelect + "  FROM " + sqlSelectJoin + ") AS As_CategorieDocumentiCorpo";
 
             EntityQuery_ColumnSqlDbType ColumnSqlDbType = new EntityQuery_ColumnSqlDbType();
 
