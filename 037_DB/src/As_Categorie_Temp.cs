@@ -148,6 +148,7 @@ namespace DB
             {
                 throw new ArgumentException("Ordinamento non valido", "ColsOrder");
             }
+            if (String.IsNullOrEmpty(ColsOrder)) return Columns.instid;
             return ColsOrder;
         }
 
@@ -326,6 +327,7 @@ namespace DB
             if (this.IsNew)
             {
                 this.Insert();
+                this.IsNew = false;
             }
             else
             {
