@@ -537,6 +537,7 @@ namespace DB
             if (IsNew)
             {
                 Insert();
+                IsNew = false;
                 return;
             }
             Update();
