@@ -253,7 +253,7 @@ public class BUS_Ditte:EntityGeneric
 		Verifica();
 		SqlCommand cmd = new SqlCommand();
 		AddParameters(cmd);
-		cmd.CommandText = "UPDATE BUS_Ditte SET  WHERE DittaBed = @DittaBed AND AziendaBusiness = @AziendaBusiness AND DittaBusiness = @DittaBusiness";
+		cmd.CommandText = "UPDATE BUS_Ditte SET DittaBed = @DittaBed WHERE DittaBed = @DittaBed AND AziendaBusiness = @AziendaBusiness AND DittaBusiness = @DittaBusiness";
 		return cmd;
 	}
 
