@@ -495,7 +495,8 @@ namespace DB
 	                              "ProgressivoTipo = @ProgressivoTipo AND " +
 	                              "CodCategoria = @CodCategoria AND " +
 	                              "Serie = @SerieOld AND"+
-	                              " Registro = @Registro";
+	                              " Registro = @Registro AND" +
+	                              " FiltroWhere = @FiltroWhere";
 
 	        return command;
         }
@@ -631,6 +632,7 @@ namespace DB
 	                              "FascicoloAutomatico = @FascicoloAutomatico," +
 	                              "TabellaGestionale = @TabellaGestionale," +
 	                              "Registro= @Registro," +
+	                              "CodCategoria = @CodCategoria," +
 	                              "ArchiviazioneConBarcode = @ArchiviazioneConBarcode " +
 	                              "WHERE AziendaBusiness = @AziendaBusiness AND " +
 	                              "CodOggetto = @CodOggetto AND " +
