@@ -208,7 +208,7 @@ namespace DB
 			Verifica();
 			SqlCommand cmd = new SqlCommand();
 			AddParameters(cmd);
-			cmd.CommandText = "UPDATE BUS_UtentiBusiness_Temp SET  WHERE instid = @instid AND UtenteBusiness = @UtenteBusiness";
+			cmd.CommandText = "UPDATE BUS_UtentiBusiness_Temp SET instid = @instid, UtenteBusiness = @UtenteBusiness WHERE instid = @instid AND UtenteBusiness = @UtenteBusiness";
 			return cmd;
 		}
 
