@@ -295,7 +295,7 @@ namespace DB
             {
              
                 Insert();
-              
+                IsNew = false;
             }
             else
             {
