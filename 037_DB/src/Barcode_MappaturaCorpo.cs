@@ -587,7 +587,8 @@ namespace DB
             if(IsNew)
             {
              
-                Insert();
+                _Progressivo = Insert();
+                _IsNew = false;
               
             }
             else
