@@ -336,7 +336,7 @@ namespace DB
 		/// </summary>
 		public void Save()
 		{
-			if (IsNew) Insert(); else Update();
+			if (IsNew) { _Id = Insert(); _IsNew = false; } else Update();
 		}
 
 		/// <summary>
