@@ -442,7 +442,7 @@ namespace DB {
 		/// Save CampiTabella.
 		/// </summary>
 		public void Save() {
-			if (IsNew) Insert();
+			if (IsNew) { Insert(); IsNew = false; }
 			else Update();
 		}
 		/// <summary>
@@ -636,7 +636,7 @@ namespace DB {
  public static int GetPosizioneMinima(object codiceTabellaBase)
         {
             
-            String query = "SELECT min(Posizione) AS minimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
+            String query = "SELECT isnull( min(Posizione),0) AS minimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
 
             DataTable dt = TnetSql.ExecuteReader(query);
 
@@ -648,7 +648,7 @@ namespace DB {
         public static int GetPosizioneMassima(object codiceTabellaBase)
         {
 
-            String query = "SELECT max(Posizione) AS massimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
+            String query = "SELECT isnull( max(Posizione),0) AS massimo FROM  [CampiTabella] where [CodTabella] = " + Convert.ToInt32(codiceTabellaBase);
 
             DataTable dt = TnetSql.ExecuteReader(query);
 
