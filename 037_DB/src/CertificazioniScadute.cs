@@ -419,6 +419,7 @@ namespace DB
                 {
                     if (dstDati.Rows.Count > 0)
                     {
+                        NonPresenti = string.IsNullOrEmpty(dstDati.Rows[0][0].ToString());
                         if (!string.IsNullOrEmpty(dstDati.Rows[0][0].ToString()))
                         {
                             DateTime dt;
