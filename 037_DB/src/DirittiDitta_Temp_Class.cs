@@ -514,6 +514,7 @@ namespace DB
             if (IsNew)
             {
                 Insert();
+                IsNew = false;
             }
             else
             {
