@@ -207,7 +207,10 @@ return TnetSql.ExecuteNonQuery(cmd);
 public void Save()
 {
 if (this.IsNew)
+{
 this.Insert();
+this.IsNew = false;
+}
 else
 this.Update();
 }
