@@ -396,10 +396,12 @@ namespace DB
 
                     ListaNomiCampi = ListaNomiCampi.TrimEnd(',');
 
+                    string ListaNomiCampiOrigine = (collegamentiGestionale + spostamentoValoriTabella).TrimEnd(',');
+
                     //inserisco nella nuova TabGen
                     SqlCommand cmdTabGenInsert = new SqlCommand("INSERT INTO " + QuotaIdentificatore(ClsStrutture.Prefisso.Categoria + recordTestataProspettiva.Descrizione +
                                                  "_Tempkkk") + " ("
-                                                 + ListaNomiCampi + ") SELECT " + ListaNomiCampi + " FROM " + QuotaIdentificatore(ClsStrutture.Prefisso.Categoria + testataProspettivaDB.Descrizione)
+                                                 + ListaNomiCampi + ") SELECT " + ListaNomiCampiOrigine + " FROM " + QuotaIdentificatore(ClsStrutture.Prefisso.Categoria + testataProspettivaDB.Descrizione)
                                                  );
 
 
