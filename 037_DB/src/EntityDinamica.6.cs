@@ -287,10 +287,12 @@ namespace DB
             if (filtri != null && filtri.Count > 0)
             {
                 strWhere = CostruisciFiltri(filtri, strFiltroAndOr, true, "[" + strPrefisso + strNomeTabella + "]");
+                if (strWhere.Trim() == "WHERE")
+                    strWhere = string.Empty;
 
                 if (!string.IsNullOrEmpty(sWhereMultifileAggiuntiva))
                 {
-                   strWHereUnion = strWhere + " AND " + sWhereMultifileAggiuntiva;
+                   strWHereUnion = (string.IsNullOrEmpty(strWhere) ? " WHERE " : strWhere + " AND ") + sWhereMultifileAggiuntiva;
                 }
                 else
                 strWHereUnion = strWhere;
@@ -320,7 +322,7 @@ namespace DB
                 else
                 {
                     strSql += " where ";
-                    strSQLUnion = strSQLUnion + "  where   ";
+                    strSQLUnion = strSQLUnion + (string.IsNullOrEmpty(strWHereUnion) ? "  where   " : " and  ");
                 }
 
                 strSql = strSql + "  ( " + whereVisibilita + " ) ";
@@ -907,7 +909,7 @@ namespace DB
                     }
                     else
                         if (!primo_filtro)
-                            strWhere = strWhere + filtroAndOr + descrizione + " " + strOperat + " " + strValore1Formattato + " ";
+                            strWhere = strWhere + filtroAndOr + descrizione + " " + strOperat + " " + (strOperat.Trim().ToUpper() == "IN" ? strValore1Formattato.Replace("'(", "(").Replace(")'", ")") : strValore1Formattato) + " ";
                         else
                         { 
 

@@ -1,5 +1,8 @@
+using System.Collections.Generic;
+using System.Data;
 using DB;
 using Tests.Programmi;
+using Utility;
 using Xunit;
 
 namespace Tests.DB
@@ -58,6 +61,21 @@ namespace Tests.DB
             Assert.Null(CampiTabella.GetByPk(1, 2));
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Province' AND column_name = 'Nome'"));
             Assert.Equal(2, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Clienti'"));
+        }
+
+        [Fact]
+        public void IDocumentiDellaCategoriaConLaSolaVisualizzazioneDellaTabellaDiBaseAssociata()
+        {
+            // nel filtro del visualizzatore e' spuntata solo la visualizzazione della tabella di base Province associata (multifile)
+            db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (7, 'Verbali')");
+            db.Esegui("CREATE TABLE [P_Verbali] ([IdCampo] INT NOT NULL PRIMARY KEY, [CodiceDitta] NVARCHAR(10))");
+            db.Esegui("INSERT INTO [P_Verbali] VALUES (1, 'D1'), (2, 'D1')");
+            var filtri = new List<ClsFiltroGenerico> { new ClsFiltroGenerico { NomeFiltro = "MultiFile_Associazione.Visualizzazione", CodCategoria = 7, CodTabBase = 1 } };
+
+            string errore;
+            DataTable documenti = EntityDinamica.GetCategoria(false, 7, filtri, "", "", " AND ", true, "admin", 7, out errore);
+            Assert.NotNull(documenti);
+            Assert.Equal(2, documenti.Rows.Count);
         }
     }
 }
