@@ -1167,8 +1167,8 @@ public class FE_Consolle_Notifiche : EntityGeneric
 					FE_Consolle_Notifiche newNotifiche = new FE_Consolle_Notifiche();
 					newNotifiche.Id_Notifica	= System.Convert.ToInt32(testRow["Id_Notifica"] );	
 					newNotifiche.ID_Record	= System.Convert.ToInt32(testRow["ID_Record"] );	
-					newNotifiche.CodiceCategoria	= System.Convert.ToInt32(testRow["CodiceCategoria"] );
-					newNotifiche.ChiaveRecordCategoria=System.Convert.ToInt32(testRow["ChiaveRecordCategoria"] );
+					newNotifiche.CodiceCategoria	= testRow["CodiceCategoria"] != System.DBNull.Value ? (Int32?)System.Convert.ToInt32(testRow["CodiceCategoria"] ) : null;
+					newNotifiche.ChiaveRecordCategoria=testRow["ChiaveRecordCategoria"] != System.DBNull.Value ? (Int32?)System.Convert.ToInt32(testRow["ChiaveRecordCategoria"] ) : null;
 					newNotifiche.U_IdNotifica	= System.Convert.ToString(testRow["U_IdNotifica"]);
 					NotificheCollection.Add(newNotifiche);
 				}

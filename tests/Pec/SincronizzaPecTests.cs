@@ -60,6 +60,27 @@ namespace Tests.Pec
             Assert.Equal("N", FE_Consolle_Notifiche_Passive.GetByPk(database.NotificaPassiva).SyncroPec ?? "N");
         }
 
+        [Theory]
+        [InlineData("/a", "ElaboraNotificheAttive")]
+        [InlineData("/p", "ElaboraNotifichePassive")]
+        public void UnaNotificaSenzaCategoriaNonFermaLaLetturaDelleNotifiche(string opzione, string elaborazione)
+        {
+            // le colonne della categoria ammettono NULL (una notifica di un documento non archiviato)
+            TnetSql.ExecuteNonQuery("INSERT INTO FE_Consolle_Notifiche (ID_Record, Tipo, U_IdNotifica, SyncroPec) VALUES (1, 'S', 'opec3@pec.fatturapa.it', 'N')");
+            TnetSql.ExecuteNonQuery("INSERT INTO FE_Consolle_Notifiche_Passive (CodiceDitta, NomeFattura, Id_Sdi, Tipo, U_IdNotifica, SyncroPec) VALUES ('" + DatabasePec.Ditta + "', 'IT09876543210_00002', '223', 'F', 'opec4@pec.fatturapa.it', 'N')");
+            try
+            {
+                DatabasePec.Lancia("LanlaFen.exe", opzione, "/s");
+
+                Assert.Contains("Esecuzione " + elaborazione + "() errore: UnlockComponent", console.ToString());
+            }
+            finally
+            {
+                TnetSql.ExecuteNonQuery("DELETE FROM FE_Consolle_Notifiche WHERE U_IdNotifica = 'opec3@pec.fatturapa.it'");
+                TnetSql.ExecuteNonQuery("DELETE FROM FE_Consolle_Notifiche_Passive WHERE U_IdNotifica = 'opec4@pec.fatturapa.it'");
+            }
+        }
+
         /// <summary>Una PEC di ricevuta dello SDI, con i dati di certificazione (daticert.xml) e l'identificativo della notifica.</summary>
         private static string Pec(string idNotifica)
         {
