@@ -156,8 +156,8 @@ namespace DB
 					FE_Consolle_Notifiche_Passive obj = new FE_Consolle_Notifiche_Passive
 					{
 						Id_Notifica = Convert.ToInt32(dr["Id_Notifica"]),
-						CodiceCategoria = Convert.ToInt32(dr["CodiceCategoria"]),
-						ChiaveRecordCategoria = Convert.ToInt32(dr["ChiaveRecordCategoria"]),
+						CodiceCategoria = dr["CodiceCategoria"] == System.DBNull.Value ? (int?)null : Convert.ToInt32(dr["CodiceCategoria"]),
+						ChiaveRecordCategoria = dr["ChiaveRecordCategoria"] == System.DBNull.Value ? (int?)null : Convert.ToInt32(dr["ChiaveRecordCategoria"]),
 						U_IdNotifica = Convert.ToString(dr["U_IdNotifica"]),
 					};
 					coll.Add(obj);
