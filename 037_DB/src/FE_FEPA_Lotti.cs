@@ -451,8 +451,10 @@ namespace DB {
 		/// </summary>
 		public void Save() {
 
-			if (IsNew) 
+			if (IsNew) {
 				Insert();
+				IsNew = false;
+			}
 			else 
 				Update();
 		}
