@@ -379,6 +379,7 @@ namespace DB
 			if (this.IsNew ) 
 			{
 				Insert();
+				this.IsNew = false;
 			}
 			else
 			{
