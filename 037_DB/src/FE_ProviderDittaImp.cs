@@ -334,7 +334,7 @@ namespace DB
         /// </remarks>
         public void Save()
         {
-            if (IsNew) Insert();
+            if (IsNew) { Insert(); IsNew = false; }
             else Update();
         }
 
