@@ -276,7 +276,10 @@ namespace DB
 		public void Save()
 		{
 			if (this.IsNew) 
+			{
 				this.Insert(); 
+				this._IsNew = false;
+			}
 			else 
 				this.Update();
 		}
