@@ -270,7 +270,10 @@ namespace DB
 		public void Save()
 		{
 			if (this.IsNew) 
+			{
 				this.Insert(); 
+				_IsNew = false;
+			}
 			else 
 				this.Update();
 		}
