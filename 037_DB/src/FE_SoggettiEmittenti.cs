@@ -363,7 +363,8 @@ namespace DB
         {
             if (IsNew)
             {
-                Insert();
+                _idSoggettoEmittente = Insert();
+                _IsNew = false;
                 return;
             }
             Update();
