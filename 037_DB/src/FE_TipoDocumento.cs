@@ -497,7 +497,10 @@ namespace DB
 		public void Save()
 		{
 			if (this.IsNew)
-				this.Insert();
+			{
+				this._idTipoDocumento = this.Insert();
+				this._IsNew = false;
+			}
 			else
 				this.Update();
 		}
