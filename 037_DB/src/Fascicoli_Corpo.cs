@@ -690,6 +690,7 @@ namespace DB
 			if (IsNew)
 			{
 				this.Insert();
+				IsNew = false;
 			}
 			else
 			{
