@@ -471,6 +471,7 @@ namespace DB
             if (this.IsNew)
             {
                 this.Insert();
+                this.IsNew = false;
             }
             else
             {
