@@ -358,7 +358,7 @@ namespace DB
 			this.Verifica();
             SqlCommand cmd = new SqlCommand();
 			this.AddParameters(cmd);
-			cmd.CommandText = "UPDATE Gruppi_AssociazioneUtenti SET  WHERE CodGruppo = @CodGruppo AND Utente = @Utente";
+			cmd.CommandText = "UPDATE Gruppi_AssociazioneUtenti SET CodGruppo = @CodGruppo, Utente = @Utente WHERE CodGruppo = @CodGruppo AND Utente = @Utente";
 			return cmd;
 		}
 
