@@ -163,7 +163,7 @@ namespace DB
 			this.Verifica();
 			var cmd = new System.Data.SqlClient.SqlCommand();
 			this.AddParameters(cmd);
-			cmd.CommandText = "UPDATE HH_Clienti_GetDoc SET " +
+			cmd.CommandText = "UPDATE HH_Clienti_GetDoc SET CodCliente = @CodCliente " +
 							" WHERE CodCliente = @CodCliente";
 			return cmd; 
 		}
