@@ -563,6 +563,7 @@ namespace DB
             if (this.IsNew)
             {
                 this.Insert();
+                this.IsNew = false;
             }
             else
             {
