@@ -580,9 +580,22 @@ namespace DB
                     Query = _Query,
                     Classe = _Classe
                 };
-                IdInserto= GetMax() + 1;
-                insert.Id = IdInserto;
-                insert.Insert();
+                while (true)
+                {
+                    IdInserto= GetMax() + 1;
+                    insert.Id = IdInserto;
+                    try
+                    {
+                        insert.Insert();
+                        break;
+                    }
+                    catch (Exception)
+                    {
+                        //Id preso nel frattempo da un'altra richiesta: si riprova con il nuovo massimo
+                        if (GetMax() < IdInserto)
+                            throw;
+                    }
+                }
     
                 return true;
             }

@@ -118,5 +118,30 @@ namespace Tests.GestoreFramework
                 db.Esegui("DROP TABLE OPERAT");
             }
         }
+
+        /// <summary>
+        /// Il log delle attivita' (LOG_ATTIVITA_BUSINESSFILE.LogAttivita) scritto da tre richieste insieme: ogni riga e' salvata,
+        /// nessuna si perde perche' un'altra ha preso lo stesso Id (massimo + 1).
+        /// </summary>
+        [Fact]
+        public void IlLogScrittoDaPiuRichiesteInsiemeTieneOgniRiga()
+        {
+            int falliti = 0;
+            System.Threading.Thread[] richieste = Enumerable.Range(0, 3).Select(r => new System.Threading.Thread(() =>
+            {
+                for (int i = 0; i < 30; i++)
+                {
+                    int id = 0; string errore = "";
+                    if (!global::DB.LOG_ATTIVITA_BUSINESSFILE.LogAttivita(DatabaseSchermate.Ditta, DatabaseSchermate.Login, global::DB.LOG_TIPO_OPERAZIONE.OPERAZIONE_BEGIN,
+                        "passo " + r + "." + i, "", "PROVA_CONCORRENZA", ref id, ref errore))
+                        System.Threading.Interlocked.Increment(ref falliti);
+                }
+            })).ToArray();
+            foreach (System.Threading.Thread t in richieste) t.Start();
+            foreach (System.Threading.Thread t in richieste) t.Join();
+
+            Assert.Equal(0, falliti);
+            Assert.Equal(90, db.Conta("SELECT COUNT(*) FROM LOG_ATTIVITA_BUSINESSFILE WHERE Classe = @p0", "PROVA_CONCORRENZA"));
+        }
     }
 }
