@@ -366,6 +366,7 @@ namespace DB
             if (IsNew) 
 			{                
 				Insert();
+				IsNew = false;
                 return;
 			}
 			Update();
