@@ -509,6 +509,7 @@ Columns.IdAssociazione + " = @IdAssociazione";
 			if (IsNew)
 			{
 				this.Insert();
+				IsNew = false;
 				return;
 			}
 			this.Update();
