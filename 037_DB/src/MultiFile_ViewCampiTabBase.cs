@@ -284,7 +284,7 @@ namespace DB {
 			AddParameters(cmd);
 			
 			cmd.CommandText="UPDATE MultiFile_ViewCampiTabBase SET " +
-			  " " +
+			  "CodCampo = @CodCampo " +
 			 "WHERE CodiceCategoria = @CodiceCategoria " +
 			"AND CodiceTabBase = @CodiceTabBase " +
 			"AND CodCampo = @CodCampo"
