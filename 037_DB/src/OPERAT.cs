@@ -837,6 +837,7 @@ namespace DB
             if (IsNew)
             {
                 Insert();
+                IsNew = false;
             }
             else
             {
