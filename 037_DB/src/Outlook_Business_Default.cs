@@ -129,7 +129,7 @@ namespace DB
 			Verifica();
 			SqlCommand cmd = new SqlCommand();
 			AddParameters(cmd);
-			cmd.CommandText = "UPDATE Outlook_Business_Default SET " + 
+			cmd.CommandText = "UPDATE Outlook_Business_Default SET Codicecategoria = @Codicecategoria " + 
 				" WHERE Codicecategoria = @Codicecategoria AND TipoEmail = @TipoEmail AND CodiceBusOggetti = @CodiceBusOggetti";
 			return cmd;
 		}
