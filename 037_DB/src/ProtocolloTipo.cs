@@ -245,6 +245,7 @@ public class ProtocolloTipo_Validation
 			if(IsNew)
 			{
 				Insert();
+				_IsNew = false;
 			}
 			else
 			{
