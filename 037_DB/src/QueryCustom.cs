@@ -52,10 +52,10 @@ namespace DB {
             string txtsqlString = string.Empty;
             if (bPerAssociazioneTabelleDiBase) {
                 txtsqlString = ("SELECT D.DittaBusiness,C.* FROM BUS_Ditte D JOIN BUS_Connessioni C ON D.AziendaBusine" +
-                        ("ss = C.AziendaBusiness WHERE D.DittaBed=\'[" + (ValoreSql(codiceDitta) + "]\'")));
+                        ("ss = C.AziendaBusiness WHERE D.DittaBed=\'" + (ValoreSql(codiceDitta) + "\'")));
             }
             else {
-                txtsqlString = ("SELECT * FROM BUS_Connessioni WHERE AziendaBusiness=\'[" + (ValoreSql(codiceDitta) + "]+\'"));
+                txtsqlString = ("SELECT * FROM BUS_Connessioni WHERE AziendaBusiness=\'" + (ValoreSql(codiceDitta) + "\'"));
             }
             DataTable retValue = TnetSql.ExecuteReader(txtsqlString);
             if ((retValue.Rows.Count > 0)) {
@@ -67,13 +67,13 @@ namespace DB {
         public static DataTable GetAssociazioneCampiCategoria(string codAzienda, string codOggetto, int progressivoTipo, int codCategoria, string serie, string registro) {
             DataTable retValue = TnetSql.ExecuteReader(("SELECT A.NomeCampoBus, C.Descrizione, C.Tipo, C.Lunghezza FROM BUS_Link_CampiOg" +
                     ("getto_CampiCategoria A JOIN StrutturaProspettive C ON A.CodCategoria = C.CodScheda AND A.CodiceC" +
-                        ("ampoBed = C.numCampo WHERE A.AziendaBusiness = \'[" +
-                            (ValoreSql(codAzienda) + "]\' AND A.CodOggetto = \'[" +
-                                (ValoreSql(codOggetto) + ("]\' AND A.ProgressivoTipo = " +
+                        ("ampoBed = C.numCampo WHERE A.AziendaBusiness = \'" +
+                            (ValoreSql(codAzienda) + "\' AND A.CodOggetto = \'" +
+                                (ValoreSql(codOggetto) + ("\' AND A.ProgressivoTipo = " +
                                     (progressivoTipo + (" AND A.CodCategoria = " +
-                                        (codCategoria + (" AND A.Serie = \'[" +
-                                            (ValoreSql(serie) + ("]\' AND A.Registro = \'[" +
-                                                (ValoreSql(registro) + "]\'"))))))))))))));
+                                        (codCategoria + (" AND A.Serie = \'" +
+                                            (ValoreSql(serie) + ("\' AND A.Registro = \'" +
+                                                (ValoreSql(registro) + "\'"))))))))))))));
             if ((retValue.Rows.Count > 0)) {
                 return retValue;
             }
