@@ -300,6 +300,7 @@ namespace DB
             if (this.IsNew)
             {
                 this.Insert();
+                this.IsNew = false;
             }
             else
             {
