@@ -357,6 +357,7 @@ namespace DB
             if (IsNew) 
 			{                
 				Insert();
+				IsNew = false;
                 return;
 			}
 			Update();
