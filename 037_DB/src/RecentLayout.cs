@@ -285,6 +285,7 @@ public class RecentLayout : EntityGeneric
 			if ( IsNew )
 			{
 				Insert();
+				IsNew = false;
 			}
 			else
 			{
