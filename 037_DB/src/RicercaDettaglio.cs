@@ -137,9 +137,30 @@ public class RicercaDettaglio : EntityGeneric
 
 		private static string VerificaOrdine(string ColsOrder)
 		{
-			if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^[\w\s,\.\[\]]+$"))
+			if (!string.IsNullOrEmpty(ColsOrder))
 			{
-				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
+				string[] colonne = { Columns.IdProgressivo, Columns.IdTestataRicerca, Columns.Tipo, Columns.NomeMetadato, Columns.ElencoCategorie, Columns.NomeCampoSistema, Columns.Operatore, Columns.ValoreRicerca1, Columns.ValoreRicerca2 };
+				foreach (string parte in ColsOrder.Split(','))
+				{
+					string[] token = parte.Trim().Split(new char[] { ' ', '\t', '\r', '\n' }, StringSplitOptions.RemoveEmptyEntries);
+					if (token.Length < 1 || token.Length > 2)
+					{
+						throw new ArgumentException("Ordinamento non valido", "ColsOrder");
+					}
+					string nome = token[0].Replace("[", "").Replace("]", "");
+					if (nome.StartsWith("RicercaDettaglio.", StringComparison.OrdinalIgnoreCase))
+					{
+						nome = nome.Substring("RicercaDettaglio.".Length);
+					}
+					if (!Array.Exists(colonne, c => string.Equals(c, nome, StringComparison.OrdinalIgnoreCase)))
+					{
+						throw new ArgumentException("Ordinamento non valido", "ColsOrder");
+					}
+					if (token.Length == 2 && !string.Equals(token[1], "ASC", StringComparison.OrdinalIgnoreCase) && !string.Equals(token[1], "DESC", StringComparison.OrdinalIgnoreCase))
+					{
+						throw new ArgumentException("Ordinamento non valido", "ColsOrder");
+					}
+				}
 			}
 			return ColsOrder;
 		}
