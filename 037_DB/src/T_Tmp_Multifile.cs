@@ -308,7 +308,7 @@ namespace DB {
 			SqlCommand cmd= new SqlCommand();
 			AddParameters(cmd);
 
-			cmd.CommandText="UPDATE T_Tmp_Multifile SET Id_Key_Tmp = @Id_Key_Tmp,Utente = @Utente,ValoreNumerico = @ValoreNumerico,ValoreStringa = @ValoreStringa,ValoreDecimale = @ValoreDecimale,ValoreData = @ValoreData";
+			cmd.CommandText="UPDATE T_Tmp_Multifile SET Id_Key_Tmp = @Id_Key_Tmp,Utente = @Utente,ValoreNumerico = @ValoreNumerico,ValoreStringa = @ValoreStringa,ValoreDecimale = @ValoreDecimale,ValoreData = @ValoreData WHERE Id_Key_Tmp = @Id_Key_Tmp";
 
 			return cmd;
 
@@ -324,7 +324,8 @@ namespace DB {
 		public SqlCommand GetDeleteCommand()
 		{	
 			SqlCommand cmd= new SqlCommand();
-			cmd.CommandText="DELETE T_Tmp_Multifile";
+			AddParameters(cmd);
+			cmd.CommandText="DELETE T_Tmp_Multifile WHERE Id_Key_Tmp = @Id_Key_Tmp";
 			return cmd;
 		}
 		
