@@ -392,6 +392,11 @@ public  class TnetConvert
             return Guid.Empty;
         }
 
+        if (string.IsNullOrEmpty(valore.ToString()))
+        {
+            return Guid.Empty;
+        }
+
 
         try
         {
