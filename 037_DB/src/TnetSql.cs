@@ -137,7 +137,7 @@ public static class TnetSql
 
         catch (Exception ex)
         {
-
+            _idDbAlternativo = string.Empty;
             return null;
         }
     }
@@ -575,10 +575,11 @@ public static class TnetSql
 
     public static int ExecuteNonQuery(SqlCommand cmd, string idDbAlternativo)
     {
+        SqlConnection cn = null;
         try
         {
             _idDbAlternativo = idDbAlternativo;
-            SqlConnection cn = new SqlConnection(TnetSql._strConn);
+            cn = new SqlConnection(TnetSql._strConn);
             cmd.Connection = cn;
 
             cn.Open();
@@ -597,6 +598,14 @@ public static class TnetSql
             _idDbAlternativo = string.Empty;
             _parametriDbAlternativo = string.Empty;
             throw new Exception(ex.Message, ex);
+        }
+        finally
+        {
+            if (cn != null)
+            {
+                cn.Close();
+                cn.Dispose();
+            }
         }
 
     }
@@ -816,7 +825,7 @@ public static class TnetSql
                 switch (parameter.DbType)
                 {
                     case DbType.Boolean:
-                        value = Convert.ToBoolean(parameter.Value) ? "1" : "0";
+                        value = parameter.Value == DBNull.Value ? "NULL" : (Convert.ToBoolean(parameter.Value) ? "1" : "0");
                         break;
 
                     case DbType.String:

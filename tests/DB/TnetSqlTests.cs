@@ -62,5 +62,17 @@ namespace Tests.DB
             TnetSql.ExecuteTransaction(simulata, true);
             Assert.Null(Descrizione("SIM"));
         }
+
+        [Fact]
+        public void LaTransazioneScriveUnSiNoNonIndicato()
+        {
+            SqlCommand cmd = new SqlCommand("INSERT INTO FE_Parametri (DittaImprontaInf, Cedente_Organiz_Presente) VALUES (@ditta, @presente)");
+            cmd.Parameters.AddWithValue("@ditta", "SINONULL");
+            cmd.Parameters.Add("@presente", SqlDbType.Bit).Value = DBNull.Value;
+            TnetSqlCommandCollection coll = new TnetSqlCommandCollection();
+            coll.AddCommand(cmd);
+            TnetSql.ExecuteTransaction(coll);
+            Assert.Equal(1, Convert.ToInt32(TnetSql.ExecuteScalar(new SqlCommand("SELECT COUNT(*) FROM FE_Parametri WHERE DittaImprontaInf = 'SINONULL' AND Cedente_Organiz_Presente IS NULL"))));
+        }
     }
 }
