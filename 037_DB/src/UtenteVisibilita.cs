@@ -87,7 +87,7 @@ public static System.Data.DataTable GetCategoriaByUtenteDitta(object par_Utente,
 public static System.Data.DataTable GetCategoriaByUtenteDitta(object par_Utente, bool bscrittura, object codCategoria, bool bCopia)
     {
 
-        string sql = @"  SELECT    distinct  UTENTEVISIBILITA.CodCategoria  as CodCategoria       FROM         UTENTEVISIBILITA INNER JOIN        (   SELECT     Gruppi_Anagrafe.CodGruppo AS gRUPPO, Utenti.Login AS UTENTE FROM         Gruppi_AssociazioneUtenti INNER JOIN                       Gruppi_Anagrafe ON Gruppi_AssociazioneUtenti.CodGruppo = Gruppi_Anagrafe.CodGruppo RIGHT OUTER JOIN                       Utenti ON Gruppi_AssociazioneUtenti.Utente = Utenti.Login                                          Where Utenti.Login=@LoginUtente) U  ON U.UTENTE=UTENTEVISIBILITA.cODuTENTE  OR U.gRUPPO=UTENTEVISIBILITA.CodGruppo   and  ([LETTURA]='S' or  [SCRITTURA]='S' or [COPIAFILE]='S' )   ";
+        string sql = @"  SELECT    distinct  UTENTEVISIBILITA.CodCategoria  as CodCategoria       FROM         UTENTEVISIBILITA INNER JOIN        (   SELECT     Gruppi_Anagrafe.CodGruppo AS gRUPPO, Utenti.Login AS UTENTE FROM         Gruppi_AssociazioneUtenti INNER JOIN                       Gruppi_Anagrafe ON Gruppi_AssociazioneUtenti.CodGruppo = Gruppi_Anagrafe.CodGruppo RIGHT OUTER JOIN                       Utenti ON Gruppi_AssociazioneUtenti.Utente = Utenti.Login                                          Where Utenti.Login=@LoginUtente) U  ON (U.UTENTE=UTENTEVISIBILITA.cODuTENTE  OR U.gRUPPO=UTENTEVISIBILITA.CodGruppo)   and  ([LETTURA]='S' or  [SCRITTURA]='S' or [COPIAFILE]='S' )   ";
 
         if (bscrittura)
         {
@@ -118,7 +118,7 @@ public static System.Data.DataTable GetCategoriaByUtenteDitta(object par_Utente,
 
         if (codCategoria != null)
         {
-            sql2 += @"  and  strutturaprospettive.codscheda =  @CodCategoria";
+            sql2 += @"  and  strutturaprospettive.codscheda =  @CodCategoria ";
         }
 
 

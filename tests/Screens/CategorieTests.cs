@@ -143,6 +143,16 @@ namespace Tests.Screens
             Assert.Equal("S", db.Valore("SELECT Lettura FROM DirittiGruppi WHERE Tipo = 'C' AND Codice = @p0 AND CodGruppo = 'LEGALE'", codice));
         }
 
+        /// <summary>La visibilita' data a un utente (UtenteVisibilita) con la sola lettura: la categoria e' tra quelle che legge, non tra quelle che scrive.</summary>
+        [Fact]
+        public void LaVisibilitaInSolaLetturaNonDaLaScrittura()
+        {
+            db.Esegui("INSERT INTO Utenti (Login, Disattivo, ObbligoCambioPwd) VALUES ('lettore', 'N', 'N')");
+            db.Esegui("INSERT INTO UtenteVisibilita (CodCategoria, CodCampo, CodUtente, ValoreAttributo, CodDitta, Lettura, Scrittura, CopiaFile) VALUES (901, 1, 'lettore', 'X', 'DEFAULT', 'S', 'N', 'N')");
+            Assert.Equal(new[] { 901 }, global::DB.UtenteVisibilita.GetCategoriaByUtenteDitta("lettore", false, 901).Rows.Cast<System.Data.DataRow>().Select(r => Convert.ToInt32(r["CodCategoria"])));
+            Assert.Empty(global::DB.UtenteVisibilita.GetCategoriaByUtenteDitta("lettore", true, 901).Rows);
+        }
+
         /// <summary>Il clic dell'utente su una casella della riga corrente, al suo centro: la pressione (chiude la cella aperta, CellClick),
         /// il rilascio e il clic sulla casella che la spunta o la toglie.</summary>
         private static void Clic(RadGridView grd, string colonna)
