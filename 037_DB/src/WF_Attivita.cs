@@ -645,6 +645,7 @@ namespace DB
 		{
 			if (IsNew) {
 			Insert();
+			IsNew = false;
 			} else {
 			Update();
 			}
