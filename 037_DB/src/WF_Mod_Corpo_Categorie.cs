@@ -92,7 +92,7 @@ namespace DB
 		public WF_Mod_Corpo_Categorie()
 		{
 			this._IsNew = true;
-			this._wmg_flgObblig = "((0))";
+			this._wmg_flgObblig = "0";
 		}
 		#endregion
 		
