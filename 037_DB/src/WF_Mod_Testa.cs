@@ -399,6 +399,7 @@ VALUES (
 			if (this.IsNew)
 			{
 				this.Insert();
+				this.IsNew = false;
 				return;
 			}
 			this.Update();
