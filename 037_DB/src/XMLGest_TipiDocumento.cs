@@ -219,7 +219,7 @@ namespace DB
 		public void Save()
 		{
 			// se l'arrivo è un nuovo record --> insert
-			if (IsNew) Insert();
+			if (IsNew) { Insert(); IsNew = false; }
 			// altrimenti e' un record vecchio --> update
 			else Update();
 		}
