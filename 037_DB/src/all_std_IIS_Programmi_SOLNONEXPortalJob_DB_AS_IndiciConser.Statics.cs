@@ -207,7 +207,9 @@ namespace DB
             {
                 string fieldname = campo.Key;
 
-                var righeCampo = Ddt_mascheraTestataTipiEletto.AsEnumerable().Where(r => r.Field<String>("AttributoConservazione").ToLower() == fieldname.ToLower());
+                var righeCampo = Ddt_mascheraTestataTipiEletto.AsEnumerable().Where(r => r.Field<String>("AttributoConservazione") != null && r.Field<String>("AttributoConservazione").ToLower() == fieldname.ToLower());
+                if (!righeCampo.Any())
+                    continue;
                 String nomeCampoIndice = righeCampo.Select(r => r.Field<String>("nomeCampoIndice")).First();
                 String tipo = righeCampo.Select(r => r.Field<String>("Tipo")).First();
                 String CodCampoMetadato = righeCampo.Select(r => r.Field<String>("codCampo")).First();
