@@ -708,7 +708,7 @@ namespace DB
 			///<param name='ColsOrder'>Colonne di Ordinamento. Può essere lasciato vuoto</param>
 			public static anacesp_Collection GetAllCollection_Ord(string ColsOrder)
 			{
-				SqlCommand cmd = new SqlCommand(@"SELECT * FROM anacesp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ");
+				SqlCommand cmd = new SqlCommand(@"SELECT * FROM anacesp " + (String.IsNullOrEmpty(ColsOrder) ? "" : "ORDER BY " + VerificaOrdinamento(ColsOrder)) + " ");
 				return anacesp.GetByDataReader(cmd);
 			}
 		
@@ -728,7 +728,7 @@ namespace DB
 			///<param name='ColsOrder'>Colonne di Ordinamento. Può essere lasciato vuoto</param>
 			public static DataTable GetAllDatatable_Ord(string ColsOrder)
 			{
-			    string strSQL = @"SELECT * FROM anacesp ORDER BY " + VerificaOrdinamento(ColsOrder) + " ";
+			    string strSQL = @"SELECT * FROM anacesp " + (String.IsNullOrEmpty(ColsOrder) ? "" : "ORDER BY " + VerificaOrdinamento(ColsOrder)) + " ";
 			    return TnetSql.ExecuteReader(strSQL);
 			}
 
@@ -1449,7 +1449,7 @@ namespace DB
             }         
 			public void Save()
         	{
-            	if(IsNew) Insert();
+            	if(IsNew) { Insert(); IsNew = false; }
             	else Update();
         	}
         	public SqlCommand GetSaveCommand()
