@@ -3438,7 +3438,7 @@ namespace DB
 
 		#region Costruttori
 
-		public artico(string connectionString, string codiceDitta)
+		public artico(string connectionString, string codiceDitta) : this()
 		{
 			this._connectionString = connectionString;
 			this._codiceDitta = codiceDitta;
