@@ -269,6 +269,7 @@ namespace DB
             if (IsNew == true)
             {
                 Insert();
+                _IsNew = false;
             }
             else
             {
