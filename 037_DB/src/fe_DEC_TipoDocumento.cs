@@ -247,6 +247,7 @@ namespace DB
             if (this.IsNew)
             {
                 this.Insert();
+                this.IsNew = false;
                 return;
             }
             this.Update();
