@@ -231,6 +231,8 @@ namespace DB
             return value == null ? null : value.Replace("]", "]]");
         }
 
+        private static readonly string[] OperatoriConfronto = { "=", "<>", "!=", "<", ">", "<=", ">=", "!<", "!>" };
+
         public static filtro_Collection GetAllColumnsCategoria(int CodCategoria)
         {
             SqlCommand PCommand = new SqlCommand("SELECT NumCampo,Nome , CASE ChiavePrimaria WHEN 'S' then 'Si' WHEN 'N' then 'No' END AS ChiavePrimariaDato,  " +
@@ -365,7 +367,7 @@ namespace DB
 	END AS Lunghezza   FROM  sysobjects JOIN syscolumns  
 				ON sysobjects.id = syscolumns.id   
 			JOIN systypes   
-				ON syscolumns.xtype = systypes.xtype  WHERE sysobjects.name=@sysobjectsName or  @sysobjectsName is null	 order by syscolumns.name");
+				ON syscolumns.xusertype = systypes.xusertype  WHERE sysobjects.name=@sysobjectsName or  @sysobjectsName is null	 order by syscolumns.name");
             SqlParameter P0 = null;
 
             if (sysobjectsName == null) P0 = new SqlParameter("@sysobjectsName", System.DBNull.Value);
@@ -837,7 +839,15 @@ namespace DB
 
                     }
                     else
-                        SQL += " AND " + item.NomeFiltro + " " + item.Operatore + " @" + item.NomeFiltro;
+                    {
+                        string operatore = item.Operatore.Trim();
+                        if (!OperatoriConfronto.Contains(operatore))
+                        {
+                            msgErrore = "Operatore di filtro non valido.";
+                            return false;
+                        }
+                        SQL += " AND " + item.NomeFiltro + " " + operatore + " @" + item.NomeFiltro;
+                    }
 
 
                 }
@@ -899,7 +909,10 @@ namespace DB
                 SQLEsistenza += " AND  " + item.Key + "=@" + item.Key;
                 SqlParameter P = new SqlParameter("@" + item.Key, item.Value);
                 string colonnaFiltro = "column_name ='" + item.Key + "'";
-                string TipoDatoNameField = dtColonne.Select(colonnaFiltro)[0]["data_type"].ToString();
+                DataRow[] righeColonna = dtColonne.Select(colonnaFiltro);
+                if (righeColonna.Length == 0)
+                    return false;
+                string TipoDatoNameField = righeColonna[0]["data_type"].ToString();
                 P.SqlDbType = ClsUtilityCompareCampi.GetSqlDbType(TipoDatoNameField);
                 sc.Parameters.Add(P);
             }

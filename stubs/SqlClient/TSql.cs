@@ -45,8 +45,8 @@ namespace System.Data.SqlClient
             // sysobjects, syscolumns, systypes: SQL Server's catalog of the current database (tables U and views V, their columns with the
             // length of a character type, the type names), read from INFORMATION_SCHEMA
             Rule(@"(?<=\b(?:FROM|JOIN)\s+)sysobjects\b", "(SELECT TABLE_NAME AS name, TABLE_NAME AS id, CASE TABLE_TYPE WHEN 'VIEW' THEN 'V' ELSE 'U' END AS xtype FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA = DATABASE()) AS sysobjects"),
-            Rule(@"(?<=\b(?:FROM|JOIN)\s+)syscolumns\b", "(SELECT COLUMN_NAME AS name, TABLE_NAME AS id, " + XType + " AS xtype, CHARACTER_MAXIMUM_LENGTH AS length FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS syscolumns"),
-            Rule(@"(?<=\b(?:FROM|JOIN)\s+)systypes\b", "(SELECT DISTINCT " + XType + " AS xtype, DATA_TYPE AS name FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS systypes"),
+            Rule(@"(?<=\b(?:FROM|JOIN)\s+)syscolumns\b", "(SELECT COLUMN_NAME AS name, TABLE_NAME AS id, " + XType + " AS xtype, " + XType + " AS xusertype, CHARACTER_MAXIMUM_LENGTH AS length FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS syscolumns"),
+            Rule(@"(?<=\b(?:FROM|JOIN)\s+)systypes\b", "(SELECT DISTINCT " + XType + " AS xtype, " + XType + " AS xusertype, DATA_TYPE AS name FROM INFORMATION_SCHEMA.COLUMNS WHERE TABLE_SCHEMA = DATABASE()) AS systypes"),
             // SELECT OBJECT_ID('name'): the table's id (its name, as sysobjects' id above) where it is in the current database, else NULL
             Rule(@"^\s*SELECT\s+OBJECT_ID\s*\(\s*N?(\u0001\d+\u0001)\s*\)\s*$", "SELECT (SELECT TABLE_NAME FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_SCHEMA = DATABASE() AND TABLE_NAME = $1)"),
             Rule(@"\bAS\s+N?VARCHAR\s*(?=\))", "AS CHAR"),  // CAST(x AS varchar): MariaDB wants a length, or CHAR
