@@ -1776,6 +1776,7 @@ namespace DB
 		{
 			if (IsNew) {
 				Insert();
+				IsNew = false;
 			}
 			else
 			{
