@@ -2949,6 +2949,7 @@ namespace DB
 			if(this.IsNew)
 			{
 				this.Insert();
+				this.IsNew = false;
 				return;
 			}
 			this.Update();
