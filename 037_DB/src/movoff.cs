@@ -2249,7 +2249,7 @@ namespace DB
         public static System.Data.DataTable GetRighe(object par_codditt, object par_tm_tipork, object par_tm_anno, object par_tm_serie, object par_tm_numdoc, object par_tm_vers, string idDb)
         {
             string _sql = @"SELECT DISTINCT * 
-                    FROM movord
+                    FROM movoff
                     WHERE codditt=@codditt
                         AND mo_tipork=@mo_tipork
                         AND mo_anno=@mo_anno
