@@ -3607,7 +3607,7 @@ namespace DB {
             SqlCommand cmdBus = new SqlCommand() { CommandText = queryBus };
 
             cmdBus.Parameters.Add("@codditt", SqlDbType.VarChar).Value = par_codditt;
-            cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = System.DateTime.Now.ToString(par_pn_datreg.ToString());
+            cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = par_pn_datreg;
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = (int)par_pn_numreg;
 
             return TnetSql.ExecuteReaderBus(cmdBus, idDb);
@@ -3629,7 +3629,7 @@ namespace DB {
             SqlCommand cmdBus = new SqlCommand() { CommandText = queryBus };
 
             cmdBus.Parameters.Add("@codditt", SqlDbType.VarChar).Value = par_codditt;
-            cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = System.DateTime.Now.ToString(par_pn_datreg.ToString());
+            cmdBus.Parameters.Add("@pn_datreg", SqlDbType.DateTime).Value = par_pn_datreg;
             cmdBus.Parameters.Add("@pn_numreg", SqlDbType.Int).Value = (int)par_pn_numreg;
             
             return TnetSql.ExecuteReaderBus(cmdBus, idDb);
