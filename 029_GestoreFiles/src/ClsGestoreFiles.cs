@@ -145,7 +145,7 @@ namespace GestoreFiles
                     case ".tga":
                         try
                         {
-                            DeleteFile(pathFile.Replace(estensione, "_thumb" + estensione), bImpersonator);
+                            DeleteFile(pathFile.Substring(0, pathFile.Length - estensione.Length) + "_thumb" + estensione, bImpersonator);
                             bRet = true;
                         }
                         catch
