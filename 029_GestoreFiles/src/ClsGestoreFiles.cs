@@ -128,7 +128,7 @@ namespace GestoreFiles
                     case ".pdf":
                         try
                         {
-                            DeleteFile(pathFile.Replace(".pdf", "_thumb.jpg"), bImpersonator);
+                            DeleteFile(pathFile.Substring(0, pathFile.Length - estensione.Length) + "_thumb.jpg", bImpersonator);
                             bRet = true;
                         }
                         catch
