@@ -991,7 +991,7 @@ namespace TelerikWinFormGriglie
                         try
                         {
                             datiThumb = GestoreFiles.ClsGestoreFiles.FileReadAllBytes(GestoreFiles.ClsGestoreFiles.GetPathAssoluto(
-                                                                        pathFile.Replace(".pdf", "_thumb.jpg"), false), bimpersonate);
+                                                                        pathFile.Substring(0, pathFile.Length - ext.Length) + "_thumb.jpg", false), bimpersonate);
                         }
                         catch
                         {
