@@ -132,6 +132,7 @@ namespace GestoreFramework
             IsElaborazioneNotificheAttive = false;
 
             List<ClsFE_Parametri> ListParametriDitteImp;
+            string errElab = null;
 
             bool res = true;
             bool isConnesso = false;
@@ -174,7 +175,10 @@ namespace GestoreFramework
                             };
 
                             if (CollNotifichePassive.Count > 0)
-                                ElaboraRecord(oImpInf, null, CollNotifichePassive, worker, e, out err);
+                            {
+                                if (!ElaboraRecord(oImpInf, null, CollNotifichePassive, worker, e, out err))
+                                    errElab = err;
+                            }
                             else
                                 GestException("Non ci sono record da elaborare", ClsStrutture.enumTipoErrore.Informazione);
 
@@ -182,6 +186,8 @@ namespace GestoreFramework
                     }
                 }
             }
+            if (string.IsNullOrEmpty(err))
+                err = errElab;
             return string.IsNullOrEmpty(err);
         }
 
