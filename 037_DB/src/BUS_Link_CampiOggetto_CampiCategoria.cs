@@ -154,7 +154,7 @@ namespace DB
 		{
 			if (string.IsNullOrEmpty(ColsOrder))
 				return ColsOrder;
-			if (!Regex.IsMatch(ColsOrder, @"^[A-Za-z0-9_\s,\.\[\]]+$"))
+			if (!Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", RegexOptions.IgnoreCase))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}
