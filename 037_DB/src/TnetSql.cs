@@ -732,9 +732,14 @@ public static class TnetSql
     public static object ExecuteScalar(SqlCommand cmd, string idDbAlternativo)
     {
         _idDbAlternativo = idDbAlternativo;
-        object _Scalar = ExecuteScalar(cmd);
-        _idDbAlternativo = string.Empty;
-        return _Scalar;
+        try
+        {
+            return ExecuteScalar(cmd);
+        }
+        finally
+        {
+            _idDbAlternativo = string.Empty;
+        }
     }
 
     public static object ExecuteScalar(string sql)
@@ -1147,10 +1152,10 @@ public static class TnetSql
         SqlConnection cn = new SqlConnection(TnetSql._strConn);
         cmd.Connection = cn;
 
-        cn.Open();
-
         try
         {
+            cn.Open();
+
             // SE GESTITO IL DEBUG TRACCIA TUTTE LE LOG
             if (ClsDebug.bAttivaDebugSQL)
             {
