@@ -264,11 +264,8 @@ namespace DB
 		{
 			if (string.IsNullOrEmpty(ColsOrder))
 				return ColsOrder;
-			foreach (char ch in ColsOrder)
-			{
-				if (!char.IsLetterOrDigit(ch) && " _,.[]".IndexOf(ch) < 0)
-					throw new ArgumentException("Ordinamento non valido: " + ColsOrder);
-			}
+			if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+				throw new ArgumentException("Ordinamento non valido: " + ColsOrder);
 			return ColsOrder;
 		}
 		/// <summary>
