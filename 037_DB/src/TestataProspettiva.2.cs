@@ -125,11 +125,8 @@ namespace DB
         {
             if (string.IsNullOrEmpty(ColsOrder))
                 return;
-            foreach (char ch in ColsOrder)
-            {
-                if (!char.IsLetterOrDigit(ch) && ch != '_' && ch != ',' && ch != ' ' && ch != '.' && ch != '[' && ch != ']')
-                    throw new ArgumentException("Ordinamento non valido", "ColsOrder");
-            }
+            if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+                throw new ArgumentException("Ordinamento non valido", "ColsOrder");
         }
 
         public static TestataProspettiva_Collection GetByDataReader(SqlCommand cmd)
