@@ -604,7 +604,11 @@ namespace GestoreFramework
                     linkProgressivo.TipologiaOggetto = tipologiaOggetto;
                     linkProgressivo.Serie = serie;
                     linkProgressivo.Registro = registro;
-                    linkProgressivo.Insert();
+                    if (linkProgressivo.Insert() == 0)
+                    {
+                        progressivoReturned = progEleProgressivoReturned;
+                        return false;
+                    }
                 }
                 catch (Exception exc)
                 {
