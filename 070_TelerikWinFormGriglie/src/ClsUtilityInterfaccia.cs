@@ -1010,7 +1010,7 @@ namespace TelerikWinFormGriglie
                         try
                         {
                             datiThumb = GestoreFiles.ClsGestoreFiles.FileReadAllBytes(GestoreFiles.ClsGestoreFiles.GetPathAssoluto(
-                                                                                 pathFile.Replace(ext, string.Format("_thumb{0}", ext)), false), bimpersonate);
+                                                                                 pathFile.Substring(0, pathFile.Length - ext.Length) + string.Format("_thumb{0}", ext), false), bimpersonate);
                         }
                         catch
                         {
