@@ -3890,7 +3890,7 @@ namespace GestoreFramework
                 }
                 else if(extension.ToLower()==".tga")
                 {
-                    thumbPath = pathFileArchiviato.Replace(extension, string.Format("_thumb{0}",extension));
+                    thumbPath = pathFileArchiviato.Substring(0, pathFileArchiviato.Length - extension.Length) + string.Format("_thumb{0}",extension);
                 }
                 if(!string.IsNullOrEmpty(thumbPath))
                 {
