@@ -227,7 +227,7 @@ namespace DB
 
         private static string CheckColsOrder(string colsOrder)
             {
-            if (!string.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase))
+            if (!string.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase))
                 throw new ArgumentException("Ordinamento non valido", "ColsOrder");
             return colsOrder;
             }

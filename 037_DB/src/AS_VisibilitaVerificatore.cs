@@ -121,7 +121,7 @@ namespace DB
 		// Ammette solo nomi di colonna, virgole, spazi, punti e parentesi quadre
 		private static string ValidaOrdinamento(string ColsOrder)
 		{
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase))
 			{
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}

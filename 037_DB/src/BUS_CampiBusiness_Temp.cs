@@ -213,7 +213,7 @@ namespace DB
 		/// Accetta solo nomi di colonna, virgole, spazi e parentesi quadre nell'ordinamento
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder){
-			if(ColsOrder!=null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+			if(ColsOrder!=null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, System.Text.RegularExpressions.RegexOptions.IgnoreCase))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

@@ -154,7 +154,7 @@ namespace DB
 		{
 			if (string.IsNullOrEmpty(ColsOrder))
 				return ColsOrder;
-			if (!Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", RegexOptions.IgnoreCase))
+			if (!Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE, RegexOptions.IgnoreCase))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return ColsOrder;
 		}

@@ -203,7 +203,7 @@ public class AS_Solrilin_Parametri : EntityGeneric {
 
 	// Ammette solo nomi di colonna, virgole, spazi e parentesi quadre nell'ordinamento
 	private static string CheckOrder(string ColsOrder) {
-		if (ColsOrder != null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", System.Text.RegularExpressions.RegexOptions.IgnoreCase)) {
+		if (ColsOrder != null && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, System.Text.RegularExpressions.RegexOptions.IgnoreCase)) {
 			throw new System.ArgumentException("Ordinamento non valido", "ColsOrder");
 		}
 		return ColsOrder;

@@ -232,7 +232,7 @@ namespace DB
             {
                 return ColsOrder;
             }
-            if (!Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", RegexOptions.IgnoreCase))
+            if (!Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE, RegexOptions.IgnoreCase))
             {
                 throw (new Exception("Ordinamento non valido: " + ColsOrder));
             }

@@ -1045,7 +1045,7 @@ namespace DB
         /// <param name="ColsOrder">colonne di ordinamento</param>
         private static String VerificaOrdinamento(String ColsOrder)
         {
-            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", RegexOptions.IgnoreCase))
+            if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE, RegexOptions.IgnoreCase))
                 throw new ArgumentException("Colonne di ordinamento non valide");
             return ColsOrder;
         }

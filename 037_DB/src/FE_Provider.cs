@@ -164,7 +164,7 @@ namespace DB
 		// Ammette nell'ordinamento solo nomi di colonna, parentesi quadre, punti, virgole e spazi
 		private static string VerificaOrdinamento(string colsOrder)
 		{
-			if (!string.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase))
+			if (!string.IsNullOrEmpty(colsOrder) && !Regex.IsMatch(colsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase))
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			return colsOrder;
 		}

@@ -198,7 +198,7 @@ namespace DB
 
         private static bool IsValidSqlIdentifierList(string s)
         {
-            return s == null || Regex.IsMatch(s, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase);
+            return s == null || Regex.IsMatch(s, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase);
         }
 
         #region Advanced

@@ -132,7 +132,7 @@ namespace DB
 		/// <returns>Le colonne di ordinamento verificate</returns>
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", RegexOptions.IgnoreCase))
+			if (!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE, RegexOptions.IgnoreCase))
 			{
 				throw new System.Exception("Campo ColsOrder: contiene caratteri non consentiti");
 			}

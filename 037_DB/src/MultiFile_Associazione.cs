@@ -264,7 +264,7 @@ namespace DB
 		{
 			if (string.IsNullOrEmpty(ColsOrder))
 				return ColsOrder;
-			if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+			if (!System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE, System.Text.RegularExpressions.RegexOptions.IgnoreCase))
 				throw new ArgumentException("Ordinamento non valido: " + ColsOrder);
 			return ColsOrder;
 		}

@@ -379,7 +379,7 @@ namespace DB {
 		/// Verifies that an ORDER BY list holds only column names, and throws an exception if something is wrong.
 		/// </summary>
 		private static string VerificaOrdinamento(string ColsOrder){
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase)){
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase)){
 				throw new ArgumentException("Invalid order columns.", "ColsOrder");
 			}
 			return ColsOrder;

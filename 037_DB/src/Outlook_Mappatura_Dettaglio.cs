@@ -40,7 +40,7 @@ namespace DB
 		}
 		private static string VerificaOrdinamento(string ColsOrder)
 		{
-			if(!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder,@"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", RegexOptions.IgnoreCase))
+			if(!string.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder,TnetSql.ORDINAMENTO_COLONNE, RegexOptions.IgnoreCase))
 			{
 				throw new ArgumentException("Ordinamento non valido","ColsOrder");
 			}

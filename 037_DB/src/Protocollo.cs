@@ -134,7 +134,7 @@ namespace DB
         // CONSENTE SOLO NOMI DI COLONNA, SPAZI, VIRGOLE E PARENTESI QUADRE NELL'ORDINAMENTO
         private static string VerificaOrdinamento(string ColsOrder)
         {
-            if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase))
+            if (!String.IsNullOrEmpty(ColsOrder) && !Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase))
             {
                 throw new ArgumentException("Ordinamento non valido");
             }

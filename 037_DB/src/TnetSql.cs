@@ -8,6 +8,12 @@ using DB;
 
 public static class TnetSql
 {
+    // La clausola ORDER BY che le entita' accettano: nomi di colonna (anche [tra parentesi] e col prefisso della tabella),
+    // separati da virgole, ognuno con ASC o DESC facoltativo
+    private const string COLONNA_ORDINAMENTO = @"(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?";
+    public const string ORDINAMENTO_COLONNE = @"^\s*(?:" + COLONNA_ORDINAMENTO + @"(?:\s*,\s*" + COLONNA_ORDINAMENTO + @")*\s*)$";
+    public const string ORDINAMENTO_COLONNE_O_VUOTO = @"^\s*(?:" + COLONNA_ORDINAMENTO + @"(?:\s*,\s*" + COLONNA_ORDINAMENTO + @")*\s*)?$";
+
 	public static bool _bNoTimeOut = false;
 
 

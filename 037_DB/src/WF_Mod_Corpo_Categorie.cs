@@ -200,7 +200,7 @@ namespace DB
 		/// <param name="ColsOrder">The cols order.</param>
 		private static string CheckColsOrder(string ColsOrder)
 		{
-			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)?$", RegexOptions.IgnoreCase))
+			if (ColsOrder != null && !Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, RegexOptions.IgnoreCase))
 			{
 				throw new ArgumentException("Ordinamento non valido", "ColsOrder");
 			}

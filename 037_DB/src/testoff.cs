@@ -1854,7 +1854,7 @@ namespace DB
         /// </summary>
         private static string ValidaOrdinamento(string ColsOrder)
         {
-            if (!String.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, @"^\s*(?:(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?(?:\s*,\s*(?:\[[\w\s]+\]|\w+)(?:\.(?:\[[\w\s]+\]|\w+))*(?:\s+(?:ASC|DESC))?)*\s*)$", System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+            if (!String.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE, System.Text.RegularExpressions.RegexOptions.IgnoreCase))
                 throw new ArgumentException("Clausola order by non valida", "ColsOrder");
             return ColsOrder;
         }
