@@ -16,7 +16,7 @@ namespace DB
 		
 		public static testmag_Collection GetAllCollection_Ord(string ColsOrder)
 		{
-		 return GetByDataReader(new System.Data.SqlClient.SqlCommand("SELECT * FROM testmag" + " ORDER BY " + ColsOrder + " " )); 
+		 return GetByDataReader(new System.Data.SqlClient.SqlCommand("SELECT * FROM testmag" + " ORDER BY " + CheckColsOrder(ColsOrder) + " " )); 
 		}
 
 		public static System.Data.DataTable GetAllDatatable()
@@ -27,7 +27,16 @@ namespace DB
 		
 		public static System.Data.DataTable GetAllDatatable_Ord(string ColsOrder)
 		{
-		 return TnetSql.ExecuteReader("SELECT * FROM testmag" + " ORDER BY " + ColsOrder + " "); 
+		 return TnetSql.ExecuteReader("SELECT * FROM testmag" + " ORDER BY " + CheckColsOrder(ColsOrder) + " "); 
+		}
+
+		private static string CheckColsOrder(string ColsOrder)
+		{
+		 if (!string.IsNullOrEmpty(ColsOrder) && !System.Text.RegularExpressions.Regex.IsMatch(ColsOrder, TnetSql.ORDINAMENTO_COLONNE_O_VUOTO, System.Text.RegularExpressions.RegexOptions.IgnoreCase))
+		 {
+		  throw new ArgumentException("Ordinamento non valido", "ColsOrder");
+		 }
+		 return ColsOrder;
 		}
 		
 		public static testmag_Collection GetByDataReader(System.Data.SqlClient.SqlCommand cmd)
