@@ -1235,7 +1235,7 @@ namespace PelvoVia
                     }
                 }
                 ClsGestoreFiles.LogFilePath = "";
-                return false;
+                return true;
             }
             catch (Exception ex)
             {

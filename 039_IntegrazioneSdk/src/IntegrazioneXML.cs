@@ -1144,7 +1144,6 @@ namespace IntegrazioneSdk
 
                 if (PelvoVia.ClsXml.AggiungiFileALottiTramiteXml(pathXml, nomeFileAssolutoLog, out strMsgErrore))
                 {
-                    GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(null, "", strMsgErrore, enumTipoErrore.ERROR);
                     bElaborazioneConclusa = true;
                 }
 
