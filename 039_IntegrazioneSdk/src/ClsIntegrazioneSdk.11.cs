@@ -30,6 +30,7 @@ namespace IntegrazioneSdk
         public bool SDKIndicizzazioneAutomatica(ClsBusSalvataggio busSalvataggioSDK, string PathFile, bool bArchiviazioneMassiva, int codiceCategoria, Dictionary<int, string> ListaValoriAttributi, string barcode, bool bArchiviazioneBarcodeMultiCategoria, bool MantieniFile, out int idDocumentoRet, out string MsgError)
         {
             idDocumentoRet = -1;
+            ClsStrutture.enumMessaggeType originalTipoMessaggio = ClsGestioneMessaggi.TipoMessaggio;
             try
             {
                 GestoreFramework.ClsDocumento clsDocumento = new ClsDocumento(this);
@@ -91,7 +92,7 @@ namespace IntegrazioneSdk
                         if (barcode != string.Empty)
                         {
                             var CampoBarcode =clsRetDocumento.ValoriCorpo.Find(c=>c.CorpoCat.Nome.Equals("BarcodeNTSP"));
-                            if (CampoBarcode.Valore.Trim() == string.Empty)
+                            if (CampoBarcode != null && CampoBarcode.Valore.Trim() == string.Empty)
                                 CampoBarcode.Valore = barcode;
                         }
                         clsRetDocumento.LoadStreamFromfile(PathFile);
@@ -102,7 +103,7 @@ namespace IntegrazioneSdk
                         clsRetDocumento.SetNomeFile(nomeFile);
                         clsRetDocumento.MantieniFileOriginale = MantieniFile;
 
-                        ClsStrutture.enumMessaggeType originalTipoMessaggio = ClsGestioneMessaggi.TipoMessaggio;
+                        originalTipoMessaggio = ClsGestioneMessaggi.TipoMessaggio;
                         ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.MsgBoxDisabilitato;
 
                         ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
@@ -200,6 +201,7 @@ namespace IntegrazioneSdk
             }
             catch (Exception ex)
             {
+                ClsGestioneMessaggi.TipoMessaggio = originalTipoMessaggio;
                 MsgError = ex.InnerException != null ? ex.InnerException.ToString() : ex.ToString();
                 return false;
             }
