@@ -716,11 +716,14 @@ namespace IntegrazioneSdk
 
                         percorsoFileEstratto = percorsoFileEstrazione + "\\" + objDoc.getNomeFile();
                         objDoc.PathCartellaEstratti = percorsoFileEstrazione;
-                        objDoc.IsLockFileEstratto = true;
-                        objDoc.UtenteFileEstratto = objUtente.Login;
-                        objDoc.DataFileEstratto = DateTime.Now;
-                        objDoc.AggiornaEstrazioneFile();
                         result = objDoc.DowloadFile(percorsoFileEstratto, false);
+                        if (result)
+                        {
+                            objDoc.IsLockFileEstratto = true;
+                            objDoc.UtenteFileEstratto = objUtente.Login;
+                            objDoc.DataFileEstratto = DateTime.Now;
+                            objDoc.AggiornaEstrazioneFile();
+                        }
                     }
                     else
                     {

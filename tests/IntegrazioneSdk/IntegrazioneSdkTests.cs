@@ -265,6 +265,41 @@ namespace Tests.Sdk
                 Assert.Equal(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.LOGIN_NOT_VALID), errore);
             }
         }
+
+        [Fact]
+        public void UnEstrattoNonScrittoNonLasciaIlDocumentoBloccato()
+        {
+            database.EntraDopoIlLogin();
+            ClsParametri parametri = ClsParametri.GetRecordParametri();
+            parametri.PathBaseFileIndicizzati = archivio;
+            Assert.Equal(1, parametri.Update());
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = "EstrattiSDK";
+            categoria.CorpoCAT = new List<CorpoCategoria> { new CorpoCategoria(null) { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 60, Posizione = 1, Visibile = true, ValDefault = "" } };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<global::GestoreFramework.ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+            int codCategoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "EstrattiSDK").Codice.Value;
+
+            ClsDocumento documento = ClsDocumento.GetDocumentoById(codCategoria);
+            documento.LoadStreamFromfile(file);
+            documento.PathCompletoFile = file;
+            documento.PathCompletoFileDowload = file;
+            documento.SetNomeFile(Path.GetFileName(file));
+            documento.MantieniFileOriginale = true;
+            Assert.True(documento.SalvaDocumento(), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+
+            using (var sdk = new ClsIntegrazioneSdk())
+            {
+                // In una cartella che non c'è il file non si scrive: il documento non risulta estratto e si estrae dopo.
+                string estratto = null, errore = null;
+                Assert.False(sdk.SDK_DocumentoCheckout(codCategoria, documento.IdDocumento.Value, Path.Combine(archivio, "manca"), ref estratto, ref errore));
+                string cartella = Directory.CreateDirectory(Path.Combine(archivio, "estratti")).FullName;
+                Assert.True(sdk.SDK_DocumentoCheckout(codCategoria, documento.IdDocumento.Value, cartella, ref estratto, ref errore), errore);
+                Assert.Equal(File.ReadAllText(file), File.ReadAllText(estratto));
+            }
+        }
     }
 
     /// <summary>
