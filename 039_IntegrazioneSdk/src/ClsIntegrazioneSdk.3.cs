@@ -177,6 +177,7 @@ namespace IntegrazioneSdk
                         if (!string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.NumeroCivico)) FatturaElettronicaHeader.CedentePrestatore.Sede.NumeroCivico = objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.NumeroCivico;
                         if (!string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.CAP)) FatturaElettronicaHeader.CedentePrestatore.Sede.CAP = objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.CAP;
                         if (!string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.Comune)) FatturaElettronicaHeader.CedentePrestatore.Sede.Comune = objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.Comune;
+                        if (!string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.Provincia)) FatturaElettronicaHeader.CedentePrestatore.Sede.Provincia = objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.Provincia;
                         if (!string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.Nazione)) FatturaElettronicaHeader.CedentePrestatore.Sede.Nazione = objIn.FatturaElettronicaHeader.CedentePrestatore.Sede.Nazione;
                     }
 
@@ -418,7 +419,6 @@ namespace IntegrazioneSdk
                     }
                     else if (!string.IsNullOrEmpty(objIn.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.CodiceFiscale))
                     {
-                        FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.IdFiscaleIVA = new IdFiscaleType();
                         FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.CodiceFiscale = objIn.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.CodiceFiscale;
                     }
 

@@ -458,5 +458,40 @@ namespace Tests.Sdk
                 if (percorso != null) File.Delete(percorso);
             }
         }
+
+        [Fact]
+        public void CedenteETerzoDelChiamanteVannoNellaFatturaComeDati()
+        {
+            database.EntraDopoIlLogin();
+            Scambio.FatturaElettronicaType dati = Dati();
+            dati.FatturaElettronicaHeader.CedentePrestatore = new Scambio.CedentePrestatoreType
+            {
+                DatiAnagrafici = new Scambio.DatiAnagraficiCedenteType
+                {
+                    IdFiscaleIVA = new Scambio.IdFiscaleType { IdPaese = "IT", IdCodice = "09876543210" },
+                    Anagrafica = new Scambio.AnagraficaType { Items = new[] { "Bianchi Srl" }, ItemsElementName = new[] { Scambio.ItemsChoiceType.Denominazione } },
+                    RegimeFiscale = Scambio.RegimeFiscaleType.RF01
+                },
+                Sede = new Scambio.IndirizzoType { Indirizzo = "Via Po", NumeroCivico = "3", CAP = "20121", Comune = "Milano", Provincia = "MI", Nazione = "IT" }
+            };
+            // Il terzo ha solo il codice fiscale: nessun IdFiscaleIVA (vuoto sarebbe fuori schema).
+            dati.FatturaElettronicaHeader.TerzoIntermediarioOSoggettoEmittente = new Scambio.TerzoIntermediarioSoggettoEmittenteType
+            {
+                DatiAnagrafici = new Scambio.DatiAnagraficiTerzoIntermediarioType
+                {
+                    CodiceFiscale = "VRDLGU70A01L219K",
+                    Anagrafica = new Scambio.AnagraficaType { Items = new[] { "Verdi Servizi Srl" }, ItemsElementName = new[] { Scambio.ItemsChoiceType.Denominazione } }
+                }
+            };
+
+            using (var sdk = new ClsIntegrazioneSdk())
+            {
+                var parametri = (ClsFE_Parametri)Passo(sdk, "GetParametri", Impronta, null, "")[1];
+                var testata = ((global::FattElettr_1_2.FatturaElettronicaType)Passo(sdk, "CreazioneOggettoFatturazioneElettronica", dati, parametri, null, "")[2]).FatturaElettronicaHeader;
+                Assert.Equal("MI", testata.CedentePrestatore.Sede.Provincia);
+                Assert.Null(testata.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.IdFiscaleIVA);
+                Assert.Equal("VRDLGU70A01L219K", testata.TerzoIntermediarioOSoggettoEmittente.DatiAnagrafici.CodiceFiscale);
+            }
+        }
     }
 }
