@@ -376,7 +376,7 @@ namespace IntegrazioneSdk
         private decimal FormattazioneDecimaliPuntoSepMigliaia(object value, short numDecimali)
         {
             var pictureString = "#." + new string('0', numDecimali);
-            return Convert.ToDecimal(((decimal)value).ToString(pictureString), new CultureInfo("it-IT"));
+            return Convert.ToDecimal(((decimal)value).ToString(pictureString, new CultureInfo("it-IT")), new CultureInfo("it-IT"));
         }
 
         public bool GetProgressivoFatturaElettronica(string valorePartenza, ref string valoreFinale, ref string strErrore)
@@ -605,6 +605,8 @@ namespace IntegrazioneSdk
                             }
                         }
                     }
+                    else
+                        return false;
                 }
                 else
                 {
