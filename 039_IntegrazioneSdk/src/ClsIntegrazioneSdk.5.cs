@@ -77,8 +77,8 @@ namespace IntegrazioneSdk
                 }
                 else
                 {
-                    clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.NessunDocumentoSelezionato);
-                    return result;
+                    strErrori = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.NessunDocumentoSelezionato);
+                    return false;
                 }
                 if (LDocFirmati != null && LDocFirmati.Count > 0)
                 {
@@ -691,7 +691,8 @@ namespace IntegrazioneSdk
                                 return false;
                             }
                         }
-                        return true;
+                        strErrori = string.Concat(strErrori, "Download del documento non riuscito");
+                        return false;
                     }
                 }
 
@@ -758,7 +759,8 @@ namespace IntegrazioneSdk
                                 return true;
                             }
                         }
-                        return true;
+                        strErrori = string.Concat(strErrori, "Download del documento non riuscito");
+                        return false;
                        
                     }
                 }
@@ -812,7 +814,8 @@ namespace IntegrazioneSdk
                             return false;
                       } 
                     }
-
+                    strErrori = string.Concat(strErrori, "Download del documento non riuscito");
+                    return false;
                 }
                 else
                 { strErrori =  string.Concat(strErrori,"Documento non trovato"); return false; }
