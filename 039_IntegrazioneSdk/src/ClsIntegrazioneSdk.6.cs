@@ -262,6 +262,7 @@ namespace IntegrazioneSdk
             string oggettoFile = "";
             string nomeFile = "";
             bool elaborabile_FE_Normale = false;
+            ClsStrutture.enumMessaggeType? tmpTipoMessaggio = null;
             try
             {
                 if (!this.InitBf06(aziendaBus, dittaBus, operatoreBus, ref msgErrore))
@@ -298,7 +299,7 @@ namespace IntegrazioneSdk
                 docObj.MantieniFileOriginale = bMantieniFileOriginale;
 
                 //inizializzo la lista errori padre
-                ClsStrutture.enumMessaggeType tmpTipoMessaggio = GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio;
+                tmpTipoMessaggio = GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio;
                 GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.messaggioDirectSave;
                 GestoreMessaggi.ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
 
@@ -345,6 +346,13 @@ namespace IntegrazioneSdk
             {
                 GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this, null, clsErrori.enumTipoErrore.ErrGenerico, ClsStrutture.enumTipoErrore.Senza_Eccezione, new string[] { ex.ToString() });
                 return false;
+            }
+            finally
+            {
+                if (tmpTipoMessaggio.HasValue)
+                {
+                    GestoreMessaggi.ClsGestioneMessaggi.TipoMessaggio = tmpTipoMessaggio.Value;
+                }
             }
 
 
