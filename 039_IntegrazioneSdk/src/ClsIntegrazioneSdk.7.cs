@@ -16,7 +16,7 @@ namespace IntegrazioneSdk
             int CodWorkflow = 0;
 
             MsgError = string.Empty;
-            bool ret = true;
+            bool ret = false;
             int iCodFascicolo = -1;
             string sDescFascicolo = string.Empty;
 
@@ -129,7 +129,7 @@ namespace IntegrazioneSdk
                         busFascicelo.Riferimento1 = "";
                         busFascicelo.Riferimento2 = "";
                         busFascicelo.Riferimento3 = "";
-                        if (!BFascicoloTemporaneo && CodWorkflow > 0)
+                        if (!btemporaneo && CodWorkflow > 0)
                         {
                             busFascicelo.Insert(CodWorkflow);
                         }
