@@ -647,7 +647,7 @@ namespace IntegrazioneSdk
                 if (!bSimulazione)
                 {
                     if (string.IsNullOrEmpty(infoSalvataggio.AziendaBus)) { infoSalvataggio.AziendaBus = AziendaBusiness; }
-                    if (string.IsNullOrEmpty(infoSalvataggio.CodiceOggetto)) { infoSalvataggio.DittaBUS = dittaBF; ; }
+                    if (string.IsNullOrEmpty(infoSalvataggio.DittaBUS)) { infoSalvataggio.DittaBUS = dittaBF; ; }
                     //Gestione archiviazione
                     ritorno = SDKArchiviazioneDifferitaFE(tipoDocumento, elencoTagValoriAssociazione, infoSalvataggio, pathFileXmlFinale, dittaBF, dittaImprontaInf, bFromXML, idConsolleOld, ref bcancellazioneeffettuata, ref idConsolle, ref strErrori);
                 }
