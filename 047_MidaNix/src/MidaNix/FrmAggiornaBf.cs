@@ -87,10 +87,19 @@ namespace MidaNix
       System.Threading.Thread t = new System.Threading.Thread(() =>
       {
         System.Threading.Thread.Sleep(3000);
-        Invoke((Action)(() =>
+        try
         {
-          InstallazioneSetup();
-        }));
+          Invoke((Action)(() =>
+          {
+            InstallazioneSetup();
+          }));
+        }
+        catch (ObjectDisposedException)
+        {
+        }
+        catch (InvalidOperationException)
+        {
+        }
       });
       t.Start();
     }
@@ -649,11 +658,11 @@ namespace MidaNix
     {
 
       if (
-            (processError != null && processError.Length > 0) &&
-            ((exitCode == 0) || (exitCode == EnumExitCode.ERRORE))
+            ((processError != null && processError.Length > 0) && (exitCode == 0)) ||
+            (exitCode == EnumExitCode.ERRORE)
          )
       {
-        UpdatePassaggioInstallazione(posizione, operazione, MSG_RISULTATO_KO, processError);
+        UpdatePassaggioInstallazione(posizione, operazione, MSG_RISULTATO_KO, processError ?? string.Empty);
         return false;
       }
 
