@@ -92,7 +92,7 @@ namespace VelnoZo
             info = new Dictionary<string, string>();
             message = "Inizio elaborazione: {0} ";
             info.Add(I1, message);
-            message = "Login= {0} ,        dataInizio={1}, dataFine={3},',   Oggetto={4}, TipiDocumento={5}";
+            message = "Login= {0} ,        dataInizio={1}, dataFine={2},',   Oggetto={3}, TipiDocumento={4}";
             info.Add(I9, message);
             message = "Sono stati collegati: {0} documenti";
             info.Add(I31, message);
@@ -307,11 +307,19 @@ namespace VelnoZo
 
                     //Elaborazione terminata con errori
                     appendI(I32B, dittaBusiness, Utente, codCategoria, tipoElab, log_data.ToString());
+                    sqls = new TnetSqlCommandCollection();
                     foreach (GestoreFramework.clsDiff_log log in lDIFFlog)
                     {
                         DB.DIFF_log row = new DB.DIFF_log(Id_Elab, _index, log.DataElab, log.TipoElab, log.Utente, log.Esito, log.Note, log.CodCategoria, log.DittaBusiness);
                         sqls.AddCommand(row.GetInsertCommand());
                         _index++;
+                    }
+                    try
+                    {
+                        TnetSql.ExecuteTransaction(sqls);
+                    }
+                    catch
+                    {
                     }
                 }
             }
