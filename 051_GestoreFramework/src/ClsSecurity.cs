@@ -560,6 +560,7 @@ namespace GestoreFramework
 
                     if (!passwordMd5.ToLower().Equals(passdb))
                     {
+                        passworddb = string.Empty;
                         errore = "La password inserita non è corretta";
                         ClsGestioneMessaggi.GeneraErrore(NomeMetodo, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
                         return false;
@@ -578,6 +579,7 @@ namespace GestoreFramework
             }
             catch (Exception ex)
             {
+                passworddb = string.Empty;
                 errore = "Errore. Eccezione: " + ex.ToString();
                 ClsGestioneMessaggi.GeneraErrore(NomeMetodo, sChiamante, errore, ClsStrutture.enumTipoErrore.BLOCCANTE);
                 return false;
