@@ -1514,6 +1514,11 @@ namespace VELTADEX.Dll
             }
             catch (WebException ex)
             {
+                if (ex.Response == null)
+                {
+                    err = ex.ToString();
+                    return false;
+                }
                 using (var reader = new StreamReader(ex.Response.GetResponseStream()))
                 {
                     HttpStatusCode? statusCode = (ex.Response as HttpWebResponse)?.StatusCode;

@@ -258,6 +258,20 @@ namespace Tests.Sdk
         }
 
         [Fact]
+        public void SeDocEasyNonRispondeLaRicezioneFinisceConLErrore()
+        {
+            database.EntraDopoIlLogin();
+            ClsParametri parametri = ClsParametri.GetRecordParametri();
+            parametri.urlWsDocEasyApi = "http://127.0.0.1:1"; // nessun servizio in ascolto
+            Assert.Equal(1, parametri.Update());
+
+            string err;
+            using (FEGatewayDiProva gateway = Gateway())
+                Assert.False(gateway.RiceviDaDocEasy(out err));
+            Assert.False(string.IsNullOrEmpty(err));
+        }
+
+        [Fact]
         public void DopoIlLoginLeFattureEmesseSonoSmistatePerDittaELImportazioneInConsolleChiedeLaLicenza()
         {
             database.EntraDopoIlLogin();
