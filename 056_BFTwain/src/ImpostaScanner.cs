@@ -34,6 +34,7 @@ namespace BF_Twain
 
         private AcquiredImageCollection _images = new AcquiredImageCollection();
         private int _imageIndex = -1;
+        private bool _salvataggioRiuscito;
 
         public event EventHandler ImmagineSalvata;
         
@@ -1063,13 +1064,15 @@ namespace BF_Twain
         private void btnSalva_Click(object sender, EventArgs e)
         {
             Salva();
-            EliminaImmagini();
+            if (_salvataggioRiuscito)
+                EliminaImmagini();
         }
         
         private void Salva()
         {
             // gestione errori        
             string NomeMetodo = "saveImageButton_Click";
+            _salvataggioRiuscito = false;
             string Chiamante = GetChiamante(NomeClasse, NomeMetodo);
 
             //  save dialog per selezione cartella
@@ -1097,6 +1100,7 @@ namespace BF_Twain
                     filename = PathFileScanner + "\\" + DateTime.Now.ToString("yyyyMMddhhmmss") + "_" + 1 + ".pdf";
                 }
                 this.Cursor = Cursors.WaitCursor;
+                _salvataggioRiuscito = true;
                 Salva(filename, true);
 
                 stringheFilePath.Add(filename);
@@ -1115,6 +1119,7 @@ namespace BF_Twain
 
                 if (this.PathFileScanner != string.Empty)
                 {
+                    _salvataggioRiuscito = true;
                     for (int s = 0; s < this._images.Count; s++)
                     {
                         this._imageIndex = s;
@@ -1196,6 +1201,7 @@ namespace BF_Twain
             }
             catch (Exception ex)
             {
+                _salvataggioRiuscito = false;
                 this.Cursor = Cursors.Default;
                 ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.ImpossibileSalvarePDF, ClsStrutture.enumTipoErrore.Errore, ex.Message);
             }

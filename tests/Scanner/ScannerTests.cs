@@ -115,5 +115,29 @@ namespace Tests.Scanner
             Assert.Equal(new double[] { 320 }, LarghezzeImmagini(salvati[0]));
             Assert.Equal(new double[] { 340 }, LarghezzeImmagini(salvati[1]));
         }
+
+        [Fact]
+        public void SeIlSalvataggioNonRiesceLePagineAcquisiteRestano()
+        {
+            using (ImpostaScanner frm = new ImpostaScanner(destinazione))
+            {
+                frm.Show();
+                Application.DoEvents();
+                Campo<RadMenuItem>(frm, "btnNuovaScanzione").PerformClick();
+                Application.DoEvents();
+
+                // la cartella di destinazione non c'è più: il PDF non si scrive
+                Directory.Delete(destinazione);
+                Campo<RadMenuItem>(frm, "btnSalva").PerformClick();
+                Assert.Equal(3, Campo<Vintasoft.Twain.AcquiredImageCollection>(frm, "_images").Count);
+
+                // tornata la cartella, le stesse pagine si salvano
+                Directory.CreateDirectory(destinazione);
+                Campo<RadMenuItem>(frm, "btnSalva").PerformClick();
+                Assert.Empty(Campo<Vintasoft.Twain.AcquiredImageCollection>(frm, "_images"));
+                Assert.Equal(3, Directory.GetFiles(destinazione, "*.pdf").Sum(f => LarghezzeImmagini(f).Count));
+                frm.Close();
+            }
+        }
     }
 }
