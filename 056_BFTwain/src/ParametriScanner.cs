@@ -208,7 +208,7 @@ namespace BF_Twain
                     return; 
                 }
 
-                string descrizioneProfilo = cmbProfili.SelectedText.ToString();
+                string descrizioneProfilo = cmbProfili.Text;
 
                 frmSelezionaUtenti  frm = new frmSelezionaUtenti(descrizioneProfilo);
                 frm.ShowDialog();
