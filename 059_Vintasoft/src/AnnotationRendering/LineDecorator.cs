@@ -8,7 +8,7 @@ namespace AnnotationRendering
     {
         internal static void DrawPathArrows(DrawingContext drawingContext, DrawingStyle style, PathGeometry geometry)
         {
-            drawingContext.DrawGeometry(null, style.GetFillStyle(), geometry);
+            drawingContext.DrawGeometry(null, style.GetPen(), geometry);
             PathFigureCollection figures = geometry.Figures;
             for (Int32 i = 0; i < figures.Count; i++)
             {
@@ -38,7 +38,7 @@ namespace AnnotationRendering
                                 retPoint = ((PolyQuadraticBezierSegment)currSegment).Points[0];
                             else if (currSegment is ArcSegment)
                                 throw new NotSupportedException();
-                            Pen clonePen = style.GetFillStyle().Clone();
+                            Pen clonePen = style.GetPen().Clone();
                             clonePen.DashStyle = DashStyles.Solid;
                             DrawArrow(drawingContext, clonePen, style.GetFillStyle(), retPoint, currFigure.StartPoint);
                         }
@@ -89,7 +89,7 @@ namespace AnnotationRendering
                             }
                             else if (currLastSegment is ArcSegment)
                                 throw new NotSupportedException();
-                            Pen clonePen = style.GetFillStyle().Clone();
+                            Pen clonePen = style.GetPen().Clone();
                             clonePen.DashStyle = DashStyles.Solid;
                             DrawArrow(drawingContext, clonePen, style.GetOutlineStyle(), retFirstPoint, retSecondPoint);
                         }
@@ -100,7 +100,7 @@ namespace AnnotationRendering
 
         internal static void DrawPolylineArrows(DrawingContext drawingContext, DrawingStyle style, Point[] points)
         {
-            Pen linePen = style.GetFillStyle();
+            Pen linePen = style.GetPen();
             for (int index = 0; index < points.Length - 1; index++)
                 drawingContext.DrawLine(linePen, points[index], points[index + 1]);
             if (points.Length > 1)
