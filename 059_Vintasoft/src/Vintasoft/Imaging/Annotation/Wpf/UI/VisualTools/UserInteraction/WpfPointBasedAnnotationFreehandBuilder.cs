@@ -104,7 +104,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI.VisualTools.UserInteraction
                         // if number of placed points greater than minimum and mouse is released at last point
                         if (pointCount > MinPointCount && AngleCalculator.ArePointsEqual(_lastPoint, location))
                         {
-                            if (args.MouseClickCount > 1)
+                            if (args.MouseClickCount > 0)
                                 args.InteractionFinished = true;
                         }
 
