@@ -147,6 +147,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI.VisualTools.UserInteraction
                 }
                 else
                 {
+                    selectedPointList.Clear();
                     for (int i = 0; i < value.Length; i++)
                     {
                         selectedPointList.Add(polygonPointList[value[i]]);
