@@ -99,14 +99,15 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI.VisualTools.UserInteraction
         {
             get
             {
-                return boundingBoxSelection;
+                return boundingBoxArea;
             }
             set
             {
                 if (value == null)
                     throw new ArgumentNullException();
 
-                boundingBoxSelection = value;
+                boundingBoxArea = value;
+                InteractionAreaList[10] = value;
             }
         }
 
