@@ -584,7 +584,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI.VisualTools
             base.OnMouseUp(e);
 
             if (!e.Handled &&
-                e.RightButton == MouseButtonState.Released &&
+                e.ChangedButton == MouseButton.Right &&
                 AnnotationInteractionMode == AnnotationInteractionMode.Edit &&
                 FocusedAnnotationView != null &&
                 FocusedAnnotationView.ContextMenu != null &&
