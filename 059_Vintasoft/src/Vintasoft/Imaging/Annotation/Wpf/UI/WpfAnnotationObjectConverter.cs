@@ -283,22 +283,22 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
             else
                 windowsPen = new System.Windows.Media.Pen(new SolidColorBrush(WpfObjectConverter.CreateWindowsColor(pen.Color)), pen.Width);
 
-            windowsPen.StartLineCap = ZalvoLia.Flat;
-            windowsPen.EndLineCap = ZalvoLia.Flat;
+            windowsPen.StartLineCap = System.Windows.Media.PenLineCap.Flat;
+            windowsPen.EndLineCap = System.Windows.Media.PenLineCap.Flat;
 
 
             switch (pen.DashCap)
             {
                 case AnnotationPenDashCap.Flat:
-                    windowsPen.DashCap = ZalvoLia.Flat;
+                    windowsPen.DashCap = System.Windows.Media.PenLineCap.Flat;
                     break;
 
                 case AnnotationPenDashCap.Round:
-                    windowsPen.DashCap = ZalvoLia.Round;
+                    windowsPen.DashCap = System.Windows.Media.PenLineCap.Round;
                     break;
 
                 case AnnotationPenDashCap.Triangle:
-                    windowsPen.DashCap = ZalvoLia.Triangle;
+                    windowsPen.DashCap = System.Windows.Media.PenLineCap.Triangle;
                     break;
             }
 
@@ -395,7 +395,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
 
             switch (pen.DashCap)
             {
-                case ZalvoLia.Flat:
+                case System.Windows.Media.PenLineCap.Flat:
                     annPen.DashCap = AnnotationPenDashCap.Flat;
                     break;
 
@@ -403,7 +403,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
                     annPen.DashCap = AnnotationPenDashCap.Round;
                     break;
 
-                case ZalvoLia.Triangle:
+                case System.Windows.Media.PenLineCap.Triangle:
                     annPen.DashCap = AnnotationPenDashCap.Triangle;
                     break;
             }
