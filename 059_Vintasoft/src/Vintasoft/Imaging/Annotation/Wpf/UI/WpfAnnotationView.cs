@@ -962,7 +962,8 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
             if (annotationVisualTool == null)
                 return false;
 
-            return annotationVisualTool.AnnotationInteractionMode == AnnotationInteractionMode.SelectionAllAnnotations;
+            return annotationVisualTool.AnnotationInteractionMode == AnnotationInteractionMode.Selection ||
+                annotationVisualTool.AnnotationInteractionMode == AnnotationInteractionMode.SelectionAllAnnotations;
         }
         #endregion
 
