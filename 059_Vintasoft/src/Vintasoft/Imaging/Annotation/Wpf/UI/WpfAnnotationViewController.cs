@@ -151,9 +151,9 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
             for (int i = 0; i < Images.Count; i++)
             {
                 WpfAnnotationViewCollection view = GetAnnotationsView(i);
-                view.Clear();
                 using (VintasoftImage img = (VintasoftImage)Images[i].Clone())
-                    annotations.Draw(Images[i], img);
+                    view.Draw(Images[i], img);
+                view.Clear();
             }
         }
 
