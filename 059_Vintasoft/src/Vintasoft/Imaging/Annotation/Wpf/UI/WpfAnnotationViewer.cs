@@ -746,11 +746,6 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
                             if (!newDataToSelect.Contains(selectedAnnotationViews[i]))
                                 newDataToSelect.Add(selectedAnnotationViews[i]);
                         }
-                        for (int i = 0; i < annotationViews.Length; i++)
-                        {
-                            if (selectedAnnotationViews.Contains(annotationViews[i]))
-                                selectedAnnotationViews.Remove(annotationViews[i]);
-                        }
                         
                         
                         break;
