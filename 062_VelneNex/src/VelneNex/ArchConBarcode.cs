@@ -2314,7 +2314,10 @@ namespace VelneNex
         {
             try
             {
-                string[] files = Directory.GetFiles(cartella, Path.GetFileNameWithoutExtension(nomeFile) + "*" + Path.GetExtension(nomeFile));
+                string prefisso = Path.GetFileNameWithoutExtension(nomeFile) + "_";
+                string[] files = Directory.GetFiles(cartella, prefisso + "*" + Path.GetExtension(nomeFile))
+                    .Where(f => Path.GetFileNameWithoutExtension(f).Length > prefisso.Length && Path.GetFileNameWithoutExtension(f).Substring(prefisso.Length).All(char.IsDigit))
+                    .ToArray();
                 foreach (string file in files)
                 {
                     if (!objSdk.CancellaFile(file, ref eccezioni))
