@@ -7,7 +7,7 @@ namespace VelneNex
     {
         #region Funzioni
         /// <summary>
-        /// Toglie dall'elenco i file da escludere (thumbs.dll)
+        /// Toglie dall'elenco i file da escludere (thumbs.db)
         /// </summary>
         /// <param name="args">Percorsi dei file da filtrare</param>
         public static string[] TogliFileEsclusi(this string[] args)
@@ -19,7 +19,7 @@ namespace VelneNex
             // e toglie dal elenco file da scartare
             foreach (string Parametro in args)
             {
-                if (string.Compare("thumbs.dll", Path.GetFileName(Parametro), true) != 0)
+                if (string.Compare("thumbs.db", Path.GetFileName(Parametro), true) != 0)
                 {
                     //Aggiunge file al array che contiene file da elaborare
                     ListaFileValidi.Add(Parametro);
