@@ -172,6 +172,7 @@ namespace QuateRa
                 //se esiste associazione seleziono immediatamente quella ditta ma deshabilito e disabilito i pulsanti e cmb
                 if (objAsso != null)
                 {
+                    cmbDittaBF.DataSource = null;
                     cmbDittaBF.Items.Clear();
                     cmbDittaBF.Items.Add(new Telerik.WinControls.UI.RadListDataItem(objAsso.DittaBed, objAsso.DittaBed));
                     cmbDittaBF.SelectedValue = objAsso.DittaBed;
