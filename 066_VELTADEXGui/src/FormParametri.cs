@@ -636,7 +636,7 @@ namespace VELTADEX.Gui
                                 if (ui_avaible && !reinstall_comp_flag && oBFLive.Setting_AbilitaInstallCompAuto)
                                 {
                                     notifyIcon.Tag = EnumTipoNotifica.ONLINE_COMP;
-                                    this.NotifyIcon_BalloonTipClicked(notifyIcon, new EventArgs());
+                                    this.Invoke(new Action(() => this.NotifyIcon_BalloonTipClicked(notifyIcon, new EventArgs())));
                                 }
                             }                                
                         }                            

@@ -33,6 +33,8 @@ namespace System.ServiceProcess
 
         public void Refresh() { }
 
+        public void WaitForStatus(ServiceControllerStatus desiredStatus) { throw NonInstallato(); }
+
         public void ExecuteCommand(int command) { throw NonInstallato(); }
 
         public void Dispose() { }
