@@ -126,6 +126,7 @@ namespace TelerikWinFormGriglie
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default;
                         GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, Utility.clsErrori.enumTipoErrore.info_foglioDiLavoroInesistente, Utility.ClsStrutture.enumTipoErrore.info_Utente, "BusinessFile_Modello_Import");
                         ScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
+                        return false;
                     }
 
                     objWoorksheet = (Microsoft.Office.Interop.Excel.Worksheet)objExcel.Worksheets["BusinessFile_Modello_Import"];
@@ -135,6 +136,7 @@ namespace TelerikWinFormGriglie
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default;
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, Utility.clsErrori.enumTipoErrore.info_foglioDiLavoroInesistente, Utility.ClsStrutture.enumTipoErrore.info_Utente, "BusinessFile_Modello_Import");
                     ScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
+                    return false;
                 }
                 
                 // ... e tento di aprirlo nel caso in cui si chiami come atteso.
@@ -173,7 +175,10 @@ namespace TelerikWinFormGriglie
                 msg += "Confermi alimentazione della tabella di base " + nomeTB.ToUpper() + " tramite importazione dati da foglio Excel?";
 
                 if (clsTabBase.TestataTB.Codice == -1)
+                {
                     EsciEScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
+                    return false;
+                }
 
                 if (GestoreFramework.ClsSecurity.GetPermesso(login, codiceDitta, Utility.ClsStrutture.enumTipoDiOggetto.TABELLA_DIZIONARIO, Convert.ToInt32(clsTabBase.TestataTB.Codice)) != Utility.ClsStrutture.enumPermessi.GESTIONE)
                 {
@@ -186,7 +191,10 @@ namespace TelerikWinFormGriglie
                 if (bVisMsgConferma)
                 {
                     if (GestoreFramework.ClsUtility.ConfermaDaUtente(senderStatico, chiamante, 0, Utility.ClsStrutture.Stile_interfaccia.GENERICO, null, Utility.ClsStrutture.Colonna.Colonna1, Utility.ClsStrutture.Colonna.Colonna1, Utility.ClsStrutture.Rigore.Alto, Utility.ClsStrutture.Default_yesno.DEFAULT_YES) == Utility.ClsStrutture.enumListConferma.RISPOSTA_NO)
+                    {
                         EsciEScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
+                        return false;
+                    }
                 }
 
                 titoloMsgBox = string.Empty;
@@ -196,6 +204,7 @@ namespace TelerikWinFormGriglie
                 if (!VerificaStrutturaTabella(clsTabBase, objExcel, titoloMsgBox, objWoorkbook, objWoorksheet, objRange))
                 {
                     EsciEScaricaExcel(objExcel, objWoorkbook, objWoorksheet, objRange);
+                    return false;
                 }
 
                 if (bOverwriteDati)
@@ -254,16 +263,9 @@ namespace TelerikWinFormGriglie
                                 strg.Valore = "N";
                             }
 
-                            // Test di riga bianca, se ne trovo
-                            // una visibile esco dal ciclo.
-                            if (strg.Valore != null && !strg.Valore.Equals(string.Empty))
-                            {
-                                bTrovatoDatiNellaRiga = true;
-                            }
-
                         }
 
-                        if (!bTrovatoDatiNellaRiga)
+                        if (!bTrovatoDatiNellaRiga && str_CorpoTB[j].Visibile.Equals("S"))
                             break;
 
                         lggg.Add(strg);
@@ -351,7 +353,8 @@ namespace TelerikWinFormGriglie
 
                 if (numcampivisibili != count)
                     GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, Utility.clsErrori.enumTipoErrore.info_importazioneStrutturaNonVerificata, Utility.ClsStrutture.enumTipoErrore.errore, count.ToString(), numcampivisibili.ToString());
-                blnVerifica = true;
+                else
+                    blnVerifica = true;
             }
             catch (Exception exc)
             {
