@@ -87,7 +87,7 @@ namespace TelerikWinFormGriglie
         {
             errore = string.Empty;
 
-            if (rigaCorrente.Cells[strNomeColonna].Value != null && (int)rigaCorrente.Cells[strNomeColonna].Value == 0)
+            if (rigaCorrente.Cells[strNomeColonna].Value == null || (int)rigaCorrente.Cells[strNomeColonna].Value == 0)
             {
                 rigaCorrente.ErrorText = rigaCorrente.ErrorText + " Colonna " + strNomeColonna + ": E' obbligatorio inserire un valore.";
                 errore = rigaCorrente.ErrorText;
@@ -105,7 +105,7 @@ namespace TelerikWinFormGriglie
         {
             errore = string.Empty;
             ClsMetadato objMetadato = new ClsMetadato();
-            if ((rigaCorrente.Cells[strNomeColonna].Value).ToString().Length > objMetadato.GetLengthPerson(strNomeColonna))
+            if (Convert.ToString(rigaCorrente.Cells[strNomeColonna].Value).Length > objMetadato.GetLengthPerson(strNomeColonna))
             {
                 rigaCorrente.ErrorText = rigaCorrente.ErrorText + " Colonna " + strNomeColonna + ": La lunghezza massima consentita è errata.";
                 errore = rigaCorrente.ErrorText;
