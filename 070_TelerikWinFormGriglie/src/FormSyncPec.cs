@@ -97,6 +97,7 @@ namespace TelerikWinFormGriglie
             // ClsSyncPec
             // 
             ClsSyncPec.OnProgressUpdate+=this.OnUpdateLabel;
+            this.FormClosed+=(s, ev) => ClsSyncPec.OnProgressUpdate-=this.OnUpdateLabel;
             // 
             // BackgroundWorker
             // 
