@@ -124,6 +124,7 @@ namespace TelerikWinFormGriglie
 
                 cmbTipoDocumento.Width = 200;
                 
+                cmbTipoDocumento.SelectedIndexChanged -= cmbTipoDocumento_SelectedIndexChanged;
                 cmbTipoDocumento.DisplayMember = "Descrizione";
                 cmbTipoDocumento.ValueMember = "Codice";
                 cmbTipoDocumento.DataSource = confValori;
@@ -133,8 +134,10 @@ namespace TelerikWinFormGriglie
                 if (clsAssCategoriaTipoDocumento != null)
                 {
                     txtTipoDocumento.Text = clsAssCategoriaTipoDocumento.TestaAssociazione.Codice.ToString();
-                    cmbTipoDocumento.SelectedValue = clsAssCategoriaTipoDocumento.TestaAssociazione.Descrizione;
+                    cmbTipoDocumento.SelectedValue = clsAssCategoriaTipoDocumento.TestaAssociazione.Codice;
                 }
+                iIndexTipoDocumento = cmbTipoDocumento.SelectedIndex;
+                cmbTipoDocumento.SelectedIndexChanged += cmbTipoDocumento_SelectedIndexChanged;
 
                 
                 grd.Rows.Clear();

@@ -3,6 +3,7 @@ using System.Collections.Generic;
 using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
+using GestoreFramework;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
@@ -362,6 +363,30 @@ namespace Tests.Screens
             }
 
             Assert.Equal("9 DDT", db.Valore("SELECT CONCAT(CodTipoDocumento, ' ', CodClasseRaggruppamento) FROM AS_Categorie WHERE CodCategoria = @p0", codice));
+        }
+
+        /// <summary>L'impostazione per l'archiviazione sostitutiva si apre sul tipo documento dell'associazione, senza chiedere di
+        /// eliminare le associazioni che ci sono.</summary>
+        [Fact]
+        public void ArchiviazioneSostitutivaSiApreSulTipoDocumentoSenzaDomande()
+        {
+            db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, flgDocEasy, LUL) VALUES (21, 'Fatture', 'N', 'N', 'N', 'N'), (22, 'Contratti', 'N', 'N', 'N', 'N')");
+            ClsAssCategoriaTipoDocumento ass = new ClsAssCategoriaTipoDocumento(null);
+            ass.TestaAssociazione = TestaTipoDocumento.GetAllCollection().Single(t => t.Codice == 22);
+            ass.CorpoAssociazione = new List<CorpoAssCategoriaTipoDocumento>();
+            List<string> domande = new List<string>();
+            using (Timer timer = new Timer { Interval = 50 })
+            {
+                timer.Tick += (s, e) => { foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Visible && f.Modal).ToArray()) { domande.Add(f.GetType().Name); f.Close(); } };
+                timer.Start();
+                using (Frm_AssociaCampiArchSost frm = new Frm_AssociaCampiArchSost(ass))
+                {
+                    frm.Show();
+                    Application.DoEvents();
+                    Assert.Equal(22, Finestre.Trova<RadDropDownList>(frm, "cmbTipoDocumento").SelectedValue);
+                }
+            }
+            Assert.Empty(domande);
         }
     }
 }
