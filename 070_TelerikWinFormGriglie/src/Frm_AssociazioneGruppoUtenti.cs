@@ -383,8 +383,25 @@ namespace TelerikWinFormGriglie
                     frmSeleziona.SetProvenienza(ClsStrutture.enumProvenienzaFormSeleziona.PROVENIENZA_SELEZIONA_UTENTE);
                     frmSeleziona.SetGruppo(this.txt.Text);
                     frmSeleziona.ShowDialog();
-                    frmSeleziona.GetUtente();
+                    string utenteSelezionato = frmSeleziona.GetUtente();
                     frmSeleziona.Dispose();
+
+                    if (!string.IsNullOrEmpty(utenteSelezionato))
+                    {
+                        GestoreFramework.ClsAssociazioneGruppiUtenti a = this.lstAssociazione.Find(x => x.Utente == utenteSelezionato);
+                        if (a == null)
+                        {
+                            a = new GestoreFramework.ClsAssociazioneGruppiUtenti();
+
+                            a.CodGruppo = this.txt.Text;
+                            a.Utente = utenteSelezionato;
+
+                            this.lstAssociazione.Add(a);
+                        }
+                        a.IsAssociato = true;
+
+                        ReloadGrid(this.grd, lstAssociazione);
+                    }
                 }
 
                 if (provenienza == ClsStrutture.enumProvenienzaFormAssociazioneGruppi.PROVENIENZA_UTENTE)
