@@ -191,6 +191,7 @@ namespace TelerikWinFormGriglie
                     grid = grdDatabaseArcProc;
 
                 grid.EditorManager.EndEdit();
+                bool bDatiValidi = true;
                 foreach (GridViewRowInfo row in grid.Rows)
                 {
                     ClsBusConnessioni ObjBus = ValorizzaByRecordGriglia(row, isArcProc);
@@ -203,6 +204,8 @@ namespace TelerikWinFormGriglie
                         {
                             ObjBus.Update(false);
                         }
+                        else
+                            bDatiValidi = false;
                     }
                     else
                     {
@@ -210,11 +213,13 @@ namespace TelerikWinFormGriglie
                         {
                             ObjBus.Insert();
                         }
+                        else
+                            bDatiValidi = false;
                     }
-                    bChangeRecord = false;
+                    bChangeRecord = !bDatiValidi;
                 }
 
-                return true;
+                return bDatiValidi;
 
             }
             catch (Exception e)
