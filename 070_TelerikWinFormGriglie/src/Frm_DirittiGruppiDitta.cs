@@ -314,11 +314,13 @@ namespace TelerikWinFormGriglie
 
             if (provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiGruppiDitte.DITTA)
             {
-                grid.DataSource = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaDitta(codDitta);
+                listaDirittiGruppiDitta = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaDitta(codDitta);
+                grid.DataSource = listaDirittiGruppiDitta;
             }
             else if (provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiGruppiDitte.GRUPPO)
             {
-                grid.DataSource = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaGruppi(codGruppo);
+                listaDirittiGruppiDitta = ClsDirittiGruppiDitta.GetDirittiGruppiDittaDaGruppi(codGruppo);
+                grid.DataSource = listaDirittiGruppiDitta;
             }
 
             ImpostazioniGriglia();

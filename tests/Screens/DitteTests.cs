@@ -93,6 +93,28 @@ namespace Tests.Screens
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM Ditte WHERE Codice = 'CHIUSA'"));
         }
 
+        /// <summary>Ripristina rilegge i diritti salvati: il salvataggio che segue non scrive le scelte annullate.</summary>
+        [Fact]
+        public void RipristinaAnnullaIDirittiNonSalvati()
+        {
+            DittaDiProva("AGENZIA");
+            using (Frm_Ditte frm = Schermate.Apri<Frm_Ditte>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grd"), "Codice", "AGENZIA");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnDirittiGruppi_Click"), f =>
+                {
+                    if (!(f is Frm_DirittiGruppiDitta)) return false;
+                    Schermate.Evento(f, "rdmSelezionaScrittura_Click");
+                    Schermate.Evento(f, "rdmRipristina_Click");
+                    Schermate.Evento(f, "rdmSaveQuit_Click");
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM DirittiGruppiDitta WHERE CodiceDitta = 'AGENZIA' AND Scrittura = 'S'"));
+        }
+
         /// <summary>L'ultima riga eliminata: la griglia, data di nuovo la stessa lista, mostra le altre ditte senza errori.</summary>
         [Fact]
         public void EliminaLaDittaDellUltimaRiga()
