@@ -509,6 +509,10 @@ namespace TelerikWinFormGriglie
             if (e.Row != null)
             {
                 e.Row.ErrorText = string.Empty;
+                if (e.Row.Cells["Codice"].Value != null)
+                    objDitta.Codice = e.Row.Cells["Codice"].Value.ToString();
+                if (e.Row.Cells["Descrizione"].Value != null)
+                    objDitta.Descrizione = e.Row.Cells["Descrizione"].Value.ToString();
                 if (e.Column.FieldName.Equals("Codice") && e.Row.Cells["Codice"].Value != null)
                 {
                     if (e.Row.Cells["Codice"].Value.ToString() != string.Empty)
@@ -530,7 +534,7 @@ namespace TelerikWinFormGriglie
                     {
                         if (e.Row.IsModified && (e.Row as GridViewNewRowInfo) != null)
                         {
-                            if (objDitta.IsEsistente(lstDitte))
+                            if (objDitta.IsEsistente(new List<ClsDitte>(lstDitte) { objDitta }))
                             {
                                 #region Gestione Messaggi di Log
                                 ClsGestioneMessaggi.GeneraErrore(this, NomeFunzione, "Codice esistente.", ClsStrutture.enumTipoErrore.INFORMAZIONE);

@@ -93,6 +93,24 @@ namespace Tests.Screens
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM Ditte WHERE Codice = 'CHIUSA'"));
         }
 
+        /// <summary>Una riga nuova con il codice di una ditta che c'e' e' rifiutata: la ditta che c'e' resta com'era.</summary>
+        [Fact]
+        public void RifiutaUnaDittaNuovaConIlCodiceDiUnaCheCe()
+        {
+            DittaDiProva("SEDE");
+            using (Frm_Ditte frm = Schermate.Apri<Frm_Ditte>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                grd.EditingControl.Text = "SEDE";
+                Schermate.Scrivi(grd, "Descrizione", "Altra sede");
+                Schermate.Evento(frm, "btnSalvaRiga_Click");
+                Assert.Contains("Codice esistente.", Schermate.Messaggi());
+            }
+
+            Assert.Equal("Ditta SEDE", db.Valore("SELECT Descrizione FROM Ditte WHERE Codice = 'SEDE'"));
+        }
+
         /// <summary>Ripristina rilegge i diritti salvati: il salvataggio che segue non scrive le scelte annullate.</summary>
         [Fact]
         public void RipristinaAnnullaIDirittiNonSalvati()
