@@ -916,6 +916,7 @@ namespace TelerikWinFormGriglie
         {
             NomeMetodo = "ImpostaDirittiGruppo";
             string NomeFunzione = GetChiamante(NomeClasse, NomeMetodo);
+            GridViewRowInfo rigaCorrente = grd.CurrentRow;
 
             //per abilitare il tasto indietro sulla grid in caso di esito false
             bool esito = true;
@@ -937,8 +938,8 @@ namespace TelerikWinFormGriglie
                 }
 
                 ///se il gruppo corrente è amministratore non si eseguono modifiche sui diritti dei gruppi
-                if (grd.CurrentRow != null && grd.CurrentRow.Cells["IsAmministratore"].Value != null
-                    && Convert.ToBoolean(grd.CurrentRow.Cells["IsAmministratore"].Value))
+                if (rigaCorrente != null && rigaCorrente.Cells["IsAmministratore"].Value != null
+                    && Convert.ToBoolean(rigaCorrente.Cells["IsAmministratore"].Value))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, NomeFunzione
                                 , clsErrori.enumTipoErrore.AMMINISTRATORE_DIRITTI_GRUPPO_NON_MODIFICABILI, ClsStrutture.enumTipoErrore.Grave);
