@@ -324,8 +324,8 @@ namespace TelerikWinFormGriglie
                     : string.Empty;
                 rigaCatNew.Visibile = ((riga.Cells["Visibile"].Value != null)
                                         && (Convert.ToBoolean(riga.Cells["Visibile"].Value)))
-                    ? false
-                    : true;
+                    ? true
+                    : false;
                 return rigaCatNew;
             }
             catch (Exception ex)
