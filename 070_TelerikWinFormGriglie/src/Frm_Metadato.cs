@@ -108,7 +108,8 @@ namespace TelerikWinFormGriglie
                 foreach (GridViewRowInfo riga in this.grd.Rows)
                 {
                     ClsMetadato obj = ValorizzaByRecordGriglia(riga);
-                    obj.Update();
+                    if (obj != null)
+                        obj.Update();
 
                 } //end ciclo for della griglia                
             }
@@ -259,6 +260,7 @@ namespace TelerikWinFormGriglie
                     foreach (GridViewRowInfo riga in rowCollection)
                     {
                         ClsMetadato obj = ValorizzaByRecordGriglia(riga);
+                        if (obj == null) continue;
                         if (!obj.IsUtilizzato(obj)) 
                             obj.Delete();
                         else
@@ -301,6 +303,7 @@ namespace TelerikWinFormGriglie
             catch (Exception ex)
             {
                 ClsGestioneMessaggi.GeneraErrore(this, Chiamante, ex.ToString());
+                Metadato = null;
             }
             return Metadato;
         }
