@@ -150,6 +150,7 @@ namespace TelerikWinFormGriglie
                         else
                             if (NomeCampo.Equals("NumeroCategoria"))
                                 txtPercentualeTolleranzaMinima.Focus();
+                        return false;
                     }
                 }
                 else
