@@ -299,7 +299,7 @@ namespace TelerikWinFormGriglie
                 cBase.Posizione             = Convert.ToInt32(gridViewRowInfo.Cells["Posizione"].Value);
                 cBase.Tipo                  = gridViewRowInfo.Cells["Tipo"].Value.ToString();
                 cBase.Univoco               = gridViewRowInfo.Cells["Univoco"].Value.ToString();
-                cBase.ValDefault            = gridViewRowInfo.Cells["ValDefault"].Value.ToString();
+                cBase.ValDefault            = gridViewRowInfo.Cells["ValDefault"].Value == null ? null : gridViewRowInfo.Cells["ValDefault"].Value.ToString();
                 cBase.Visibile              = gridViewRowInfo.Cells["Visibile"].Value.ToString();
 
             
