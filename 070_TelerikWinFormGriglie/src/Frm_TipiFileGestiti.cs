@@ -258,6 +258,7 @@ namespace TelerikWinFormGriglie
                 List<ClsTipiFileGestiti> LstFile = new List<ClsTipiFileGestiti>();
                 foreach (ClsTipiFileGestiti tipoFile in lstTipiFileGestiti)
                 {
+                    if (tipoFile.Estensione == null) continue;
                     ClsTipiFileGestiti clsNew = new ClsTipiFileGestiti();
                     clsNew.CodGruppo = tipoFile.CodGruppo;
                     clsNew.Descrizione = tipoFile.Descrizione;

@@ -100,6 +100,33 @@ namespace Tests.Screens
         }
 
         [Fact]
+        public void SalvaITipiDiFileSenzaLaRigaSenzaEstensione()
+        {
+            GruppoDiProva("ARCHIVIO");
+            using (Frm_Gruppo frm = Schermate.Apri<Frm_Gruppo>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grd"), "CodGruppo", "ARCHIVIO");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnTipiFileGestibili_Click"), f =>
+                {
+                    if (!(f is Frm_TipiFileGestiti)) return false;
+                    RadGridView grd = Finestre.Trova<RadGridView>(f, "grd");
+                    Schermate.Evento(f, "btnNuovaRiga_Click");
+                    Schermate.Scrivi(grd, "Estensione", "pdf");
+                    Schermate.Evento(f, "btnSalvaRiga_Click");
+                    Schermate.Evento(f, "btnNuovaRiga_Click");
+                    Schermate.Scrivi(grd, "Descrizione", "Da completare");
+                    Schermate.Evento(f, "btnSalvaRiga_Click");
+                    Schermate.Evento(f, "btnSalvaEsci_Click");
+                    Assert.False(f.Visible);
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+            }
+
+            Assert.Equal("pdf", db.Valore("SELECT GROUP_CONCAT(Estensione) FROM TipiFileGestiti WHERE CodGruppo = 'ARCHIVIO'"));
+        }
+
+        [Fact]
         public void NonCambiaIDirittiDelGruppoAmministratore()
         {
             using (Frm_Gruppo frm = Schermate.Apri<Frm_Gruppo>())
