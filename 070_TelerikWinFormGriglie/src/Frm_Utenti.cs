@@ -711,7 +711,8 @@ namespace TelerikWinFormGriglie
 
                                 // verifico se username di windows già collegato ad un profilo sw, skip the row =  i don't care in caso di update
                                 bool skipTheRow = e.Row is GridViewNewRowInfo ? true : false;
-                                if (ClsUtenti.IsUtenteWindowOutlookEsistente(lstUtenti, e.Row.Cells["UtenteWindowOutlookAddin"].Value.ToString(),
+                                if (e.Row.Cells["UtenteWindowOutlookAddin"].Value != null &&
+                                    ClsUtenti.IsUtenteWindowOutlookEsistente(lstUtenti, e.Row.Cells["UtenteWindowOutlookAddin"].Value.ToString(),
                                     skipTheRow))
                                 {
                                     ClsGestioneMessaggi.GeneraErrore(this, stackTrace,
