@@ -121,7 +121,8 @@ namespace TelerikWinFormGriglie
 		public void SetFascicolo(TestaFascicolo fascicolo)
 		{
 			this.fascicoloCorrente = fascicolo;
-			currentFascicoloChanged(this, new ChangedEventArgs(this.fascicoloCorrente));
+			if (currentFascicoloChanged != null)
+				currentFascicoloChanged(this, new ChangedEventArgs(this.fascicoloCorrente));
 			WriteFascicolo();
 			this.Focus();
 		}
