@@ -160,7 +160,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
                         if (this.panel.Controls[txt.Name] != null)
                         {
                             txt = (RadTextBox)panel.Controls[txt.Name];
-                            txt.Text = filtro.Valore.Replace("%", "");
+                            txt.Text = filtro.Valore != null ? filtro.Valore.Replace("%", "") : "";
                             RadTextBox txtA = new RadTextBox();
                             txtA.Name = this.GetNome("txtA", campo.CorpoCat);
                             if (this.panel.Controls[txtA.Name] != null)
@@ -1063,7 +1063,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
                     Math.Abs(this.panel.AutoScrollPosition.X),
                     Math.Abs(pScroll.Y));
 
-                this.battivaTextChange = false;
+                this.battivaTextChange = true;
 
 
             }
