@@ -74,6 +74,11 @@ namespace TelerikWinFormGriglie
                 this.SDK = SDK;
                 this.Visualizzazione = bVisualizza;
                 AssociazioneMultifileoriginane = docCorrente.AssociazioneMultifile;
+                if (docCorrente.AssociazioneMultifile != null)
+                {
+                    AssociazioneMultifileoriginane = new ClsMultiFile_Associazione_Collection();
+                    AssociazioneMultifileoriginane.AddRange(docCorrente.AssociazioneMultifile);
+                }
               
 
             }
@@ -603,6 +608,7 @@ namespace TelerikWinFormGriglie
             }
 
             txt.TextChanging += new Telerik.WinControls.TextChangingEventHandler(txt_TextChanging);
+            txt.TextChanged += new EventHandler(txt_TextChanged);
         }
 
         private string GetNome(string p, CorpoTabellaBase corpoTabella)
@@ -794,6 +800,14 @@ namespace TelerikWinFormGriglie
                     e.Cancel = true;
                     return;
                 }
+        }
+
+        void txt_TextChanged(object sender, EventArgs e)
+        {
+            if (!battivaTextChange)
+            {
+                return;
+            }
 
            AggiornaRicerca();
         }
@@ -1033,6 +1047,7 @@ namespace TelerikWinFormGriglie
 
                 if (bcheck)
                 {                    
+                    if (docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione & x.CodiceCategoria == ass.CodiceCategoria & x.CodiceDittaCategoria == ass.CodiceDittaCategoria & x.CodCampoCategoria == ass.CodCampoCategoria & x.CodiceDittaTabBase == ass.CodiceDittaTabBase & x.CodiceTabBase == ass.CodiceTabBase & x.ValoreKeyTabBase == ass.ValoreKeyTabBase) == null)
                         docCorrente.AssociazioneMultifile.Add(ass);
                     
                 }
