@@ -199,6 +199,11 @@ namespace TelerikWinFormGriglie
                         return;
                     }
                 }
+                else
+                {
+                    ClsGestioneMessaggi.GeneraErrore(this, sChiamante, "Numero protocollo non valido: " + txt, enumTipoErrore.ERROREALLARME);
+                    return;
+                }
                 
                 string sRetErr = "";
                 
