@@ -520,6 +520,8 @@ namespace TelerikWinFormGriglie
             else
             {
                 CorpoTabellaBase chiavePrimaria = tabBaseCorrente.CorpoTB.Find(c => c.ChiavePrimaria == "S" && !c.Nome.Equals("CodiceDitta"));
+                if (grd.CurrentRow == null || grd.CurrentRow.Cells[chiavePrimaria.Nome].Value == null)
+                    return;
                 returnCodeItem = grd.CurrentRow.Cells[chiavePrimaria.Nome].Value.ToString();
                 this.Close();
             }
@@ -677,8 +679,7 @@ namespace TelerikWinFormGriglie
                                 ClsParametri.getControlloCheckInOut()
                                 )
                                 {
-                                    bool bControllaGraficiCheckin = true;
-                                    ClsParametri.getControlloCheckInOut_FileGrafici();
+                                    bool bControllaGraficiCheckin = ClsParametri.getControlloCheckInOut_FileGrafici();
 
                                     string nomeUtente = clsUtente.Login;
                                     string valorePathFile = String.Empty;
