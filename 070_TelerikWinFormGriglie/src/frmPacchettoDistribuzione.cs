@@ -157,8 +157,10 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
 
         private List<ClsFiltroGenerico> GetFiltriImpostati()
         {
-            battivaTextChange = false;
             List<ClsFiltroGenerico> lstFiltri = new List<ClsFiltroGenerico>();
+            if (collTipiDocumento_Campi == null)
+                return lstFiltri;
+            battivaTextChange = false;
             //FILTRO SUI PARAMETRI
 
             foreach (CorpoTipoDocumento valore in collTipiDocumento_Campi)
@@ -453,6 +455,7 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
                 txt.Tag = "N";
             }
             txt.TextChanged += new EventHandler(txt_TextChanged);
+            txt.TextChanging += txt_TextChanging;
         }
 
         private void txt_TextChanging(object sender, TextChangingEventArgs e)
@@ -772,6 +775,8 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
 
         private void grdMetadatiIndici_CellDoubleClick(object sender, GridViewCellEventArgs e)
         {
+            if (!(e.Row is GridViewDataRowInfo) || e.Row.Cells["NomeFile"].Value == null)
+                return;
             //Recupero il path dell'applicazione
             var pathApp = ClsFramework.PATH_APPLICAZIONE + "\\App";
             if (!ClsGestoreFiles.EsistenzaCartella(pathApp))
