@@ -236,6 +236,11 @@ namespace TelerikWinFormGriglie
                 ddlDataAperturaA.Visible = true;
                 dtDataApertura2.Visible = true;
             }
+            else
+            {
+                ddlDataAperturaA.Visible = false;
+                dtDataApertura2.Visible = false;
+            }
             if (paramRicercaAutomatica)
             {
                 Ricerca();
