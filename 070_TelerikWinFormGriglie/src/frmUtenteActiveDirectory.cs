@@ -105,6 +105,7 @@ namespace TelerikWinFormGriglie
 
         private void LoadGruppi(bool bUtenteCorrente)
         {
+            cmbGruppi.DataSource = null;
             cmbGruppi.Items.Clear();
             List<String> lstGruppi = new List<string>();
             if (bUtenteCorrente)
