@@ -151,8 +151,7 @@ namespace TelerikWinFormGriglie
 
         private void tlbExit_Click(object sender, EventArgs e)
         {
-            if (Salva())
-                this.Close();
+            this.Close();
         }
 
         private void tlbRipristina_Click(object sender, EventArgs e)
