@@ -578,7 +578,7 @@ namespace TelerikWinFormGriglie
                                     grid.Columns[colonna.FieldName].IsVisible = false;
                                 }
                             }
-                            if (corpotb.ChiavePrimaria == "S")
+                            if (corpotb != null && corpotb.ChiavePrimaria == "S")
                             {
                                 listaPkFields.Add(colonna.FieldName);
                             }
@@ -746,7 +746,7 @@ namespace TelerikWinFormGriglie
                     e.Cancel = true;
                     return;
                 }
-                if (e.RowIndex > 0)
+                if (e.RowIndex >= 0)
                 {
                     if (!string.IsNullOrEmpty(grdTabellaBase.Tag.ToString()))
                     {

@@ -180,6 +180,27 @@ namespace Tests.Screens
             Assert.Equal("Corriere veloce", db.Valore("SELECT [Ragione sociale] FROM [T_Corrieri] WHERE Codice = 'K001'"));
         }
 
+        /// <summary>La chiave di una riga gia' salvata non si apre alla modifica, anche nella prima riga; gli altri campi si'.</summary>
+        [Fact]
+        public void LaChiaveDellaPrimaRigaNonSiModifica()
+        {
+            NuovaTabella("Banche");
+            using (frm_AlimentaTabellaBase frm = Schermate.Apri<frm_AlimentaTabellaBase>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "cmbTabBase").SelectedValue = Convert.ToInt32(db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Banche'"));
+                Application.DoEvents();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabellaBase");
+                Schermate.Evento(frm, "btnNuovaRiga_Click");
+                Schermate.Scrivi(grd, "Codice", "B001");
+                Schermate.Scrivi(grd, "Ragione sociale", "Banca Uno");
+                Schermate.Evento(frm, "btnSalvaRiga_Click");
+                grd.CurrentRow = grd.Rows[0];
+                Assert.False(grd.CurrentRow.Cells["Codice"].BeginEdit());
+                Assert.True(grd.CurrentRow.Cells["Ragione sociale"].BeginEdit());
+                Schermate.NessunMessaggio(Schermate.SenzaLicenza);
+            }
+        }
+
         /// <summary>Strumenti (Frm_TabelleBaseExcel): il modello Excel di una tabella di base, compilato con due righe, le importa.</summary>
         [Fact]
         public void ImportaInUnaTabellaDiBaseIlModelloExcelCompilato()
