@@ -26,6 +26,7 @@ namespace TelerikWinFormGriglie
         bool bAttvaSelectIndexCombo = true;
         bool IsModified;   //Vale true se modifico alcune colonne(per le quali sono ammesse modifiche) nella tabella delle categorie - oggetti sulla quale ho la focus
         bool IsModifiedCampi; //Vale true se modifico alcune colonne(per le quali sono ammesse modifiche) nella tabella dei Campi Categoria - Gestionale sulla quale ho la focus
+        bool bEsitoSalva; //Vale true se l'ultimo salvataggio eseguito da Salva() e' andato a buon fine
         ClsTestaAssociazioneCategoriaGestionale associazioneOriginale;//Salvo qui l'associazione originale per poi passarle tramite il metodo update della classe 
 
         #endregion
@@ -320,7 +321,7 @@ namespace TelerikWinFormGriglie
             grdCampi.DataSource = null;
             grdCampi.Rows.Clear();
             grdCampi.Refresh();
-            if (collLinkCategoria != null & collLinkCategoria.Count>0)
+            if (collLinkCategoria != null && collLinkCategoria.Count>0)
             {
                 grdCampi.ReadOnly = false;
                 LoadGrigliaCampi(grdCategorieOggetti.CurrentRow);
@@ -1015,7 +1016,8 @@ namespace TelerikWinFormGriglie
         private void radMenuItem1_Click(object sender, EventArgs e)
         {
             Salva();
-            this.Close();
+            if (bEsitoSalva)
+                this.Close();
         }
 
         private void radMenuItem3_Click(object sender, EventArgs e)
@@ -1054,15 +1056,16 @@ namespace TelerikWinFormGriglie
             try
             {
                 #region Sono sulla grid dei campi oppure su quella delle associazioni categorie-oggetti
+                bEsitoSalva = false;
                 if (this.ActiveControl.Name == grdCampi.Name)
                 {
                     grdCampi.EndEdit();
-                    SalvaCampi(grdCampi.CurrentRow);
+                    bEsitoSalva = SalvaCampi(grdCampi.CurrentRow);
                 }
                 else
                 {
                     grdCategorieOggetti.EndEdit();
-                    SalvaTabella(grdCategorieOggetti.CurrentRow);
+                    bEsitoSalva = SalvaTabella(grdCategorieOggetti.CurrentRow);
                     
                 }
                 #endregion
@@ -1289,10 +1292,7 @@ namespace TelerikWinFormGriglie
                     }
                     else
                     {
-                        if (bControlloGenerale)
-                            GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this,sMetodo,clsErrori.enumTipoErrore.CHECK_CORRETTEZZA_ASSOCIAZIONE_GENERALE_OK,Utility.ClsStrutture.enumTipoErrore.ErroreConInformazione);
-                        else
-                            GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this,sMetodo,clsErrori.enumTipoErrore.CHECK_CORRETTEZZA_ASSOCIAZIONE_SINGOLA_OK_MSG,Utility.ClsStrutture.enumTipoErrore.ErroreConInformazione,((GridViewRowInfo)grdCategorieOggetti.SelectedRows[0]).Cells["CodCategoria"].Value.ToString(),((GridViewRowInfo)grdCategorieOggetti.SelectedRows[0]).Cells["CodOggetto"].Value.ToString());
+                        return false;
                     }
                 }
                 else
