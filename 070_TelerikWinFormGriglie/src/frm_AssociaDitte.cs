@@ -439,6 +439,7 @@ namespace TelerikWinFormGriglie
             NomeMetodo = "Salva";
             string nomeLog = GetChiamante(NomeClasse, NomeMetodo);
             bool bRet = false;
+            bool bValidi = true;
             try
             {
                 this.grdBusDitte.EndEdit();
@@ -457,6 +458,8 @@ namespace TelerikWinFormGriglie
                                 cAggiornata.Insert();
                                 bRet = true;
                             }
+                            else
+                                bValidi = false;
                         }
                         else
                         {
@@ -466,6 +469,8 @@ namespace TelerikWinFormGriglie
                                 cAggiornata.Insert();
                                 bRet = true;
                             }
+                            else
+                                bValidi = false;
                         }                    
                     }
                     else
@@ -476,14 +481,14 @@ namespace TelerikWinFormGriglie
                     }
                 }
                 this.bEditMode = false;
-                if (bRet)
+                if (bRet && bValidi)
                     this.LoadGriglia();
             }
             catch (Exception ex)
             {
                 GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this, nomeLog, ex.ToString(), Utility.ClsStrutture.enumTipoErrore.ERRORE);
             }
-            return bRet;
+            return bRet && bValidi;
         }
         private bool AggiornaBusDitta(GridViewRowInfo riga, ClsBusDitte dittaModifica, out bool isNew, out ClsBusDitte dittaOriginale)
         {

@@ -244,6 +244,29 @@ namespace Tests.Screens
             Assert.Equal("ERP02", db.Valore("SELECT DittaBusiness FROM BUS_Ditte WHERE AziendaBusiness = 'AZ1' AND DittaBed = 'FILIALE'"));
         }
 
+        /// <summary>Salva ed esci con una riga nuova senza la ditta del gestionale, accanto a una riga gia' salvata: la schermata resta aperta con la riga.</summary>
+        [Fact]
+        public void SalvaEdEsciConUnaDittaIncompletaNonChiude()
+        {
+            db.Esegui("DELETE FROM BUS_Ditte WHERE AziendaBusiness = 'AZ1'");
+            db.Esegui("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES (@p0, 'AZ1', 'ERP01')", DatabaseSchermate.Ditta);
+            try
+            {
+                using (frm_AssociaDitte frm = Schermate.Apri<frm_AssociaDitte>())
+                {
+                    RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdBusDitte");
+                    Schermate.Evento(frm, "btnNuovaRiga_Click");
+                    Scegli(grd, "DittaBedCmb", "FILIALE");
+                    grd.GridNavigator.SelectNextRow(1);
+                    Schermate.Evento(frm, "btnSalvaEsci_Click");
+                    Assert.Contains("La ditta business non può essere nullo.", Schermate.Messaggi());
+                    Assert.False(frm.IsDisposed);
+                    Assert.Contains("FILIALE", Finestre.Valori(grd, "DittaBedCmb"));
+                }
+            }
+            finally { db.Esegui("DELETE FROM BUS_Ditte WHERE AziendaBusiness = 'AZ1'"); }
+        }
+
         [Fact]
         public void AssociaUnUtenteAUnOperatoreDelGestionale()
         {
