@@ -25,6 +25,8 @@ namespace TelerikWinFormGriglie
         private BUS_LinkTabBaseTabGestionale_Collection collLinkTabBase = new BUS_LinkTabBaseTabGestionale_Collection();
         private bool bEditMode;
         private bool bEditModeCampi;
+        private int iIndiceAziendaPrec = -1;
+        private bool bRipristinoAzienda;
 
         public ClsRecent rec = new ClsRecent();
 
@@ -75,12 +77,27 @@ namespace TelerikWinFormGriglie
 
         private void cmbAziendeBusiness_SelectedIndexChanged(object sender, PositionChangedEventArgs e)
         {
+            if (bRipristinoAzienda) return;
+
             if (bEditMode)
             {
                 DialogResultBF _res = UtilityInterfaccia.clsMessaggioCustom.show(Utility.clsErrori.enumTipoErrore.MsgCambioAzienda, MessageBoxButtonsBF.YesNo);
-                if (_res == DialogResultBF.No) return;
+                if (_res == DialogResultBF.No)
+                {
+                    bRipristinoAzienda = true;
+                    try
+                    {
+                        cmbAziendBusiness.SelectedIndex = iIndiceAziendaPrec;
+                    }
+                    finally
+                    {
+                        bRipristinoAzienda = false;
+                    }
+                    return;
+                }
             }
 
+            iIndiceAziendaPrec = cmbAziendBusiness.SelectedIndex;
             LoadGrigliaTabella();
         }
 
@@ -848,7 +865,11 @@ namespace TelerikWinFormGriglie
                                         {
                                             valore.Update();
                                         }
-                                        catch { }
+                                        catch (Exception exUpd)
+                                        {
+                                            GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exUpd.ToString(), Utility.ClsStrutture.enumTipoErrore.Normale);
+                                            return false;
+                                        }
                                     }
                                     bEditMode = false;
                                 }

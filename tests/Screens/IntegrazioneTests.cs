@@ -267,6 +267,33 @@ namespace Tests.Screens
             finally { db.Esegui("DELETE FROM BUS_Ditte WHERE AziendaBusiness = 'AZ1'"); }
         }
 
+        /// <summary>Cambio d'azienda con una riga in modifica, risposto No: la tendina resta sull'azienda della griglia.</summary>
+        [Fact]
+        public void CambioAziendaRispostoNoTieneLAziendaDellaGriglia()
+        {
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "AZ2", Descrizione = "Seconda azienda", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            db.Esegui("DELETE FROM BUS_LinkTabBaseTabGestionale WHERE AziendaBusiness = 'AZ1'");
+            try
+            {
+                using (frm_AssociaTabelleBase frm = Schermate.Apri<frm_AssociaTabelleBase>())
+                {
+                    RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTabBaseTabGestionale");
+                    RadDropDownList aziende = Finestre.Trova<RadDropDownList>(frm, "cmbAziendBusiness");
+                    Assert.Equal("AZ1", aziende.SelectedValue);
+                    Schermate.Scrivi(grd, "DescrTabBaseCmb", 1);
+                    grd.EndEdit();
+                    Schermate.ConRisposte(() => aziende.SelectedValue = "AZ2", Finestre.Tasto("btnNo"));
+                    Assert.Equal("AZ1", aziende.SelectedValue);
+                }
+            }
+            finally
+            {
+                db.Esegui("DELETE FROM BUS_LinkTabBaseTabGestionale WHERE AziendaBusiness = 'AZ1'");
+                db.Esegui("DELETE FROM BUS_Connessioni WHERE AziendaBusiness = 'AZ2'");
+            }
+        }
+
         [Fact]
         public void AssociaUnUtenteAUnOperatoreDelGestionale()
         {
