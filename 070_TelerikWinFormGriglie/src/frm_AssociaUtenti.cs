@@ -215,7 +215,7 @@ namespace TelerikWinFormGriglie
 
                 for (int i = 0; i < grdBusUtenti.Rows.Count; i++)
                 {
-                    if (grdBusUtenti.CurrentRow != grdBusUtenti.Rows[i])
+                    if (grdBusUtenti.CurrentRow != grdBusUtenti.Rows[i] && grdBusUtenti.Rows[i].Cells["UtenteBusinessCmb"].Value != null)
                     {
                         string posizione = grdBusUtenti.Rows[i].Cells["UtenteBusinessCmb"].Value.ToString().Trim().ToLower();
                         foreach (ClsOperat o in oper)
@@ -243,7 +243,7 @@ namespace TelerikWinFormGriglie
 
             for (int i = 0; i < grdBusUtenti.Rows.Count; i++)
             {
-                if (grdBusUtenti.CurrentRow != grdBusUtenti.Rows[i])
+                if (grdBusUtenti.CurrentRow != grdBusUtenti.Rows[i] && grdBusUtenti.Rows[i].Cells["UtenteBedCmb"].Value != null)
                 {
                     string posizione = grdBusUtenti.Rows[i].Cells["UtenteBedCmb"].Value.ToString().Trim().ToLower();
                     foreach (ClsUtenti u in utentilist)
