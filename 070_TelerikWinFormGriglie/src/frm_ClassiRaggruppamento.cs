@@ -164,19 +164,19 @@ namespace TelerikWinFormGriglie
 
                 if (e.Row.Cells[e.Column.Name].Value == null) return;
 
-                if (e.Column.Name == "Codice" && e.OldValue.ToString() != e.Value.ToString()){ 
+                if (e.Column.Name == "Codice" && Convert.ToString(e.OldValue) != Convert.ToString(e.Value)){ 
                 
-                    List<ClsClassiRaggruppamento> rowsCodice = collClassiRaggruppamento.FindAll(x => x.Codice == e.Value.ToString());
+                    List<ClsClassiRaggruppamento> rowsCodice = collClassiRaggruppamento.FindAll(x => x.Codice == Convert.ToString(e.Value));
                     if (rowsCodice != null && rowsCodice.Count > 0)
                     {
-                        ClsGestioneMessaggi.GeneraErrore(this, StrChiamate, clsErrori.enumTipoErrore.CLASSE_RAGGRUPPAMENTO_CONTROLLO_CLASSE_DUPLICATION, Utility.ClsStrutture.enumTipoErrore.CRITICO,  new string[1] {e.Value.ToString() });
+                        ClsGestioneMessaggi.GeneraErrore(this, StrChiamate, clsErrori.enumTipoErrore.CLASSE_RAGGRUPPAMENTO_CONTROLLO_CLASSE_DUPLICATION, Utility.ClsStrutture.enumTipoErrore.CRITICO,  new string[1] {Convert.ToString(e.Value) });
                         e.Row.Cells[e.Column.Name].Value = e.OldValue;
                         e.Cancel = true;
                         return;
                     }
                 }
 
-                if (e.Value.ToString().Contains("|"))
+                if (Convert.ToString(e.Value).Contains("|"))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, StrChiamate, clsErrori.enumTipoErrore.CLASSE_RAGGRUPPAMENTO_CONTROLLO_CLASSE_CARATTERI_ERRATI, Utility.ClsStrutture.enumTipoErrore.CRITICO, new string[1] { "|" });
                     e.Cancel = true;
