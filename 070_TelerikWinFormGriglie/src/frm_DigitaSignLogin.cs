@@ -153,6 +153,7 @@ namespace TelerikWinFormGriglie
                         {
                             FirmaListaLotti();
                             this.Close();
+                            return;
                         }
 
                         if (lDocsFirmare == null)
