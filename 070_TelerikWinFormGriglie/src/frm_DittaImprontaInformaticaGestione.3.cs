@@ -169,6 +169,11 @@ namespace TelerikWinFormGriglie
                         txtCodice.Enabled = false;
                         Ditta.IsNew = false;
                     }
+                    else
+                    {
+                        ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.errore_DL_Non_definito);
+                        return false;
+                    }
 
                     if (SalvaDelegato())
                         ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.i_delegati_sono_stati_salvati, ClsStrutture.enumTipoErrore.Attenzione);
