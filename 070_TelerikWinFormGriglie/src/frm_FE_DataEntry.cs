@@ -83,7 +83,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    if(e.OldValue == null && e.Value != null)
+                    if((e.OldValue == null) != (e.Value == null))
                     {
                         bEffettuateModifiche = true;
                     }
