@@ -283,7 +283,11 @@ namespace TelerikWinFormGriglie
                                     notifica.Selezionata = false;
                                 }
                             }
+                            else
+                                notifica.Selezionata = false;
                         }
+                        else
+                            notifica.Selezionata = false;
                     }
                 }
                 if (docs.Count == 0)
