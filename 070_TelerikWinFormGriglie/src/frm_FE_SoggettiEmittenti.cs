@@ -163,7 +163,7 @@ namespace TelerikWinFormGriglie
                 else {
                     ogg = null;
                 }
-                if (e.Column.Name.Trim().ToLower() == "SoggettoEmittente".ToLower())
+                if (e.Column.Name.Trim().ToLower() == "ddlSoggettoEmittente".ToLower())
                 {
                     if(ogg != null)
                     {
