@@ -181,6 +181,7 @@ namespace TelerikWinFormGriglie
 
         private void frm_ImpostazioniGDPR_FormClosed(object sender, FormClosedEventArgs e)
         {
+            ClsCategoria.OnElaborazioneStato -= objUtility_ElaborazioneStato;
             NomeMetodo = "Frm_Parametri_FormClosed";
             string sChiamante = UtilityInterfaccia.TelerikBase.GetChiamante(NomeClasse, NomeMetodo);
 
@@ -520,6 +521,7 @@ namespace TelerikWinFormGriglie
         {
             prBarElaborazione.Text = " ";
             prBarElaborazione.Visible = true;
+            ClsCategoria.OnElaborazioneStato -= objUtility_ElaborazioneStato;
             ClsCategoria.OnElaborazioneStato += objUtility_ElaborazioneStato;
             grdDocumentiCriptati.EndEdit();
             if (bModificheEffettuateCriptaggio)
@@ -639,6 +641,7 @@ namespace TelerikWinFormGriglie
             }
             prBarElaborazione.Text = " ";
             prBarElaborazione.Visible = true;
+            ClsCategoria.OnElaborazioneStato -= objUtility_ElaborazioneStato;
             ClsCategoria.OnElaborazioneStato += objUtility_ElaborazioneStato;
             ClsGestioneMessaggi.DialogResultBF dialog = clsMessaggioCustom.showOptionCorrenteTutteAnnulla(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ChiediDecriptaggioCategoria, new string[] { categoria.Descrizione }));
             int Totale = 0;
@@ -734,6 +737,7 @@ namespace TelerikWinFormGriglie
 
             prBarElaborazione.Visible = true;
             prBarElaborazione.Visible = true;
+            ClsCategoria.OnElaborazioneStato -= objUtility_ElaborazioneStato;
             ClsCategoria.OnElaborazioneStato += objUtility_ElaborazioneStato;
             if (dialog == ClsGestioneMessaggi.DialogResultBF.OnlyThis)
             {
@@ -762,7 +766,7 @@ namespace TelerikWinFormGriglie
                     sErrori += "Elaborazione categoria: '" + parm.Descrizione + "'" + Environment.NewLine;
                     string strErrore = "";
                     ClsCategoria.VerificaCategoria(parm.Codice.Value, ref strErrore);
-                    if (String.IsNullOrEmpty(strErrore))
+                    if (!String.IsNullOrEmpty(strErrore))
                     {
                         sErrori += strErrore;
                     }

@@ -55,6 +55,19 @@ namespace Tests.Screens
             Assert.Equal("S", db.Valore("SELECT EventoVisualizzazione FROM GDPR_ParametriCategorie WHERE CodiceCategoria = 1 AND CodiceGruppo = 'ADMIN'"));
         }
 
+        // Verifica categoria, Tutte: una categoria senza file fuori posto e' data come scaricabile
+        [Fact]
+        public void LaVerificaDiTutteDaScaricabileLaCategoriaIntegra()
+        {
+            db.Esegui("CREATE TABLE [P_Contratti] ([IdCampo] INT, [PathFile] VARCHAR(255), [FirmaDigitale] CHAR(1), [CodiceDitta] VARCHAR(20), [Documento Criptato] CHAR(1))");
+            using (frm_ImpostazioniGDPR frm = Schermate.Apri<frm_ImpostazioniGDPR>())
+            {
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnVerificaCategoria_Click"), Finestre.Tasto("btnAll"));
+                string messaggi = Schermate.Messaggi();
+                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.CategoriaScaricabile + ": Contratti"), messaggi);
+            }
+        }
+
         [Fact]
         public void IlLogMostraGliEventiScelti()
         {
