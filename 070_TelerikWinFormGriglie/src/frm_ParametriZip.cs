@@ -297,7 +297,7 @@ namespace TelerikWinFormGriglie
 
             List<Utility.Documento> DocSelezioniti = new List<Utility.Documento>();
             foreach (Utility.Documento doc in listaDoc)
-                if (this.ElencoCategorie.Contains(doc.idCategoria.ToString() + ";"))
+                if (this.ElencoCategorie.Split(';').Contains(doc.idCategoria.ToString()))
                     DocSelezioniti.Add(doc);
 
 
