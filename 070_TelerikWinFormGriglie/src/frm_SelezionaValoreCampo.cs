@@ -94,6 +94,7 @@ namespace TelerikWinFormGriglie
                 ClsTabellaBase cls = new ClsTabellaBase(null);
                 cls.ValorizzaClasseTabellaByCodice(valoriTabBase.CodTabella);
                 dt = cls.GetTabellaBaseAssociazione(0, lstFiltro, " AND ",IdCategoria, IdDocumento, valoriTabBase.Nome, KeyDinanamica, statoDocumento, false);
+                colDesc = valoriTabBase.Nome;
                 if (valoriTabBase.Tipo.Equals("D"))
                 {
                     dt.DefaultView.Sort = colDesc + " DESC";
