@@ -1393,9 +1393,12 @@ namespace TelerikWinFormGriglie
                             }
                             else
                             {
-                                foreach (GridViewCellInfo cell in riga.Cells)
+                                if (riga != null && iRowIndex == grdTabellaBase.CurrentRow.Index)
                                 {
-                                    grdTabellaBase.CurrentRow.Cells[cell.ColumnInfo.Name].Value = cell.Value;
+                                    foreach (GridViewCellInfo cell in riga.Cells)
+                                    {
+                                        grdTabellaBase.CurrentRow.Cells[cell.ColumnInfo.Name].Value = cell.Value;
+                                    }
                                 }
                             }
                         }
