@@ -187,8 +187,8 @@ namespace TelerikWinFormGriglie
                             return;
                         }
 
-                        List<TestaTipoDocumento> lista = collTipiDocumento_Testata.FindAll(x => x.Descrizione == e.Value.ToString());
-                        if (lista != null && lista.Count > 1)
+                        List<TestaTipoDocumento> lista = collTipiDocumento_Testata.FindAll(x => !ReferenceEquals(x, e.Row.DataBoundItem) && x.Descrizione == e.Value.ToString());
+                        if (lista != null && lista.Count > 0)
                         {
                             ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.ControlliTipoRegistrazioneENumClasse_DescrizioneGiaInUso, ClsStrutture.enumTipoErrore.Warning);
                             e.Row.Cells[e.Column.Name].Value = e.OldValue;
@@ -276,7 +276,12 @@ namespace TelerikWinFormGriglie
                 else
                 {
                     string err = string.Empty;
-                    SalvaRiga(e.CurrentRow, true, out err);
+                    if (!SalvaRiga(e.CurrentRow, true, out err))
+                    {
+                        ClsGestioneMessaggi.GeneraErrore(this, GetChiamante(NomeClasse, "grdTipologia_CurrentRowChanging"), clsErrori.enumTipoErrore.TipologieDocumento_SalvaTestata, ClsStrutture.enumTipoErrore.Warning);
+                        e.Cancel = true;
+                        return;
+                    }
                     SalvaCampi();
                     bEffettuateModificheCampi = false;
                 }
@@ -404,8 +409,8 @@ namespace TelerikWinFormGriglie
                     else
                         return;
 
-                    List<CorpoTipoDocumento> lista = collTipiDocumento_Campi.FindAll(x => ((x.Descrizione != null) && (x.Descrizione.ToUpper().Trim() == desc)));
-                    if (lista != null && lista.Count > 1)
+                    List<CorpoTipoDocumento> lista = collTipiDocumento_Campi.FindAll(x => (!ReferenceEquals(x, e.Row.DataBoundItem) && (x.Descrizione != null) && (x.Descrizione.ToUpper().Trim() == desc)));
+                    if (lista != null && lista.Count > 0)
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.ControlliTipoRegistrazioneENumClasse_CodiceGiaInUso, ClsStrutture.enumTipoErrore.Warning, e.Value.ToString());
                         e.Row.Cells[e.Column.Name].Value = e.OldValue;
@@ -817,7 +822,7 @@ namespace TelerikWinFormGriglie
             else
             {
                 string err = string.Empty;
-                if (grdTipologia.MasterView.CurrentRow.DataBoundItem == null)
+                if (grdTipologia.MasterView.CurrentRow == null || grdTipologia.MasterView.CurrentRow.DataBoundItem == null)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.NessuneTipologiaSelezionataInGrigliaTipologieDocumento, ClsStrutture.enumTipoErrore.Information);
                     return;
@@ -1086,7 +1091,7 @@ namespace TelerikWinFormGriglie
 
         private bool IsTipologiaDocumentoAssociatoACategorie(TestaTipoDocumento testaTipoDocumento)
         {
-            if (testaTipoDocumento != null)
+            if (testaTipoDocumento != null && testaTipoDocumento.Codice != null)
             {
                 ClsCategorieAs_Collection lista = ClsCategorieAs.GetByCodTipoDocumento(testaTipoDocumento.Codice.Value);
                 if (lista != null && lista.Count > 0)

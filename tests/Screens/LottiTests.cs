@@ -85,5 +85,22 @@ namespace Tests.Screens
 
             Assert.Equal("12", db.Valore("SELECT TipoDocImprontaInf FROM AS_TipiDocumento_Testata WHERE Codice = 2"));
         }
+
+        // frm_TipologieDocumento: la descrizione di un'altra tipologia scritta su una riga e' rifiutata
+        [Fact]
+        public void RifiutaLaDescrizioneDiUnAltraTipologia()
+        {
+            db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, flgDocEasy, LUL, TipoProceduraSolrilin) VALUES (3, 'Ricevute', 'N', 'N', 'N', 'N', '')");
+            using (frm_TipologieDocumento frm = Schermate.Apri<frm_TipologieDocumento>())
+            {
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grdTipologia");
+                Finestre.Seleziona(grd, "Descrizione", "Ricevute");
+                Schermate.Scrivi(grd, "Descrizione", "Fatture attive");
+                grd.EndEdit();
+                string messaggi = Schermate.Messaggi();
+                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.ControlliTipoRegistrazioneENumClasse_DescrizioneGiaInUso.ToString()), messaggi);
+                Assert.Equal("Ricevute", grd.CurrentRow.Cells["Descrizione"].Value);
+            }
+        }
     }
 }
