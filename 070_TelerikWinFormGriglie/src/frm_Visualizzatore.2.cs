@@ -25,7 +25,9 @@ namespace TelerikWinFormGriglie
 
             if (docDaDuplicare != null && docDaDuplicare.ValoriCorpo != null)
             {
-                snomeFileduplicato = docDaDuplicare.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("NomeFileOriginale")).Valore;
+                var valoreNomeFile = docDaDuplicare.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("NomeFileOriginale"));
+                if (valoreNomeFile != null)
+                    snomeFileduplicato = valoreNomeFile.Valore;
             }
             AttivaVisualizzazioneInserimento = bInserimento;
             frmVisualizzatore();
