@@ -43,7 +43,7 @@ namespace TelerikWinFormGriglie
                                 {
                                     indexFileCorrente = 0;
 
-                                    if (countFile > 0 && indexFileCorrente == countFile - 1)
+                                    if (countFile > 0 && i == countFile - 1)
                                         this.IsMostraMessaggioAggiorna = true;
 
                                     this.Salva();

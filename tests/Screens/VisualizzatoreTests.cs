@@ -200,6 +200,44 @@ namespace Tests.Screens
                 frm.Close();
             }
         }
+
+        /// <summary>"Salva cartella intera" (abilitato nelle personalizzazioni) archivia i due file della cartella, poi da' il messaggio finale.</summary>
+        [Fact]
+        public void SalvaLaCartellaIntera()
+        {
+            string sorgente = Directory.CreateDirectory(Path.Combine(db.Archivio, "Cartella")).FullName;
+            string[] file = { Path.Combine(sorgente, "Ordine_Bianchi.pdf"), Path.Combine(sorgente, "Ordine_Neri.pdf") };
+            foreach (string f in file) File.WriteAllBytes(f, DatabaseVisualizzatore.Pdf());
+            db.Esegui("UPDATE Utenti SET CartellaSorgente = @p0 WHERE Login = @p1", sorgente, DatabaseSchermate.Login);
+            db.Esegui("UPDATE Parametri SET MessaggioAvvenutaIndicizzazione = 'S'");
+            db.Esegui("INSERT INTO ElencoParametriValori (IdParametriValori, Utente, Ditta, IdParametro, ValoreParametro) VALUES (90, '*', '*', @p0, 'S')", (int)ClsParametriPersonalizzazioni.Paramtri.SalvaInteraCartellaAbilitata);
+            db.Esegui("DELETE FROM TipiFileGestiti WHERE CodGruppo = 'ADMIN' AND Estensione = '.pdf'");
+            db.Esegui("INSERT INTO TipiFileGestiti (CodGruppo, Estensione, Descrizione) VALUES ('ADMIN', '.pdf', 'PDF')");
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT"); // la cultura del programma
+            frm_Visualizzatore frm = new frm_Visualizzatore(true);
+            try
+            {
+                foreach (string passo in new[] { "LodDimensioniMiniature", "InitializeComponent" })
+                    typeof(frm_Visualizzatore).GetMethod(passo, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(frm, null);
+                frm.Show();
+                Finestre.Trova<RadDropDownList>(frm, "cmbCambiaCategoria").SelectedValue = db.Categoria;
+                Application.DoEvents();
+                RadCheckBox intera = (RadCheckBox)typeof(frm_Visualizzatore).GetField("chkSalvaCartellaIntera", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(frm);
+                Assert.True(intera.Visible);
+                intera.Checked = true;
+                Schermate.Messaggi();
+                Schermate.ConRisposte(() => ((CommandBarButton)typeof(frm_Visualizzatore).GetField("btnSalva", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(frm)).PerformClick(), Finestre.Tasto("btnYes"));
+                string messaggi = Schermate.Messaggi();
+                Assert.Equal("2", db.Valore("SELECT COUNT(*) FROM [P_Contratti firmati] WHERE NomeFileOriginale IN ('Ordine_Bianchi.pdf', 'Ordine_Neri.pdf')"));
+                Assert.False(file.Any(File.Exists), messaggi);
+                Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.eERRMESSAGGIOAGGIORNAMENTO.ToString()), messaggi);
+            }
+            finally
+            {
+                frm.Close();
+                db.Esegui("DELETE FROM TipiFileGestiti WHERE CodGruppo = 'ADMIN' AND Estensione = '.pdf'");
+            }
+        }
     }
 
     /// <summary>frm_Visualizzatore mostra la pagina di una scansione TIFF senza risoluzione.</summary>
