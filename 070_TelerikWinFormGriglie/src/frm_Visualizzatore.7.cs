@@ -61,6 +61,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception Ex)
             {
+                GestoreMessaggi.ClsGestioneMessaggi.VisualizzaMessaggio = true;
                 GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(this, "", Utility.clsErrori.enumTipoErrore.ERR_CARICA_LISTA_DOCUMENTI, Utility.ClsStrutture.enumTipoErrore.Errore);
             }
             return ListDoc;
