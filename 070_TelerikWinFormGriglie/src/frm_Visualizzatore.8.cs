@@ -281,6 +281,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
+                ClsGestioneMessaggi.VisualizzaMessaggio = true;
                 ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.DATIINCOMPLETI, ClsStrutture.enumTipoErrore.Applicazione);
             }
             return lstDocumenti;
@@ -533,6 +534,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
+                ClsGestioneMessaggi.GeneraErrore(this, null, ex.Message, ClsStrutture.enumTipoErrore.Applicazione);
             }
         }
 
