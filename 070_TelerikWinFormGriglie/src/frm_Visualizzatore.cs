@@ -25,6 +25,7 @@ namespace TelerikWinFormGriglie
             this.ucVisualizzatore.Dispose();
             if (MiniatureViewer != null)
                 MiniatureViewer.Dispose();
+            base.Dispose();
             GC.SuppressFinalize(this);
         }
 
