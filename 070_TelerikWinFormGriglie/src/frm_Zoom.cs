@@ -205,7 +205,7 @@ namespace TelerikWinFormGriglie
                             ClsGestioneMessaggi.GeneraErrore(this, Chiamante, Utility.clsErrori.enumTipoErrore.SetFilterDescriptionGrid, Utility.ClsStrutture.enumTipoErrore.Errore);
                         }
 
-                        grd.DataSource = TestaFascicolo.GetAllCollection();
+                        grd.DataSource = categoriaCorrente.GetRecordCategoria(true, Convert.ToInt32(txtTop.Text), lstFiltriFormCorrente, " AND ", GetOrdinamento(), string.Empty);
 
                         ClsUtilityTelerik.ImpostaLarghezza(grd);
                     }
