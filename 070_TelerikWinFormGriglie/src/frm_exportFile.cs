@@ -414,7 +414,7 @@ namespace TelerikWinFormGriglie
             }
 
             nomeFile = this.txtNomeFile.Text;
-            if (cmbEstenzione.SelectedValue.ToString() != String.Empty)
+            if (cmbEstenzione.SelectedValue != null && cmbEstenzione.SelectedValue.ToString() != String.Empty)
             {
                 nomeFile += cmbEstenzione.SelectedValue;
             }
