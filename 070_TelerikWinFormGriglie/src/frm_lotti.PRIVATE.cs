@@ -421,6 +421,7 @@ namespace TelerikWinFormGriglie
                         string Messaggio = string.Empty;
 
                         prBarElaborazione.Visible = true;
+                        ClsPacchettoConservazione.OnElaborazioneStato -= objUtility_ElaborazioneStato;
                         ClsPacchettoConservazione.OnElaborazioneStato += objUtility_ElaborazioneStato;
 
                         if (ClsPacchettoVersamento.Crea(objASLottotestata.Codice.Value,
@@ -450,6 +451,7 @@ namespace TelerikWinFormGriglie
             }
             finally
             {
+                ClsPacchettoConservazione.OnElaborazioneStato -= objUtility_ElaborazioneStato;
                 loginDigitalSign = null;
                 frm_LoginDigSign.Dispose();
                 Cursor.Current = Cursors.Default;
