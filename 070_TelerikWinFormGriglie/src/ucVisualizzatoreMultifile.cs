@@ -168,7 +168,7 @@ namespace TelerikWinFormGriglie
             {
 
 
-                cmbStatoDocumento.SelectedValue = "T";
+                cmbStatoDocumento.SelectedValue = "";
                 AggiornaRicerca();
             }
         }
@@ -833,7 +833,7 @@ namespace TelerikWinFormGriglie
             }
             if (ClsParametri.GetRecordParametri().FiltroAutomaticoInRicercaInCategoria)
             {
-                AggiornaRicerca();
+                this.BeginInvoke(new MethodInvoker(AggiornaRicerca));
             }
         }
 
@@ -1166,7 +1166,10 @@ namespace TelerikWinFormGriglie
                //ticket #2950: 09/12/2011
                 if (bcheck)
                 {
-                    docCorrente.AssociazioneMultifile.Add(ass);
+                    if (docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione && x.CodiceCategoria == ass.CodiceCategoria && x.CodiceDittaCategoria == ass.CodiceDittaCategoria &&
+                                                                    x.CodCampoCategoria == ass.CodCampoCategoria && x.CodiceDittaTabBase == ass.CodiceDittaTabBase && x.CodiceTabBase == ass.CodiceTabBase &&
+                                                                    x.ValoreKeyTabBase == ass.ValoreKeyTabBase) == null)
+                        docCorrente.AssociazioneMultifile.Add(ass);
                 }
                 else
                 {

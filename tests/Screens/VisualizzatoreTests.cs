@@ -158,6 +158,29 @@ namespace Tests.Screens
                 frm.Close();
             }
         }
+
+        /// <summary>L'associazione multipla del documento (frmAssociazioneMultiplaEspansa): "Seleziona tutti" premuto due volte associa ogni riga una volta.</summary>
+        [Fact]
+        public void SelezionaTuttiDueVolteAssociaUnaVolta()
+        {
+            db.Esegui("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale, Schedulazione) VALUES (1, 'Province', 'N', 'S', 'N')");
+            db.Esegui("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) " +
+                "VALUES (1, 1, 1, 'Sigla', 'A', 2, 'S', '', 'S', 'S', 'S', 'N')");
+            db.Esegui("CREATE TABLE [T_Province] ([Sigla] NVARCHAR(2) NOT NULL PRIMARY KEY)");
+            db.Esegui("INSERT INTO [T_Province] (Sigla) VALUES ('MI'), ('TO')");
+            db.Esegui("INSERT INTO MultiFile_CategoriaTabBase (CodiceCategoria, CodiceTabBase, ordine) VALUES (@p0, 1, 1)", db.Categoria);
+            ClsDocumento doc = ClsDocumento.GetDocumentoById(db.Categoria, 1, false);
+            using (frmAssociazioneMultiplaEspansa frm = new frmAssociazioneMultiplaEspansa(doc, null, false, false))
+            {
+                frm.Show();
+                Application.DoEvents();
+                ucVisualizzatoreMultifile uc = Finestre.Trova<ucVisualizzatoreMultifile>(frm, "ucVisualizzatoreMultifile_1");
+                Finestre.Trova<RadDropDownList>(uc, "cmbStatoDocumento").SelectedValue = ""; // TUTTI
+                Finestre.Trova<RadButton>(uc, "btnSelezionaTutti").PerformClick();
+                Finestre.Trova<RadButton>(uc, "btnSelezionaTutti").PerformClick();
+                Assert.Equal(new[] { "MI", "TO" }, doc.AssociazioneMultifile.Select(a => a.ValoreKeyTabBase).OrderBy(v => v));
+            }
+        }
     }
 
     /// <summary>
