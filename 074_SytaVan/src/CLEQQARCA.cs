@@ -542,7 +542,8 @@ namespace SytaVan
 				else
 					bRis = ocldBase.ScriviTabellaSemplice(strDittaCorrente, strNomeTabella, ref dtTabella, strActLogProg, strActLogNomOggLog, strActLogDesLog);
 
-				dsShared.Tables[strNomeTabella].AcceptChanges();
+				if (bRis)
+					dsShared.Tables[strNomeTabella].AcceptChanges();
 
 				Salva = bRis;
 
