@@ -115,8 +115,9 @@ namespace RalmeLin
                 }
 
             }
-            catch (Exception)
+            catch (Exception ex)
             {
+                ClsGestioneMessaggi.GeneraErrore("", "", "Attenzione errore imprevisto." + System.Environment.NewLine + ex.ToString(), ClsStrutture.enumTipoErrore.Interno);
                 ClsGestioneMessaggi.TipoMessaggio = VecchioTipoMsg;
             }
         }
