@@ -131,7 +131,7 @@ namespace Utility
 
                     return Tipo.GetIntero();
                 case "uniqueidentifier":
-                    return Tipo.GetIntero();
+                    return Tipo.GetAlfanumerico();
 
                 case "nvarchar":
                     return Tipo.GetAlfanumerico();//A
