@@ -191,7 +191,7 @@ namespace TorroTia {
 
               if (cmbDitteBusinessFile.SelectedValue.ToString() == "ALL")
               {
-                  lstDitteESel = (List<ClsDitte>)cmbDitteBusinessFile.DataSource;
+                  lstDitteESel = ((List<ClsDitte>)cmbDitteBusinessFile.DataSource).FindAll(d => d.Codice != "ALL");
               }
               else
               {

@@ -116,10 +116,9 @@ namespace Tests.Sdk
             Esegui("UPDATE [P_" + Categoria + "] SET CodiceDitta = @p0 WHERE IdCampo = @p1", Ditta2, Archivia(codCategoria, campoNumero, "12", Path.Combine(archivio, "ddt12.txt")));
 
             var motore = new clsLD_Engine { tipoElaborazione = "Manuale", assMultipla = false };
-            // "(Tutte)" in Frm_ElaboraLink: tutte le ditte e la voce stessa; quelle senza configurazione (DEFAULT, ALL) sono annotate E10.
+            // "(Tutte)" in Frm_ElaboraLink: tutte le ditte, senza la voce stessa; quelle senza configurazione (DEFAULT) sono annotate E10.
             List<ClsDitte> ditte;
             Assert.True(new ClsDitte().GetDitte(out ditte));
-            ditte.Add(new ClsDitte("ALL", "(Tutte)"));
             var tipi = new List<object> { new ClsBus_CodificaInternaOggetti { CodOggetto = Oggetto, TipologiaOggetto = Tipo } };
             Assert.True(motore.CD_Engine(ditte, ClsBusOggetti.GetByPK(Oggetto), tipi, 1, 100, true), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
 
@@ -132,7 +131,7 @@ namespace Tests.Sdk
 
             // Il log dell'elaborazione: una riga per ogni passo, con la ditta di Business e la categoria.
             List<DataRow> log = TnetSql.ExecuteReader("SELECT * FROM DIFF_log ORDER BY NRiga").Rows.Cast<DataRow>().ToList();
-            Assert.Equal(new[] { "I1", "E10", "E27", "I31", "I31A", "W25", "E27", "I31", "I31A", "E10", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
+            Assert.Equal(new[] { "I1", "E10", "E27", "I31", "I31A", "W25", "E27", "I31", "I31A", "I33" }, log.Select(r => r["Esito"].ToString()).ToArray());
             Assert.Single(log.Select(r => r["Id_Elab"]).Distinct());
             Assert.Equal(new[] { 6 }, Enumerable.Range(0, log.Count).Where(i => log[i]["DittaBusiness"].ToString() != DatabaseSdk.DittaBus));
             Assert.Equal("DittaBF=DEFAULT inesistente", log[1]["Note"].ToString().Trim());
