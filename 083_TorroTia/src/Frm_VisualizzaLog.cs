@@ -158,6 +158,10 @@ namespace TorroTia
             {
                 return;
             }
+            if (cmbDitteBusiness.SelectedValue == null)
+            {
+                return;
+            }
             string Dittabusiness = cmbDitteBusiness.SelectedValue.ToString();
             cmbAvvertimenti.Visible = opAvvertimenti.IsChecked;
             try
