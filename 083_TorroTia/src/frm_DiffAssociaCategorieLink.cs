@@ -39,6 +39,7 @@ namespace TorroTia
             InitializeComponent();
             cmbAziendeBusiness.SelectedIndexChanged += new Telerik.WinControls.UI.Data.PositionChangedEventHandler(this.cmbAziendeBusiness_SelectedIndexChanged);
             cmbOggettiBusiness.SelectedIndexChanged += new Telerik.WinControls.UI.Data.PositionChangedEventHandler(this.cmbOggettiBusiness_SelectedIndexChanged);
+            grdCampi.CellEndEdit += new Telerik.WinControls.UI.GridViewCellEventHandler(this.grdCampi_CellEndEdit);
         }
         #endregion
 
@@ -388,8 +389,8 @@ namespace TorroTia
                     if (clsMessaggioCustom.show(clsErrori.enumTipoErrore.Err064, ClsGestioneMessaggi.MessageBoxButtonsBF.YesNo) == ClsGestioneMessaggi.DialogResultBF.Yes)
                     {
                         e.Cancel = !SalvaTabella(e.Row);
-                        if (e.Cancel == true) IsModified = false;
-                        LoadGridCategoria(true);
+                        if (e.Cancel == false) IsModified = false;
+                        if (e.Cancel == false) LoadGridCategoria(true);
 
                     }
                     else
@@ -1152,7 +1153,7 @@ namespace TorroTia
                 clsDIFF_Link_CampiOggetto_CampiCategoria LinkCategoria = this.ValorizzaCampiByRecordGriglia(e.Row);
                 if (LinkCategoria != null)
                 {
-                    if (LinkCategoria.CodiceCampoBed == 0 && LinkCategoria.NomeCampoBus != string.Empty)
+                    if (LinkCategoria.NomeCampoBus != string.Empty)
                     {
                         e.Row.ErrorText = string.Empty;
                         e.Cancel = !ValidaRigaCampi(e.Row);
@@ -1166,7 +1167,7 @@ namespace TorroTia
                             System.Windows.Forms.SendKeys.Send("{ESC}");
 
                         }
-                        return;
+                        if (e.Cancel == true || LinkCategoria.CodiceCampoBed == 0) return;
                     }
                 }
 

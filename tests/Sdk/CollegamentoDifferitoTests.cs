@@ -278,6 +278,71 @@ namespace Tests.Sdk
             }
         }
 
+        /// <summary>Mappatura gestionale, griglia dei campi: un campo della categoria già collegato non si collega a un secondo campo del
+        /// gestionale (rifiutata la riga, No torna ai valori salvati e l'altro collegamento resta com'era); un altro campo del gestionale si salva.</summary>
+        [Fact]
+        public void UnCampoDellaCategoriaGiaCollegatoNonSiCollegaDueVolte()
+        {
+            database.EntraDopoIlLogin();
+            ClsFramework.AziendaBusiness = DatabaseSdk.AziendaBus;
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = DatabaseSdk.AziendaBus, Descrizione = "Gestionale", Server = DatabaseSdk.Server, Login = DatabaseSdk.UtenteDb,
+                Password = DatabaseSdk.PasswordDb, DataBase = database.NomeDb, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            CollegamentoDifferitoTests.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')");
+            CollegamentoDifferitoTests.Esegui("CREATE TABLE IF NOT EXISTS erp_campi ([codditt] NVARCHAR(12), [tm_numdoc] INT, [cliente] NVARCHAR(60))");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_Oggetti (Codice, Descrizione, Visibile, TabellaGestionale, Fl_Diff, AmmetteSerie, AmmetteTipoDoc) VALUES ('ERPCAMPI', 'Documenti', 'S', 'erp_campi', 'S', 'N', 'S')");
+            CollegamentoDifferitoTests.Esegui("INSERT INTO BUS_CodificaInternaOggetti (CodOggetto, TipologiaOggetto, CodificaInterna, DescrizioneEstesa) VALUES ('ERPCAMPI', 'V', 'DDT', 'DDT di vendita')");
+            var categoria = new ClsCategoria(null);
+            categoria.TestataCAT.Descrizione = "CampiGestionale";
+            categoria.CorpoCAT = new List<CorpoCategoria>
+            {
+                new CorpoCategoria(null) { Nome = "Numero", Descrizione = "Numero", Tipo = "A", Lunghezza = 10, Posizione = 1, Visibile = true, ValDefault = "" },
+                new CorpoCategoria(null) { Nome = "Cliente", Descrizione = "Cliente", Tipo = "A", Lunghezza = 60, Posizione = 2, Visibile = true, ValDefault = "" }
+            };
+            categoria.RegolaNomeFile = new List<ClsRegolaNomeFile>();
+            categoria.UtenteVisibilita = new List<ClsUtenteVisibilita>();
+            categoria.BarcodeMappatura = new List<global::GestoreFramework.ClsBarcodeMappatura>();
+            Assert.True(categoria.SalvaCategoria(ClsStrutture.enumOperazione.Nuovo), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+            int codCategoria = ClsCategoria.GetTestateOrderBy("Descrizione").Single(t => t.Descrizione == "CampiGestionale").Codice.Value;
+            var letta = new ClsCategoria(null);
+            Assert.True(letta.ValorizzaClasseCategoriaByCodice(codCategoria));
+            int numero = letta.CorpoCAT.Single(c => c.Nome == "Numero").NumCampo.Value, cliente = letta.CorpoCAT.Single(c => c.Nome == "Cliente").NumCampo.Value;
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, Serie, Registro, TabellaGestionale) VALUES (@p0, 'ERPCAMPI', 'V', @p1, '*', '*', 'erp_campi')", DatabaseSdk.AziendaBus, codCategoria);
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) " +
+                "VALUES (@p0, 'ERPCAMPI', 'V', @p1, 'tm_numdoc', @p2, '*', '*'), (@p0, 'ERPCAMPI', 'V', @p1, 'cliente', @p3, '*', '*')", DatabaseSdk.AziendaBus, codCategoria, numero, cliente);
+            Func<string> collegati = () => Convert.ToString(TnetSql.ExecuteScalar(new SqlCommand("SELECT GROUP_CONCAT(CONCAT(NomeCampoBus, '=', CodiceCampoBed) ORDER BY CodiceCampoBed) FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'ERPCAMPI'")));
+            string salvati = "tm_numdoc=" + numero + ",cliente=" + cliente;
+            try
+            {
+                using (frm_DiffAssociaCategorieLink frm = Apri<frm_DiffAssociaCategorieLink>())
+                {
+                    RadGridView campi = Finestre.Trova<RadGridView>(frm, "grdCampi");
+                    Assert.Equal(new[] { "tm_numdoc", "cliente" }, Finestre.Valori(campi, "NomeCampoBus"));
+                    campi.Focus();
+                    campi.CurrentRow = campi.Rows[1];
+                    Tests.Screens.Schermate.Scrivi(campi, "CodiceCampoBed", numero); // il campo Cliente della categoria diventa Numero, già collegato
+                    campi.EndEdit();
+                    Finestre.ConRisposte(() => campi.CurrentRow = campi.Rows[0], Finestre.Tasto("btnNo"));
+                    Assert.Equal(salvati, collegati());
+                    // un altro campo del gestionale per il campo Cliente si salva
+                    campi.CurrentRow = campi.Rows[1];
+                    Tests.Screens.Schermate.Scrivi(campi, "NomeCampoBus", "codditt");
+                    campi.EndEdit();
+                    campi.CurrentRow = campi.Rows[0];
+                }
+                Assert.Contains(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Err354), DatabaseSdk.Errori());
+                Assert.Equal("tm_numdoc=" + numero + ",codditt=" + cliente, collegati());
+            }
+            finally
+            {
+                CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE CodOggetto = 'ERPCAMPI'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM DIFF_LinkOggettiCategorie WHERE CodOggetto = 'ERPCAMPI'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_CodificaInternaOggetti WHERE CodOggetto = 'ERPCAMPI'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Oggetti WHERE Codice = 'ERPCAMPI'");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM BUS_Connessioni");
+                CollegamentoDifferitoTests.Esegui("DELETE FROM KEY_DatiLicenza");
+            }
+        }
+
         /// <summary>Le copie tra aziende (l'oggetto corrente con Sì, tutti gli oggetti con OK) fanno nella seconda azienda i collegamenti
         /// dell'oggetto e i loro campi, ciascuno col suo tipo; No e Annulla non copiano.</summary>
         [Fact]
