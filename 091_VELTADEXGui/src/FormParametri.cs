@@ -194,7 +194,7 @@ namespace VELTADEX.Gui
                     if (sc.Status == ServiceControllerStatus.Stopped && (sender as RadButton).Tag.ToString() == "START")
                     {
                         sc.Start();
-                        while (sc.Status == ServiceControllerStatus.Stopped) { Thread.Sleep(1000); sc.Refresh(); }
+                        sc.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30));
                         sc.ExecuteCommand(128);
                         sc.ExecuteCommand(129);
                     }
@@ -202,7 +202,7 @@ namespace VELTADEX.Gui
                     if (sc.Status == ServiceControllerStatus.Running && (sender as RadButton).Tag.ToString() == "STOP")
                     {
                         sc.Stop();
-                        while (sc.Status == ServiceControllerStatus.Running) { Thread.Sleep(1000); sc.Refresh(); }
+                        sc.WaitForStatus(ServiceControllerStatus.Stopped, TimeSpan.FromSeconds(30));
                     }
 
                     GetInfoServizio();

@@ -33,7 +33,7 @@ namespace System.ServiceProcess
 
         public void Refresh() { }
 
-        public void WaitForStatus(ServiceControllerStatus desiredStatus) { throw NonInstallato(); }
+        public void WaitForStatus(ServiceControllerStatus desiredStatus, TimeSpan timeout) { throw NonInstallato(); }
 
         public void ExecuteCommand(int command) { throw NonInstallato(); }
 
