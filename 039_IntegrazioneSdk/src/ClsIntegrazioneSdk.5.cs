@@ -158,7 +158,7 @@ namespace IntegrazioneSdk
                 }
                 else
                 {
-                    clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.NessunDocumentoSelezionato);
+                    strErrori = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.NessunDocumentoSelezionato);
                     return false;
                 }
                 return true;
