@@ -739,7 +739,7 @@ namespace IntegrazioneSdk
         public bool SDKAggiornaPrecedenteArchiviazioneAutomatica(ClsBusSalvataggio busSalvataggioSDK, int codiceCategoria, Dictionary<int, string> IdDocumentiFiles, out string MsgError)
         {
             MsgError = string.Empty;
-            bool ret = true;
+            bool ret = false;
             try
             {
 
