@@ -101,7 +101,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
 
             DrawingStyle pen = WpfAnnotationObjectConverter.CreateWindowsPenAndCaps(Data.Outline);
 
-            pen.GetFillStyle().Thickness = UnitHelper.GetSurfaceAdjustedValue(drawingSurface, pen.GetFillStyle().Thickness);
+            pen.GetPen().Thickness = UnitHelper.GetSurfaceAdjustedValue(drawingSurface, pen.GetPen().Thickness);
             LineDecorator.DrawPolylineArrows(drawingContext, pen, new Point[] { StartPoint, EndPoint });
         }
 
