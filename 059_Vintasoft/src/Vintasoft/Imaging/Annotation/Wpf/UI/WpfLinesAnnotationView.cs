@@ -202,7 +202,7 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
             PathGeometry pathGeometry = GetAsPathGeometry();
 
             var annotationPen = WpfAnnotationObjectConverter.CreateWindowsPenAndCaps(Data.Outline);
-            annotationPen.GetFillStyle().Thickness = UnitHelper.GetSurfaceAdjustedValue(drawingSurface, annotationPen.GetFillStyle().Thickness);
+            annotationPen.GetPen().Thickness = UnitHelper.GetSurfaceAdjustedValue(drawingSurface, annotationPen.GetPen().Thickness);
             LineDecorator.DrawPathArrows(drawingContext, annotationPen, pathGeometry);
         }
 
