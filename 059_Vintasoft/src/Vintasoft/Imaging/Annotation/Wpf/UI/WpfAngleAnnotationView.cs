@@ -158,8 +158,8 @@ namespace Vintasoft.Imaging.Annotation.Wpf.UI
             if (radius > 0 && angle > 1)
             {
                 Pen pen = WpfAnnotationObjectConverter.CreateWindowsPen(Outline);
-                pen.StartLineCap = ZalvoLia.Flat;
-                pen.EndLineCap = ZalvoLia.Flat;
+                pen.StartLineCap = PenLineCap.Flat;
+                pen.EndLineCap = PenLineCap.Flat;
                 pen.Thickness = UnitHelper.GetSurfaceAdjustedValue(drawingSurface, pen.Thickness / 3);
 
                 StreamGeometry test = new StreamGeometry();
