@@ -1614,6 +1614,11 @@ namespace VELTADEX.Dll
             }
             catch (WebException ex)
             {
+                if (ex.Response == null)
+                {
+                    err = ex.ToString();
+                    return false;
+                }
                 using (var reader = new StreamReader(ex.Response.GetResponseStream()))
                 {
                     HttpStatusCode? statusCode = (ex.Response as HttpWebResponse)?.StatusCode;
@@ -1750,6 +1755,11 @@ namespace VELTADEX.Dll
             }
             catch (WebException ex)
             {
+                if (ex.Response == null)
+                {
+                    err = ex.ToString();
+                    return false;
+                }
                 using (var reader = new StreamReader(ex.Response.GetResponseStream()))
                 {
                     HttpStatusCode? statusCode = (ex.Response as HttpWebResponse)?.StatusCode;
