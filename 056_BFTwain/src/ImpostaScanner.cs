@@ -1172,7 +1172,8 @@ namespace BF_Twain
                     if (valParametro.ToString().ToUpper() == "S")
                     {
                         Salva();
-                        EliminaImmagini();
+                        if (_salvataggioRiuscito)
+                            EliminaImmagini();
                     }
                 }
             }
