@@ -764,9 +764,9 @@ namespace VELTADEX.Dll
                                 {
                                     processErroRetValue = DecodificaErrore(processEseguito.StandardOutput.ReadToEnd());
                                     processEseguito.WaitForExit();
-                                    exitCode = (EnumExitCode)processEseguito.ExitCode;
+                                    exitCode = (EnumExitCode)(sbyte)processEseguito.ExitCode; // Unix passes the exit code on as one byte (-1 as 255)
 
-                                    if (processErroRetValue != null && processErroRetValue.Length > 0)
+                                    if ((processErroRetValue != null && processErroRetValue.Length > 0) || exitCode == EnumExitCode.ERRORE)
                                     {
                                         if (exitCode == 0 || exitCode == EnumExitCode.ERRORE)
                                         {
