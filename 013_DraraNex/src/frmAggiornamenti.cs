@@ -139,11 +139,7 @@ namespace DraraNex
                             {
                                 svc_fe.Start();
 
-                                while (svc_fe.Status == ServiceControllerStatus.Stopped)
-                                {
-                                    System.Threading.Thread.Sleep(1000);
-                                    svc_fe.Refresh();
-                                }
+                                svc_fe.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(30));
 
                                 // spegne e riaccende il worker del servizio dopo l'avvio
                                 svc_fe.ExecuteCommand((int)ServiceCustomCommands.StopWorker);
