@@ -686,6 +686,7 @@ namespace TelerikWinFormGriglie
         {
             NomeMetodo = "ImpostaDirittiGruppi_Ditte";
             string NomeFunzione = GetChiamante(NomeClasse, NomeMetodo);
+            GridViewRowInfo rigaCorrente = grd.CurrentRow;
             bool esito = true;
 
             try
@@ -703,8 +704,8 @@ namespace TelerikWinFormGriglie
                 }
 
                 ///se il gruppo corrente è amministratore non si eseguono modifiche sui diritti dei gruppi
-                if (grd.CurrentRow != null && grd.CurrentRow.Cells["IsAmministratore"].Value != null
-                    && Convert.ToBoolean(grd.CurrentRow.Cells["IsAmministratore"].Value))
+                if (rigaCorrente != null && rigaCorrente.Cells["IsAmministratore"].Value != null
+                    && Convert.ToBoolean(rigaCorrente.Cells["IsAmministratore"].Value))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, NomeFunzione
                                 , clsErrori.enumTipoErrore.AMMINISTRATORE_NON_SI_PUO_MODIFICARE, ClsStrutture.enumTipoErrore.Grave);
@@ -738,6 +739,7 @@ namespace TelerikWinFormGriglie
         {
             NomeMetodo = "ImpostaDirittiGruppoLotti";
             string NomeFunzione = GetChiamante(NomeClasse, NomeMetodo);
+            GridViewRowInfo rigaCorrente = grd.CurrentRow;
 
             //per abilitare il tasto indietro sulla grid in caso di esito false
             bool esito = true;
@@ -759,8 +761,8 @@ namespace TelerikWinFormGriglie
                 }
 
                 ///se il gruppo corrente è amministratore non si eseguono modifiche sui diritti dei gruppi
-                if (grd.CurrentRow != null && grd.CurrentRow.Cells["IsAmministratore"].Value != null
-                    && Convert.ToBoolean(grd.CurrentRow.Cells["IsAmministratore"].Value))
+                if (rigaCorrente != null && rigaCorrente.Cells["IsAmministratore"].Value != null
+                    && Convert.ToBoolean(rigaCorrente.Cells["IsAmministratore"].Value))
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, NomeFunzione
                                , clsErrori.enumTipoErrore.AMMINISTRATORE_NON_SI_PUO_MODIFICARE, ClsStrutture.enumTipoErrore.Grave);
