@@ -114,7 +114,8 @@ namespace TelerikWinFormGriglie
                     btnElabora.Enabled = true;
                 }
                 
-                AssociazioneMultifileoriginane = docCorrente.AssociazioneMultifile;
+                AssociazioneMultifileoriginane = new ClsMultiFile_Associazione_Collection();
+                AssociazioneMultifileoriginane.AddRange(docCorrente.AssociazioneMultifile);
                 clsTabelle_Collection AssociazioniBase = ClsMultiFile_CategoriaTabBase.GetTabelleAssocibiliMultifile(docCorrente.IdCategoria.Value);
 
                 if (AssociazioniBase.Count == 0)
