@@ -254,6 +254,11 @@ namespace TelerikWinFormGriglie
                 ddlDataChiusuraA.Visible = true;
                 dtDataChiusura2.Visible = true;
             }
+            else
+            {
+                ddlDataChiusuraA.Visible = false;
+                dtDataChiusura2.Visible = false;
+            }
             if (paramRicercaAutomatica)
             {
                 Ricerca();
