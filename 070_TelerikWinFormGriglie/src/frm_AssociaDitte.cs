@@ -251,7 +251,7 @@ namespace TelerikWinFormGriglie
             //scegliere due volte la stessa.
             for (int i = 0; i < this.grdBusDitte.Rows.Count; i++)
             {
-                if (this.grdBusDitte.CurrentRow != this.grdBusDitte.Rows[i])
+                if (this.grdBusDitte.CurrentRow != this.grdBusDitte.Rows[i] && this.grdBusDitte.Rows[i].Cells["DittaBusinessCmb"].Value != null)
                 {
                     string sCod = this.grdBusDitte.Rows[i].Cells["DittaBusinessCmb"].Value.ToString();
                     foreach (var item in output)
@@ -274,7 +274,7 @@ namespace TelerikWinFormGriglie
             //scegliere due volte la stessa.
             for (int i = 0; i < this.grdBusDitte.Rows.Count; i++)
             {
-                if (this.grdBusDitte.CurrentRow != this.grdBusDitte.Rows[i])
+                if (this.grdBusDitte.CurrentRow != this.grdBusDitte.Rows[i] && this.grdBusDitte.Rows[i].Cells["DittaBedCmb"].Value != null)
                 {
                     string sCod = this.grdBusDitte.Rows[i].Cells["DittaBedCmb"].Value.ToString();
                     foreach (var item in output)
