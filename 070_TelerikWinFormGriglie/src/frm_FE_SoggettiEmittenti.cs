@@ -138,7 +138,7 @@ namespace TelerikWinFormGriglie
                     if (e.OldValue.ToString().Trim() != e.Value.ToString().Trim())
                         bEffettuateModifiche = true;
                 }
-                if (e.OldValue == null && e.Value != null)
+                if ((e.OldValue == null) != (e.Value == null))
                 {
                     bEffettuateModifiche = true;
                 }
