@@ -135,7 +135,7 @@ namespace TelerikWinFormGriglie
                     this.bEffettuateModifiche = true;
                 }
 
-                if (e.OldValue == null && e.Value != null)
+                if ((e.OldValue == null) != (e.Value == null))
                 {
                     this.bEffettuateModifiche = true;
                 }
