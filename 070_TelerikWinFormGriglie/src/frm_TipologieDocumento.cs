@@ -156,7 +156,7 @@ namespace TelerikWinFormGriglie
                             return;
                         }
 
-                        List<TestaTipoDocumento> lista = collTipiDocumento_Testata.FindAll(x => x.Codice.Value == System.Convert.ToInt16(valore));
+                        List<TestaTipoDocumento> lista = collTipiDocumento_Testata.FindAll(x => x.Codice == System.Convert.ToInt16(valore));
                         if (lista != null && lista.Count > 0)
                         {
                             ClsGestioneMessaggi.GeneraErrore(this, Chiamante, clsErrori.enumTipoErrore.ControlliTipoRegistrazioneENumClasse_CodiceGiaInUso, ClsStrutture.enumTipoErrore.Warning, e.Value.ToString());
