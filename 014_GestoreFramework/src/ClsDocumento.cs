@@ -149,6 +149,7 @@ namespace GestoreFramework
             }
             catch (Exception ex)
             {                
+                ClsGestioneMessaggi.VisualizzaMessaggio = true;
                 ClsGestioneMessaggi.GeneraErrore(null, String.Empty, Utility.clsErrori.enumTipoErrore.GENERIC, ClsStrutture.enumTipoErrore.FATAL);
             }
 
