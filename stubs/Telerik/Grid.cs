@@ -1365,6 +1365,8 @@ namespace Telerik.WinControls.UI
         protected override void OnCellEndEdit(DataGridViewCellEventArgs e)
         {
             base.OnCellEndEdit(e);
+            var validated = validatedInEdit; validatedInEdit = null;
+            if (validated != null && validated.RowIndex == e.RowIndex && validated.ColumnIndex == e.ColumnIndex) RaiseCellValidated(validated);
             var ed = editor; editor = null;
             Raise(() => CellEndEdit?.Invoke(this, new GridViewCellEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), ed)));
         }
@@ -1431,9 +1433,17 @@ namespace Telerik.WinControls.UI
             e.Cancel = a.Cancel;
             refused = a.Cancel ? cell : null;
         }
+        DataGridViewCellEventArgs validatedInEdit; // the open cell validated: Mono tells it before it stores the editor's value
+        /// <summary>CellValidated comes with the cell's new value, as in Telerik: for an open cell, Mono's grid raises it before it stores
+        /// the editor's value, so it is raised when the edit ends.</summary>
         protected override void OnCellValidated(DataGridViewCellEventArgs e)
         {
             base.OnCellValidated(e);
+            validatedInEdit = IsCurrentCellInEditMode && CurrentCell.RowIndex == e.RowIndex && CurrentCell.ColumnIndex == e.ColumnIndex ? e : null;
+            if (validatedInEdit == null) RaiseCellValidated(e);
+        }
+        void RaiseCellValidated(DataGridViewCellEventArgs e)
+        {
             if (e.RowIndex >= 0 && e.RowIndex < base.Rows.Count)
                 Raise(() => CellValidated?.Invoke(this, new CellValidatedEventArgs(RowAt(e.RowIndex), ColAt(e.ColumnIndex), base.Rows[e.RowIndex].Cells[e.ColumnIndex].Value)));
         }
