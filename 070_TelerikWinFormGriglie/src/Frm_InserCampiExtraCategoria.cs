@@ -322,10 +322,9 @@ namespace TelerikWinFormGriglie
                 rigaCatNew.ValDefault = (riga.Cells["ValDefault"].Value != null)
                     ? riga.Cells["ValDefault"].Value.ToString()
                     : string.Empty;
-                rigaCatNew.Visibile = ((riga.Cells["Visibile"].Value != null)
-                                        && (Convert.ToBoolean(riga.Cells["Visibile"].Value)))
-                    ? true
-                    : false;
+                rigaCatNew.Visibile = (riga.Cells["Visibile"].Value == null)
+                    ? false
+                    : Convert.ToBoolean(riga.Cells["Visibile"].Value);
                 return rigaCatNew;
             }
             catch (Exception ex)

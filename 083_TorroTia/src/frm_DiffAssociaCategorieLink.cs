@@ -389,8 +389,11 @@ namespace TorroTia
                     if (clsMessaggioCustom.show(clsErrori.enumTipoErrore.Err064, ClsGestioneMessaggi.MessageBoxButtonsBF.YesNo) == ClsGestioneMessaggi.DialogResultBF.Yes)
                     {
                         e.Cancel = !SalvaTabella(e.Row);
-                        if (e.Cancel == false) IsModified = false;
-                        if (e.Cancel == false) LoadGridCategoria(true);
+                        if (e.Cancel == false)
+                        {
+                            IsModified = false;
+                            LoadGridCategoria(true);
+                        }
 
                     }
                     else
