@@ -473,7 +473,7 @@ Partial Public Class CLEHHBUSF
             ' A fixed label that is reported whatever subKey is actually opened.
             cartellaRicerca = "HKEY_LOCAL_MACHINE\SOFTWARE\WOW6432Node\NTS_PROJECT"
 
-            ret = RegOpenKeyEx(HKEY_LOCAL_MACHINE, subKey, 0, 131609, hKEY)
+            ret = RegOpenKeyEx(HKEY_LOCAL_MACHINE, subKey, 0, RegistryRights.ReadKey Or KEY_WOW64_32KEY, hKEY)
             If ret <> 0 Then
                 Return False
             End If
