@@ -265,8 +265,8 @@ Partial Class CLEHHBUSF
         Dim numRegContab As Integer
 
         Dim bLegataConFattElettrPassiva As Boolean
-        Dim idDocumento As String = ""
-        Dim nomeFileOriginale As String = ""
+        Dim nomeFattElettrPass As String = ""
+        Dim idSdi As String = ""
 
         Try
 
@@ -318,7 +318,7 @@ Partial Class CLEHHBUSF
 
                 'AE fatture passive
                 'Verifico se la registrazione contabile e' gia' legata ad una fattura elettronica passiva
-                If Not Me.ocldHhBusF.PrimaNota_IsLegataConFattElettrPassiva(codDitt, dataRegContab, numRegContab, bLegataConFattElettrPassiva, idDocumento, nomeFileOriginale) Then
+                If Not Me.ocldHhBusF.PrimaNota_IsLegataConFattElettrPassiva(codDitt, dataRegContab, numRegContab, bLegataConFattElettrPassiva, nomeFattElettrPass, idSdi) Then
                     Return False
                 End If
 
@@ -326,15 +326,15 @@ Partial Class CLEHHBUSF
                 ' ensures the keys never carry electronic invoice data for a registration that is
                 ' not linked.
                 If Not bLegataConFattElettrPassiva Then
-                    idDocumento = ""
-                    nomeFileOriginale = ""
+                    nomeFattElettrPass = ""
+                    idSdi = ""
                 End If
             End If
 
             '-------------------------------------------------------------------
             'Costruzione chiavi prime note
             '-------------------------------------------------------------------
-            If Not CLEHHCRAR.FattDiff_CreazioneChiaviFascicolazione(CType(oApp.Db, CLA__DBAS).Nome, codDitt, tipoRicevute, annoRic, serieRic, numRic, dtListaDocumenti, dtListaOrdini, numRegContab, dataRegContab, idDocumento, nomeFileOriginale, listaInformazioniFascicolazione) Then
+            If Not CLEHHCRAR.FattDiff_CreazioneChiaviFascicolazione(CType(oApp.Db, CLA__DBAS).Nome, codDitt, tipoRicevute, annoRic, serieRic, numRic, dtListaDocumenti, dtListaOrdini, numRegContab, dataRegContab, nomeFattElettrPass, idSdi, listaInformazioniFascicolazione) Then
                 Return False
             End If
 

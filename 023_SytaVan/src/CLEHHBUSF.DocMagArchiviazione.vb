@@ -404,8 +404,8 @@ Partial Public Class CLEHHBUSF
         Dim dtMovMag As DataTable = Nothing
         Dim datRegEfc As Date = #1/1/1900#
         Dim numRegEfc As Integer = 0
-        Dim strNumMov As String = ""
-        Dim strTipoMov As String = ""
+        Dim nomeFattElettrPass As String = ""
+        Dim idSdi As String = ""
         Dim bLegataFattElettrPass As Boolean = False
 
         Try
@@ -441,18 +441,18 @@ Partial Public Class CLEHHBUSF
 
             'Se ho le chiavi di Prima Nota prendo da lì le informazioni relative all'eventuale fattura elettronica passiva legata alla Prima Nota.
             If numRegEfc > 0 Then
-                If Not Me.ocldHhBusF.PrimaNota_IsLegataConFattElettrPassiva(codiceDitta, datRegEfc, numRegEfc, bLegataFattElettrPass, strNumMov, strTipoMov) Then Return False
+                If Not Me.ocldHhBusF.PrimaNota_IsLegataConFattElettrPassiva(codiceDitta, datRegEfc, numRegEfc, bLegataFattElettrPass, nomeFattElettrPass, idSdi) Then Return False
 
                 ' When there is no link, the number and type are cleared so that only data of a
                 ' linked invoice reach the key creation.
                 If Not bLegataFattElettrPass Then
-                    strNumMov = ""
-                    strTipoMov = ""
+                    nomeFattElettrPass = ""
+                    idSdi = ""
                 End If
             End If
 
             'Creo e restituisco la lista contenente tutti i dati da passare al webservice.
-            If Not CLEHHCRAR.DocMag_CreazioneChiaviFascicolazione(CType(oApp.Db, CLA__DBAS).Nome, codiceDitta, tipoOrdine, anno, serie, numeroDocumento, objEntity.dsShared.Tables("CORPO"), numRegEfc, datRegEfc, strNumMov, strTipoMov, listaInformazioniFascicolazione) Then Return False
+            If Not CLEHHCRAR.DocMag_CreazioneChiaviFascicolazione(CType(oApp.Db, CLA__DBAS).Nome, codiceDitta, tipoOrdine, anno, serie, numeroDocumento, objEntity.dsShared.Tables("CORPO"), numRegEfc, datRegEfc, nomeFattElettrPass, idSdi, listaInformazioniFascicolazione) Then Return False
 
             Return True
 

@@ -293,8 +293,8 @@ Partial Public Class CLEHHBUSF
         Dim dtRegEC As Date = New Date(1900, 1, 1)
         Dim numRegEC As Integer = 0
         Dim bFatturaPassivaCollegata As Boolean = False
-        Dim pernr As String = ""
-        Dim anno_pnot As String = ""
+        Dim nomeFattElettrPass As String = ""
+        Dim idSdi As String = ""
 
         Try
             '-- Controllo presenza campi BF
@@ -324,17 +324,17 @@ Partial Public Class CLEHHBUSF
             dtOrdini = ocldHhBusF.FattDiff_GetOrdini(oVeFDIn.dsShared.Tables("ELENCODDT"))
 
             '-- Se prima nata e' legata ad una fatture elettronica passiva
-            If numRegEC > 0 AndAlso Not ocldHhBusF.PrimaNota_IsLegataConFattElettrPassiva(ditta, dtRegEC, numRegEC, bFatturaPassivaCollegata, pernr, anno_pnot) Then Return False
+            If numRegEC > 0 AndAlso Not ocldHhBusF.PrimaNota_IsLegataConFattElettrPassiva(ditta, dtRegEC, numRegEC, bFatturaPassivaCollegata, nomeFattElettrPass, idSdi) Then Return False
             ' Without a linked passive invoice, the key builder gets empty strings rather than
             ' whatever the lookup left in these variables.
             If Not bFatturaPassivaCollegata Then
-                pernr = ""
-                anno_pnot = ""
+                nomeFattElettrPass = ""
+                idSdi = ""
             End If
 
             '-- Creo l'array delle chiavi per il salvataggio in BF
             If Not CLEHHCRAR.FattDiff_CreazioneChiaviFascicolazione(oApp.Db.Nome, ditta, tipork, anno, serie, numDoc, oVeFDIn.dsShared.Tables("ELENCODDT"), _
-                                                    dtOrdini, numRegEC, dtRegEC, pernr, anno_pnot, listaInformazioniFascicolazione) Then
+                                                    dtOrdini, numRegEC, dtRegEC, nomeFattElettrPass, idSdi, listaInformazioniFascicolazione) Then
 
                 Return False
             End If
