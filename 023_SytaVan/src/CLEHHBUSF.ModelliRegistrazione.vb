@@ -145,7 +145,7 @@ Partial Public Class CLEHHBUSF
                                   ByRef strPartitaIva As String, ByRef strCodiceFiscale As String, ByRef strStatoIso As String,
                                  ByRef isClienteEstero As Boolean, ByRef msgError As String) As Boolean
         Dim fatt As FattElettr_1_2.FatturaElettronicaType = Nothing
-        Dim sms As Decimal = 0
+        Dim sommaRiepilogo As Decimal = 0
         isClienteEstero = False
         strStatoIso = ""
 
@@ -161,12 +161,12 @@ Partial Public Class CLEHHBUSF
                 importoDoc = CLN__STD.NTSCDec(fatt.FatturaElettronicaBody(indexBody).DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumento)
             Else
                 For Each datiRiepilogo As FattElettr_1_2.DatiRiepilogoType In fatt.FatturaElettronicaBody(indexBody).DatiBeniServizi.DatiRiepilogo
-                    sms += datiRiepilogo.ImponibileImporto + datiRiepilogo.Imposta
+                    sommaRiepilogo += datiRiepilogo.ImponibileImporto + datiRiepilogo.Imposta
                     If datiRiepilogo.SpeseAccessorieSpecified Then
-                        sms += datiRiepilogo.SpeseAccessorie
+                        sommaRiepilogo += datiRiepilogo.SpeseAccessorie
                     End If
                 Next
-                importoDoc = sms
+                importoDoc = sommaRiepilogo
 
             End If
             ' The customer data is read from the shared header, not from the body at indexBody, so
