@@ -53,15 +53,15 @@ Public Class FAEP_ModelloRegistrazionePrimaNota
 
   Public ReadOnly Property WarningString() As String
     Get
-      Dim _strErr As String = String.Empty
+      Dim _strWarning As String = String.Empty
       If ErrorList.Count > 0 Then
         For Each singleError As FAEP_ErrorMessage In ErrorList
           If singleError.Tipo = FAEP_ErrorType.WARNING_MSG Then
-            _strErr &= singleError.Messaggio & vbCrLf
+            _strWarning &= singleError.Messaggio & vbCrLf
           End If
         Next
       End If
-      Return _strErr
+      Return _strWarning
     End Get
   End Property
 
