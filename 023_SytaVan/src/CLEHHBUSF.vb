@@ -92,7 +92,7 @@ Partial Public Class CLEHHBUSF
         ' Logging happens only when a log path is set. Every write appends, so repeated resolves
         ' keep growing the same file.
         Dim bLogCheckIntegrazione As Boolean = (Not String.IsNullOrEmpty(pathLogCheckIntegrazione)) And Not bResolveEventHandlerTestato
-        Dim noAuthUI As String = ""
+        Dim strMessaggio As String = ""
         Dim sRegistroDirFile As String = ""
         Try
             If bLogCheckIntegrazione Then
@@ -101,10 +101,10 @@ Partial Public Class CLEHHBUSF
             For Each asr As Reflection.AssemblyName In System.Reflection.Assembly.GetExecutingAssembly.GetReferencedAssemblies
                 If asr.FullName.Substring(0, asr.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
                     Dim sKeyPath As String = ""
-                    Dim sPercorso As String = ""
+                    Dim sBusinessFileAttivo As String = ""
                     Dim sPath As String = ""
                     sRegistroDirFile = "SOFTWARE\" & GetNomeKeyRegistroNtsProject()
-                    If Not GetValoreStringaRegistroLocalMachine(sRegistroDirFile, "BusinessFileAttivo", sKeyPath, sPercorso) Then
+                    If Not GetValoreStringaRegistroLocalMachine(sRegistroDirFile, "BusinessFileAttivo", sKeyPath, sBusinessFileAttivo) Then
                         If bLogCheckIntegrazione Then
                             IO.File.AppendAllText(pathLogCheckIntegrazione, "Chiave registro " & sKeyPath & "\BusinessFileAttivo non trovata" & vbCrLf)
                         End If
@@ -115,7 +115,7 @@ Partial Public Class CLEHHBUSF
                         End If
                         ' The check trims and ignores case, so " s " counts as active. Any other
                         ' value stops the SDK from being resolved at all.
-                        If sPercorso.Trim.ToUpper <> "S" Then
+                        If sBusinessFileAttivo.Trim.ToUpper <> "S" Then
                             If bLogCheckIntegrazione Then
                                 IO.File.AppendAllText(pathLogCheckIntegrazione, "Chiave registro BusinessFileAttivo con valore diverso da S" & vbCrLf)
                             End If
@@ -131,10 +131,10 @@ Partial Public Class CLEHHBUSF
                     End If
 
                     If sPath.Trim = "" Then
-                        noAuthUI = "La chiave PathInstallazione del registro di windows non è valorizzata oppure non è stato possibile recuperarne il valore"
-                        MsgBox(noAuthUI)
+                        strMessaggio = "La chiave PathInstallazione del registro di windows non è valorizzata oppure non è stato possibile recuperarne il valore"
+                        MsgBox(strMessaggio)
                         If bLogCheckIntegrazione Then
-                            IO.File.AppendAllText(pathLogCheckIntegrazione, noAuthUI & vbCrLf)
+                            IO.File.AppendAllText(pathLogCheckIntegrazione, strMessaggio & vbCrLf)
                         End If
                         Return Nothing
                     End If
@@ -142,10 +142,10 @@ Partial Public Class CLEHHBUSF
                         IO.File.AppendAllText(pathLogCheckIntegrazione, "Cartella installazione BusinessFile:  " & sPath.Trim & vbCrLf)
                     End If
                     If Not IO.Directory.Exists(sPath) Then
-                        noAuthUI = "La cartella dove risiede l'assembly dell'sdk: " & sPath & " non risulta esistente/raggiungibile"
-                        MsgBox(noAuthUI)
+                        strMessaggio = "La cartella dove risiede l'assembly dell'sdk: " & sPath & " non risulta esistente/raggiungibile"
+                        MsgBox(strMessaggio)
                         If bLogCheckIntegrazione Then
-                            IO.File.AppendAllText(pathLogCheckIntegrazione, noAuthUI & vbCrLf)
+                            IO.File.AppendAllText(pathLogCheckIntegrazione, strMessaggio & vbCrLf)
                         End If
                         Return Nothing
                     End If
@@ -325,7 +325,7 @@ Partial Public Class CLEHHBUSF
     ''' text is empty nothing is shown, the SDK list is kept and Nothing is returned.
     ''' </summary>
     Public Overridable Function GestMessaggi(Optional tipo As String = "", Optional IsCheckMessaggiBF As Boolean = False, Optional messaggio As String = "") As NTSEventArgs
-        Dim noAuthUI As NTSEventArgs = Nothing
+        Dim risposta As NTSEventArgs = Nothing
         Dim msg As String = String.Empty
         Try
             msg = messaggio
@@ -336,7 +336,7 @@ Partial Public Class CLEHHBUSF
                 Next
             End If
             If Not String.IsNullOrEmpty(msg) Then
-                noAuthUI = ObjUtility.GestMessaggi(tipo, msg)
+                risposta = ObjUtility.GestMessaggi(tipo, msg)
                 ' The SDK list is cleared only after it has been shown, so unshown errors survive
                 ' to the next call.
                 If IsCheckMessaggiBF Then AzzeraListaMessaggiErrore()
@@ -344,7 +344,7 @@ Partial Public Class CLEHHBUSF
         Catch ex As Exception
             GestException(ex)
         End Try
-        Return noAuthUI
+        Return risposta
     End Function
     Public Overridable Sub GestException(exception As Exception)
         ObjUtility.GestException(exception)
@@ -510,8 +510,8 @@ Partial Public Class CLEHHBUSF
     Public Const EVENTO_APERTURA_FILE_SBC As String = "hhntsp_apri_file_sbc"
 
     Public Overridable Sub VisualizzaFileSuSbc(ByVal nomeFile As String)
-        Dim noAuthUI As New NTSEventArgs(EVENTO_APERTURA_FILE_SBC, nomeFile)
-        MyBase.ThrowRemoteEvent(noAuthUI)
+        Dim evento As New NTSEventArgs(EVENTO_APERTURA_FILE_SBC, nomeFile)
+        MyBase.ThrowRemoteEvent(evento)
     End Sub
 
     ''' <summary>
@@ -520,30 +520,30 @@ Partial Public Class CLEHHBUSF
     ''' next call tries again.
     ''' </summary>
     Public Overridable Function Test_BusinessFile() As Boolean
-        Dim bCheckKey As Object = ""
+        Dim valoreBusinessFileAttivo As Object = ""
         Dim sKeyPath As String = ""
         Try
             If businessFileAttivo = enumBusinessFileAttivo.ATTIVO Then Return True
             If businessFileAttivo = enumBusinessFileAttivo.NON_ATTIVO Then Return False
 
-            If Not GetValoreStringaRegistroLocalMachine("SOFTWARE\" & GetNomeKeyRegistroNtsProject(), "BusinessFileAttivo", sKeyPath, bCheckKey) Then
+            If Not GetValoreStringaRegistroLocalMachine("SOFTWARE\" & GetNomeKeyRegistroNtsProject(), "BusinessFileAttivo", sKeyPath, valoreBusinessFileAttivo) Then
                 Return False
             End If
 
             ' An empty value counts as not active and is cached as such.
-            If bCheckKey.ToString = "" Then
+            If valoreBusinessFileAttivo.ToString = "" Then
                 businessFileAttivo = enumBusinessFileAttivo.NON_ATTIVO
                 Return False
             End If
 
-            If bCheckKey.ToString.ToUpper = "N" Then
+            If valoreBusinessFileAttivo.ToString.ToUpper = "N" Then
                 businessFileAttivo = enumBusinessFileAttivo.NON_ATTIVO
                 Return False
             End If
 
             ' "S" is active only while bBusinessFileAttivoAll is True. Any other non-empty value
             ' ends up NON_ATTIVO.
-            If bCheckKey.ToString.ToUpper = "S" And bBusinessFileAttivoAll Then
+            If valoreBusinessFileAttivo.ToString.ToUpper = "S" And bBusinessFileAttivoAll Then
                 businessFileAttivo = enumBusinessFileAttivo.ATTIVO
                 Return True
             End If
