@@ -464,11 +464,11 @@ Partial Public Class CLEHHBUSF
     Public Overridable Function ArchiviazioneAutomaticaPossibile(ByVal oggetto As String, ByVal tipoOggetto As String, _
                                                                  ByVal serie As String, ByVal registro As String, _
                                                                  ByRef categoria As Integer, ByVal bArchiviazioneMassiva As Boolean) As Boolean
-        Dim strErrore As String = ""
+        Dim confermaArchiviazione As String = ""
         Dim informazioniSalvataggio As ClsBusSalvataggio = Nothing
         Dim strErrMsg As String = ""
         Dim lstCategoriePossibili As List(Of Integer) = Nothing
-        Dim RetMsg As String = ""
+        Dim cartellaRicerca As String = ""
 
         Try
 
@@ -515,14 +515,14 @@ Partial Public Class CLEHHBUSF
             categoria = lstCategoriePossibili.Item(0)
 
             'Recupero dell'eventuale configurazione del context menu di conferma dell'archiviazione automatica
-            If Not GetValoreStringaRegistroLocalMachine("SOFTWARE\" & GetNomeKeyRegistroNtsProject(), "ConfermaArchiviazioneAutomatica", RetMsg, strErrore) Then
+            If Not GetValoreStringaRegistroLocalMachine("SOFTWARE\" & GetNomeKeyRegistroNtsProject(), "ConfermaArchiviazioneAutomatica", cartellaRicerca, confermaArchiviazione) Then
                 'Return di impostazione di default N in caso di mancata impostazione del valore di registro
-                strErrore = "N"
+                confermaArchiviazione = "N"
             End If
 
             ' The prompt appears only when the setting equals "S" (any case, because of ToUpper)
             ' and the application is not in batch mode. Batch runs never ask.
-            If strErrore.ToUpper = "S" AndAlso Not oApp.Batch Then
+            If confermaArchiviazione.ToUpper = "S" AndAlso Not oApp.Batch Then
                 ' A "NO" answer cancels the automatic archiving even though a category was already
                 ' found and stored in the ByRef categoria.
                 If GestMessaggi("MSG_YESNO", False, "Confermi l'archiviazione automatica di Business File?").RetValue = "NO" Then
