@@ -27,8 +27,8 @@ Partial Public Class CLEHHBUSF
 
         Dim informazioniSalvataggio As Utility.ClsBusSalvataggio = Nothing
         Dim dtPrimaNota As DataTable = Nothing
-        Dim Key As String = "0"
-        Dim nomeCategoria As String = " "
+        Dim numRegistro As String = "0"
+        Dim serieRegistro As String = " "
 
         Try
             'Se non è attivo BF esco
@@ -61,8 +61,8 @@ Partial Public Class CLEHHBUSF
 
                 'devo prendermi la categoria da associare per i documenti in arrivo (provenienti da finanziarie)
                 'questa informazione sta nel registro
-                'se al documento associato era stato associato un registro iva con quella categoria restituisce key
-                If Not PrimaNota_CercaInfoRegistro(codditt, newDataRegPN, newNumRegPN, Key, nomeCategoria) Then Return False
+                'se al documento associato era stato associato un registro iva con quella categoria restituisce numRegistro
+                If Not PrimaNota_CercaInfoRegistro(codditt, newDataRegPN, newNumRegPN, numRegistro, serieRegistro) Then Return False
 
                 ' A fresh object keeps the keys built for CambiaChiaviAssociazione apart from the
                 ' ones built here.
@@ -76,13 +76,13 @@ Partial Public Class CLEHHBUSF
 
                 ' The results of this call and the next are discarded, so a failure in either does
                 ' not make the function return False. Only pn_causale of the first row is used.
-                Call DirectCast(ocldHhBusF, CLDHHBUSF).PrimaNota_AggiornaLegameConFatturaElettrPassiva(oldDataRegPN, oldNumRegPN, _
+                Call ocldHhBusF.PrimaNota_AggiornaLegameConFatturaElettrPassiva(oldDataRegPN, oldNumRegPN, _
                                                                                                        newDataRegPN, newNumRegPN, _
                                                                                                        "")
                 Call AggiornaRecordCategorieDaModificaRiferimentiPrimaNota("PRIMA_NOTA", informazioniSalvataggio, _
                                                                                NTSCStr(dtPrimaNota.Rows(0)("pn_causale")), _
-                                                                               nomeCategoria, _
-                                                                              Key)
+                                                                               serieRegistro, _
+                                                                              numRegistro)
             End If
 
             Return True

@@ -364,7 +364,7 @@ Partial Class CLEHHBUSF
 
         Dim dtPrimaNota As DataTable
         Dim numRegistro As String = "0"
-        Dim tipoRegistro As String = " "
+        Dim serieRegistro As String = " "
 
 
         Try
@@ -448,7 +448,7 @@ Partial Class CLEHHBUSF
             'Recupero informazione sul numero e tipo registro della prima nota
             dtPrimaNota = ocldHhBusF.PrimaNota_InfoPrimaNota(codditt, dataReg, numReg)
             If Not dtPrimaNota Is Nothing AndAlso dtPrimaNota.Rows.Count > 0 Then
-                If Not PrimaNota_CercaInfoRegistro(codditt, dataReg, numReg, numRegistro, tipoRegistro) Then
+                If Not PrimaNota_CercaInfoRegistro(codditt, dataReg, numReg, numRegistro, serieRegistro) Then
                     Return False
                 End If
 
@@ -462,7 +462,7 @@ Partial Class CLEHHBUSF
                 'Creazione chiave principale e chiave secondaria 
                 If Not Generico_AggiornamentoRecordDaModificaRiferimentiPrimaNota_CreaArrayValoriChiavi(infoSalvataggio.ListaInfoSalvataggio, codditt, dataReg, numReg) Then Return False
 
-                Me.AggiornaRecordCategorieDaModificaRiferimentiPrimaNota("PRIMA_NOTA", infoSalvataggio, NTSCStr(dtPrimaNota.Rows.Item(0).Item("pn_causale")), tipoRegistro, numRegistro)
+                Me.AggiornaRecordCategorieDaModificaRiferimentiPrimaNota("PRIMA_NOTA", infoSalvataggio, NTSCStr(dtPrimaNota.Rows.Item(0).Item("pn_causale")), serieRegistro, numRegistro)
 
             End If
 
@@ -472,7 +472,7 @@ Partial Class CLEHHBUSF
 
             infoSalvataggioCancellazione.CodiceOggetto = "DOC_MAG"
             ' dtPrimaNota is read here without the row check used above.
-            Me.PrimaNota_FascicolazioneAutomatica(infoSalvataggio, infoSalvataggioCancellazione, True, NTSCStr(dtPrimaNota.Rows.Item(0).Item("pn_causale")), tipoRegistro, numRegistro, True, False, False)
+            Me.PrimaNota_FascicolazioneAutomatica(infoSalvataggio, infoSalvataggioCancellazione, True, NTSCStr(dtPrimaNota.Rows.Item(0).Item("pn_causale")), serieRegistro, numRegistro, True, False, False)
 
             ' The document is linked to the new registration only after the automatic filing has
             ' run.

@@ -564,8 +564,8 @@ Partial Public Class CLEHHBUSF
     Public Overridable Sub VisPrimaNota_ArchiviazioneDaToolbar(ByVal drPrimaNota As DataRow)
 
         Dim objInfoBusSalvataggio As Utility.ClsBusSalvataggio = Nothing
-        Dim strCodReg As String = "0"
-        Dim strFileAssociato As String = " "
+        Dim strNumRegistro As String = "0"
+        Dim strSerieRegistro As String = " "
         Dim intCausale As Integer = 0
 
         Dim objClass As CLECGSTPN = Nothing
@@ -593,10 +593,10 @@ Partial Public Class CLEHHBUSF
 
             ' The defaults "0" and " " reach InserimentoDaSdk only if the lookup returns True
             ' without setting them.
-            If PrimaNota_CercaInfoRegistro(objClass.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCInt(NTSCStr(drPrimaNota("pn_numreg"))), strCodReg, strFileAssociato) = False Then Exit Sub
+            If PrimaNota_CercaInfoRegistro(objClass.strDittaCorrente, NTSCDate(drPrimaNota("pn_datreg")), NTSCInt(NTSCStr(drPrimaNota("pn_numreg"))), strNumRegistro, strSerieRegistro) = False Then Exit Sub
 
             '***** Preparo oggetto per Sdk di datafile e definizione della lista dei tipidocumento
-            InserimentoDaSdk("PRIMA_NOTA", intCausale, strFileAssociato, strCodReg, objInfoBusSalvataggio)
+            InserimentoDaSdk("PRIMA_NOTA", intCausale, strSerieRegistro, strNumRegistro, objInfoBusSalvataggio)
 
         Catch ex As Exception
             GestException(ex)

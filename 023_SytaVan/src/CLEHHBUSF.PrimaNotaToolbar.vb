@@ -225,8 +225,8 @@ Partial Public Class CLEHHBUSF
 
     ' These defaults are used when PrimaNota_CercaInfoRegistro leaves them unchanged. The file key
     ' is a single space, not empty.
-    Dim strNumeroCartella As String = "0"
-    Dim strChiaveFascicolo As String = " "
+    Dim strNumRegistro As String = "0"
+    Dim strSerieRegistro As String = " "
     Try
       ' Both the integration module and the archiving module must be enabled. Viewing needs only
       ' integration.
@@ -244,13 +244,13 @@ Partial Public Class CLEHHBUSF
       If Not Me.PrimaNota_CercaInfoRegistro(NTSCStr(clecgprin.strDittaCorrente), _
                                             NTSCDate(clecgprin.strDatreg), _
                                             NTSCInt(clecgprin.lNumeroReg), _
-                                            strNumeroCartella, _
-                                            strChiaveFascicolo) Then Exit Sub
+                                            strNumRegistro, _
+                                            strSerieRegistro) Then Exit Sub
 
       Me.InserimentoDaSdk("PRIMA_NOTA", _
                           NTSCStr(clecgprin.dttTabcauc.Rows(0)("tb_codcauc")), _
-                          strChiaveFascicolo, _
-                          strNumeroCartella, _
+                          strSerieRegistro, _
+                          strNumRegistro, _
                            objSdkBusSal)
 
     Catch ex As Exception

@@ -430,8 +430,8 @@ Partial Public Class CLEHHBUSF
 
     Public Overridable Sub StampaScadenzario_ArchiviazioneDaToolbar(ByVal drCorrente As DataRow)
         Dim objClsComuni As ClsBusSalvataggio = Nothing
-        Dim chiaveAncestor As String = "0"
-        Dim predTab As String = " "
+        Dim numRegistro As String = "0"
+        Dim serieRegistro As String = " "
         Dim intCausale As Integer = 0
 
         Try
@@ -445,9 +445,9 @@ Partial Public Class CLEHHBUSF
 
             If Not PrimaNota_CreaArrayValoriChiavi(False, NTSCStr(drCorrente.Item("codditt")), NTSCDate(drCorrente.Item("sc_datreg")), NTSCStr(drCorrente.Item("sc_numreg")), objClsComuni) Then Exit Sub
 
-            If Not PrimaNota_CercaInfoRegistro(NTSCStr(drCorrente.Item("codditt")), NTSCDate(drCorrente.Item("sc_datreg")), NTSCStr(drCorrente.Item("sc_numreg")), chiaveAncestor, predTab) Then Exit Sub
+            If Not PrimaNota_CercaInfoRegistro(NTSCStr(drCorrente.Item("codditt")), NTSCDate(drCorrente.Item("sc_datreg")), NTSCStr(drCorrente.Item("sc_numreg")), numRegistro, serieRegistro) Then Exit Sub
 
-            Me.InserimentoDaSdk("PRIMA_NOTA", intCausale, predTab, chiaveAncestor, objClsComuni)
+            Me.InserimentoDaSdk("PRIMA_NOTA", intCausale, serieRegistro, numRegistro, objClsComuni)
 
         Catch ex As Exception
             GestException(ex)
@@ -556,8 +556,8 @@ Partial Public Class CLEHHBUSF
 
     Public Overridable Sub Partitari_ArchiviazioneDaToolbar(ByVal drCorrente As DataRow)
         Dim objClsComuni As ClsBusSalvataggio = Nothing
-        Dim chiaveAncestor As String = "0"
-        Dim predTab As String = " "
+        Dim numRegistro As String = "0"
+        Dim serieRegistro As String = " "
         Dim intCausale As Integer = 0
 
         Try
@@ -575,9 +575,9 @@ Partial Public Class CLEHHBUSF
 
             If Not PrimaNota_CreaArrayValoriChiavi(False, NTSCStr(drCorrente.Item("codditt")), NTSCDate(drCorrente.Item("pn_datreg")), NTSCStr(drCorrente.Item("pn_numreg")), objClsComuni) Then Exit Sub
 
-            If Not PrimaNota_CercaInfoRegistro(NTSCStr(drCorrente.Item("codditt")), NTSCDate(drCorrente.Item("pn_datreg")), NTSCStr(drCorrente.Item("pn_numreg")), chiaveAncestor, predTab) Then Exit Sub
+            If Not PrimaNota_CercaInfoRegistro(NTSCStr(drCorrente.Item("codditt")), NTSCDate(drCorrente.Item("pn_datreg")), NTSCStr(drCorrente.Item("pn_numreg")), numRegistro, serieRegistro) Then Exit Sub
 
-            Me.InserimentoDaSdk("PRIMA_NOTA", intCausale, predTab, chiaveAncestor, objClsComuni)
+            Me.InserimentoDaSdk("PRIMA_NOTA", intCausale, serieRegistro, numRegistro, objClsComuni)
         Catch ex As Exception
             GestException(ex)
         End Try
