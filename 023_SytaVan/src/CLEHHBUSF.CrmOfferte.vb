@@ -209,7 +209,7 @@ Partial Public Class CLEHHBUSF
             If IsModuloIntegrazioneAbilitato = False Then Exit Sub
             If objSdk.TrovaCodInternaOggetto("CRM_OFFERTE", NTSCStr(CFRM.dsShared.Tables("TESTA").Rows(0)("et_tipork")), collInfoCodificaInternaOggetti) = False Then Exit Sub
             ' NomeClasseDoc stays empty when the SDK returns no coding.
-            If TypeOf (collInfoCodificaInternaOggetti) Is GestoreFramework.ClsBus_CodificaInternaOggetti.ClsBus_CodificaInternaOggetti_Collection AndAlso CType(collInfoCodificaInternaOggetti, GestoreFramework.ClsBus_CodificaInternaOggetti.ClsBus_CodificaInternaOggetti_Collection).Count > 0 Then
+            If TypeOf (collInfoCodificaInternaOggetti) Is GestoreFramework.ClsBus_CodificaInternaOggetti.ClsBus_CodificaInternaOggetti_Collection AndAlso collInfoCodificaInternaOggetti.Count > 0 Then
                 NomeClasseDoc = collInfoCodificaInternaOggetti.Item(0).DescrizioneEstesa
             End If
 
