@@ -549,7 +549,7 @@ namespace DB
 
         public int Insert()
         {
-            return (int)TnetSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -564,7 +564,7 @@ namespace DB
 
         public int Update()
         {
-            return (int)TnetSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -612,7 +612,7 @@ namespace DB
 
         public int Delete()
         {
-            return (int)TnetSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
        

@@ -359,23 +359,23 @@ namespace DB
 			Fascicoli_Corpo ent = new Fascicoli_Corpo();
 			if(dr["CodFascicolo"] != System.DBNull.Value)
 			{
-				ent.CodFascicolo = (int)Convert.ToInt32(dr["CodFascicolo"]);
+				ent.CodFascicolo = Convert.ToInt32(dr["CodFascicolo"]);
 			}
 			if(dr["CodiceDitta"] != System.DBNull.Value)
 			{
-				ent.CodiceDitta = (string)Convert.ToString(dr["CodiceDitta"]);
+				ent.CodiceDitta = Convert.ToString(dr["CodiceDitta"]);
 			}
 			if(dr["CodProspettiva"] != System.DBNull.Value)
 			{
-				ent.CodProspettiva = (int)Convert.ToInt32(dr["CodProspettiva"]);
+				ent.CodProspettiva = Convert.ToInt32(dr["CodProspettiva"]);
 			}
 			if(dr["ChiaveProspettiva"] != System.DBNull.Value)
 			{
-				ent.ChiaveProspettiva = (int)Convert.ToInt32(dr["ChiaveProspettiva"]);
+				ent.ChiaveProspettiva = Convert.ToInt32(dr["ChiaveProspettiva"]);
 			}
 			if(dr["DaFascicolazioneAutomatica"] != System.DBNull.Value)
 			{
-				ent.DaFascicolazioneAutomatica = (string)Convert.ToString(dr["DaFascicolazioneAutomatica"]);
+				ent.DaFascicolazioneAutomatica = Convert.ToString(dr["DaFascicolazioneAutomatica"]);
 			}
 			ent.IsNew = false;
 

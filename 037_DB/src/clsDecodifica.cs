@@ -220,7 +220,7 @@ namespace DB
 
         public int Insert()
         {
-            return (int)TnetSql.ExecuteNonQuery(GetInsertCommand());
+            return TnetSql.ExecuteNonQuery(GetInsertCommand());
         }
 
         public SqlCommand GetUpdateCommand()
@@ -235,7 +235,7 @@ namespace DB
 
         public int Update()
         {
-            return (int)TnetSql.ExecuteNonQuery(GetUpdateCommand());
+            return TnetSql.ExecuteNonQuery(GetUpdateCommand());
         }
 
         public SqlCommand GetDeleteCommand()
@@ -259,7 +259,7 @@ namespace DB
 
         public int Delete()
         {
-            return (int)TnetSql.ExecuteNonQuery(GetDeleteCommand());
+            return TnetSql.ExecuteNonQuery(GetDeleteCommand());
         }
 
        
