@@ -896,7 +896,7 @@ namespace DB
 	        List<string> listOggetti = new List<string>();
 	        
 	        //Query d'estrazione di tutte le righe
-	        TnetSqlCommandCollection branotorSqlCommandColl = new TnetSqlCommandCollection();
+	        TnetSqlCommandCollection tnetSqlCommandColl = new TnetSqlCommandCollection();
 
 	        string selectCodOgg = String.Concat(" SELECT DISTINCT CodOggetto ",
 		        " from  BUS_LinkOggettiCategorie  ",
@@ -907,7 +907,7 @@ namespace DB
 
 	        SqlCommand cmdcodOggetto = new SqlCommand(selectCodOgg);
 
-	        branotorSqlCommandColl.AddCommand(cmdcodOggetto);
+	        tnetSqlCommandColl.AddCommand(cmdcodOggetto);
 	        DataTable dtCods = TnetSql.ExecuteReader(selectCodOgg);
 	        if (dtCods != null && dtCods.Rows.Count > 0)
 		        listOggetti = dtCods.AsEnumerable().Select(r => r.Field<string>("CodOggetto")).ToList();

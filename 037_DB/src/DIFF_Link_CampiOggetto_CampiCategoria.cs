@@ -287,32 +287,32 @@ bool tutto_ok = true;
 
 try
 {
-TnetSqlCommandCollection _BranotorColl = new TnetSqlCommandCollection();
+TnetSqlCommandCollection _TnetColl = new TnetSqlCommandCollection();
 System.Data.SqlClient.SqlCommand cmd1;
 
 cmd1 = new System.Data.SqlClient.SqlCommand("DELETE DIFF_Link_CampiOggetto_CampiCategoria  WHERE AziendaBusiness = @AziendaBusinessDestinazione AND CodOggetto = @CodOggetto");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
 cmd1 = new System.Data.SqlClient.SqlCommand("DELETE FROM DIFF_LinkOggettiCategorie WHERE AziendaBusiness = @AziendaBusinessDestinazione AND CodOggetto = @CodOggetto");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
 cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness,CodOggetto,ProgressivoTipo,CodCategoria,Serie,TipologiaOggetto,ArchiviazioneAutomatica,FascicoloAutomatico,TabellaGestionale,ArchiviazioneConBarcode, Registro) SELECT @AziendaBusinessDestinazione,CodOggetto,ProgressivoTipo,CodCategoria,Serie,TipologiaOggetto,ArchiviazioneAutomatica,FascicoloAutomatico,TabellaGestionale,ArchiviazioneConBarcode, Registro FROM DIFF_LinkOggettiCategorie WHERE AziendaBusiness = @AziendaBusinessOrigine AND CodOggetto = @CodOggetto");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
 cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro) SELECT @AziendaBusinessDestinazione, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, Serie, CodiceCampoBed, NomeCampoBus, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness = @AziendaBusinessOrigine AND CodOggetto = @CodOggetto");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
 cmd1.Parameters.AddWithValue("@CodOggetto", codiceOggetto ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
-TnetSql.ExecuteTransaction(_BranotorColl);
+TnetSql.ExecuteTransaction(_TnetColl);
 
 tutto_ok = true;
 }
@@ -330,28 +330,28 @@ bool tutto_ok = true;
 
 try
 {
-TnetSqlCommandCollection _BranotorColl = new TnetSqlCommandCollection();
+TnetSqlCommandCollection _TnetColl = new TnetSqlCommandCollection();
 System.Data.SqlClient.SqlCommand cmd1;
 
 cmd1 = new System.Data.SqlClient.SqlCommand("DELETE FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessDestinazione");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
 cmd1 = new System.Data.SqlClient.SqlCommand("DELETE FROM DIFF_LinkOggettiCategorie WHERE AziendaBusiness=@AziendaBusinessDestinazione");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
 cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_LinkOggettiCategorie (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, TipologiaOggetto, ArchiviazioneAutomatica, Serie, FascicoloAutomatico, TabellaGestionale, ArchiviazioneConBarcode, Registro)   Select @AziendaBusinessDestinazione ,CodOggetto, ProgressivoTipo, CodCategoria, TipologiaOggetto, ArchiviazioneAutomatica, Serie, FascicoloAutomatico, TabellaGestionale, ArchiviazioneConBarcode, Registro FROM DIFF_LinkOggettiCategorie  WHERE AziendaBusiness=@AziendaBusinessOrigine");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
 cmd1 = new System.Data.SqlClient.SqlCommand("INSERT INTO DIFF_Link_CampiOggetto_CampiCategoria (AziendaBusiness, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro) SELECT @AziendaBusinessDestinazione, CodOggetto, TipologiaOggetto, ProgressivoTipo, CodCategoria, NomeCampoBus, CodiceCampoBed, Serie, Registro FROM DIFF_Link_CampiOggetto_CampiCategoria WHERE AziendaBusiness=@AziendaBusinessOrigine");
 cmd1.Parameters.AddWithValue("@AziendaBusinessDestinazione", AziendaBusinessDestinazione ?? string.Empty);
 cmd1.Parameters.AddWithValue("@AziendaBusinessOrigine", AziendaBusinessOrigine ?? string.Empty);
-_BranotorColl.AddCommand(cmd1);
+_TnetColl.AddCommand(cmd1);
 
-TnetSql.ExecuteTransaction(_BranotorColl);
+TnetSql.ExecuteTransaction(_TnetColl);
 
 tutto_ok = true;
 }

@@ -22,37 +22,37 @@ namespace DB
             {
               if (EntityDinamica.GetCategorieAssociateAllaTabellaBase(recordTabella.Codice) == string.Empty)
               {
-                var branotorSqlCommandCollection = new TnetSqlCommandCollection();
+                var tnetSqlCommandCollection = new TnetSqlCommandCollection();
 
                 SqlCommand sqlCommand = BUS_LinkCampiTabBaseCampiGestionale.GetDeleteCommand(recordTabella.Codice.Value);
-                branotorSqlCommandCollection.AddCommand(sqlCommand);
+                tnetSqlCommandCollection.AddCommand(sqlCommand);
 
                 sqlCommand = BUS_LinkTabBaseTabGestionale.GetDeleteCommand(recordTabella.Codice);
-                branotorSqlCommandCollection.AddCommand(sqlCommand);
+                tnetSqlCommandCollection.AddCommand(sqlCommand);
 
                 foreach (var item in lstDirittiGruppi)
                 {
                   sqlCommand = item.GetDeleteCommand();
-                  branotorSqlCommandCollection.AddCommand(sqlCommand);
+                  tnetSqlCommandCollection.AddCommand(sqlCommand);
                 }
                 foreach (var item in lstDirittiDitta)
                 {
                   sqlCommand = item.GetDeleteCommand();
-                  branotorSqlCommandCollection.AddCommand(sqlCommand);
+                  tnetSqlCommandCollection.AddCommand(sqlCommand);
                 }
 
                 sqlCommand = EntityDinamica.DropTabDinamica(recordTabella.Codice.Value, ClsStrutture.Prefisso.Prefisso_Base);
-                branotorSqlCommandCollection.AddCommand(sqlCommand);
+                tnetSqlCommandCollection.AddCommand(sqlCommand);
 
                 foreach (var item in lstCampiTabella)
                 {
                   sqlCommand = item.GetDeleteCommand();
-                  branotorSqlCommandCollection.AddCommand(sqlCommand);
+                  tnetSqlCommandCollection.AddCommand(sqlCommand);
                 }
                 sqlCommand = recordTabella.GetDeleteCommand();
-                branotorSqlCommandCollection.AddCommand(sqlCommand);
+                tnetSqlCommandCollection.AddCommand(sqlCommand);
 
-                TnetSql.ExecuteTransaction(branotorSqlCommandCollection);
+                TnetSql.ExecuteTransaction(tnetSqlCommandCollection);
               }
               else
               {
@@ -135,14 +135,14 @@ namespace DB
     {
       errore = string.Empty;
       bool bRes = true;
-      var branotorSqlCommandCollection = new TnetSqlCommandCollection();
+      var tnetSqlCommandCollection = new TnetSqlCommandCollection();
 
       try
       {
         var tabella = Tabelle.GetByPk(recordTabella.Codice);
         SqlCommand sqlCommand;
         sqlCommand = recordTabella.GetUpdateCommand();
-        branotorSqlCommandCollection.AddCommand(sqlCommand);
+        tnetSqlCommandCollection.AddCommand(sqlCommand);
 
         var lstCampiOriginali = CampiTabella.GetByCodice(recordTabella.Codice);
         var stringaCampiOriginali = string.Empty;
@@ -177,7 +177,7 @@ namespace DB
           if (bControlloUpdate)
           {
             sqlCommand = item.GetUpdateCommand();
-            branotorSqlCommandCollection.AddCommand(sqlCommand);
+            tnetSqlCommandCollection.AddCommand(sqlCommand);
             if (item.Tipo == "A")
             {
               var strutturaProspettive = StrutturaProspettive.GetByCodiceTabellaCodiceCampo(item.CodTabella, item.CodCampo);
@@ -187,7 +187,7 @@ namespace DB
                 {
                   strutturaProspettive[i].Lunghezza = (short)(item.Lunghezza.Value);
                   sqlCommand = strutturaProspettive[i].GetUpdateCommand();
-                  branotorSqlCommandCollection.AddCommand(sqlCommand);
+                  tnetSqlCommandCollection.AddCommand(sqlCommand);
                 }
               }
             }
@@ -200,7 +200,7 @@ namespace DB
                 {
                   strutturaProspettive[i].Metadato = item.Metadato;
                   sqlCommand = strutturaProspettive[i].GetUpdateCommand();
-                  branotorSqlCommandCollection.AddCommand(sqlCommand);
+                  tnetSqlCommandCollection.AddCommand(sqlCommand);
                 }
               }
             }
@@ -234,7 +234,7 @@ namespace DB
           }
           it.CodCampo = c;
           sqlCommand = it.GetInsertCommand();
-          branotorSqlCommandCollection.AddCommand(sqlCommand);
+          tnetSqlCommandCollection.AddCommand(sqlCommand);
         }
                 
         foreach (var campiOriginali in lstCampiOriginali)
@@ -250,7 +250,7 @@ namespace DB
           if (bControllo)
           {
             sqlCommand = campiOriginali.GetDeleteCommand();
-            branotorSqlCommandCollection.AddCommand(sqlCommand);
+            tnetSqlCommandCollection.AddCommand(sqlCommand);
             OldCampiupdate = OldCampiupdate + "[" + QuotaNome(campiOriginali.Nome) + "] , ";
           }
         }
@@ -287,29 +287,29 @@ namespace DB
         recordTabella.Descrizione = recordTabella.Descrizione + "_Tempkkk";
         
         var sqlCommand1 = CreaScriptNuovaTabellaBase(recordTabella, lstCampiTabella);
-        branotorSqlCommandCollection.AddCommand(sqlCommand1);
+        tnetSqlCommandCollection.AddCommand(sqlCommand1);
 
         recordTabella.Descrizione = nomeTabella;
        
         var sqlCommand2 = new SqlCommand("INSERT INTO [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione + "_Tempkkk") + "] ("
           + stringaCampiOriginali + ") SELECT " + stringaCampiOriginali + " FROM [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + tabella.Descrizione) + "]");
-        branotorSqlCommandCollection.AddCommand(sqlCommand2);
+        tnetSqlCommandCollection.AddCommand(sqlCommand2);
 
         var sqlCommand3 = new SqlCommand("DROP TABLE [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + tabella.Descrizione) + "] ");
-        branotorSqlCommandCollection.AddCommand(sqlCommand3);
+        tnetSqlCommandCollection.AddCommand(sqlCommand3);
 
         var sqlCommand4 = new SqlCommand(CancellaChiavePrimaria(ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione + "_Tempkkk"));
-        branotorSqlCommandCollection.AddCommand(sqlCommand4);
+        tnetSqlCommandCollection.AddCommand(sqlCommand4);
 
         var sqlCommand5 = new SqlCommand("EXECUTE sp_rename @objname, @newname, 'OBJECT'");
         sqlCommand5.Parameters.AddWithValue("@objname", "dbo.[" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione + "_Tempkkk") + "]");
         sqlCommand5.Parameters.AddWithValue("@newname", ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione);
-        branotorSqlCommandCollection.AddCommand(sqlCommand5);
+        tnetSqlCommandCollection.AddCommand(sqlCommand5);
 
         var sqlCommand6 = new SqlCommand(InserisciChiavePrimaria(ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione, ChiavePrimaria, out errore));
-        branotorSqlCommandCollection.AddCommand(sqlCommand6);
+        tnetSqlCommandCollection.AddCommand(sqlCommand6);
 
-        TnetSql.ExecuteTransaction(branotorSqlCommandCollection);
+        TnetSql.ExecuteTransaction(tnetSqlCommandCollection);
       }
       catch (Exception ex)
       {
