@@ -1537,8 +1537,7 @@ namespace DB
             foreach (KeyValuePair<string, string> kvp in ListaValoriPrincipaleControllati)
             {
                 SqlParameter par = new SqlParameter("@" + kvp.Key, kvp.Value);
-                string x = "column_name ='" + QuotaLiterale(kvp.Key) + "'";
-                string dataType = dt.Select(x)[0]["data_type"].ToString();
+                string dataType = dt.Select("column_name ='" + QuotaLiterale(kvp.Key) + "'")[0]["data_type"].ToString();
                 par.SqlDbType = Utility.ClsUtilityCompareCampi.GetSqlDbType(dataType);
                 cmd.Parameters.Add(par);
             }

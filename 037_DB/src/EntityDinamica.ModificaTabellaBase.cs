@@ -213,27 +213,26 @@ namespace DB
             }
           }
         }
-        int c = -1;
+        int codCampo = -1;
         foreach (var item in lstCampiDaInserire)
         {
-          var it = item;
-          if (c == -1)
+          if (codCampo == -1)
           {
             if (item.CodTabella > 0)
             {
-              c = CampiTabella.GetMaxIdCampo(item.CodTabella) + 1;
+              codCampo = CampiTabella.GetMaxIdCampo(item.CodTabella) + 1;
             }
             else
             {
-              c = 1;
+              codCampo = 1;
             }
           }
           else
           {
-            c++;
+            codCampo++;
           }
-          it.CodCampo = c;
-          sqlCommand = it.GetInsertCommand();
+          item.CodCampo = codCampo;
+          sqlCommand = item.GetInsertCommand();
           tnetSqlCommandCollection.AddCommand(sqlCommand);
         }
                 

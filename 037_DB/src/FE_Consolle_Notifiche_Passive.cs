@@ -107,12 +107,12 @@ namespace DB
 		public static int GetMaxCodice()
 		{
 			DataTable dt = TnetSql.ExecuteReader("SELECT isnull(max(Id_Notifica),0) AS massimo FROM  [FE_Consolle_Notifiche_passive] ");
-			Int32 temp = 0;
+			Int32 massimo = 0;
 			if (dt != null && dt.Rows.Count > 0)
 			{
-				Int32.TryParse(dt.Rows[0]["massimo"].ToString(), out temp);
+				Int32.TryParse(dt.Rows[0]["massimo"].ToString(), out massimo);
 			}
-			return temp;
+			return massimo;
 		}
 
 
