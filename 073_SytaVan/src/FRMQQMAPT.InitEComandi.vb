@@ -54,25 +54,25 @@ Partial Public Class FRMQQMAPT
             ' throws) does not stop the grid and combo setup below. The first failure skips every
             ' glyph after it, so the order here decides which buttons keep an image.
             Try
-                With CType(Me.tlbNuovo, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbNuovo
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\new.png")
                 End With
-                With CType(Me.tlbSalva, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbSalva
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\save.png")
                 End With
-                With CType(Me.tlbCancella, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbCancella
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\delete.png")
                 End With
-                With CType(Me.tlbRipristina, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbRipristina
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\restore.png")
                 End With
-                With CType(Me.tlbZoom, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbZoom
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\zoom.png")
                 End With
-                With CType(Me.tlbGuida, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbGuida
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\help.png")
                 End With
-                With CType(Me.tlbEsci, DevExpress.XtraBars.BarButtonItem)
+                With Me.tlbEsci
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\exit.png")
                 End With
 
