@@ -28,7 +28,7 @@ Partial Public Class CLEQQCOFE
             End If
 
             ' An ID of zero means the row has no linked business file; the viewer is not called.
-            If NTSCInt(NTSCInt(drRow("hh_Id_BusinessFile"))) = 0 Then
+            If NTSCInt(drRow("hh_Id_BusinessFile")) = 0 Then
                 MyBase.ThrowRemoteEvent(New NTSEventArgs("", "ID BusinessFile della fattura non trovato"))
                 Exit Sub
             End If
