@@ -333,55 +333,53 @@ Partial Public Class FRMQQMAPT
         Try
             'SCRIPT SPECIALIZZABILE:
 
-            Dim oDrFalten As DataRow
-
             'ENTITY::
             If tbMap.SelectedTabPage.Tag.ToString = "ModalitaPagamento" Then
 
-                If grvTipPag.NTSDeleteRigaCorrente(dcMapt_TipPag, True, oDrFalten) = False Then
+                If grvTipPag.NTSDeleteRigaCorrente(dcMapt_TipPag, True, Nothing) = False Then
                     Exit Sub
                 End If
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "ModalitaPagamentoFP" Then
 
-                If grvModPag.NTSDeleteRigaCorrente(dcMapt_ModPag, True, oDrFalten) = False Then
+                If grvModPag.NTSDeleteRigaCorrente(dcMapt_ModPag, True, Nothing) = False Then
                     Exit Sub
                 End If
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "Natura" Then
 
-                If grvCodIva.NTSDeleteRigaCorrente(dcMapt_CodIva, True, oDrFalten) = False Then
+                If grvCodIva.NTSDeleteRigaCorrente(dcMapt_CodIva, True, Nothing) = False Then
                     Exit Sub
                 End If
 
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "CausalePagamento" Then
 
-                If grvCausPag.NTSDeleteRigaCorrente(dcMapt_CausPag, True, oDrFalten) = False Then
+                If grvCausPag.NTSDeleteRigaCorrente(dcMapt_CausPag, True, Nothing) = False Then
                     Exit Sub
                 End If
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "CondizionePagamento" Then
 
-                If grvCondPag.NTSDeleteRigaCorrente(dcMapt_CondPag, True, oDrFalten) = False Then
+                If grvCondPag.NTSDeleteRigaCorrente(dcMapt_CondPag, True, Nothing) = False Then
                     Exit Sub
                 End If
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "TipoCassa" Then
 
-                If grvTipCass.NTSDeleteRigaCorrente(dcMapt_TipCass, True, oDrFalten) = False Then
+                If grvTipCass.NTSDeleteRigaCorrente(dcMapt_TipCass, True, Nothing) = False Then
                     Exit Sub
                 End If
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "TipoRitenuta" Then
 
-                If grvTipRit.NTSDeleteRigaCorrente(dcMapt_TipRit, True, oDrFalten) = False Then
+                If grvTipRit.NTSDeleteRigaCorrente(dcMapt_TipRit, True, Nothing) = False Then
                     Exit Sub
                 End If
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "TipoDocumento" Then
 
-                If grvTipDoc.NTSDeleteRigaCorrente(dcMapt_TipDoc, True, oDrFalten) = False Then
+                If grvTipDoc.NTSDeleteRigaCorrente(dcMapt_TipDoc, True, Nothing) = False Then
                     Exit Sub
                 End If
 
