@@ -35,21 +35,21 @@ Public Class FRMQQAGDB
 
         Dim sChiaveErr As String = ""
 
-        Dim oCLEAGDB As Object = Nothing
+        Dim oTmp As Object = Nothing
 
         ' On failure the error key is shown and Init returns False before any handler or entity
         ' state is set up.
-        If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNQQAGDB", "BEQQAGDB", oCLEAGDB, sChiaveErr, False, "", "") Then
+        If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNQQAGDB", "BEQQAGDB", oTmp, sChiaveErr, False, "", "") Then
             oApp.MsgBoxErr(oApp.Tr(Me, 128696805805312500, "ERRORE in fase di creazione Entity:" & vbCrLf & "|" & sChiaveErr & "|"))
             Return False
         End If
 
         ' Throws InvalidCastException if the created object is not a CLEQQAGDB.
-        Me.oCleAgdb = CType(oCLEAGDB, CLEQQAGDB) ' Me.: the local oCLEAGDB hides the field (names are not case-sensitive)
+        oCleAgdb = CType(oTmp, CLEQQAGDB)
 
         ' Attached before oCleAgdb.Init so any RemoteEvent raised during Init reaches
         ' GestisciEventiEntity.
-        AddHandler CType(oCleAgdb, CLE__BASN).RemoteEvent, AddressOf GestisciEventiEntity
+        AddHandler oCleAgdb.RemoteEvent, AddressOf GestisciEventiEntity
         If Not oCleAgdb.Init(oApp, oScript, oMenu.oCleComm, "", False, "", "") Then Return False
 
         Return True
