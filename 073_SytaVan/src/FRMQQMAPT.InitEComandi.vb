@@ -94,7 +94,7 @@ Partial Public Class FRMQQMAPT
             grvTipRit.NTSSetParam(oMenu, "TIPI RITENUTA")
             grvCarSpec.NTSSetParam(oMenu, "CARATTERI SPECIALI")
 
-            ' One table feeds both payment-type combos (102 and 105), so a code added here appears
+            ' One table feeds both payment-type combos (id_tipopagamento and id_tipopagamentofp), so a code added here appears
             ' in both. Codes "1" to "5" are stored as cod and shown as val.
             Dim dtTipoPagamento As New DataTable
             dtTipoPagamento.Columns.Add("cod", GetType(String))
@@ -121,7 +121,7 @@ Partial Public Class FRMQQMAPT
             modalitapagamento.NTSSetParamCMB(oMenu, "Modalità pagamento", dtModalitaPagamento, "val", "cod")
             xx_descrpagamento.NTSSetParamSTR(oMenu, "Descrizione pagamento", 50, True)
             ' The caption contains a non-breaking space (ChrW(160)), so it is not the same string
-            ' as the caption at 113.
+            ' as the caption of modalitapagamento.
             modalitapagamentofp.NTSSetParamCMB(oMenu, "Modalità" & ChrW(160) & " pagamento", dtModalitaPagamento, "val", "cod")
 
             id_codiceiva.NTSSetParamNUMTabe(oMenu, "Codice Iva", 110)
@@ -158,8 +158,8 @@ Partial Public Class FRMQQMAPT
             tipodocumento.NTSSetParamCMB(oMenu, "Tipo Documento", dtTipoDocumento, "val", "cod")
             codice_tipdoc.NTSSetParamSTR(oMenu, "Codice tipo documento", 50, True)
 
-            ' The special-character id is numeric with an upper bound of 999. The character (150)
-            ' and its replacement (151) are one character each.
+            ' The special-character id is numeric with an upper bound of 999. The character (carattere)
+            ' and its replacement (sostituzione) are one character each.
             id_char.NTSSetParamNUM(oMenu, "ID Char", "0", 999)
             carattere.NTSSetParamSTR(oMenu, "Carattere", 1)
             sostituzione.NTSSetParamSTR(oMenu, "Sostizione", 1)
@@ -173,7 +173,7 @@ Partial Public Class FRMQQMAPT
             GestErr(ex, Me, "")
         End Try
 
-        ' This runs outside the Try, so EndInit is always paired with the BeginInit at 48, even
+        ' This runs outside the Try, so EndInit is always paired with the BeginInit above, even
         ' when setup failed and GestErr reported it.
         Me.InitControlsBeginEndInit(Me, True)
     End Sub
@@ -236,7 +236,7 @@ Partial Public Class FRMQQMAPT
     Public Overridable Sub FRMQQMAPT_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' Closing is refused while Salva fails, so the window cannot be left with rows that were
-        ' not saved. Every Close runs this, including the one at 181 when the tables are missing.
+        ' not saved. Every Close runs this, including the one in FRMQQMAPT_Load when the tables are missing.
         If Salva() = False Then e.Cancel = True
 
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class FRMQQMAPT
 
             ElseIf tbMap.SelectedTabPage.Tag.ToString = "Carattere" Then
 
-                ' The special-characters tab takes no new rows. Undo at 453 is still allowed on
+                ' The special-characters tab takes no new rows. Undo (tlbRipristina) is still allowed on
                 ' it.
                 oApp.MsgBoxErr("Non è possbile inserire nuove righe")
 
