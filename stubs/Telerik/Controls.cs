@@ -160,7 +160,7 @@ namespace Telerik.WinControls.UI
         public RootRadElement RootElement { get; } = new RootRadElement();
         void ISupportInitialize.BeginInit() { }
         void ISupportInitialize.EndInit() { }
-        public ToggleState ToggleState { get => (ToggleState)(int)CheckState; set => CheckState = (CheckState)(int)value; }
+        public ToggleState ToggleState { get => (ToggleState)CheckState; set => CheckState = (CheckState)value; }
         public bool IsChecked { get => Checked; set => Checked = value; }
         public ContentAlignment TextAlignment { get => TextAlign; set => TextAlign = value; }
         public event StateChangedEventHandler ToggleStateChanged;

@@ -69,14 +69,14 @@ namespace Telerik.WinControls
         /// alone (ImageOnly) or it has no text, else its text (its Text stays its own).</summary>
         public DisplayStyle DisplayStyle
         {
-            get => displayStyle ?? (DisplayStyle)(int)Host.DisplayStyle;
+            get => displayStyle ?? (DisplayStyle)Host.DisplayStyle;
             set { displayStyle = value; ApplyDisplay(); }
         }
         internal virtual bool ImageOnly => displayStyle == DisplayStyle.Image;
         void ApplyDisplay()
         {
             if (displayStyle != null)
-                Host.DisplayStyle = displayStyle == DisplayStyle.Image && Host.Image == null ? ToolStripItemDisplayStyle.Text : (ToolStripItemDisplayStyle)(int)displayStyle.Value;
+                Host.DisplayStyle = displayStyle == DisplayStyle.Image && Host.Image == null ? ToolStripItemDisplayStyle.Text : (ToolStripItemDisplayStyle)displayStyle.Value;
             string own = tipShown ? text : Host.Text;
             bool tip = (string.IsNullOrEmpty(own) || ImageOnly) && Host.Image == null && !string.IsNullOrEmpty(Host.ToolTipText) && !(Host is ToolStripControlHost);
             if (tip || tipShown) Host.Text = tip ? Host.ToolTipText : own;

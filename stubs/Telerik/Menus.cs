@@ -123,7 +123,7 @@ namespace Telerik.WinControls.UI
         }
         public bool Checked { get => Box.Checked; set => Box.Checked = value; }
         public bool IsChecked { get => Checked; set => Checked = value; }
-        public ToggleState ToggleState { get => (ToggleState)(int)Box.CheckState; set => Box.CheckState = (CheckState)(int)value; }
+        public ToggleState ToggleState { get => (ToggleState)Box.CheckState; set => Box.CheckState = (CheckState)value; }
         public event StateChangedEventHandler ToggleStateChanged;
     }
 
