@@ -278,7 +278,7 @@ namespace WebServices
             WSGFatturaPAStatoInvio stato = fatturaPAControllaInvio(SessioneID, int.TryParse(FatturaID, out id) ? id : 0);
             return EsitoV1(new V1.WSGFatturaStatoInvio { FatturaID = stato.FatturaID, Messaggio = stato.Messaggio,
                 StatoFattura = (V1.WSGFatturaPAStatoFatturaEnum)Enum.Parse(typeof(V1.WSGFatturaPAStatoFatturaEnum), stato.StatoFattura.ToString()),
-                StatoInvio = (V1.WSGFatturaPAStatoInvioEnum)(int)stato.StatoInvio }, stato);
+                StatoInvio = (V1.WSGFatturaPAStatoInvioEnum)stato.StatoInvio }, stato);
         }
     }
 }
