@@ -199,7 +199,7 @@ namespace DevExpress.XtraEditors
         public ComboBoxEdit() { Properties = new RepositoryItemComboBox(); Properties.OwnerEdit = this; }
         public RepositoryItemComboBox Properties { get; }
         public event EventHandler EditValueChanged;
-        public object EditValue { get => SelectedValue ?? (object)Text; set { if (DataSource != null) SelectedValue = value; else Text = Convert.ToString(value); } }
+        public object EditValue { get => SelectedValue ?? Text; set { if (DataSource != null) SelectedValue = value; else Text = Convert.ToString(value); } }
         protected override void OnSelectedIndexChanged(EventArgs e) { base.OnSelectedIndexChanged(e); EditValueChanged?.Invoke(this, EventArgs.Empty); }
         protected override void OnCreateControl()
         {

@@ -72,7 +72,7 @@ namespace System.Data.SqlClient
         public override object GetValue(int ordinal)
         {
             object valore = _reader.GetValue(ordinal);
-            return IsInt32(ordinal) && valore is long ? (object)checked((int)(long)valore) : valore;
+            return IsInt32(ordinal) && valore is long ? checked((int)(long)valore) : valore;
         }
         public override int GetValues(object[] values)
         {
