@@ -192,7 +192,7 @@ namespace DevExpress.XtraBars
         public void BeginInit() { }
 
         /// <summary>The sides of the dock controls in the order the designer adds them, for those it gives no Dock.</summary>
-        private static readonly DockStyle[] Roles = { DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right };
+        private static readonly DockStyle[] Sides = { DockStyle.Top, DockStyle.Bottom, DockStyle.Left, DockStyle.Right };
 
         public void EndInit()
         {
@@ -200,7 +200,7 @@ namespace DevExpress.XtraBars
             for (var n = 0; n < DockControls.Count; n++)
             {
                 var d = DockControls[n];
-                if (d.Dock == DockStyle.None && n < Roles.Length) d.Dock = Roles[n];
+                if (d.Dock == DockStyle.None && n < Sides.Length) d.Dock = Sides[n];
                 if (d.Dock == DockStyle.Top || d.Dock == DockStyle.Bottom) d.Height = 0; else d.Width = 0;
             }
             foreach (var b in Bars)
