@@ -72,13 +72,13 @@ namespace GestoreFramework
             string numeroRigaStr = GetChiamante(NomeClasse, methodName);
             try
             {
-                DB.WF_Mod_Corpo_Categorie_Collection dbEnt = DB.WF_Mod_Corpo_Categorie.GetByPk((object)codiceWmc);
+                DB.WF_Mod_Corpo_Categorie_Collection dbEnt = DB.WF_Mod_Corpo_Categorie.GetByPk(codiceWmc);
                 if (dbEnt == null)
                 {
                     return null;
                 }
                 List<clsWF_MCorpo_Categorie> rVal = new List<clsWF_MCorpo_Categorie>();
-                foreach (DB.WF_Mod_Corpo_Categorie item in (List<DB.WF_Mod_Corpo_Categorie>)dbEnt)
+                foreach (DB.WF_Mod_Corpo_Categorie item in dbEnt)
                 {
                     clsWF_MCorpo_Categorie cat = new clsWF_MCorpo_Categorie();
                     cat.codiceTp = item.wmg_codiceTp ?? 0;

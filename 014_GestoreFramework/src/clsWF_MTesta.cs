@@ -134,7 +134,7 @@ namespace GestoreFramework
             clsWF_MTesta_Collection rVal = new clsWF_MTesta_Collection();
             if (db != null)
             {
-                foreach (DB.WF_Mod_Testa item in (List<DB.WF_Mod_Testa>)db)
+                foreach (DB.WF_Mod_Testa item in db)
                 {
                     rVal.Add(GetDB(item));
                 }

@@ -80,13 +80,13 @@ namespace GestoreFramework
             string numeroRigaStr = GetChiamante(NomeClasse, methodName);
             try
             {
-                DB.WF_Mod_Testa_Categorie_Collection dbEnt = DB.WF_Mod_Testa_Categorie.GetByPk((object)CodiceWmt);
+                DB.WF_Mod_Testa_Categorie_Collection dbEnt = DB.WF_Mod_Testa_Categorie.GetByPk(CodiceWmt);
                 if (dbEnt == null)
                 {
                     return null;
                 }
                 clsWF_MTesta_Categorie_Collection rVal = new clsWF_MTesta_Categorie_Collection();
-                foreach (DB.WF_Mod_Testa_Categorie item in (List<DB.WF_Mod_Testa_Categorie>)dbEnt)
+                foreach (DB.WF_Mod_Testa_Categorie item in dbEnt)
                 {
                     rVal.Add(GetDB(item));
                 }
