@@ -69,7 +69,7 @@ namespace GestoreFramework
         public static List<clsWF_MCorpo_Categorie> GetByPk(int codiceWmc)
         {
             string methodName = "GetByPk";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Corpo_Categorie_Collection dbEnt = DB.WF_Mod_Corpo_Categorie.GetByPk(codiceWmc);
@@ -90,7 +90,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }

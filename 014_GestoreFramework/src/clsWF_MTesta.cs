@@ -101,7 +101,7 @@ namespace GestoreFramework
         public static clsWF_MTesta GetByPk(object Codice)
         {
             string methodName = "GetByPk";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Testa dbEnt = DB.WF_Mod_Testa.GetByPk(Codice);
@@ -113,7 +113,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -146,14 +146,14 @@ namespace GestoreFramework
         public static clsWF_MTesta_Collection GetAllCollection()
         {
             string methodName = "GetAllCollection";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 return GetDB(DB.WF_Mod_Testa.GetAllCollection());
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return new clsWF_MTesta_Collection();
             }
         }
@@ -164,14 +164,14 @@ namespace GestoreFramework
         public static clsWF_MTesta_Collection GetAllCollectionAttive()
         {
             string methodName = "GetAllCollectionAttive";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 return GetDB(DB.WF_Mod_Testa.GetAllValidiCollection_Ord(DB.WF_Mod_Testa.Columns.wmt_Descrizione));
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return new clsWF_MTesta_Collection();
             }
         }

@@ -77,7 +77,7 @@ namespace GestoreFramework
         public static clsWF_MTesta_Categorie_Collection GetCollectionByWmp_CodiceWmt(int CodiceWmt)
         {
             string methodName = "GetCollectionByWmp_CodiceWmt";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Testa_Categorie_Collection dbEnt = DB.WF_Mod_Testa_Categorie.GetByPk(CodiceWmt);
@@ -94,7 +94,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
