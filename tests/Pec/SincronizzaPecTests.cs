@@ -195,9 +195,9 @@ Content-Disposition: attachment; filename=""IT09876543210_00007_DT_001.xml""
         public void DietroLoSbloccoLaDecorrenzaTerminiDiUnaFatturaRicevutaEntraTraLeNotifiche()
         {
             const string idNotifica = "opec30@pec.fatturapa.it";
-            bool connesso = false;
+            bool cambioPassword = false;
             // l'utente di servizio con cui /n entra nella ditta, poi la categoria delle notifiche ricevute e dove archiviarle
-            Assert.True(ClsSecurity.ImpostaDatiLogin("admin", "", DatabasePec.Ditta, false, false, true, ClsStrutture.enumTipoProvenienzaLog.Servizio, ref connesso, true));
+            Assert.True(ClsSecurity.ImpostaDatiLogin("admin", "", DatabasePec.Ditta, false, false, true, ClsStrutture.enumTipoProvenienzaLog.Servizio, ref cambioPassword, true));
             string archivio = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), database.NomeDb + "_notifiche")).FullName;
             var categoria = new ClsCategoria(null);
             categoria.TestataCAT.Descrizione = "NotificheRicevute";
