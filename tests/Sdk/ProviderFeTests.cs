@@ -84,14 +84,14 @@ namespace Tests.Sdk
         {
             string file = Path.Combine(archivio, nome);
             ValidazioneFatturaTests.Fattura(NS, "FPR12", "FPR12", true).Save(file);
-            string ditta = null, err = null, commenti = null, xml = null, ivaOCF = null, errore = null, partitaIva = null, cFiscale = null, msg = null;
+            string ditta = null, err = null, cf = null, piva = null, numero = null, ragione = null, tipoGestionale = null, cfPrestatore = null, msg = null;
             bool firmato = false;
             DateTime data = DateTime.MinValue;
             var tipo = new ClsFE_TipoDocumento();
             var doc = new ClsDocumento(null);
             int id = 0;
             Assert.True(ClsFE_Consolle.GetDocFatturaElettronicaImportManuale(file, false, true, ref ditta, ref firmato, ref tipo, ref err, ref doc, ref data,
-                ref commenti, ref xml, ref ivaOCF, ref errore, ref partitaIva, ref cFiscale), err);
+                ref cf, ref piva, ref numero, ref ragione, ref tipoGestionale, ref cfPrestatore), err);
             doc.SetNomeFile(nome);
             doc.MantieniFileOriginale = true;
             Assert.True(doc.SalvaDocumentoNoMessaggiVideo(ref msg), msg + string.Join(Environment.NewLine, DatabaseSdk.Errori()));
