@@ -18,8 +18,7 @@ namespace Tests.Programmi
         {
             if (File.Exists(fileIni)) iniPrecedente = File.ReadAllBytes(fileIni);
             ClsGestioneMessaggi.SetMessaggiArray(true);
-            bool creato = CreaDataBaseBFTests.Crea(Nome);
-            Assert.True(creato, ClsGestioneMessaggi.GettMessaggiArray(true));
+            Assert.True(CreaDataBaseBFTests.Crea(Nome), ClsGestioneMessaggi.GettMessaggiArray(true));
         }
 
         public void Dispose()

@@ -29,8 +29,7 @@ namespace Tests.Programmi
         {
             if (File.Exists(fileIni)) iniPrecedente = File.ReadAllBytes(fileIni);
             ClsGestioneMessaggi.SetMessaggiArray(true);
-            bool creato = CreaDataBaseBFTests.Crea(Nome);
-            Assert.True(creato, ClsGestioneMessaggi.GettMessaggiArray(true));
+            Assert.True(CreaDataBaseBFTests.Crea(Nome), ClsGestioneMessaggi.GettMessaggiArray(true));
 
             string cifrata = "", errore = "";
             Assert.True(ClsEncryptionSecurity.EncryptDataOne(Pwd, ref cifrata, ref errore), errore);
