@@ -47,9 +47,9 @@ namespace Tests.Programmi
         /// <summary>Il database creato come lo crea CreaDataBaseBF (Frm_ParametriDB, pulsante Salva); Accessodb.ini punta a lui.</summary>
         public static bool Crea(string nome)
         {
-            using (ClsGestioneDB objgestioneDB = new ClsGestioneDB(null))
+            using (ClsGestioneDB gestioneDB = new ClsGestioneDB(null))
             {
-                return objgestioneDB.CreaNuovoDatabase(Server, nome, Utente, Password, "SQLSERVER");
+                return gestioneDB.CreaNuovoDatabase(Server, nome, Utente, Password, "SQLSERVER");
             }
         }
 
@@ -72,11 +72,11 @@ namespace Tests.Programmi
         {
             string indicizzati = Directory.CreateDirectory(Path.Combine(cartella, "Indicizzati")).FullName;
             string aggiornamenti = Directory.CreateDirectory(Path.Combine(cartella, "Aggiornamenti")).FullName;
-            ClsGestioneDB clsGestioneDB = new ClsGestioneDB(null);
+            ClsGestioneDB gestioneDB = new ClsGestioneDB(null);
 
-            Assert.True(clsGestioneDB.SalvaImpostazioniIniziali(cartella, indicizzati, aggiornamenti));
+            Assert.True(gestioneDB.SalvaImpostazioniIniziali(cartella, indicizzati, aggiornamenti));
             Assert.True(Crea(nome), string.Join(Environment.NewLine, Messaggi()));
-            Assert.True(clsGestioneDB.SalvaImpostazioniInizialiCartelleDb(cartella, indicizzati, aggiornamenti));
+            Assert.True(gestioneDB.SalvaImpostazioniInizialiCartelleDb(cartella, indicizzati, aggiornamenti));
 
             Assert.Equal(new[] { "Database creato correttamente." }, Messaggi());
             foreach (string nomeCartella in new[] { "Sorgente", "Scollegati", "Reindicizzati", "Modificati" })
@@ -90,7 +90,7 @@ namespace Tests.Programmi
 
             // Frm_ParametriIniziali: le cartelle dell'utente admin scelte una per una
             string[] sotto = new[] { "Sorgente", "Scollegati", "Reindicizzati", "Modificati" }.Select(c => Path.Combine(cartella, c)).ToArray();
-            Assert.True(clsGestioneDB.SalvaImpostazioniIniziali(sotto[0], sotto[1], sotto[2], sotto[3], indicizzati, ""));
+            Assert.True(gestioneDB.SalvaImpostazioniIniziali(sotto[0], sotto[1], sotto[2], sotto[3], indicizzati, ""));
             Utenti admin = Utenti.GetByPk("Admin");
             Assert.Equal(sotto, new[] { admin.CartellaSorgente, admin.CartellaScollegati, admin.CartellaReindicizzati, admin.CartellaModificati });
 
