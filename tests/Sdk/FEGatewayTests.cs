@@ -119,14 +119,14 @@ namespace Tests.Sdk
             if (!radiceEsisteva && Directory.Exists(radice)) Directory.Delete(radice, true);
         }
 
-        /// <summary>Le impostazioni di ElreVan_Gui.xml: utente e ditta di Business File, provider DocEasy (2).</summary>
+        /// <summary>Le impostazioni di ElreVan_Gui.xml: utente e ditta di Business File, provider DocEasy.</summary>
         private static FEGatewayDiProva Gateway()
         {
             var gateway = new FEGatewayDiProva();
             gateway.SDK_SetSetting("username", DatabaseSdk.Utente);
             gateway.SDK_SetSetting("password", ClsSecurity.ComputeHashSHA2(Password));
             gateway.SDK_SetSetting("ditta", DatabaseSdk.Ditta);
-            gateway.SDK_SetSetting("id_provider_invio_fatture_emesse", "2");
+            gateway.SDK_SetSetting("id_provider_invio_fatture_emesse", ((int)FEGateway.EnumTipoDriverFornitore.DOC).ToString());
             return gateway;
         }
 
