@@ -31,17 +31,17 @@ namespace Tests
             File.WriteAllText(eml, PecMail(xmlNamespace, hash).Replace("\n", "\r\n"));
 
             // what LetturaNotifiche does with each mail of the mailbox
-            EmailWrapper em = new EmailWrapper(PathChilkat);
-            Assert.True(em.LoadEml(eml));
-            Assert.Equal(1, em.NumAttachments);
-            Assert.Equal("daticert.xml", em.GetAttachmentFilename(0));
-            Assert.True(em.SaveAttachedFile(0, _dir));
+            EmailWrapper email = new EmailWrapper(PathChilkat);
+            Assert.True(email.LoadEml(eml));
+            Assert.Equal(1, email.NumAttachments);
+            Assert.Equal("daticert.xml", email.GetAttachmentFilename(0));
+            Assert.True(email.SaveAttachedFile(0, _dir));
 
             GestorePEC gestorePec = new GestorePEC() { PathChilkatAssembly = PathChilkat };
             GestorePEC.TipoNotifica tipoNotifica = GestorePEC.TipoNotifica.NESSUNO;
             object datiNotifica = null;
             string errori = "";
-            Assert.True(gestorePec.AnalizzaMail(true, Path.Combine(_dir, "daticert.xml"), "@pec.fatturapa.it", "IT01234567890_", "", em, new ZipWrapper(PathChilkat),
+            Assert.True(gestorePec.AnalizzaMail(true, Path.Combine(_dir, "daticert.xml"), "@pec.fatturapa.it", "IT01234567890_", "", email, new ZipWrapper(PathChilkat),
                 _dir, "", "preavviso", true, ref tipoNotifica, ref datiNotifica, ref errori), errori);
 
             Assert.Equal(GestorePEC.TipoNotifica.SDI, tipoNotifica);

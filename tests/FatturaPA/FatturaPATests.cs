@@ -113,17 +113,17 @@ namespace Tests.FatturaPA
                 Assert.Equal(new[] { "Mario", "Rossi" }, letta.FatturaElettronicaHeader.CessionarioCommittente.DatiAnagrafici.Anagrafica.Items);
                 Assert.Null(letta.FatturaElettronicaHeader.CessionarioCommittente.DatiAnagrafici.IdFiscaleIVA);
                 Assert.Equal(RegimeFiscaleType.RF01, letta.FatturaElettronicaHeader.CedentePrestatore.DatiAnagrafici.RegimeFiscale);
-                FatturaElettronicaBodyType c = letta.FatturaElettronicaBody.Single();
-                Assert.Equal(TipoDocumentoType.TD01, c.DatiGenerali.DatiGeneraliDocumento.TipoDocumento);
-                Assert.Equal(new DateTime(2024, 3, 5), c.DatiGenerali.DatiGeneraliDocumento.Data);
-                Assert.True(c.DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumentoSpecified);
-                Assert.Equal(122.00m, c.DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumento);
-                Assert.False(c.DatiGenerali.DatiGeneraliDocumento.ArrotondamentoSpecified);
-                Assert.Equal(2.00m, c.DatiBeniServizi.DettaglioLinee.Single().Quantita);
-                Assert.False(c.DatiBeniServizi.DatiRiepilogo.Single().NaturaSpecified);
-                Assert.Equal(EsigibilitaIVAType.I, c.DatiBeniServizi.DatiRiepilogo.Single().EsigibilitaIVA);
-                Assert.Equal(ModalitaPagamentoType.MP05, c.DatiPagamento.Single().DettaglioPagamento.Single().ModalitaPagamento);
-                Assert.Equal(new DateTime(2024, 4, 30), c.DatiPagamento.Single().DettaglioPagamento.Single().DataScadenzaPagamento);
+                FatturaElettronicaBodyType corpoLetto = letta.FatturaElettronicaBody.Single();
+                Assert.Equal(TipoDocumentoType.TD01, corpoLetto.DatiGenerali.DatiGeneraliDocumento.TipoDocumento);
+                Assert.Equal(new DateTime(2024, 3, 5), corpoLetto.DatiGenerali.DatiGeneraliDocumento.Data);
+                Assert.True(corpoLetto.DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumentoSpecified);
+                Assert.Equal(122.00m, corpoLetto.DatiGenerali.DatiGeneraliDocumento.ImportoTotaleDocumento);
+                Assert.False(corpoLetto.DatiGenerali.DatiGeneraliDocumento.ArrotondamentoSpecified);
+                Assert.Equal(2.00m, corpoLetto.DatiBeniServizi.DettaglioLinee.Single().Quantita);
+                Assert.False(corpoLetto.DatiBeniServizi.DatiRiepilogo.Single().NaturaSpecified);
+                Assert.Equal(EsigibilitaIVAType.I, corpoLetto.DatiBeniServizi.DatiRiepilogo.Single().EsigibilitaIVA);
+                Assert.Equal(ModalitaPagamentoType.MP05, corpoLetto.DatiPagamento.Single().DettaglioPagamento.Single().ModalitaPagamento);
+                Assert.Equal(new DateTime(2024, 4, 30), corpoLetto.DatiPagamento.Single().DettaglioPagamento.Single().DataScadenzaPagamento);
             }
             finally
             {

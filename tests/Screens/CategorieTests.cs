@@ -158,8 +158,8 @@ namespace Tests.Screens
         /// il rilascio e il clic sulla casella che la spunta o la toglie.</summary>
         private static void Clic(RadGridView grd, string colonna)
         {
-            var r = grd.GetCellDisplayRectangle(grd.Columns[colonna].Index, grd.CurrentRow.Index, false);
-            var mouse = new MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width / 2, r.Y + r.Height / 2, 0);
+            var cella = grd.GetCellDisplayRectangle(grd.Columns[colonna].Index, grd.CurrentRow.Index, false);
+            var mouse = new MouseEventArgs(MouseButtons.Left, 1, cella.X + cella.Width / 2, cella.Y + cella.Height / 2, 0);
             foreach (string evento in new[] { "OnMouseDown", "OnMouseUp", "OnMouseClick" })
                 typeof(DataGridView).GetMethod(evento, BindingFlags.Instance | BindingFlags.NonPublic).Invoke(grd, new object[] { mouse });
         }
@@ -371,15 +371,15 @@ namespace Tests.Screens
         public void ArchiviazioneSostitutivaSiApreSulTipoDocumentoSenzaDomande()
         {
             db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, flgDocEasy, LUL) VALUES (21, 'Fatture', 'N', 'N', 'N', 'N'), (22, 'Contratti', 'N', 'N', 'N', 'N')");
-            ClsAssCategoriaTipoDocumento ass = new ClsAssCategoriaTipoDocumento(null);
-            ass.TestaAssociazione = TestaTipoDocumento.GetAllCollection().Single(t => t.Codice == 22);
-            ass.CorpoAssociazione = new List<CorpoAssCategoriaTipoDocumento>();
+            ClsAssCategoriaTipoDocumento associazione = new ClsAssCategoriaTipoDocumento(null);
+            associazione.TestaAssociazione = TestaTipoDocumento.GetAllCollection().Single(t => t.Codice == 22);
+            associazione.CorpoAssociazione = new List<CorpoAssCategoriaTipoDocumento>();
             List<string> domande = new List<string>();
             using (Timer timer = new Timer { Interval = 50 })
             {
                 timer.Tick += (s, e) => { foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Visible && f.Modal).ToArray()) { domande.Add(f.GetType().Name); f.Close(); } };
                 timer.Start();
-                using (Frm_AssociaCampiArchSost frm = new Frm_AssociaCampiArchSost(ass))
+                using (Frm_AssociaCampiArchSost frm = new Frm_AssociaCampiArchSost(associazione))
                 {
                     frm.Show();
                     Application.DoEvents();
