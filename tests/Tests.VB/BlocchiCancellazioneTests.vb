@@ -36,9 +36,9 @@ Public Class BlocchiCancellazioneTests
 
     ''' <summary>The guards as the ERP's programs create them (BEQQNOIN), their messages collected.</summary>
     Private Function Blocchi(ByVal menu As CLE__MENU) As CLEQQNOIN
-        Dim obj As Object = Nothing, errore As String = ""
-        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BEVEBOLL", "BEQQNOIN", obj, errore), errore)
-        Dim noin As CLEQQNOIN = CType(obj, CLEQQNOIN)
+        Dim istanza As Object = Nothing, errore As String = ""
+        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BEVEBOLL", "BEQQNOIN", istanza, errore), errore)
+        Dim noin As CLEQQNOIN = CType(istanza, CLEQQNOIN)
         AddHandler noin.RemoteEvent, Sub(sender As Object, ByRef e As NTSEventArgs) messaggi.Add(e.Message)
         Assert.True(noin.Init(menu.App, Nothing, Nothing, "", False, "", ""))
         Return noin

@@ -39,9 +39,9 @@ Public Class HookTests
 
         Dim menu As CLE__MENU = database.Menu()
         NuovoLogErrori(menu.App)
-        Dim obj As Object = Nothing, errore As String = ""
-        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BEVEBOLL", "BEHHBUSF", obj, errore), errore)
-        hook = CType(obj, CLEHHBUSF)
+        Dim istanza As Object = Nothing, errore As String = ""
+        Assert.True(CLN__STD.NTSIstanziaDll(menu.App.ServerDir, menu.App.NetDir, "BEVEBOLL", "BEHHBUSF", istanza, errore), errore)
+        hook = CType(istanza, CLEHHBUSF)
         AddHandler hook.RemoteEvent, Sub(s As Object, ByRef e As NTSEventArgs) eventi.Add(e.TipoEvento & ":" & e.Message)
         Assert.True(hook.Init(menu.App, Nothing, Nothing, "", False, "", ""))
         hook.businessFileAttivo = CLEHHBUSF.enumBusinessFileAttivo.ATTIVO

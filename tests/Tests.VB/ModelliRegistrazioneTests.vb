@@ -132,8 +132,8 @@ Public Class ModelliRegistrazioneTests
         End Using
         Assert.Equal("", TestoLog(log))
 
-        Dim t As DataTable = TnetSql.ExecuteReader("SELECT codditt, tb_descrmodello, tb_causale, tb_tipodocumento, tb_regauto, tb_operat FROM HHNTSPJ_FEPA_ModelliRegistrazione WHERE tb_codmodello = 1")
-        Assert.Equal({DatabaseSytaVan.Ditta, "Consulenze", "10", "F", "S", DatabaseSytaVan.Utente}, t.Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray())
+        Dim salvato As DataTable = TnetSql.ExecuteReader("SELECT codditt, tb_descrmodello, tb_causale, tb_tipodocumento, tb_regauto, tb_operat FROM HHNTSPJ_FEPA_ModelliRegistrazione WHERE tb_codmodello = 1")
+        Assert.Equal({DatabaseSytaVan.Ditta, "Consulenze", "10", "F", "S", DatabaseSytaVan.Utente}, salvato.Rows(0).ItemArray.Select(Function(v) CStr(v)).ToArray())
         Assert.Equal(1, Conta("HHNTSPJ_FEPA_MODELLI_IVA", "mi_codmodello", 1))
         Assert.Equal(1, Conta("HHNTSPJ_FEPA_MODELLI_CONTROP", "mc_codmodello", 1))
         Assert.Equal(1, Conta("HHNTSPJ_FEPA_ModelliFornitori", "mf_codmodello", 1))
