@@ -1,8 +1,0 @@
-using System;
-
-namespace GestoreFramework
-{
-    public partial class ClsDocumento : Cls_Base, IDisposable, ICloneable
-    {
-    }
-}
