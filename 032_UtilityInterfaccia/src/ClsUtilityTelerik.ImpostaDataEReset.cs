@@ -20,7 +20,7 @@ namespace UtilityInterfaccia
         /// <summary>
         /// "Reset della griglia": il layout salvato viene cancellato alla chiusura (clsLayoutGriglie, Tag "RESET")
         /// </summary>
-        private static void r_Click(object sender, EventArgs e)
+        private static void ResetGriglia_Click(object sender, EventArgs e)
             {
             RadGridView grd = (RadGridView)((RadMenuItem)sender).Tag;
             grd.Tag = "RESET";

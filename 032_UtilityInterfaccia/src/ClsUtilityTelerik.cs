@@ -286,7 +286,7 @@ namespace UtilityInterfaccia
                     //
                     RadMenuItem ResetGriglia = new RadMenuItem();
                     ResetGriglia.Text = "Reset della griglia";
-                    ResetGriglia.Click += new EventHandler(r_Click);
+                    ResetGriglia.Click += new EventHandler(ResetGriglia_Click);
                     ResetGriglia.Tag = sender;
                     
                     if (e.ContextMenu.Items.All(x => x.Text!=ResetGriglia.Text))
