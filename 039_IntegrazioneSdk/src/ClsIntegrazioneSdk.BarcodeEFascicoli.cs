@@ -323,12 +323,12 @@ namespace IntegrazioneSdk
 
                 objDocumento.ValoriCorpo.Find(c => c.CorpoCat.Nome.Equals("BarcodeNTSP")).Valore = barcode;
 
-                foreach (KeyValuePair<string, object> cpLinkVectore in lstCmapiPossibilitConValore)
+                foreach (KeyValuePair<string, object> campoValore in lstCmapiPossibilitConValore)
                 {
                     for (int z = 0; z < objDocumento.ValoriCorpo.Count; z++)
                     {
-                        if (cpLinkVectore.Key == objDocumento.ValoriCorpo[z].CorpoCat.Nome)
-                            objDocumento.ValoriCorpo[z].Valore = cpLinkVectore.Value.ToString();
+                        if (campoValore.Key == objDocumento.ValoriCorpo[z].CorpoCat.Nome)
+                            objDocumento.ValoriCorpo[z].Valore = campoValore.Value.ToString();
 
                     }
 
