@@ -241,7 +241,7 @@ namespace UtilityInterfaccia
         private static void TextBoxElement_ValueChanging(object sender, CancelEventArgs e)
             {
             ValueChangingEventArgs arg = e as ValueChangingEventArgs;
-            if ((object)arg != null)
+            if (arg != null)
                 {
                 arg.Cancel = true;
                 }

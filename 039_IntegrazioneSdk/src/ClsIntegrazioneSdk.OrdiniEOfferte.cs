@@ -73,7 +73,7 @@ namespace IntegrazioneSdk
                         if (int.TryParse(rigaOrdine["mo_riga"].ToString(), out riga))
                         {
                             if (OrdiniRiga_CreazioneChiaviSalvataggio(AziendaBus, DittaBUS, tipoOggetto, anno,
-                                    serie, numeroOrdine, (int)riga, 0, 0, ref informazioniSalvataggio))
+                                    serie, numeroOrdine, riga, 0, 0, ref informazioniSalvataggio))
                             {
                                 if (SdkFunzioni.SDKFascicolazioneAutomaticaPossibile(informazioniSalvataggio, out Errore))
                                 {
@@ -525,7 +525,7 @@ namespace IntegrazioneSdk
                         if (int.TryParse(rigaOrdine["mo_riga"].ToString(), out riga))
                         {
                             if (CRM_OffertaRiga_CreazioneChiaviSalvataggio(AziendaBus, DittaBUS, tipoOggetto, anno,
-                                    serie, numeroOrdine, versione, (int)riga, 0, 0,0,false, ref informazioniSalvataggio))
+                                    serie, numeroOrdine, versione, riga, 0, 0,0,false, ref informazioniSalvataggio))
                             {
                                 if (SdkFunzioni.SDKFascicolazioneAutomaticaPossibile(informazioniSalvataggio, out Errore))
                                 {

@@ -53,7 +53,7 @@ namespace IntegrazioneSdk
         {
             try
             {
-                if (ClsBusUtenti.GetByUtenteBed((object)loginUtente) == null)
+                if (ClsBusUtenti.GetByUtenteBed(loginUtente) == null)
                 {
                     if (bVisMsgUtenteNonEsistente)
                     {
@@ -79,7 +79,7 @@ namespace IntegrazioneSdk
             try
             {
                 ClsDitte ditta = new ClsDitte();
-                ditta = (ClsDitte)ditta.GetByPK((object)codiceDitta);
+                ditta = ditta.GetByPK(codiceDitta);
                 if (ditta == null)
                 {
                     if (bVisMsgDittaNonEsistente)
