@@ -743,11 +743,11 @@ namespace IntegrazioneSdk
         private static void Chiudi_E_Firma_Lotto(ref bool bret, int idCertificatoFirma, ClsDigitalSign objDigitalSign, structListaLottiGestore _lotto, ref bool bretLotto, ref string sErroreLotto, ClsASLottiTestata clsLottoCorrente)
         {
             List<Utility.Documento> lstDocumenti = null;
-            ClsASLottiCorpo_Collection localClsASLottiCorpo_Collection = ClsASLottiCorpo.GetByLotto(_lotto.codLotto);
+            ClsASLottiCorpo_Collection corpoLotto = ClsASLottiCorpo.GetByLotto(_lotto.codLotto);
             lstDocumenti = new List<Utility.Documento>();
-            foreach (ClsASLottiCorpo localClsASLottiCorpo_Collection_loopVariable in localClsASLottiCorpo_Collection)
+            foreach (ClsASLottiCorpo rigaLotto in corpoLotto)
             {
-                ClsDocumento doc = ClsDocumento.GetDocumentoById(localClsASLottiCorpo_Collection_loopVariable.CodCategoria.Value, localClsASLottiCorpo_Collection_loopVariable.CodCampo.Value, false);
+                ClsDocumento doc = ClsDocumento.GetDocumentoById(rigaLotto.CodCategoria.Value, rigaLotto.CodCampo.Value, false);
                 Utility.Documento itemDocumento = new Utility.Documento();
                 itemDocumento.idCategoria = doc.IdCategoria.Value;
                 itemDocumento.idDocumento = doc.IdDocumento.Value;
