@@ -145,7 +145,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, "Eccezione nel caricamento form:" + ex.Message, ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, "Eccezione nel caricamento form:" + ex.Message, ClsStrutture.enumTipoErrore.Error);
             }
         }
 
@@ -159,7 +159,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, "Errore in chiusura form: " + Environment.NewLine + ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, "Errore in chiusura form: " + Environment.NewLine + ex.ToString(), ClsStrutture.enumTipoErrore.Error);
             }
         }
 
@@ -172,19 +172,19 @@ namespace TelerikWinFormGriglie
                 this.Text = this.CostruisciTitoloForm();
                 if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.GestAccessoRestrizioniTabella)
                 {
-                    this.grd.DataSource = (object)this.listaDirittiGruppi;
+                    this.grd.DataSource = this.listaDirittiGruppi;
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.UtenteDiritti)
                 {
-                    this.grd.DataSource = (object)this.listaDirittiDitta;
+                    this.grd.DataSource = this.listaDirittiDitta;
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.AnagGruppoGestDirittiGruppi)
                 {
-                    this.grd.DataSource = (object)this.listaDirittiGruppi;
+                    this.grd.DataSource = this.listaDirittiGruppi;
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.AnagGruppiUtentiDitteGruppi)
                 {
-                    this.grd.DataSource = (object)this.listaDirittiDitta;
+                    this.grd.DataSource = this.listaDirittiDitta;
                 }
 
                 if (grd.Rows.Count > 0)
@@ -217,7 +217,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, "Si è verificata la seguente eccezione nel caricamento form impostazione diritti oggetti:" + ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, "Si è verificata la seguente eccezione nel caricamento form impostazione diritti oggetti:" + ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -317,7 +317,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -448,7 +448,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, "Si è verificata la seguente eccezione nella routine di settaggio form impostazione diritti oggetti:" + ex.Message, ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, "Si è verificata la seguente eccezione nella routine di settaggio form impostazione diritti oggetti:" + ex.Message, ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -463,7 +463,7 @@ namespace TelerikWinFormGriglie
                 if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.AnagGruppoGestDirittiGruppi)
                 {
                     this.listaDirittiGruppi = this.GetListaGruppiByGrid(this.grd);
-                    ClsDirittiGruppi.senderStatico = (object)this;
+                    ClsDirittiGruppi.senderStatico = this;
                     bool seti = false;
                     if (this.tipoGestito == ClsStrutture.enumOggettiPerDiritti.TabellaBase)
                         seti = ClsDirittiGruppi.SetDirittiGruppoDaOggetto(this.listaDirittiGruppi, this.identificatoreTipologia, this.iCodiceTabellaBase);
@@ -471,34 +471,34 @@ namespace TelerikWinFormGriglie
                         seti = ClsDirittiGruppi.SetDirittiGruppoDaOggetto(this.listaDirittiGruppi, this.identificatoreTipologia, this.iCodiceCategoria);
 
                     if (!seti)
-                        ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
+                        ClsGestioneMessaggi.GeneraErrore(this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.AnagGruppiUtentiDitteGruppi)
                 {
                     this.listaDirittiDitta = this.GetListaDitteByGrid(this.grd);
-                    ClsDirittiDitta.senderStatico = (object)this;
+                    ClsDirittiDitta.senderStatico = this;
                     if (!ClsDirittiDitta.SetDirittiDittaDaOggetto(this.listaDirittiDitta, this.identificatoreTipologia, this.iCodiceTabellaBase, out msgToShow))
-                        ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
+                        ClsGestioneMessaggi.GeneraErrore(this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.GestAccessoRestrizioniTabella)
                 {
                     this.listaDirittiGruppi = this.GetListaGruppiByGrid(this.grd);
-                    ClsDirittiGruppi.senderStatico = (object)this;
+                    ClsDirittiGruppi.senderStatico = this;
                     if (!ClsDirittiGruppi.SetDirittiGruppoDaGruppo(this.listaDirittiGruppi, this.identificatoreTipologia, this.codGruppo))
-                        ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
+                        ClsGestioneMessaggi.GeneraErrore(this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.UtenteDiritti)
                 {
                     this.listaDirittiDitta = this.GetListaDitteByGrid(this.grd);
-                    ClsDirittiDitta.senderStatico = (object)this;
+                    ClsDirittiDitta.senderStatico = this;
                     if (!ClsDirittiDitta.SetDirittiDittaDaDitta(this.listaDirittiDitta, this.identificatoreTipologia, this.codDitta, out msgToShow))
-                        ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
+                        ClsGestioneMessaggi.GeneraErrore(this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 return;
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -512,18 +512,18 @@ namespace TelerikWinFormGriglie
                 if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.AnagGruppoGestDirittiGruppi)
                 {
                     int codiceOggetto = this.tipoGestito == ClsStrutture.enumOggettiPerDiritti.Categoria ? this.iCodiceCategoria : this.iCodiceTabellaBase;
-                    grid.DataSource = (object)ClsDirittiGruppi.GetDirittiGruppiDaOggetto(this.identificatoreTipologia, codiceOggetto);
+                    grid.DataSource = ClsDirittiGruppi.GetDirittiGruppiDaOggetto(this.identificatoreTipologia, codiceOggetto);
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.GestAccessoRestrizioniTabella)
                 {
-                    grid.DataSource = (object)ClsDirittiGruppi.GetDirittiGruppiDaGruppi(this.identificatoreTipologia, this.codGruppo);
+                    grid.DataSource = ClsDirittiGruppi.GetDirittiGruppiDaGruppi(this.identificatoreTipologia, this.codGruppo);
                 }
 
                 this.ImpostazioniGriglia();
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
             }
         }
 
@@ -531,7 +531,7 @@ namespace TelerikWinFormGriglie
         {
             this.NomeMetodo = "ReloadGrid";
             string strChiamante = GetChiamante("Frm_DirittiGruppo", this.NomeMetodo);
-            grid.DataSource = (object)lstDirittiGruppi;
+            grid.DataSource = lstDirittiGruppi;
             this.ImpostazioniGriglia();
         }
 
@@ -539,7 +539,7 @@ namespace TelerikWinFormGriglie
         {
             this.NomeMetodo = "ReloadGrid";
             string strChiamante = GetChiamante("Frm_DirittiGruppo", this.NomeMetodo);
-            grid.DataSource = (object)lstDirittiDitta;
+            grid.DataSource = lstDirittiDitta;
             this.ImpostazioniGriglia();
         }
 
@@ -602,7 +602,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -631,7 +631,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -646,20 +646,20 @@ namespace TelerikWinFormGriglie
                 foreach (GridViewRowInfo row in grd.Rows)
                 {
                     ClsDirittiGruppi dirittoGruppo = new ClsDirittiGruppi();
-                    dirittoGruppo.CodGruppo = ((object)row.Cells["CodGruppo"].Value).ToString();
-                    dirittoGruppo.DescrizioneOggetto = row.Cells["DescrizioneOggetto"].Value == null ? string.Empty : ((object)row.Cells["DescrizioneOggetto"].Value).ToString();
-                    dirittoGruppo.Codice = new int?((int)row.Cells["Codice"].Value);
+                    dirittoGruppo.CodGruppo = row.Cells["CodGruppo"].Value.ToString();
+                    dirittoGruppo.DescrizioneOggetto = row.Cells["DescrizioneOggetto"].Value == null ? string.Empty : row.Cells["DescrizioneOggetto"].Value.ToString();
+                    dirittoGruppo.Codice = (int)row.Cells["Codice"].Value;
                     dirittoGruppo.CopiaFile = (bool)row.Cells["CopiaFile"].Value;
                     dirittoGruppo.Lettura = (bool)row.Cells["Lettura"].Value;
                     dirittoGruppo.Scrittura = (bool)row.Cells["Scrittura"].Value;
-                    dirittoGruppo.Tipo = ((object)row.Cells["Tipo"].Value).ToString();
+                    dirittoGruppo.Tipo = row.Cells["Tipo"].Value.ToString();
                     list.Add(dirittoGruppo);
                 }
                 return list;
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return (List<ClsDirittiGruppi>)null;
             }
         }
@@ -674,19 +674,19 @@ namespace TelerikWinFormGriglie
                 foreach (GridViewRowInfo row in grd.Rows)
                 {
                     ClsDirittiDitta dirittoDitta = new ClsDirittiDitta();
-                    dirittoDitta.Ditta = row.Cells["Ditta"].Value == null ? string.Empty : ((object)row.Cells["Ditta"].Value).ToString();
-                    dirittoDitta.Codice = new int?((int)row.Cells["Codice"].Value);
+                    dirittoDitta.Ditta = row.Cells["Ditta"].Value == null ? string.Empty : row.Cells["Ditta"].Value.ToString();
+                    dirittoDitta.Codice = (int)row.Cells["Codice"].Value;
                     dirittoDitta.Lettura = (bool)row.Cells["Lettura"].Value;
                     dirittoDitta.Scrittura = (bool)row.Cells["Scrittura"].Value;
-                    dirittoDitta.DescrizioneOggetto = row.Cells["DescrizioneOggetto"].Value == null ? string.Empty : ((object)row.Cells["DescrizioneOggetto"].Value).ToString();
-                    dirittoDitta.Tipo = ((object)row.Cells["Tipo"].Value).ToString();
+                    dirittoDitta.DescrizioneOggetto = row.Cells["DescrizioneOggetto"].Value == null ? string.Empty : row.Cells["DescrizioneOggetto"].Value.ToString();
+                    dirittoDitta.Tipo = row.Cells["Tipo"].Value.ToString();
                     list.Add(dirittoDitta);
                 }
                 return list;
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return (List<ClsDirittiDitta>)null;
             }
         }
@@ -705,7 +705,7 @@ namespace TelerikWinFormGriglie
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
             }
         }
 
@@ -723,16 +723,16 @@ namespace TelerikWinFormGriglie
                 if (sender.GetType().ToString() == "Telerik.WinControls.UI.GridViewCellInfo")
                 {
                     if (((GridViewCellInfo)sender).ColumnInfo.FieldName == "Scrittura" && Convert.ToBoolean(e.Value))
-                        e.Row.Cells["Lettura"].Value = (object)Convert.ToBoolean(true);
+                        e.Row.Cells["Lettura"].Value = true;
                     if (((GridViewCellInfo)sender).ColumnInfo.FieldName == "Lettura" && !Convert.ToBoolean(e.Value))
-                        e.Row.Cells["Scrittura"].Value = (object)Convert.ToBoolean(false);
+                        e.Row.Cells["Scrittura"].Value = false;
                 }
                 else if (sender.GetType().ToString() == "Telerik.WinControls.UI.GridCheckBoxCellElement")
                 {
                     if (((GridCellElement)sender).ColumnInfo.FieldName == "Scrittura" && Convert.ToBoolean(e.Value))
-                        e.Row.Cells["Lettura"].Value = (object)Convert.ToBoolean(true);
+                        e.Row.Cells["Lettura"].Value = true;
                     if (((GridCellElement)sender).ColumnInfo.FieldName == "Lettura" && !Convert.ToBoolean(e.Value))
-                        e.Row.Cells["Scrittura"].Value = (object)Convert.ToBoolean(false);
+                        e.Row.Cells["Scrittura"].Value = false;
                 }                   
              }
             catch (Exception e1)
@@ -757,10 +757,10 @@ namespace TelerikWinFormGriglie
                         if (!Convert.ToBoolean(e.Value))
                         {
                             if (!Convert.ToBoolean(this.grd.CurrentRow.Cells["Lettura"].Value))
-                                this.grd.CurrentRow.Cells["Lettura"].Value = (object)Convert.ToBoolean(true);
+                                this.grd.CurrentRow.Cells["Lettura"].Value = true;
                         }
                         else
-                            this.grd.CurrentRow.Cells["Scrittura"].Value = (object)Convert.ToBoolean(false);
+                            this.grd.CurrentRow.Cells["Scrittura"].Value = false;
                     }
                     if (((GridViewCellInfo)this.grd.CurrentRow.Cells["Lettura"]).IsCurrent)
                     {
@@ -768,14 +768,14 @@ namespace TelerikWinFormGriglie
                             return;
 
                         if (!Convert.ToBoolean(e.Value) && !Convert.ToBoolean(this.grd.CurrentRow.Cells["Lettura"].Value))
-                            this.grd.CurrentRow.Cells["Scrittura"].Value = (object)Convert.ToBoolean(false);
+                            this.grd.CurrentRow.Cells["Scrittura"].Value = false;
                     }
                 }
                 return;
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
@@ -790,18 +790,18 @@ namespace TelerikWinFormGriglie
                 {
                     if (!Convert.ToBoolean(this.grd.CurrentRow.Cells["Scrittura"].Value))
                     {
-                        this.grd.CurrentRow.Cells["Scrittura"].Value = (object)Convert.ToBoolean(true);
+                        this.grd.CurrentRow.Cells["Scrittura"].Value = true;
                         if (!Convert.ToBoolean(this.grd.CurrentRow.Cells["Lettura"].Value))
-                            this.grd.CurrentRow.Cells["Lettura"].Value = (object)Convert.ToBoolean(true);
+                            this.grd.CurrentRow.Cells["Lettura"].Value = true;
                     }
                     else
-                        this.grd.CurrentRow.Cells["Scrittura"].Value = (object)Convert.ToBoolean(false);
+                        this.grd.CurrentRow.Cells["Scrittura"].Value = false;
                 }
                 return;
             }
             catch (Exception ex)
             {
-                ClsGestioneMessaggi.GeneraErrore((object)this, strChiamante, ((object)ex).ToString(), ClsStrutture.enumTipoErrore.Error);
+                ClsGestioneMessaggi.GeneraErrore(this, strChiamante, ex.ToString(), ClsStrutture.enumTipoErrore.Error);
                 return;
             }
         }
