@@ -176,7 +176,7 @@ namespace TelerikWinFormGriglie
 
             foreach (object obj in flowLayoutPanel1.Controls)
             {
-                if (obj.GetType().Name.ToString().ToLower() == "ucVisualizzatoreMultifile".ToString().ToLower())
+                if (obj.GetType().Name.ToLower() == "ucVisualizzatoreMultifile".ToLower())
                 {
                     try
                     {

@@ -262,7 +262,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                if (e.Row.GetType().Name.ToString().ToLower() != "GridViewFilteringRowInfo".ToString().ToLower())
+                if (e.Row.GetType().Name.ToLower() != "GridViewFilteringRowInfo".ToLower())
                 {
                     if(e.Column.Name != "AssociatoMFBF_chk")
                         e.Cancel = true;
@@ -355,17 +355,17 @@ namespace TelerikWinFormGriglie
                 {
                     if (ctrl.Name != panelStatoDocumento.Name && ctrl.Name != btnMaster2.Name && ctrl.Name != btnMaster.Name && ctrl.Name != dtMaster2.Name && ctrl.Name != dtMaster.Name && ctrl.Name != txtMaster2.Name && ctrl.Name != cmbMaster2.Name && ctrl.Name != txtMaster.Name && ctrl.Name != lblMaster.Name && ctrl.Name != cmbStatoDocumento.Name && ctrl.Name != lblStatoDocumento.Name)
                     {
-                        if (ctrl.GetType().Name.ToString().Trim().ToLower() == "RadTextBox".ToString().Trim().ToLower())
+                        if (ctrl.GetType().Name.Trim().ToLower() == "RadTextBox".Trim().ToLower())
                         {
-                            ((RadTextBox)(object)ctrl).Text = "";
+                            ((RadTextBox)ctrl).Text = "";
                         }
-                        if (ctrl.GetType().Name.ToString().Trim().ToLower() == "RadDateTimePicker".ToString().Trim().ToLower())
+                        if (ctrl.GetType().Name.Trim().ToLower() == "RadDateTimePicker".Trim().ToLower())
                         {
-                            ((RadDateTimePicker)(object)ctrl).Value = dtMaster.Value;
+                            ((RadDateTimePicker)ctrl).Value = dtMaster.Value;
                         }
-                        if (ctrl.GetType().Name.ToString().Trim().ToLower() == "RadDropDownList".ToString().Trim().ToLower())
+                        if (ctrl.GetType().Name.Trim().ToLower() == "RadDropDownList".Trim().ToLower())
                         {
-                            RadDropDownList cmb = (RadDropDownList)(object)ctrl;
+                            RadDropDownList cmb = (RadDropDownList)ctrl;
                             CaricaCombo(cmb);
                         }
                     }
