@@ -698,9 +698,8 @@ namespace TelerikWinFormGriglie
                 if (ctlFratello.Name.Contains( "_"))
                 {
                     string[] partName = ctlFratello.Name.Split('_');
-                    string nomeControlloDaRestituire = nomeRichiesto + partName[partName.Length - 1].ToString();
-                    Control ctl = grdFiltro1.Controls[nomeControlloDaRestituire];
-                    return ctl;
+                    string nomeControlloDaRestituire = nomeRichiesto + partName[partName.Length - 1];
+                    return grdFiltro1.Controls[nomeControlloDaRestituire];
                 }
                 return null;
             }
