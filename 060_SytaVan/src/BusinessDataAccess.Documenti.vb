@@ -25,8 +25,7 @@ Partial Public Class CLDHHBUSF
                             & " AND P.pn_datreg=" + CDataSQL(datReg) _
                             & " AND P.pn_numreg=" & numReg
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -45,8 +44,7 @@ Partial Public Class CLDHHBUSF
                    + " AND pn_datreg=" + CDataSQL(datReg) _
                    + " AND pn_numreg=" & numReg
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -249,8 +247,7 @@ Partial Public Class CLDHHBUSF
                     & " AND mo_anno=" & anno & " AND mo_tipork=" + CStrSQL(tipork) _
                     & " AND mo_serie=" + CStrSQL(serie) & " AND mo_numord=" & numord
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -267,8 +264,7 @@ Partial Public Class CLDHHBUSF
                                & " AND td_anno=" & anno & " AND td_tipork=" + CStrSQL(tipork) _
                                & " AND td_serie=" + CStrSQL(serie) & " AND td_numord=" & numord
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -287,8 +283,7 @@ Partial Public Class CLDHHBUSF
                                & " AND tm_anno=" & anno & " AND tm_tipork=" + CStrSQL(tipork) _
                                & " AND tm_serie=" + CStrSQL(serie) & " AND tm_numdoc=" & numdoc
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -425,8 +420,7 @@ Partial Public Class CLDHHBUSF
                   & " AND mm_anno=" & anno & " AND mm_tipork=" + CStrSQL(tipork) _
                   & " AND mm_serie=" + CStrSQL(serie) & " AND mm_numdoc=" & numdoc
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -447,8 +441,7 @@ Partial Public Class CLDHHBUSF
                     & " AND mo_serie=" + CStrSQL(serie) & " AND mo_numord=" & numoff _
                     & " AND mo_vers=" & versione
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -466,8 +459,7 @@ Partial Public Class CLDHHBUSF
                                & " AND td_serie=" + CStrSQL(serie) & " AND td_numord=" & numoff _
                                & " AND td_vers=" & versione
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
@@ -507,8 +499,7 @@ Partial Public Class CLDHHBUSF
             Dim sSQL As String = "SELECT * FROM opportun WHERE codditt=" + CStrSQL(codditt) _
                                & " AND op_codoppo=" & codOpportunita
 
-            Dim dt As DataTable = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
-            Return dt
+            Return Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
         Catch ex As Exception
             Throw New NTSException(GestError(ex, Me, "", oApp.InfoError, nomeFunzione, False))
