@@ -592,8 +592,7 @@ namespace TelerikWinFormGriglie
 
                 if (IdCategoriaSelezionata > -1)
                 {
-                    List<int> arrIDDocumenti = new List<int>();
-                    arrIDDocumenti = FiltroLikeSuCategoria(IdCategoriaSelezionata);
+                    List<int> arrIDDocumenti = FiltroLikeSuCategoria(IdCategoriaSelezionata);
 
                     if (arrIDDocumenti != null && arrIDDocumenti.Count > 0)
                     {
@@ -633,8 +632,7 @@ namespace TelerikWinFormGriglie
                
                 for (int i = 0; i < listaCategoryTesta.Count; i++)
                 {
-                    List<int> arrIDDocumenti = new List<int>();
-                    arrIDDocumenti = FiltroLikeSuCategoria(listaCategoryTesta[i].Codice.Value);
+                    List<int> arrIDDocumenti = FiltroLikeSuCategoria(listaCategoryTesta[i].Codice.Value);
 
                     if (arrIDDocumenti != null && arrIDDocumenti.Count > 0)
                     {
@@ -750,7 +748,7 @@ namespace TelerikWinFormGriglie
 
                     if (doc != null)
                     {
-                        if (doc.PermessoDoc == 0)
+                        if (doc.PermessoDoc == ClsStrutture.enumPermessi.NESSUN_PERMESSO)
                         {
                             msg += Environment.NewLine;
                             msg += "Documento - id:" + doc.IdDocumento + " non visibile all'utente " + Environment.NewLine; 
@@ -802,7 +800,7 @@ namespace TelerikWinFormGriglie
 		            return;
                 }
 
-                if (docCorrente.PermessoDoc == 0)
+                if (docCorrente.PermessoDoc == ClsStrutture.enumPermessi.NESSUN_PERMESSO)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, nomeMetodoChiamato, clsErrori.enumTipoErrore.UTENTE_NON_ABILITATO, ClsStrutture.enumTipoErrore.BLOCCO);
 		            return;
@@ -839,7 +837,7 @@ namespace TelerikWinFormGriglie
 		            return;
                 }
 
-                if (docCorrente.PermessoDoc == 0)
+                if (docCorrente.PermessoDoc == ClsStrutture.enumPermessi.NESSUN_PERMESSO)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, nomeMetodoChiamato, clsErrori.enumTipoErrore.UTENTE_NON_ABILITATO, ClsStrutture.enumTipoErrore.BLOCCO);
 		            return;
