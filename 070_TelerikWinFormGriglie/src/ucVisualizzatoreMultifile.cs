@@ -971,7 +971,7 @@ namespace TelerikWinFormGriglie
                     int top = 0;
                     int.TryParse(txtTop.Text, out top);
 
-                    grdCtlFiltro.DataSource = null;//6 magio 2011 per il bug ticket: #3143
+                    grdCtlFiltro.DataSource = null;
                     int topdesidered = 0;
                     int.TryParse(txtTop.Text, out topdesidered);
                     if (cmbStatoDocumento.SelectedValue.ToString().Trim() == string.Empty)
@@ -1163,7 +1163,6 @@ namespace TelerikWinFormGriglie
                     ass.ValoreKeyTabBase = riga.Cells[campoPR].Value.ToString(); 
 
                 ass.IdAssociazione = idAssociazione;
-               //ticket #2950: 09/12/2011
                 if (bcheck)
                 {
                     if (docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione && x.CodiceCategoria == ass.CodiceCategoria && x.CodiceDittaCategoria == ass.CodiceDittaCategoria &&
@@ -1173,13 +1172,11 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsMultiFile_Associazione removeass = new ClsMultiFile_Associazione();
-                    removeass = docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione && x.CodiceCategoria == ass.CodiceCategoria && x.CodiceDittaCategoria == ass.CodiceDittaCategoria &&
+                    ClsMultiFile_Associazione removeass = docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione && x.CodiceCategoria == ass.CodiceCategoria && x.CodiceDittaCategoria == ass.CodiceDittaCategoria &&
                                                                             x.CodCampoCategoria == ass.CodCampoCategoria && x.CodiceDittaTabBase == ass.CodiceDittaTabBase && x.CodiceTabBase == ass.CodiceTabBase &&
                                                                             x.ValoreKeyTabBase == ass.ValoreKeyTabBase);
                     docCorrente.AssociazioneMultifile.Remove(removeass);
                 }
-                //fine ticket#2950: 09/12/2011
             }
             ClsT_Tmp_Multifile.AggiornaTabTemporanea(AssociazioneMultifileTemporanea, keyTabTmp);
         }
