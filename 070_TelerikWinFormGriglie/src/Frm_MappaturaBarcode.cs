@@ -859,8 +859,7 @@ namespace TelerikWinFormGriglie
                 if (cmbTestaMappatura.SelectedItems != null && cmbTestaMappatura.SelectedIndex != -1)
                 {
                     Cursor.Current = Cursors.WaitCursor;
-                    ClsBarcodeMappatura backup = new ClsBarcodeMappatura();
-                    backup = clsMappaturaBarcode.Find(c => c.TestaMappaBarcode.Descrizione.Equals(cmbTestaMappatura.Text));
+                    ClsBarcodeMappatura backup = clsMappaturaBarcode.Find(c => c.TestaMappaBarcode.Descrizione.Equals(cmbTestaMappatura.Text));
                     mappaturacorrente = new ClsBarcodeMappatura(this);
                     mappaturacorrente.TestaMappaBarcode = backup.TestaMappaBarcode;
                     mappaturacorrente.CorpoMappaBarcode = new CorpoMappaturaBarcode_Collection();

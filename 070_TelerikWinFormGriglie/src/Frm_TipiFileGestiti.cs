@@ -171,8 +171,7 @@ namespace TelerikWinFormGriglie
                     }
                     if (!GiaPresente)
                     {
-                        ClsTipiFileGestiti tipoFile = new ClsTipiFileGestiti();
-                        tipoFile = tipoFileDaAggiungere;
+                        ClsTipiFileGestiti tipoFile = tipoFileDaAggiungere;
                         tipoFile.CodGruppo = this.codGruppo;
                         lstTipiFileGestiti.Add(tipoFile);
                     }

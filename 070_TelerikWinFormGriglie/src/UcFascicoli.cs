@@ -625,8 +625,7 @@ namespace TelerikWinFormGriglie
                 {
                     //prelievo dei documenti
                     ClsFascicolo clsFas = new ClsFascicolo(this);
-                    List<Documento> lstDocumenti = new List<Documento>();
-                    lstDocumenti = clsFas.GetDocumentiPerFascicolo(this.fascicoloCorrente.Codice.Value, true);
+                    List<Documento> lstDocumenti = clsFas.GetDocumentiPerFascicolo(this.fascicoloCorrente.Codice.Value, true);
                     if (lstDocumenti == null)
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.FASCICOLO_STAMPA_SENZA_DOCUMENTI, ClsStrutture.enumTipoErrore.Warning);

@@ -1053,8 +1053,7 @@ namespace TelerikWinFormGriglie
                 }
                 else
                 {
-                    ClsMultiFile_Associazione docass = new ClsMultiFile_Associazione();
-                    docass = docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione & x.CodiceCategoria == ass.CodiceCategoria & x.CodiceDittaCategoria == ass.CodiceDittaCategoria & x.CodCampoCategoria == ass.CodCampoCategoria & x.CodiceDittaTabBase == ass.CodiceDittaTabBase & x.CodiceTabBase == ass.CodiceTabBase & x.ValoreKeyTabBase == ass.ValoreKeyTabBase);
+                    ClsMultiFile_Associazione docass = docCorrente.AssociazioneMultifile.Find(x => x.IdAssociazione == ass.IdAssociazione & x.CodiceCategoria == ass.CodiceCategoria & x.CodiceDittaCategoria == ass.CodiceDittaCategoria & x.CodCampoCategoria == ass.CodCampoCategoria & x.CodiceDittaTabBase == ass.CodiceDittaTabBase & x.CodiceTabBase == ass.CodiceTabBase & x.ValoreKeyTabBase == ass.ValoreKeyTabBase);
                     docCorrente.AssociazioneMultifile.Remove(docass);
                 }
             }

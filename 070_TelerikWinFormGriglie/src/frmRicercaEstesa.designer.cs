@@ -794,8 +794,7 @@ namespace TelerikWinFormGriglie
             {
                 item.ElencoCategorie = ctl.sElencoCategorie;
                 string[] arrElenco = item.ElencoCategorie.Split(';').ToArray();
-                RadListView ctlFiltroLVCategorie = new RadListView();
-                ctlFiltroLVCategorie = (RadListView)grdFiltro1.Controls[CTL_LV_CATEGORIE + item.IdProgressivo.ToString()];
+                RadListView ctlFiltroLVCategorie = (RadListView)grdFiltro1.Controls[CTL_LV_CATEGORIE + item.IdProgressivo.ToString()];
                 TestaCategoria_Collection cat = TestaCategoria.GetCategorieTestataInLista(arrElenco);
                 if (cat != null)
                 {
@@ -942,8 +941,7 @@ namespace TelerikWinFormGriglie
                     //se questa riga è di tipo categoria aggiornaalla cordinata Y del controllo di categoria + la sua altezza
                     if (ultimoInserito.Tipo == ClsRicercaDettaglio.Tipo_Ricerca.C)
                     {
-                        RadListView ctlFiltroLVCategorie = new RadListView();
-                        ctlFiltroLVCategorie = (RadListView)grdFiltro1.Controls[CTL_LV_CATEGORIE + ultimoInserito.IdProgressivo.ToString()];
+                        RadListView ctlFiltroLVCategorie = (RadListView)grdFiltro1.Controls[CTL_LV_CATEGORIE + ultimoInserito.IdProgressivo.ToString()];
                         if (ctlFiltroLVCategorie != null)
                         {
                             iWidthFiltro = ctlFiltroLVCategorie.Location.Y + 5 + (lvCategorie.Height);
@@ -1092,24 +1090,21 @@ namespace TelerikWinFormGriglie
                     ddlRiga = (RadDropDownList)grdFiltro1.Controls[ddlRiga.Name];
                     if (ddlRiga != null)
                         item.Tipo = ddlRiga.SelectedValue.ToString();
-                    RadDropDownList ddlMetaData = new RadDropDownList();
-                    ddlMetaData = (RadDropDownList)grdFiltro1.Controls[CTL_DDL_METADATO + item.IdProgressivo];
+                    RadDropDownList ddlMetaData = (RadDropDownList)grdFiltro1.Controls[CTL_DDL_METADATO + item.IdProgressivo];
                     item.NomeMetadato = "";
                     if (ddlMetaData != null && ddlMetaData.Visible == true)
                     {
                         if (ddlMetaData.SelectedValue != null)
                             item.NomeMetadato = ddlMetaData.SelectedValue.ToString();
                     }
-                    RadDropDownList ddlCampoSis = new RadDropDownList();
-                    ddlCampoSis = (RadDropDownList)grdFiltro1.Controls[CTL_DDL_CAMPOSISTEMA + item.IdProgressivo];
+                    RadDropDownList ddlCampoSis = (RadDropDownList)grdFiltro1.Controls[CTL_DDL_CAMPOSISTEMA + item.IdProgressivo];
                     item.NomeCampoSistema = "";
                     if (ddlCampoSis != null && ddlCampoSis.Visible == true)
                     {
                         if (ddlCampoSis.SelectedValue != null)
                             item.NomeCampoSistema = ddlCampoSis.SelectedValue.ToString();
                     }
-                    RadListView lvcategorie = new RadListView();
-                    lvcategorie = (RadListView)grdFiltro1.Controls[CTL_LV_CATEGORIE + item.IdProgressivo];
+                    RadListView lvcategorie = (RadListView)grdFiltro1.Controls[CTL_LV_CATEGORIE + item.IdProgressivo];
                     item.ElencoCategorie = "";
                     if (lvcategorie != null && lvcategorie.Visible == true)
                     {
@@ -1118,23 +1113,20 @@ namespace TelerikWinFormGriglie
                             item.ElencoCategorie = item.ElencoCategorie + item2.Value.ToString() + ";";
                         }
                     }
-                    RadDropDownList ddlOperatore1 = new RadDropDownList();
-                    ddlOperatore1 = (RadDropDownList)grdFiltro1.Controls[CTL_DDL_OPERATORE_PRIMO + item.IdProgressivo];
+                    RadDropDownList ddlOperatore1 = (RadDropDownList)grdFiltro1.Controls[CTL_DDL_OPERATORE_PRIMO + item.IdProgressivo];
                     item.Operatore = "";
                     if (ddlOperatore1 != null && ddlOperatore1.Visible == true)
                     {
                         if (ddlOperatore1.SelectedValue != null)
                             item.Operatore = ddlOperatore1.SelectedValue.ToString();
                     }
-                    RadTextBox txtValore1 = new RadTextBox();
-                    txtValore1 = (RadTextBox)grdFiltro1.Controls[CTL_TXT_PRIMOVALORE + item.IdProgressivo];
+                    RadTextBox txtValore1 = (RadTextBox)grdFiltro1.Controls[CTL_TXT_PRIMOVALORE + item.IdProgressivo];
                     item.ValoreRicerca1 = "";
                     if (txtValore1 != null && txtValore1.Visible == true)
                     {
                         item.ValoreRicerca1 = txtValore1.Text;
                     }
-                    RadTextBox txtValore2 = new RadTextBox();
-                    txtValore2 = (RadTextBox)grdFiltro1.Controls[CTL_TXT_SECONDOVALORE + item.IdProgressivo];
+                    RadTextBox txtValore2 = (RadTextBox)grdFiltro1.Controls[CTL_TXT_SECONDOVALORE + item.IdProgressivo];
                     item.ValoreRicerca2 = "";
                     if (txtValore2 != null && txtValore2.Visible == true)
                     {
@@ -1144,8 +1136,7 @@ namespace TelerikWinFormGriglie
                 string textQuery = "";
                 foreach (ClsRicercaDettaglio item in  filtro)
                 {
-                    RadCheckBox chkFiltro2 = new RadCheckBox();
-                    chkFiltro2 = (RadCheckBox)grdFiltro1.Controls[CTL_CHK_FILTRO + item.IdProgressivo];
+                    RadCheckBox chkFiltro2 = (RadCheckBox)grdFiltro1.Controls[CTL_CHK_FILTRO + item.IdProgressivo];
                     item.selected = false;
                     if (chkFiltro2 != null && chkFiltro2.Checked == true)
                     {

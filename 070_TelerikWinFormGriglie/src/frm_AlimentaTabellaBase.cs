@@ -270,8 +270,7 @@ namespace TelerikWinFormGriglie
                                     foreach (GridViewCellInfo cell in e.Row.Cells)
                                     {
                                         ClsValoriCorpoTabellaBase clsCorpo = new ClsValoriCorpoTabellaBase();
-                                        CorpoTabellaBase cCorpoTb = new CorpoTabellaBase();
-                                        cCorpoTb = ClsTabellaBase.ValorizzaImpostazioniColonna(Convert.ToInt32(cmbTabBase.SelectedValue), grdTabellaBase.CurrentRow.Cells[cell.ColumnInfo.FieldName].Value, cell.ColumnInfo.FieldName);
+                                        CorpoTabellaBase cCorpoTb = ClsTabellaBase.ValorizzaImpostazioniColonna(Convert.ToInt32(cmbTabBase.SelectedValue), grdTabellaBase.CurrentRow.Cells[cell.ColumnInfo.FieldName].Value, cell.ColumnInfo.FieldName);
                                         if (clsTabBase.ValidaModificaRigaTabellaBase(cCorpoTb, Convert.ToInt32(cmbTabBase.SelectedValue)))
                                         {
                                             clsCorpo.CorpoTabellaBase = cCorpoTb;
@@ -292,8 +291,7 @@ namespace TelerikWinFormGriglie
                                     }
                                     if (e.Row.ErrorText.Equals(string.Empty))
                                     {
-                                        List<CorpoTabellaBase> ListaChiave = new List<CorpoTabellaBase>();
-                                        ListaChiave = ValorizzaListaChiave(e.Row, grdTabellaBase, Convert.ToInt32(cmbTabBase.SelectedValue));
+                                        List<CorpoTabellaBase> ListaChiave = ValorizzaListaChiave(e.Row, grdTabellaBase, Convert.ToInt32(cmbTabBase.SelectedValue));
                                         bool bIsGeneratoreSequenza = clsTabBase.TestataTB.Generale == "S" ? false : true;
                                         List<ClsFiltroGenerico> ListaFiltri = ClsTabellaBase.ValorizzaFiltriByRecord(ListaChiave, bIsGeneratoreSequenza);
                                         clsTabBase.UpdateTabDinamicaTabellaBase(Convert.ToInt32(cmbTabBase.SelectedValue), listacorpo, ListaFiltri);

@@ -570,8 +570,7 @@ namespace TelerikWinFormGriglie
                 ClsWinFormGriglie.MoveCursorToNextRow(grdTabBaseTabGestionale);
                 foreach (GridViewRowInfo gr in grdTabBaseTabGestionale.Rows)
                 {
-                    BUS_LinkTabBaseTabGestionale line = new BUS_LinkTabBaseTabGestionale();
-                    line = ValorizzaByRecordGriglia(gr);
+                    BUS_LinkTabBaseTabGestionale line = ValorizzaByRecordGriglia(gr);
 
                     if (line.IsNew)
                     {

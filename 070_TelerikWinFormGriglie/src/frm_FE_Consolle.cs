@@ -456,8 +456,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                List<Documento> listaDoc = new List<Documento>();
-                listaDoc = GetListaDoc(ClsStrutture.enumPermessi.p_READWRITE, false);
+                List<Documento> listaDoc = GetListaDoc(ClsStrutture.enumPermessi.p_READWRITE, false);
                 if (listaDoc.Count <= 0)
                 {
                     string msgErr = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.e_141_FE_Consolle_ControlloDocSelezionati);
@@ -516,8 +515,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                List<Documento> listaDoc = new List<Documento>();
-                listaDoc = GetListaDoc(ClsStrutture.enumPermessi.p_READWRITE, true);
+                List<Documento> listaDoc = GetListaDoc(ClsStrutture.enumPermessi.p_READWRITE, true);
                 if (listaDoc.Count <= 0)
                 {
                     string msgErr = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.e_35_FE_Consolle_btnFirma_NessunDocSelezionatoValido);

@@ -223,8 +223,7 @@ namespace TelerikWinFormGriglie
             bEffettuateModifiche = false;
             GestoreFramework.FE_TabellaDecodifica t = GestoreFramework.FE_TabellaDecodifica.FE_TipiDocumento;
             GridViewComboBoxColumn colddlCodFE = (GridViewComboBoxColumn)grd.Columns["ddlCodFE"];
-            ClsFE_Decodifica_Collection hc = new ClsFE_Decodifica_Collection();
-            hc = ClsFE_Decodifica.GetAllCollection(t);
+            ClsFE_Decodifica_Collection hc = ClsFE_Decodifica.GetAllCollection(t);
             colddlCodFE.DataSource = hc;
 
             if (t == GestoreFramework.FE_TabellaDecodifica.FE_TipiDocumento)

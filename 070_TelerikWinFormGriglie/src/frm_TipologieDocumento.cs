@@ -741,8 +741,7 @@ namespace TelerikWinFormGriglie
 
                     if (!corpoTipoDocumento.CodTipoDocumento.HasValue)
                     {
-                        TestaTipoDocumento testa = new TestaTipoDocumento();
-                        testa = (TestaTipoDocumento)grdTipologia.CurrentRow.DataBoundItem;
+                        TestaTipoDocumento testa = (TestaTipoDocumento)grdTipologia.CurrentRow.DataBoundItem;
                         corpoTipoDocumento.CodTipoDocumento = testa.Codice;
                     }
 

@@ -300,8 +300,7 @@ namespace TelerikWinFormGriglie
         {
 
             ClsASLottiTestata lottoManager = new ClsASLottiTestata(this);
-            List<Documento> listaDocumenti = new List<Documento>();
-            listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(lotto.Codice.Value);
+            List<Documento> listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(lotto.Codice.Value);
 
             if (listaDocumenti != null && listaDocumenti.Count > 0)
             {
@@ -347,8 +346,7 @@ namespace TelerikWinFormGriglie
         {
 
             ClsFascicolo fascicoloManager = new ClsFascicolo(this);
-            List<Documento> listaDocumenti = new List<Documento>();
-            listaDocumenti = fascicoloManager.GetDocumentiPerFascicolo(fascicolo.Codice.Value);
+            List<Documento> listaDocumenti = fascicoloManager.GetDocumentiPerFascicolo(fascicolo.Codice.Value);
 
             if (bPulisci)
             {

@@ -105,8 +105,7 @@ namespace TelerikWinFormGriglie
                         ClsTabellaBase tabCombo = new ClsTabellaBase(this);
                         tabCombo.ValorizzaClasseTabellaByCodice(codice);
 
-                        List<CorpoTabellaBase> filtroOrdinamento = new List<CorpoTabellaBase>();
-                        filtroOrdinamento = tabCombo.CorpoTB;
+                        List<CorpoTabellaBase> filtroOrdinamento = tabCombo.CorpoTB;
                         cmbOrdinamento1.DataSource = filtroOrdinamento;
                         cmbOrdinamento1.ValueMember = "CodCampo";
                         cmbOrdinamento1.DisplayMember = "Nome";
@@ -114,8 +113,7 @@ namespace TelerikWinFormGriglie
                         ClsTabellaBase tabCombo2 = new ClsTabellaBase(this);
                         tabCombo2.ValorizzaClasseTabellaByCodice(codice);
 
-                        List<CorpoTabellaBase> filtroOrdinamento2 = new List<CorpoTabellaBase>();
-                        filtroOrdinamento2 = tabCombo2.CorpoTB;
+                        List<CorpoTabellaBase> filtroOrdinamento2 = tabCombo2.CorpoTB;
                         cmbOrdinamento2.DataSource = filtroOrdinamento2;
                         cmbOrdinamento2.ValueMember = "CodCampo";
                         cmbOrdinamento2.DisplayMember = "Nome";
@@ -123,8 +121,7 @@ namespace TelerikWinFormGriglie
                         ClsTabellaBase tabCombo3 = new ClsTabellaBase(this);
                         tabCombo3.ValorizzaClasseTabellaByCodice(codice);
 
-                        List<CorpoTabellaBase> filtroOrdinamento3 = new List<CorpoTabellaBase>();
-                        filtroOrdinamento3 = tabCombo3.CorpoTB;
+                        List<CorpoTabellaBase> filtroOrdinamento3 = tabCombo3.CorpoTB;
                         cmbOrdinamento3.DataSource = filtroOrdinamento3;
                         cmbOrdinamento3.ValueMember = "CodCampo";
                         cmbOrdinamento3.DisplayMember = "Nome";
@@ -174,8 +171,7 @@ namespace TelerikWinFormGriglie
                         ClsCategoria tabCombo = new ClsCategoria(this);
                         tabCombo.ValorizzaClasseCategoriaByCodice(codice);
 
-                        List<CorpoCategoria> filtroOrdinamento = new List<CorpoCategoria>();
-                        filtroOrdinamento = tabCombo.CorpoCAT;
+                        List<CorpoCategoria> filtroOrdinamento = tabCombo.CorpoCAT;
                         cmbOrdinamento1.DataSource = filtroOrdinamento;
                         cmbOrdinamento1.ValueMember = "CodCategoria";
                         cmbOrdinamento1.DisplayMember = "Nome";
@@ -183,8 +179,7 @@ namespace TelerikWinFormGriglie
                         ClsCategoria tabCombo2 = new ClsCategoria(this);
                         tabCombo2.ValorizzaClasseCategoriaByCodice(codice);
 
-                        List<CorpoCategoria> filtroOrdinamento2 = new List<CorpoCategoria>();
-                        filtroOrdinamento2 = tabCombo2.CorpoCAT;
+                        List<CorpoCategoria> filtroOrdinamento2 = tabCombo2.CorpoCAT;
                         cmbOrdinamento2.DataSource = filtroOrdinamento2;
                         cmbOrdinamento2.ValueMember = "CodCategoria";
                         cmbOrdinamento2.DisplayMember = "Nome";
@@ -192,8 +187,7 @@ namespace TelerikWinFormGriglie
                         ClsCategoria tabCombo3 = new ClsCategoria(this);
                         tabCombo3.ValorizzaClasseCategoriaByCodice(codice);
 
-                        List<CorpoCategoria> filtroOrdinamento3 = new List<CorpoCategoria>();
-                        filtroOrdinamento3 = tabCombo3.CorpoCAT;
+                        List<CorpoCategoria> filtroOrdinamento3 = tabCombo3.CorpoCAT;
                         cmbOrdinamento3.DataSource = filtroOrdinamento3;
                         cmbOrdinamento3.ValueMember = "CodCategoria";
                         cmbOrdinamento3.DisplayMember = "Nome";

@@ -92,8 +92,7 @@ namespace TelerikWinFormGriglie
                 }
 
                 // Ricavo tutti i documenti associati al lotto corrente.
-                List<Documento> listaDocumenti = new List<Documento>();
-                listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(oLottoCorrente.Codice.Value);
+                List<Documento> listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(oLottoCorrente.Codice.Value);
 
                 // Verifico se si presenta un documento.
                 if (listaDocumenti == null)
@@ -292,8 +291,7 @@ namespace TelerikWinFormGriglie
                 }
 
                 // Ricavo tutti i documenti associati al lotto corrente.
-                List<Documento> listaDocumenti = new List<Documento>();
-                listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(oLottoCorrente.Codice.Value);
+                List<Documento> listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(oLottoCorrente.Codice.Value);
 
                 // Verifico se si presenta un documento.
                 if (listaDocumenti == null)
@@ -523,8 +521,7 @@ namespace TelerikWinFormGriglie
                 }
 
                 // Ricavo tutti i documenti associati al lotto corrente.
-                List<Documento> listaDocumenti = new List<Documento>();
-                listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(currLotto.Codice.Value);
+                List<Documento> listaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(currLotto.Codice.Value);
 
                   
 

@@ -84,8 +84,7 @@ namespace TelerikWinFormGriglie
                 ddlOperatoreStatoDoceasy.DisplayMember = "Value";
                 ddlOperatoreStatoDoceasy.ValueMember = "Key";
 
-                TestaTipoDocumento_Collection TipoDoc = new TestaTipoDocumento_Collection();
-                TipoDoc = TestaTipoDocumento.GetAllCollection();
+                TestaTipoDocumento_Collection TipoDoc = TestaTipoDocumento.GetAllCollection();
                 TipoDoc.Insert(0, new TestaTipoDocumento());
                 ddlTipoDocumento.DataSource = TipoDoc;
                 ddlTipoDocumento.ValueMember = "Codice";

@@ -498,8 +498,7 @@ namespace TelerikWinFormGriglie
                     return;
                 }
 
-                List<Documento> objListaDocumenti = new List<Documento>();
-                objListaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(objASLottotestata.Codice.Value);
+                List<Documento> objListaDocumenti = ClsASLottiTestata.GetDocumentiPerLotto(objASLottotestata.Codice.Value);
                 if (objListaDocumenti == null)
                 {
                     ClsGestioneMessaggi.GeneraErrore(this, nomeProcedura, clsErrori.enumTipoErrore.INVIO_LOTTI_DOCUMENTI_VUOTO, ClsStrutture.enumTipoErrore.INFORMATIVO);

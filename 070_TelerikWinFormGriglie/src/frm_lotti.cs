@@ -467,14 +467,12 @@ namespace TelerikWinFormGriglie
             {
                 //Colonna Tipo Documento
                 GridViewComboBoxColumn colTipoDocumento = (GridViewComboBoxColumn)grdLottiGestione.Columns["TipoDocumento"];
-                TestaTipoDocumento_Collection TipoDocumento_Coll = new TestaTipoDocumento_Collection();
-                TipoDocumento_Coll = TestaTipoDocumento.GetAllCollection();
+                TestaTipoDocumento_Collection TipoDocumento_Coll = TestaTipoDocumento.GetAllCollection();
                 colTipoDocumento.DataSource = TipoDocumento_Coll;
 
                 //Colonna Classe di Raggruppamento
                 GridViewComboBoxColumn colClasseRaggruppamento = (GridViewComboBoxColumn)grdLottiGestione.Columns["ClasseRaggruppamento"];
-                ClsClassiRaggruppamento_Collection colClasseRaggruppamento_Coll = new ClsClassiRaggruppamento_Collection();
-                colClasseRaggruppamento_Coll = ClsClassiRaggruppamento.GetAllCollection();
+                ClsClassiRaggruppamento_Collection colClasseRaggruppamento_Coll = ClsClassiRaggruppamento.GetAllCollection();
                 colClasseRaggruppamento.DataSource = colClasseRaggruppamento_Coll;
 
                 //Colonna Stato
@@ -488,8 +486,7 @@ namespace TelerikWinFormGriglie
 
                 //Colonna Intestatario Improntante 
                 GridViewComboBoxColumn colIntestatarioImpronta = (GridViewComboBoxColumn)grdLottiGestione.Columns["CodiceAnagraficaDittaImprontaInf"];
-                ClsASImprontaInfAnagrafiDitte_Collection IntestatariImprontante_Coll = new ClsASImprontaInfAnagrafiDitte_Collection();
-                IntestatariImprontante_Coll = ClsASImprontaInfAnagrafiDitte.GetAsDitteAssociate();
+                ClsASImprontaInfAnagrafiDitte_Collection IntestatariImprontante_Coll = ClsASImprontaInfAnagrafiDitte.GetAsDitteAssociate();
                 IntestatariImprontante_Coll.Add(new ClsASImprontaInfAnagrafiDitte());
                 colIntestatarioImpronta.DataSource = IntestatariImprontante_Coll;
 

@@ -456,8 +456,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
                         snomeCtrl = this.GetNome("cmb", campo.CorpoCat);
                         if (this.panel.Controls[snomeCtrl] != null)
                         {
-                            RadDropDownList cmb = new RadDropDownList();
-                            cmb = (RadDropDownList)this.panel.Controls[snomeCtrl];
+                            RadDropDownList cmb = (RadDropDownList)this.panel.Controls[snomeCtrl];
                             cmb = this.CaricaCombo(cmb, campo.CorpoCat.Tipo);
                             this.panel.Controls[snomeCtrl].Enabled = Abilita;
                         }
@@ -1151,8 +1150,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
                         string nomeCampo = this.GetNome("cmb", campo.CorpoCat);
                         if (this.panel.Controls[nomeCampo] != null)
                         {
-                            RadDropDownList cmb = new RadDropDownList();
-                            cmb = (RadDropDownList)this.panel.Controls[nomeCampo];
+                            RadDropDownList cmb = (RadDropDownList)this.panel.Controls[nomeCampo];
                             cmb = this.CaricaCombo(cmb, campo.CorpoCat.Tipo);
                             cmb.Enabled = true;
                         }
@@ -1221,8 +1219,7 @@ namespace TelerikWinFormGriglie.Visualizzatore
                         nomeCol = "chk_MF_" + tabBase.Descrizione + "_" + tabBase.Codice;
                         if (this.panel.Controls[nomeCol] != null)
                         {
-                            RadCheckBox chkCtr = new RadCheckBox();
-                            chkCtr = (RadCheckBox)this.panel.Controls[nomeCol];
+                            RadCheckBox chkCtr = (RadCheckBox)this.panel.Controls[nomeCol];
                             chkCtr.Checked = false;
                         }
                     }
