@@ -322,11 +322,11 @@ namespace TelerikWinFormGriglie
                     ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.CartellaBaseNonPresente, ClsStrutture.enumTipoErrore.Errore, this.txtPathBase.Text);
                 return;
             }
-            string txtPercorsoFileZip = string.Empty;
-            string txtMessaggi = string.Empty;
+            string percorsoFileZip = string.Empty;
+            string messaggiZip = string.Empty;
 
-            txtPercorsoFileZip = System.IO.Path.Combine(ClsFramework.PathApplicazione, "App");
-            string PathSalvataggio = System.IO.Path.Combine(txtPercorsoFileZip, this.txtNomeAllegato.Text);
+            percorsoFileZip = System.IO.Path.Combine(ClsFramework.PathApplicazione, "App");
+            string PathSalvataggio = System.IO.Path.Combine(percorsoFileZip, this.txtNomeAllegato.Text);
 
             #region .: AZIONE SALVA SU DISCO :.
 
@@ -344,7 +344,7 @@ namespace TelerikWinFormGriglie
                 return;
             }
 
-            txtPercorsoFileZip = System.IO.Path.Combine(txtPercorsoFileZip, (System.IO.Path.GetFileNameWithoutExtension(PathSalvataggio) + ".zip"));
+            percorsoFileZip = System.IO.Path.Combine(percorsoFileZip, (System.IO.Path.GetFileNameWithoutExtension(PathSalvataggio) + ".zip"));
 
             #endregion
 
@@ -361,7 +361,7 @@ namespace TelerikWinFormGriglie
                 }
             }
 
-            if (ClsZip.ComprimiFile(PathSalvataggio, PercorsoFileSource, txtPercorsoFileZip, docCorrente.IdCategoria.Value, docCorrente.IdDocumento.Value, ref txtMessaggi))
+            if (ClsZip.ComprimiFile(PathSalvataggio, PercorsoFileSource, percorsoFileZip, docCorrente.IdCategoria.Value, docCorrente.IdDocumento.Value, ref messaggiZip))
             {
                 try
                 {
@@ -376,7 +376,7 @@ namespace TelerikWinFormGriglie
                     Microsoft.Office.Interop.Outlook._MailItem mailItem = (Microsoft.Office.Interop.Outlook._MailItem)
                        outlook.CreateItem(Microsoft.Office.Interop.Outlook.OlItemType.olMailItem);
 
-                    mailItem.Attachments.Add(txtPercorsoFileZip, Microsoft.Office.Interop.Outlook.OlAttachmentType.olByValue, System.Reflection.Missing.Value, System.Reflection.Missing.Value);
+                    mailItem.Attachments.Add(percorsoFileZip, Microsoft.Office.Interop.Outlook.OlAttachmentType.olByValue, System.Reflection.Missing.Value, System.Reflection.Missing.Value);
                     mailItem.Display(false);
                 }
                 catch
@@ -386,7 +386,7 @@ namespace TelerikWinFormGriglie
             }
             else
             {
-                ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.ErroreGenerazioneZip, ClsStrutture.enumTipoErrore.Errore, txtMessaggi);
+                ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.ErroreGenerazioneZip, ClsStrutture.enumTipoErrore.Errore, messaggiZip);
             }
             #endregion
             return;
