@@ -562,11 +562,11 @@ namespace TelerikWinFormGriglie
                 }
             }
 
-            String chkMantieniFile = String.Empty;
+            String valoreMantieniFile = String.Empty;
 
-            GestoreFramework.ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.MantieniFile, GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out chkMantieniFile);
+            GestoreFramework.ClsElencoParametriValori.GetValore(Utility.ClsParametriPersonalizzazioni.Paramtri.MantieniFile, GestoreFramework.ClsFramework.CodiceDitta, GestoreFramework.ClsFramework.Login, out valoreMantieniFile);
 
-            if (!String.IsNullOrEmpty(chkMantieniFile) && chkMantieniFile.ToString().ToUpper() == "S")
+            if (!String.IsNullOrEmpty(valoreMantieniFile) && valoreMantieniFile.ToUpper() == "S")
             {
                 this.chkMantieniFile.Checked = true;
             }
