@@ -366,7 +366,7 @@ namespace TelerikWinFormGriglie
 			//applico le regole relative all'applicativo
 			ClsElencoParametriValori.GetValore(ClsParametriPersonalizzazioni.Paramtri.DATA_APERTURA_FASCICOLO_INIZIALE_UGUALE_GIORNOLAVOROSUPC, ClsFramework.CodiceDitta, ClsFramework.Login, out sValore);
             this.fascicoloCorrente.DataApertura = Convert.ToDateTime("01/01/1900") ;
-			if (!string.IsNullOrEmpty(sValore) && sValore.ToString().ToUpper() == "S")
+			if (!string.IsNullOrEmpty(sValore) && sValore.ToUpper() == "S")
 				this.fascicoloCorrente.DataApertura = DateTime.Today;
 			this.fascicoloCorrente.DataChiusura = Convert.ToDateTime("31/12/2099");
 			if (currentFascicoloChanged != null)

@@ -451,7 +451,7 @@ namespace TelerikWinFormGriglie
                                 out valore);
 
 
-                    if (!string.IsNullOrEmpty(valore) && valore.ToString().ToUpper() == "N")
+                    if (!string.IsNullOrEmpty(valore) && valore.ToUpper() == "N")
                     {
                         ucVisualizzatore.IsApriDocModifica = false;
                     }
@@ -514,7 +514,7 @@ namespace TelerikWinFormGriglie
                                 GestoreFramework.ClsFramework.Login,
                                 out valore);
             chkSalvaCartellaIntera.Visible = false;
-            if (!string.IsNullOrEmpty(valore) && valore.ToString().ToUpper() == "S" && chkMantieniFile.Visible)
+            if (!string.IsNullOrEmpty(valore) && valore.ToUpper() == "S" && chkMantieniFile.Visible)
             {
                 chkSalvaCartellaIntera.Visible = true;
             }
