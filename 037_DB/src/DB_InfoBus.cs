@@ -1614,7 +1614,6 @@ namespace DB
             return string.Empty;
         }
         #endregion
-        //Rif: #323255
         public static DataTable GetDT(int idDocumento, int idCategoria)
         {
             DB_InfoBus infoBus = new DB_InfoBus();
@@ -2047,7 +2046,6 @@ namespace DB
 
             string strSql;
 
-            //Rif #323255
             strSql = " declare @ID as int";
             strSql += @" select   @ID= ISnull( Max (Id),0)+1 from BUS_SalvataggioDoc";
             strSql += " INSERT INTO BUS_SalvataggioDoc (Id, CodiceCategoria, ChiaveRecordCategoria, DaArchiviazioneAutomatica,   DaAssociazioneDifferita,  DaArchiviazioneConBarcode, Principale, AziendaBusiness";
@@ -2138,7 +2136,6 @@ namespace DB
                 cmd.Parameters.Add(param);
             }
 
-            //Rif #323255
             strWhere = "  IF NOT EXISTS(select  CodiceCategoria, ChiaveRecordCategoria  from BUS_SalvataggioDoc  " + strWhere + ") begin ";
             strSql = strWhere + strSql + strValues + ") end";
             cmd.CommandText = strSql;

@@ -78,7 +78,6 @@ namespace IntegrazioneSdk
                             }
                         }
                     }
-                    //Anomalia 33568
                     ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
                     ClsGestioneMessaggi.TipoMessaggio = TipoMessaggioOld;
                     return true;
@@ -92,12 +91,10 @@ namespace IntegrazioneSdk
             }
             else
             {
-                //Anomalia 33568
                 ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
                 ClsGestioneMessaggi.TipoMessaggio = TipoMessaggioOld;
                 ret = false;
             }
-            //Anomalia 33568
             ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
             ClsGestioneMessaggi.TipoMessaggio = TipoMessaggioOld;
             return ret;
@@ -537,7 +534,6 @@ namespace IntegrazioneSdk
                 {
                     return false;
                 }
-                //Anomalia 33568
                 ClsStrutture.enumMessaggeType TipoMessaggioOld = ClsGestioneMessaggi.TipoMessaggio;
                 ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.SDK;
                 ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
@@ -556,7 +552,6 @@ namespace IntegrazioneSdk
                     ClsGestioneMessaggi.TipoMessaggio = TipoMessaggioOld;
                     return false;
                 }
-                //Anomalia 33568
                 ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
                 ClsGestioneMessaggi.TipoMessaggio = TipoMessaggioOld;
                 return true;

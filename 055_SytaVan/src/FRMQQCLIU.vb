@@ -689,7 +689,6 @@ Public Class FRMQQCLIU
             ' Rows in state "C" are shown bold red by the grid format condition and cannot have
             ' their state changed by hand. Other rows get their normal state rules back.
             If CLN__STD.NTSCStr(Me.grvCliu.GetFocusedRowCellValue(Me.hh_stato)) = "C" Then
-                'Prb 3968
                 'Se lo stato del Cliente è Non Congruo: l'utente non può manualmente cambiare lo stato dalla griglia!
                 Me.hh_stato.Enabled = False
             Else
