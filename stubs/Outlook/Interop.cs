@@ -1,7 +1,7 @@
 // Stand-in for Microsoft.Office.Interop.Outlook (Outlook automation): an Application with its session, inspectors and mail items.
 // A mail item is read from a mail file (NameSpace.OpenSharedItem), or made new (CreateItem); it is saved as HTML, text or a MIME
 // message (MimeKit), and Display shows it in the system's mail program. Attachment, Recipient, AddressEntry, OlSaveAsType and the
-// inspector event delegates are the declarations taken from 008_Microsoft (see Outlook.csproj).
+// inspector event delegates are the declarations taken from Microsoft (see Outlook.csproj).
 using System;
 using System.Collections;
 using System.Collections.Generic;

@@ -1,4 +1,4 @@
-// Tests of the Chilkat wrappers (084_ChilkatWrapper) on the stand-in ChilkatDotNet2.dll (stubs/Chilkat).
+// Tests of the Chilkat wrappers (ChilkatWrapper) on the stand-in ChilkatDotNet2.dll (stubs/Chilkat).
 // The stand-in refuses UnlockComponent (no licence is made), so the tests call the work methods behind that check.
 using System;
 using System.IO;

@@ -43,7 +43,7 @@ namespace Tests.Sdk
                 string errore;
                 Assert.True(ClsSecurityDB.CreaNuovoDatabase(Server, NomeDb, UtenteDb, PasswordDb, "SQLSERVER", true, out errore), errore);
                 Assert.True(ClsSecurityDB.EseguiScriptSuDatabase(Server, NomeDb, UtenteDb, PasswordDb, "SQLSERVER",
-                    FileDellaRepo("014_GestoreFramework", "Crea database BusinessFile8_4_0.SQL"), true, out errore), errore);
+                    FileDellaRepo("GestoreFramework", "Crea database BusinessFile8_4_0.SQL"), true, out errore), errore);
 
                 new Ditte { Codice = Ditta, Descrizione = "Ditta di prova SDK" }.Insert();
                 new Utenti { Login = Utente, Disattivo = "N", ObbligoCambioPwd = "N" }.Insert();

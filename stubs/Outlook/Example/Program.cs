@@ -1,4 +1,4 @@
-// Plays Outlook for the Business File add-in (OutlookBusinessFile.dll, 008_Microsoft), as the stand-in in stubs/Outlook lets it:
+// Plays Outlook for the Business File add-in (OutlookBusinessFile.dll, Microsoft), as the stand-in in stubs/Outlook lets it:
 // starts the add-in, opens a received mail with an attachment in an inspector and presses the add-in's "Indicizza" button.
 // The add-in saves the mail as PDF and its attachment in LOG_EMAIL\<id>\ of the Business File folder, writes LOG_EMAIL\<id>.xml
 // for ElroZo and starts ElroZo.exe with it. Usage: OutlookExample.exe [mail.eml]  (without a file, a sample mail is written).
