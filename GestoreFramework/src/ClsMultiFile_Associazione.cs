@@ -121,11 +121,11 @@ namespace GestoreFramework
             {
                 return new DB.MultiFile_Associazione
                 {
-                    IdAssociazione = (int)IdAssociazione,
-                    CodiceCategoria = (int)CodiceCategoria,
-                    CodCampoCategoria = (int)CodCampoCategoria,
+                    IdAssociazione = IdAssociazione,
+                    CodiceCategoria = CodiceCategoria,
+                    CodCampoCategoria = CodCampoCategoria,
                     CodiceDittaCategoria = CodiceDittaCategoria,
-                    CodiceTabBase = (int)CodiceTabBase,
+                    CodiceTabBase = CodiceTabBase,
                     CodiceDittaTabBase = CodiceDittaTabBase,
                     ValoreKeyTabBase = ValoreKeyTabBase
                 };

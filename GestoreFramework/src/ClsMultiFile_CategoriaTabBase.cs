@@ -82,9 +82,9 @@ namespace GestoreFramework
             {
                 return new DB.MultiFile_CategoriaTabBase
                 {
-                    CodiceCategoria = (int)CodiceCategoria,
-                    CodiceTabBase = (int)CodiceTabBase,
-                    ordine = (int)ordine
+                    CodiceCategoria = CodiceCategoria,
+                    CodiceTabBase = CodiceTabBase,
+                    ordine = ordine
                 };
             }
             catch (Exception Err)

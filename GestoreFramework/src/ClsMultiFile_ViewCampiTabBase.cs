@@ -76,9 +76,9 @@ namespace GestoreFramework
             {
                 return new DB.MultiFile_ViewCampiTabBase
                 {                   
-                    CodiceCategoria = (int) CodiceCategoria,
-                    CodiceTabBase = (int) CodiceTabBase,
-                    CodCampo = (int) CodCampo
+                    CodiceCategoria = CodiceCategoria,
+                    CodiceTabBase = CodiceTabBase,
+                    CodCampo = CodCampo
                 };
             }
             catch (Exception Err)

@@ -218,7 +218,7 @@ namespace GestoreFramework
                             }
 
                             ErroreDett = "";
-                            if (!AS_CheckScadenzaCertificato.AggiornaScadenzaCertificatoByCategoria((object)oCategoria.Codice, (object)oCategoria.Descrizione, ref ErroreDett))
+                            if (!AS_CheckScadenzaCertificato.AggiornaScadenzaCertificatoByCategoria(oCategoria.Codice, oCategoria.Descrizione, ref ErroreDett))
                             {
                                 Errore += "Elaborazione categoria: '" + oCategoria.Descrizione + "'  Aggiorna Scadenza Certificato Categoria Err: " + ErroreDett;
                             }

@@ -102,17 +102,17 @@ namespace GestoreFramework
             tmpCls.Descizione = objDb.Descizione;
             if (objDb.FE_Codice_Campo.HasValue)
             {
-                tmpCls.FE_Codice_Campo =(int) objDb.FE_Codice_Campo.Value;
+                tmpCls.FE_Codice_Campo = objDb.FE_Codice_Campo.Value;
             }
             tmpCls.XPathNavigator = objDb.XPathNavigator;
             if (objDb.LunghezzaCampo.HasValue)
             {
-                tmpCls.LunghezzaCampo =(int)objDb.LunghezzaCampo.Value;
+                tmpCls.LunghezzaCampo = objDb.LunghezzaCampo.Value;
             }
             tmpCls.Separatore = objDb.Separatore;
             if (objDb.IndiceSeparatore.HasValue)
             {
-                tmpCls.IndiceSeparatore =(int)objDb.IndiceSeparatore.Value;
+                tmpCls.IndiceSeparatore = objDb.IndiceSeparatore.Value;
             }
             tmpCls.TipoCampo = objDb.TipoCampo;
             return tmpCls;

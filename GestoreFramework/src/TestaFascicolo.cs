@@ -658,7 +658,7 @@ namespace GestoreFramework
                 if (!gruppiApp.Contains(gruppo))
                     InsertDiritto(gruppo, true, true, true);
             }
-            ClsParametri param = new ClsParametri((object)this);
+            ClsParametri param = new ClsParametri(this);
             param = ClsParametri.GetRecordParametri();
             ClsGruppi gru = new ClsGruppi();
             List<ClsGruppi> gruppi = new List<ClsGruppi>();

@@ -396,7 +396,7 @@ namespace GestoreFramework
                     singRVal.padreId = item.wmc_padreId ?? 0;
                     singRVal.nome = item.wmc_nome;
                     singRVal.wmc_CodiceEmail = item.wmc_CodiceEmail;
-                    DB.WF_Mod_Corpo_Categorie_Collection categorieColl = DB.WF_Mod_Corpo_Categorie.GetByPk((object)singRVal.codice);
+                    DB.WF_Mod_Corpo_Categorie_Collection categorieColl = DB.WF_Mod_Corpo_Categorie.GetByPk(singRVal.codice);
                     if (categorieColl != null)
                     {
                         foreach (DB.WF_Mod_Corpo_Categorie itemCat in (List<DB.WF_Mod_Corpo_Categorie>)categorieColl)
