@@ -111,8 +111,7 @@ namespace GestoreFramework
                 DB.Acquisizione_Profili ArrayDBRichiesta = DB.Acquisizione_Profili.GetByDescrizioneLogin(par_Descrizione, par_Login);
                 if (ArrayDBRichiesta != null)
                 {
-                    ClsAcquisizione_Profili AcquisizioneDati = this.GetClsAcquisizione_ProfiliByDB(ArrayDBRichiesta);
-                    return AcquisizioneDati;
+                    return this.GetClsAcquisizione_ProfiliByDB(ArrayDBRichiesta);
                 }
 
                 return null;
@@ -134,8 +133,7 @@ namespace GestoreFramework
                 DB.Acquisizione_Profili ArrayDBRichiesta = DB.Acquisizione_Profili.GetByPk(par_Codice, par_Login);
                 if (ArrayDBRichiesta != null)
                 {
-                    ClsAcquisizione_Profili AcquisizioneDati = this.GetClsAcquisizione_ProfiliByDB(ArrayDBRichiesta);
-                    return AcquisizioneDati;
+                    return this.GetClsAcquisizione_ProfiliByDB(ArrayDBRichiesta);
                 }
                 return null;
             }

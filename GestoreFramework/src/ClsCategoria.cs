@@ -2874,8 +2874,7 @@ namespace GestoreFramework
 
                 if (corpoDB != null)
                 {
-                    CorpoCategoria corpoBF = GetCorpoBF(corpoDB);
-                    return corpoBF;
+                    return GetCorpoBF(corpoDB);
                 }
                 return null;
             }
@@ -3329,8 +3328,7 @@ namespace GestoreFramework
             string messaggioErrore = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
             try
             {
-                int numRecord = DB.EntityDinamica.GetNumeroRecordTabellaDinamica(ClsStrutture.Prefisso.Categoria, _testaCategoria.Descrizione);
-                return numRecord;
+                return DB.EntityDinamica.GetNumeroRecordTabellaDinamica(ClsStrutture.Prefisso.Categoria, _testaCategoria.Descrizione);
             }
             catch (Exception ex)
             {

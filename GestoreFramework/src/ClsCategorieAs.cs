@@ -60,8 +60,7 @@ namespace GestoreFramework
             try
             {
                 AS_Categorie cdb = ValorizzaRecordByDB();
-                int _codice = cdb.Insert();
-                return _codice;
+                return cdb.Insert();
             }
             catch (Exception ex)
             {
@@ -77,8 +76,7 @@ namespace GestoreFramework
             try
             {
                 AS_Categorie cdb = ValorizzaRecordByDB();
-                int _codice = cdb.Update();
-                return _codice;
+                return cdb.Update();
             }
             catch (Exception ex)
             {
@@ -94,8 +92,7 @@ namespace GestoreFramework
             try
             {
                 AS_Categorie cdb = ValorizzaRecordByDB();
-                int _codice = cdb.Delete();
-                return _codice;
+                return cdb.Delete();
             }
             catch (Exception ex)
             {

@@ -47,8 +47,7 @@ namespace GestoreFramework
                 DB.Decodifica cdb = DB.Decodifica.GetByPk(codice);
                 if (cdb != null)
                 {
-                    ClsDecodifica cBusiness = ValorizzaClasseByDB(cdb);
-                    return cBusiness;
+                    return ValorizzaClasseByDB(cdb);
                 }
                 else
                 {

@@ -110,8 +110,7 @@ namespace GestoreFramework
                 DB.DecodificaMagicNumber cdb = DB.DecodificaMagicNumber.GetByPk(codice);
                 if (cdb != null)
                 {
-                    ClsDecodificaMagicNumber cBusiness = ValorizzaClasseByDB(cdb);
-                    return cBusiness;
+                    return ValorizzaClasseByDB(cdb);
                 }
                 else
                 {

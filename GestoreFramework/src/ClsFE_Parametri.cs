@@ -2124,8 +2124,7 @@ namespace GestoreFramework
             GetChiamante(NomeClasse, strChiamante);
             try
             {
-                string id = DB.FE_Parametri.GetuserFenberia(par_DittaImprontaInf);
-                return id;
+                return DB.FE_Parametri.GetuserFenberia(par_DittaImprontaInf);
 
             }
             catch (Exception)
@@ -2142,8 +2141,7 @@ namespace GestoreFramework
             GetChiamante(NomeClasse, strChiamante);
             try
             {
-                string id = DB.FE_Parametri.GetpasswordFenberia(par_DittaImprontaInf);
-                return id;
+                return DB.FE_Parametri.GetpasswordFenberia(par_DittaImprontaInf);
 
             }
             catch (Exception)
@@ -2160,8 +2158,7 @@ namespace GestoreFramework
             GetChiamante(NomeClasse, strChiamante);
             try
             {
-                string url = DB.FE_Parametri.GeturlWsFenberia();
-                return url;
+                return DB.FE_Parametri.GeturlWsFenberia();
 
             }
             catch (Exception)
@@ -2180,8 +2177,7 @@ namespace GestoreFramework
                 DB.FE_Parametri dbClasse = DB.FE_Parametri.GetByPk(par_DittaImprontaInf);
                 if (dbClasse != null)
                 {
-                    ClsFE_Parametri clsClasse = GetFE_ParametriByDb(dbClasse);
-                    return clsClasse;
+                    return GetFE_ParametriByDb(dbClasse);
                 }
                 else
                 {

@@ -234,8 +234,7 @@ namespace GestoreFramework
                 DB.FE_ProviderParametri rec = DB.FE_ProviderParametri.GetByPk(CodiceProvider, Parametro);
                 if (rec != null)
                 {
-                    ClsFE_ProviderParametri cls = ClsFE_ProviderParametri.GetDB(rec);
-                    return cls;
+                    return ClsFE_ProviderParametri.GetDB(rec);
                 }
                 return null;
             }

@@ -201,8 +201,7 @@ namespace GestoreFramework
                 DB.FE_ProviderParametriValori rec = DB.FE_ProviderParametriValori.GetByPk(DittaImprontaInf, CodiceProvider, Parametro);
                 if (rec != null)
                 {
-                    ClsFE_ProviderParametriValori cls = ClsFE_ProviderParametriValori.GetDB(rec);
-                    return cls;
+                    return ClsFE_ProviderParametriValori.GetDB(rec);
                 }
                 return null;
             }

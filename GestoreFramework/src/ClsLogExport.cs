@@ -110,14 +110,12 @@ namespace GestoreFramework
 
         bool Valida()
         {
-            bool bRet = true;
-            return bRet;
+            return true;
         }
 
         bool ValidaCancellazione()
         {
-            bool bRet = true;
-            return bRet;
+            return true;
         }
 
         public bool Insert(out string err)

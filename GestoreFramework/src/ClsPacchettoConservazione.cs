@@ -98,9 +98,7 @@ namespace GestoreFramework
 
                 ImpostaImprontaInf = ImpostaImprontaInf + "_" + string.Format("{0:000000000}", CodLotto);
 
-                string PathCartellaPacchetto = Path.Combine(PathCartellaImprontaInf, ImpostaImprontaInf);
-
-                return PathCartellaPacchetto;
+                return Path.Combine(PathCartellaImprontaInf, ImpostaImprontaInf);
             }
             catch (Exception ex)
             {

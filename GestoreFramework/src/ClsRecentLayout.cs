@@ -174,8 +174,7 @@ namespace GestoreFramework
                 DB.RecentLayout rec = DB.RecentLayout.GetByPk(Utente, Ditta, Identificatore);
                 if (rec != null)
                 {
-                    ClsRecentLayout cls = ClsRecentLayout.GetDB(rec);
-                    return cls;
+                    return ClsRecentLayout.GetDB(rec);
                 }
                 return null;
             }

@@ -303,10 +303,7 @@ namespace GestoreFramework
             string Chiamate = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
 
 
-            TnetSqlCommandCollection transaction = new TnetSqlCommandCollection();
-
-
-            return transaction;
+            return new TnetSqlCommandCollection();
 
 
         }

@@ -376,8 +376,7 @@ Codice trasmittente (saranno ritenute valide le sole mail che hanno un allegato 
 
         public static string GetNomeFileXSLLayoutDoc(string pathFileXml)
         {
-             string strFileXML = "fatturapa_layoutdoc.xsl";    
-            return strFileXML;
+             return "fatturapa_layoutdoc.xsl";
 
         }
 

@@ -95,8 +95,7 @@ namespace GestoreFramework
             string nomeMetodoCompleto = GetChiamante(NomeClasse, methodName);
             try
             {
-                bool testaTipoDocumentoDB = AS_TipiDocumento_Testata.GetflgFenberia(par_Codice);
-                return testaTipoDocumentoDB;
+                return AS_TipiDocumento_Testata.GetflgFenberia(par_Codice);
             }
             catch (Exception Err)
             {

@@ -424,8 +424,7 @@ namespace GestoreFramework
 
         public string checkField(string TableName,string ColumnName)
         {
-            string chekCampo = DB.DB_InfoBus.ChekCampo(TableName, ColumnName, ClsFramework.AziendaBusiness);
-            return chekCampo;
+            return DB.DB_InfoBus.ChekCampo(TableName, ColumnName, ClsFramework.AziendaBusiness);
         }
     }
 }
