@@ -1012,8 +1012,7 @@ namespace GestoreFramework
                 TestaTipoDocumento tip = TestaTipoDocumento.GetByPk(TipoDocumento);
                 tipoDocXml.Descrizione = tip.Descrizione;
 
-                CorpoTipoDocumento_Collection corpo_coll = new CorpoTipoDocumento_Collection();
-                corpo_coll = CorpoTipoDocumento.GetByCodTipoDocumento(tip.Codice);
+                CorpoTipoDocumento_Collection corpo_coll = CorpoTipoDocumento.GetByCodTipoDocumento(tip.Codice);
 
                 int Codfield = -1;
                 if (corpo_coll != null)
@@ -1535,8 +1534,7 @@ namespace GestoreFramework
             TestaTipoDocumento tip = TestaTipoDocumento.GetByPk(TipoDocumento);
             Dictionary<int, string> dictCampi = CorpoTipoDocumento.getElencoCampiAssociatiByCategoriaByDocumento(doc.IdCategoria, tip.Codice);
 
-            CorpoTipoDocumento_Collection coll = new CorpoTipoDocumento_Collection();
-            coll = CorpoTipoDocumento.GetByCodTipoDocumento(tip.Codice);
+            CorpoTipoDocumento_Collection coll = CorpoTipoDocumento.GetByCodTipoDocumento(tip.Codice);
 
             foreach (KeyValuePair<int, string> itemCampo in dictCampi)
             {
@@ -1844,9 +1842,7 @@ namespace GestoreFramework
 
                 CorpoTipoDocumento_Collection collTipoDocCorpo = CorpoTipoDocumento.GetByCodTipoDocumento(Convert.ToInt32(this.TipoDocumento));
 
-                List<CorpoTipoDocumento> dataValidita = new List<CorpoTipoDocumento>();
-
-                dataValidita = collTipoDocCorpo.FindAll(x => x.DataFineValiditaDocumenti);
+                List<CorpoTipoDocumento> dataValidita = collTipoDocCorpo.FindAll(x => x.DataFineValiditaDocumenti);
 
                 if (dataValidita.Count == 0)
                 {

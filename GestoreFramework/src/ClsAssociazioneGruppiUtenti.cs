@@ -142,9 +142,7 @@ namespace GestoreFramework
             List<ClsAssociazioneGruppiUtenti> lstTemp = new List<ClsAssociazioneGruppiUtenti>();
             try
             {
-                DB.Gruppi_AssociazioneUtenti_Collection gruppiUtenti = new DB.Gruppi_AssociazioneUtenti_Collection();
-
-                gruppiUtenti = DB.Gruppi_AssociazioneUtenti.GetAllCollection();             
+                DB.Gruppi_AssociazioneUtenti_Collection gruppiUtenti = DB.Gruppi_AssociazioneUtenti.GetAllCollection();
 
                 if (gruppiUtenti != null)
                 {
@@ -202,9 +200,7 @@ namespace GestoreFramework
             List<ClsAssociazioneGruppiUtenti> lstTemp = new List<ClsAssociazioneGruppiUtenti>();
             try
             {
-                DB.Gruppi_AssociazioneUtenti_Collection gruppiUtenti = new DB.Gruppi_AssociazioneUtenti_Collection();
-
-                gruppiUtenti = DB.Gruppi_AssociazioneUtenti.GetAllCollection();
+                DB.Gruppi_AssociazioneUtenti_Collection gruppiUtenti = DB.Gruppi_AssociazioneUtenti.GetAllCollection();
 
                 if (gruppiUtenti != null)
                 {
@@ -220,9 +216,7 @@ namespace GestoreFramework
                         }
                     }
 
-                    DB.Gruppi_Anagrafe_Collection gruppi = new DB.Gruppi_Anagrafe_Collection();
-                    
-                    gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
+                    DB.Gruppi_Anagrafe_Collection gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
 
                     foreach (DB.Gruppi_Anagrafe gruppo in gruppi)
                     {
@@ -256,9 +250,7 @@ namespace GestoreFramework
             List<ClsAssociazioneGruppiUtenti> lstTemp = new List<ClsAssociazioneGruppiUtenti>();
             try
             {
-                DB.Gruppi_AssociazioneUtenti_Collection gruppiUtenti = new DB.Gruppi_AssociazioneUtenti_Collection();
-
-                gruppiUtenti = DB.Gruppi_AssociazioneUtenti.GetAllCollection();
+                DB.Gruppi_AssociazioneUtenti_Collection gruppiUtenti = DB.Gruppi_AssociazioneUtenti.GetAllCollection();
 
                 if (gruppiUtenti != null)
                 {

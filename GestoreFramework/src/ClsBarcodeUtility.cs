@@ -104,8 +104,7 @@ namespace GestoreFramework
 
             string sCodStringaBarcode = "";
             //Prima di tutto cerco di vedere se ci sono delle personalizzazioni per l'oggetto che mi interessa 
-            DB.Barcode_CodificaOggetti trovato = new DB.Barcode_CodificaOggetti();
-            trovato = DB.Barcode_CodificaOggetti.GetByPk(sCodOggetto);
+            DB.Barcode_CodificaOggetti trovato = DB.Barcode_CodificaOggetti.GetByPk(sCodOggetto);
             if (trovato != null)
             {
                 sCodStringaBarcode = trovato.CodicePerBarcode;

@@ -367,9 +367,7 @@ namespace GestoreFramework
             err = "";
             try
             {
-                DataTable dt = new DataTable();
-
-                dt = DB.EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, out err);
+                DataTable dt = DB.EntityDinamica.GetCategoriaByCodiceLotto(codCategoria, codLotto, out err);
                 return dt;
             }
             catch (Exception ex)

@@ -464,8 +464,7 @@ namespace GestoreFramework
 
             try
             {
-                DB.DirittiGruppi_Collection dirittiGruppiColl = new DB.DirittiGruppi_Collection();
-                dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodice(tipo, codice);
+                DB.DirittiGruppi_Collection dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodice(tipo, codice);
 
                 if (dirittiGruppiColl != null)
                 {
@@ -545,8 +544,7 @@ namespace GestoreFramework
             string NomeFunzione = Cls_Base.GetChiamante(NomeClasse, NomeMetodo);
             //Inizializzo
             List<ClsDirittiGruppi> lst = new List<ClsDirittiGruppi>();
-            DB.DirittiGruppi_Collection dirittiGruppiColl = new DB.DirittiGruppi_Collection();
-            dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodice(tipo, codice);
+            DB.DirittiGruppi_Collection dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodice(tipo, codice);
 
             if (dirittiGruppiColl != null)
             {
@@ -640,8 +638,7 @@ namespace GestoreFramework
 
             try
             {
-                DB.DirittiGruppi_Collection dirittiGruppiColl = new DB.DirittiGruppi_Collection();
-                dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodiceGruppo(tipo, codGruppo);
+                DB.DirittiGruppi_Collection dirittiGruppiColl = DB.DirittiGruppi.GetByTipoCodiceGruppo(tipo, codGruppo);
 
                 if (dirittiGruppiColl != null)
                 {

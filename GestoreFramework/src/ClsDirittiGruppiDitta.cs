@@ -368,8 +368,7 @@ namespace GestoreFramework
             List<ClsDirittiGruppiDitta> lst = new List<ClsDirittiGruppiDitta>();
             try
             {
-                DB.DirittiGruppiDitta_Collection dirittigruppodittacoll = new DB.DirittiGruppiDitta_Collection();
-                dirittigruppodittacoll = DB.DirittiGruppiDitta.GetByCodiceDitta(codDitta);
+                DB.DirittiGruppiDitta_Collection dirittigruppodittacoll = DB.DirittiGruppiDitta.GetByCodiceDitta(codDitta);
                 if (dirittigruppodittacoll != null)
                 {
                     foreach (DB.DirittiGruppiDitta dirittigruppoditta in dirittigruppodittacoll)

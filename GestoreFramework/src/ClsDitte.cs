@@ -585,8 +585,7 @@ namespace GestoreFramework
             List<ClsDitte> lstClsDitte = new List<ClsDitte>();
             try
             {
-                DB.Ditte_Collection tsDB = new DB.Ditte_Collection();
-                tsDB = DB.Ditte.GetAllCollection();
+                DB.Ditte_Collection tsDB = DB.Ditte.GetAllCollection();
                 if (tsDB != null)
                 {
                     foreach (DB.Ditte dit in tsDB)
@@ -618,8 +617,7 @@ namespace GestoreFramework
             List<ClsDitte> lstClsDitte = new List<ClsDitte>();
             try
             {
-                DB.Ditte_Collection tsDB = new DB.Ditte_Collection();
-                tsDB = DB.Ditte.GetAllCollection();
+                DB.Ditte_Collection tsDB = DB.Ditte.GetAllCollection();
                 if (tsDB != null)
                 {
                     foreach (DB.Ditte dit in tsDB)

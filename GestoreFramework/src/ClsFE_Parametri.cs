@@ -981,8 +981,7 @@ namespace GestoreFramework
             Cedente_Rea_SocioUnico = "";
             Cedente_Rea_StatoLiquidazione = "";
 
-            ClsFE_Decodifica_Collection collection = new ClsFE_Decodifica_Collection();
-            collection = ClsFE_Decodifica.GetAllCollection(FE_TabellaDecodifica.FE_RegimeFiscale);
+            ClsFE_Decodifica_Collection collection = ClsFE_Decodifica.GetAllCollection(FE_TabellaDecodifica.FE_RegimeFiscale);
             if (collection != null && collection.Count > 0)
             {
                 Cedente_RegimeFiscale = collection[0].Codice;

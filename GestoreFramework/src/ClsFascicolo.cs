@@ -281,8 +281,7 @@ namespace GestoreFramework
 
             try
             {
-                BUS_FascicoliAutomatici busFAsc = new BUS_FascicoliAutomatici();
-                busFAsc = DB.BUS_FascicoliAutomatici.GetFascicoloAutomaticoByCodCommessa(codDitta, codAzBusiness, codCommessa);
+                BUS_FascicoliAutomatici busFAsc = DB.BUS_FascicoliAutomatici.GetFascicoloAutomaticoByCodCommessa(codDitta, codAzBusiness, codCommessa);
 
                 if (busFAsc != null)
                     if (busFAsc.CodFascicolo != null)
@@ -318,8 +317,7 @@ namespace GestoreFramework
 
             try
             {
-                BUS_FascicoliAutomatici busFAsc = new BUS_FascicoliAutomatici();
-                busFAsc = DB.BUS_FascicoliAutomatici.GetFascicoloAutomaticoByCodOppo(codDitta, codAzBusiness, codOppo);
+                BUS_FascicoliAutomatici busFAsc = DB.BUS_FascicoliAutomatici.GetFascicoloAutomaticoByCodOppo(codDitta, codAzBusiness, codOppo);
 
                 if (busFAsc != null)
                     if (busFAsc.CodFascicolo != null)
@@ -358,8 +356,7 @@ namespace GestoreFramework
 
             try
             {
-                BUS_FascicoliAutomatici busFAsc = new BUS_FascicoliAutomatici();
-                busFAsc = DB.BUS_FascicoliAutomatici.GetFascicoloAutomaticoByCodOfferta(codDitta, codAzBusiness, td_anno, td_numord, td_serie, td_tipork);
+                BUS_FascicoliAutomatici busFAsc = DB.BUS_FascicoliAutomatici.GetFascicoloAutomaticoByCodOfferta(codDitta, codAzBusiness, td_anno, td_numord, td_serie, td_tipork);
 
                 if (busFAsc != null)
                     if (busFAsc.CodFascicolo != null)
@@ -466,8 +463,7 @@ namespace GestoreFramework
                 GestoreMessaggi.ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
 
                 ClsFascicolo fascio = new ClsFascicolo(null);
-                List<Documento> lstDocCategoria = new List<Documento>();
-                lstDocCategoria = fascio.GetDocumentiPerFascicolo(icodFasc, false);
+                List<Documento> lstDocCategoria = fascio.GetDocumentiPerFascicolo(icodFasc, false);
 
                 if (lstDocCategoria != null)
                 {

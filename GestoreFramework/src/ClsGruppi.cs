@@ -143,8 +143,7 @@ namespace GestoreFramework
             List<ClsGruppi> lst = new List<ClsGruppi>();
             try
             {
-                DB.Gruppi_Anagrafe_Collection gruppi = new DB.Gruppi_Anagrafe_Collection();
-                gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
+                DB.Gruppi_Anagrafe_Collection gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
                 if (gruppi != null)
                 {
                     foreach (DB.Gruppi_Anagrafe g in gruppi)
@@ -176,8 +175,7 @@ namespace GestoreFramework
             List<ClsGruppi> lstRisposta = new List<ClsGruppi>();
             try
             {
-                DB.Gruppi_Anagrafe_Collection gruppi = new DB.Gruppi_Anagrafe_Collection();
-                gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
+                DB.Gruppi_Anagrafe_Collection gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
                 if (gruppi != null)
                 {
                     foreach (DB.Gruppi_Anagrafe g in gruppi)
@@ -211,8 +209,7 @@ namespace GestoreFramework
             List<ClsGruppi> lstRisposta = new List<ClsGruppi>();
             try
             {
-                DB.Gruppi_Anagrafe_Collection gruppi = new DB.Gruppi_Anagrafe_Collection();
-                gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
+                DB.Gruppi_Anagrafe_Collection gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
                 if (gruppi != null)
                 {
                     foreach (DB.Gruppi_Anagrafe g in gruppi)
@@ -252,8 +249,7 @@ namespace GestoreFramework
             List<ClsGruppi> lstRisposta = new List<ClsGruppi>();
             try
             {
-                DB.Gruppi_Anagrafe_Collection gruppi = new DB.Gruppi_Anagrafe_Collection();
-                gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
+                DB.Gruppi_Anagrafe_Collection gruppi = DB.Gruppi_Anagrafe.GetAllCollection();
                 if (gruppi != null)
                 {
                     foreach (DB.Gruppi_Anagrafe g in gruppi)

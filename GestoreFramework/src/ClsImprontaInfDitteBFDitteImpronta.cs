@@ -54,8 +54,7 @@ namespace GestoreFramework
 
             try
             {
-                AS_ImprontaInf_DitteBFDitteImpronta DBobj = new AS_ImprontaInf_DitteBFDitteImpronta();
-                DBobj = AS_ImprontaInf_DitteBFDitteImpronta.GetPredefinitoByCodiceDittaBF(codiceDitta);
+                AS_ImprontaInf_DitteBFDitteImpronta DBobj = AS_ImprontaInf_DitteBFDitteImpronta.GetPredefinitoByCodiceDittaBF(codiceDitta);
 
                 if (DBobj != null)
                 {
@@ -179,8 +178,7 @@ namespace GestoreFramework
 
             try
             {
-                AS_ImprontaInf_DitteBFDitteImpronta_Collection Colldb = new AS_ImprontaInf_DitteBFDitteImpronta_Collection();
-                Colldb = AS_ImprontaInf_DitteBFDitteImpronta.GetAllCollection();
+                AS_ImprontaInf_DitteBFDitteImpronta_Collection Colldb = AS_ImprontaInf_DitteBFDitteImpronta.GetAllCollection();
 
                 if (Colldb != null)
                 {
@@ -221,8 +219,7 @@ namespace GestoreFramework
 
             try
             {
-                AS_ImprontaInf_DitteBFDitteImpronta_Collection Colldb = new AS_ImprontaInf_DitteBFDitteImpronta_Collection();
-                Colldb = AS_ImprontaInf_DitteBFDitteImpronta.GetAllCollection();
+                AS_ImprontaInf_DitteBFDitteImpronta_Collection Colldb = AS_ImprontaInf_DitteBFDitteImpronta.GetAllCollection();
 
                 if (Colldb != null)
                 {
@@ -316,8 +313,7 @@ namespace GestoreFramework
 
             try
             {
-                AS_ImprontaInf_DitteBFDitteImpronta_Collection DBobjCol = new AS_ImprontaInf_DitteBFDitteImpronta_Collection();
-                DBobjCol = AS_ImprontaInf_DitteBFDitteImpronta.GetDitteImprontaConDescrizione(codiceDitta);
+                AS_ImprontaInf_DitteBFDitteImpronta_Collection DBobjCol = AS_ImprontaInf_DitteBFDitteImpronta.GetDitteImprontaConDescrizione(codiceDitta);
 
                 if (DBobjCol != null)
                 {

@@ -242,8 +242,7 @@ namespace GestoreFramework
         public bool salva(int idDocumento, int idcategoria, out string errore)
         {
             errore = string.Empty;
-            DB_InfoBus infoDB = new DB_InfoBus();
-            infoDB = ClsInfoBus.MergeGestoreToDB(this);
+            DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
             infoDB.CodiceCategoria = idcategoria;
             infoDB.ChiaveRecordCategoria = idDocumento;
             if (string.IsNullOrEmpty(infoDB.codditt))
@@ -253,8 +252,7 @@ namespace GestoreFramework
         }
         public bool delete(int idDocumento, int idcategoria, out string errore)
         {
-            DB_InfoBus infoDB = new DB_InfoBus();
-            infoDB = ClsInfoBus.MergeGestoreToDB(this);
+            DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
             infoDB.CodiceCategoria = idcategoria;
             infoDB.ChiaveRecordCategoria = idDocumento;
 
@@ -262,8 +260,7 @@ namespace GestoreFramework
         }
         public bool delete(int idDocumento, int idcategoria, int idBus, out string errore)
         {
-            DB_InfoBus infoDB = new DB_InfoBus();
-            infoDB = ClsInfoBus.MergeGestoreToDB(this);
+            DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
             infoDB.CodiceCategoria = idcategoria;
             infoDB.ChiaveRecordCategoria = idDocumento;
 
@@ -288,8 +285,7 @@ namespace GestoreFramework
 
             if (EseguiComponiStringheDaChiaviBus(string.Empty, false, string.Empty, true, false, out ValoriWhere, out ListaValoriPrincipaleControllati))
             {
-                DB_InfoBus infoDB = new DB_InfoBus();
-                infoDB = ClsInfoBus.MergeGestoreToDB(this);
+                DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
                 List<int> retCodiceFascicolo = new List<int>();
                 if (!infoDB.CheckFascicoloAutomaticoAssociato(ValoriWhere, ListaValoriPrincipaleControllati, bDeletePrimaNota, out retCodiceFascicolo))
                 {
@@ -314,8 +310,7 @@ namespace GestoreFramework
             
             if (EseguiComponiStringheDaChiaviBus(string.Empty, false, string.Empty, true, false, out ValoriWhere, out ListaValoriPrincipaleControllati))
             {
-                DB_InfoBus infoDB = new DB_InfoBus();
-                infoDB = ClsInfoBus.MergeGestoreToDB(this);
+                DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
                 List<int> retCodiceFascicolo = new List<int>();
                 if (!infoDB.CheckFascicoloAutomaticoAssociato(ValoriWhere, ListaValoriPrincipaleControllati, false, out retCodiceFascicolo))
                 {
@@ -530,8 +525,7 @@ namespace GestoreFramework
             ListaValoriPrincipaleControllati = new Dictionary<string, string>();
             try
             {
-                DB_InfoBus infoDB = new DB_InfoBus();
-                infoDB = ClsInfoBus.MergeGestoreToDB(this);
+                DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
                 Dictionary<string, string> appo = null;
                 int index = -1;
                 if (string.IsNullOrEmpty(ByBusOggetto))

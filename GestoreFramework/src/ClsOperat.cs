@@ -341,9 +341,7 @@ namespace GestoreFramework
         {
             try
             {
-                ClsBusUtenti oRef = new ClsBusUtenti();
-
-                oRef = ClsBusUtenti.GetByUtenteBed(oUtenteBf.Login);
+                ClsBusUtenti oRef = ClsBusUtenti.GetByUtenteBed(oUtenteBf.Login);
                 if (oRef == null)
                 {
                     oRef = ClsBusUtenti.GetByUtenteBusiness(oUtenteBf.Login);

@@ -75,9 +75,7 @@ namespace GestoreFramework
         {
             try
             {
-                ClsRALVENIAParametri objParametri = new ClsRALVENIAParametri();
-
-                objParametri = ClsRALVENIAParametri.GetRecordParametri();
+                ClsRALVENIAParametri objParametri = ClsRALVENIAParametri.GetRecordParametri();
 
                 ClsASLottiTestata _lotto = ClsASLottiTestata.GetByPk(CodLotto);
 
@@ -112,9 +110,7 @@ namespace GestoreFramework
         {
             try
             {
-                ClsRALVENIAParametri objParametri = new ClsRALVENIAParametri();
-
-                objParametri = ClsRALVENIAParametri.GetRecordParametri();
+                ClsRALVENIAParametri objParametri = ClsRALVENIAParametri.GetRecordParametri();
 
                 if (string.IsNullOrEmpty(objParametri.PathPacchettiVersamento))
                 {
@@ -203,9 +199,7 @@ namespace GestoreFramework
         {
             try
             {
-                ClsRALVENIAParametri objParametri = new ClsRALVENIAParametri();
-
-                objParametri = ClsRALVENIAParametri.GetRecordParametri();
+                ClsRALVENIAParametri objParametri = ClsRALVENIAParametri.GetRecordParametri();
 
                 if (objParametri.idCategorieRicevute == null)
                 {

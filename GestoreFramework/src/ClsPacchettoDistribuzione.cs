@@ -81,8 +81,7 @@ namespace GestoreFramework
                 PathAppoggio = Path.Combine(PathApp, NomeCartellaAppoggio);
 
                 //Path Pacchetti
-                ClsRALVENIAParametri f = new ClsRALVENIAParametri();
-                f = ClsRALVENIAParametri.GetRecordParametri();
+                ClsRALVENIAParametri f = ClsRALVENIAParametri.GetRecordParametri();
                 if (string.IsNullOrEmpty(f.PathPacchettiVersamento))
                 {
                     Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.PDD_MSG015, new string[] { });

@@ -58,8 +58,7 @@ namespace GestoreFramework
             try
             {
                 ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.CONTROLLO_INTEGRITA_Richiesta, RisultatoOperazione.Richiesta, CodLotto.ToString(), Utility.clsErrori.GetErrorDescription(Utility.clsErrori.enumTipoErrore.CONTROLLO_INTEGRITA_Richiesta, new string[] { CodLotto.ToString() }));
-                ClsRALVENIAParametri ObjParam = new ClsRALVENIAParametri();
-                ObjParam = ClsRALVENIAParametri.GetRecordParametri();
+                ClsRALVENIAParametri ObjParam = ClsRALVENIAParametri.GetRecordParametri();
 
                 if (string.IsNullOrEmpty(ObjParam.PathPacchettiVersamento))
                 {

@@ -675,9 +675,7 @@ namespace GestoreFramework
                     {
                         if (clsRCD.Tipo == "M" && clsRCD.selected == true)
                         {
-                            StrutturaProspettive_Collection clsSPcoll = new StrutturaProspettive_Collection();
-
-                            clsSPcoll = StrutturaProspettive.GetByCodiceMetadato(idCategoria, clsRCD.NomeMetadato);
+                            StrutturaProspettive_Collection clsSPcoll = StrutturaProspettive.GetByCodiceMetadato(idCategoria, clsRCD.NomeMetadato);
                             if (clsSPcoll != null)
                             {
 

@@ -282,8 +282,7 @@ namespace GestoreFramework
 
         public static CorpoTabellaBase ValorizzaImpostazioniColonna(int codiceTabella, object valoreColonna, string nomeColonna)
         {
-            CorpoTabellaBase colonnaCorrente = new CorpoTabellaBase();
-            colonnaCorrente = GetByCodTabellaNomeCampo(codiceTabella, nomeColonna);
+            CorpoTabellaBase colonnaCorrente = GetByCodTabellaNomeCampo(codiceTabella, nomeColonna);
 
             if (colonnaCorrente.Tipo.Equals("D"))
             {

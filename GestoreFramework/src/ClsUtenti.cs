@@ -781,7 +781,6 @@ namespace GestoreFramework
                 try
                 {
                     DB.Utenti_Collection u;
-                    u = new DB.Utenti_Collection();
                     u = DB.Utenti.GetUtentiByGruppo(codGruppo);
                     if (u != null)
                     {
@@ -841,7 +840,6 @@ namespace GestoreFramework
             try
             {
                 DB.Utenti_Collection u;
-                u = new DB.Utenti_Collection();
                 u = DB.Utenti.GetAllCollection();
                 if (u != null)
                 {
@@ -902,7 +900,6 @@ namespace GestoreFramework
             try
             {
                 DB.Utenti_Collection u;
-                u = new DB.Utenti_Collection();
                 u = DB.Utenti.GetAllCollection();
                 if (u != null)
                 {
@@ -953,7 +950,6 @@ namespace GestoreFramework
             try
             {
                 DB.Utenti_Collection u;
-                u = new DB.Utenti_Collection();
                 u = DB.Utenti.GetAllCollection();
                 if (u != null)
                 {

@@ -29,9 +29,7 @@ namespace GestoreFramework
             List<DB.Campo> tmp = DB.DB_InfoBus.GetElencoCampiBUS_SalvataggioDoc();
 
             // Creazione di un Dictionary con chiave il Nome e valore il Tipo
-            Dictionary<string, string> dictionary = new Dictionary<string, string>();
-
-            dictionary = tmp.ToDictionary(x => x.Nome, x => x.Tipo);
+            Dictionary<string, string> dictionary = tmp.ToDictionary(x => x.Nome, x => x.Tipo);
 
             return dictionary;
         }

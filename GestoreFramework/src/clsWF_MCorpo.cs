@@ -794,8 +794,7 @@ namespace GestoreFramework
         public object Clone()
         {
             clsWF_MCorpo clWMC = (clsWF_MCorpo)(this.MemberwiseClone());
-            clsWF_MCorpo clWMCClone = new clsWF_MCorpo();
-            clWMCClone = clWMC;
+            clsWF_MCorpo clWMCClone = clWMC;
 
             clWMCClone.oCorpo_CatClone.Clear();
             if (clWMCClone.oCorpo_Cat != null && clWMCClone.oCorpo_Cat.Count > 0)

@@ -372,7 +372,6 @@ namespace GestoreFramework
 
                 foreach (clsWF_MTesta o in ocol_Testa)
                 {
-                    oTesta = new clsWF_MTesta();
                     oTesta = o;
                     if (!testPreSalva())
                     {
