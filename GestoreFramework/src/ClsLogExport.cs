@@ -62,9 +62,9 @@ namespace GestoreFramework
 
         public static ClsLogExport GetDB(DB.LogExport db)
         {
-            string f = "GetDB";
+            string nomeMetodo = "GetDB";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return new ClsLogExport
@@ -86,9 +86,9 @@ namespace GestoreFramework
 
         public DB.LogExport ValorizzaRecordByDB()
         {
-            string f = "ValorizzaRecordByDB";
+            string nomeMetodo = "ValorizzaRecordByDB";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return new DB.LogExport
@@ -120,9 +120,9 @@ namespace GestoreFramework
 
         public bool Insert(out string err)
         {
-            string f = "Insert";
+            string nomeMetodo = "Insert";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 err = "";
@@ -147,9 +147,9 @@ namespace GestoreFramework
 
         public int Update()
         {
-            string f = "Update";
+            string nomeMetodo = "Update";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 if (Valida())
@@ -171,9 +171,9 @@ namespace GestoreFramework
 
         public bool Delete(out string err)
         {
-            string f = "Delete";
+            string nomeMetodo = "Delete";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 err = "";
@@ -199,9 +199,9 @@ namespace GestoreFramework
             int? idCategoria, DateTime? dt1, DateTime? dt2, string operatoreData,
             int? numFile1, int? numFile2, string operatoreNumFile)
         {
-            string f = "GetByPK";
+            string nomeMetodo = "GetByPK";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 ClsLogExport_Collection ColleLogExport = new ClsLogExport_Collection();

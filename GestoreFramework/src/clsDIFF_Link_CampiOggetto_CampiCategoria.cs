@@ -69,8 +69,8 @@ namespace GestoreFramework
             GetByAziendaBusCodOggetto(Object aziendaBusiness,
             string codOggetto, string tipologiaAggetto, int? codiceCategoria, string serie, string Registro)
         {
-            string f = "GetByAziendaBusCodOggetto";
-            string chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+            string nomeMetodo = "GetByAziendaBusCodOggetto";
+            string chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 DB.DIFF_Link_CampiOggetto_CampiCategoria_Collection Coll = DB.DIFF_Link_CampiOggetto_CampiCategoria.GetByAziendaBusCodOggetto(aziendaBusiness, codOggetto, tipologiaAggetto, codiceCategoria,serie);
@@ -113,8 +113,8 @@ namespace GestoreFramework
         public static clsDIFF_Link_CampiOggetto_CampiCategoria_Collection
             GetCorpoDB(DB.BUS_Link_CampiOggetto_CampiCategoria t)
         {
-            string f = "GetCorpoDB";
-            string chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+            string nomeMetodo = "GetCorpoDB";
+            string chiamante = GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return
@@ -131,9 +131,9 @@ namespace GestoreFramework
 
         private DB.DIFF_Link_CampiOggetto_CampiCategoria ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB()
         {
-            string f = "ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB";
+            string nomeMetodo = "ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB";
             string chiamante =
-               GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+               GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return new DB.DIFF_Link_CampiOggetto_CampiCategoria
@@ -158,9 +158,9 @@ namespace GestoreFramework
 
         public int Delete()
         {
-            string f = "Delete";
+            string nomeMetodo = "Delete";
             string chiamante =
-               GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+               GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB().Delete();
@@ -175,9 +175,9 @@ namespace GestoreFramework
 
         public int Insert()
         {
-            string f = "Insert";
+            string nomeMetodo = "Insert";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB().Insert();
@@ -192,9 +192,9 @@ namespace GestoreFramework
 
         public int Update()
         {
-            string f = "Update";
+            string nomeMetodo = "Update";
             string chiamante =
-                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 return ValorizzaRecordLinkCampoCategoriaTabGestionaleGestitiByDB().Update();
@@ -209,9 +209,9 @@ namespace GestoreFramework
 
         public bool ValidaDati(bool bTipoOggettoObbligatorio)
         {
-            string f = "ValidaDati";
+            string nomeMetodo = "ValidaDati";
             string chiamante =
-                     GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                     GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             string Messaggio = ValidaDatiMessaggio(bTipoOggettoObbligatorio);
             if (Messaggio == string.Empty)
                 return true;
@@ -225,9 +225,9 @@ namespace GestoreFramework
 
         public string ValidaDatiMessaggio(bool bTipoOggettoObbligatorio)
         {
-            string f = "ValidaDati";
+            string nomeMetodo = "ValidaDati";
             string chiamante =
-                     GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                     GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             string Messaggio = string.Empty;
             try
             {

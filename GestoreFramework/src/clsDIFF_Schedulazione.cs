@@ -211,9 +211,9 @@ namespace GestoreFramework
 
         public bool setDIFF_Schedulazione_Save(clsDIFF_Schedulazione clsDiffSche)
         {
-            string f = "SetDIFF_Schedulazione";
+            string nomeMetodo = "SetDIFF_Schedulazione";
             string chiamante =
-                  GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                  GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
 
             bool vNew = (clsDiffSche.id == 0) ? true : false;
             try
@@ -267,9 +267,9 @@ namespace GestoreFramework
 
         private bool validate(clsDIFF_Schedulazione obj)
         {
-            string f = "validate";
+            string nomeMetodo = "validate";
             string chiamante =
-                  GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                  GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
 
             if (obj.DittaBF == string.Empty)
             {
@@ -295,9 +295,9 @@ namespace GestoreFramework
 
         public clsDIFF_Schedulazione setDIFF_Schedulazione_New()
         {
-            string f = "SetDIFF_Schedulazione";
+            string nomeMetodo = "SetDIFF_Schedulazione";
             string chiamante =
-                  GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                  GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             try
             {
                 clsDIFF_Schedulazione clsDiffSche = new clsDIFF_Schedulazione();
@@ -367,9 +367,9 @@ namespace GestoreFramework
 
         public List<clsDIFF_Schedulazione> GetDIFF_Schedulazione()
         {
-            string f = "GetDIFF_SchedulazioneTranneCorrente";
+            string nomeMetodo = "GetDIFF_SchedulazioneTranneCorrente";
             string chiamante =
-                 GestoreFramework.Cls_Base.GetChiamante(NomeClasse, f);
+                 GestoreFramework.Cls_Base.GetChiamante(NomeClasse, nomeMetodo);
             DB.DIFF_Schedulazione_Collection coll = new DB.DIFF_Schedulazione_Collection();
             m_coll = new List<clsDIFF_Schedulazione>();
             try
