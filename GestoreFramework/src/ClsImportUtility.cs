@@ -118,7 +118,7 @@ namespace GestoreFramework
                                     logElaborazione += "ATTENZIONE dati di trasmissione mancanti nel file. Il file non è stato importato" + Environment.NewLine;
                                     continue;
                                 }
-                                string sNomeFile = xPaeseTrasmittente.InnerText.ToString() + xCodTrasmittente.InnerText.ToString() + "_" + xPrognotivoInvio.InnerText.ToString() + ".xml.p7m";
+                                string sNomeFile = xPaeseTrasmittente.InnerText + xCodTrasmittente.InnerText + "_" + xPrognotivoInvio.InnerText + ".xml.p7m";
                                 sNomeFile = System.IO.Path.Combine(DirXML, sNomeFile);
                                 string sCartellaDestinazione = System.IO.Path.GetDirectoryName(System.IO.Path.GetFullPath(sNomeFile));
                                 string sCartellaXML = System.IO.Path.GetFullPath(DirXML).TrimEnd(System.IO.Path.DirectorySeparatorChar, System.IO.Path.AltDirectorySeparatorChar);
