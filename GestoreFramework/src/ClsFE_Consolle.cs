@@ -562,17 +562,17 @@ namespace GestoreFramework
             {
                 if (valore.Trim().ToLower() == "S".ToLower())
                 {
-                    var gg = nomeFileDaTalvetor.IndexOf("_");
-                    if (gg > 0 )
+                    var posUnderscore = nomeFileDaTalvetor.IndexOf("_");
+                    if (posUnderscore > 0 )
                     {
-                        var ggEstensione = nomeFileDaTalvetor.IndexOf(".", gg);
+                        var posPunto = nomeFileDaTalvetor.IndexOf(".", posUnderscore);
                         ClsFE_Parametri par = ClsFE_Parametri.GetByPk(dittaImprontaInf);
                         if (par != null)
                         {
                             string progressivo = "";
                             if (par.GestioneProgressivoInvio(dittaImprontaInf, par, ref progressivo, ref strError, bRinominafileParametro))
                             {
-                                string filerinominato = nomeFileDaTalvetor.Substring(0,gg + 1) +progressivo + nomeFileDaTalvetor.Substring(ggEstensione);
+                                string filerinominato = nomeFileDaTalvetor.Substring(0,posUnderscore + 1) +progressivo + nomeFileDaTalvetor.Substring(posPunto);
 
                                 string pathTempDitteDaImportare = System.IO.Path.Combine(ClsFramework.PATH_APPLICAZIONE, "App");
                                 pathTempDitteDaImportare = System.IO.Path.Combine(pathTempDitteDaImportare, filerinominato);
