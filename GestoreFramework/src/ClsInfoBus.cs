@@ -526,14 +526,14 @@ namespace GestoreFramework
             try
             {
                 DB_InfoBus infoDB = ClsInfoBus.MergeGestoreToDB(this);
-                Dictionary<string, string> appo = null;
+                Dictionary<string, string> campiValore = null;
                 int index = -1;
                 if (string.IsNullOrEmpty(ByBusOggetto))
                 {
                     index = GetIndexPrincipale();
                     if (index > -1)
                     {
-                        appo = this.ListaInfoSalvataggio[index].ListCampiValore;
+                        campiValore = this.ListaInfoSalvataggio[index].ListCampiValore;
                     }
                 }
                 else
@@ -541,15 +541,15 @@ namespace GestoreFramework
                     ClsBusOggetti By_BusOggetti = ClsBusOggetti.GetByPK(ByBusOggetto);
                     if (By_BusOggetti != null)
                     {
-                        appo = DB_InfoBus.GetElencoCampiAggiornaMappatura(CodCategoria, idDocumento, By_BusOggetti.CampiSalvataggioDoc);
+                        campiValore = DB_InfoBus.GetElencoCampiAggiornaMappatura(CodCategoria, idDocumento, By_BusOggetti.CampiSalvataggioDoc);
 
                     }
                 }
-                if (appo != null)
+                if (campiValore != null)
                 {
                     if (bPerGestionale)
                     {
-                        foreach (KeyValuePair<string, string> elemento in appo)
+                        foreach (KeyValuePair<string, string> elemento in campiValore)
                         {
                             if (infoDB.ChekCampoBusiness(elemento.Key, TabellaBus))
                             {
@@ -559,7 +559,7 @@ namespace GestoreFramework
                     }
                     else
                     {
-                        ListaValoriPrincipaleControllati = new Dictionary<string, string>(appo, appo.Comparer);
+                        ListaValoriPrincipaleControllati = new Dictionary<string, string>(campiValore, campiValore.Comparer);
                     }
                     if (!bConsideraCodiceDittaEAzienda)
                     {
