@@ -1494,13 +1494,13 @@ namespace GestoreFramework
             {
                 if (!ClsFramework.RegWinEsistenzaChiave(hKey, subKey))
                 {
-                    var Bf_ = hKey.CreateSubKey(subKey, RegistryKeyPermissionCheck.ReadWriteSubTree);
-                    Bf_.SetValue(nomeStringa, valore);
+                    var chiave = hKey.CreateSubKey(subKey, RegistryKeyPermissionCheck.ReadWriteSubTree);
+                    chiave.SetValue(nomeStringa, valore);
                 }
                 else
                 {
-                    var Bf_ = hKey.OpenSubKey(subKey, RegistryKeyPermissionCheck.ReadWriteSubTree);
-                    Bf_.SetValue(nomeStringa, valore);
+                    var chiave = hKey.OpenSubKey(subKey, RegistryKeyPermissionCheck.ReadWriteSubTree);
+                    chiave.SetValue(nomeStringa, valore);
                 }
                 return true;
             }
