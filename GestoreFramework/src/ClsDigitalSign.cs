@@ -2229,20 +2229,20 @@ namespace GestoreFramework
             string sProcName = GetChiamante(NomeClasse, sMethodName);
 
             string reason = null;
-            Object t = null;
+            Object dataRevoca = null;
             enumCRLStatus crlaStatus = default(enumCRLStatus);
             try
             {
                 if (objDigitalSign != null)
                 {
-                    objDigitalSign.x509CRLStatus(certHandle, ref crlaStatus, ref reason, ref t);
+                    objDigitalSign.x509CRLStatus(certHandle, ref crlaStatus, ref reason, ref dataRevoca);
                     bool Res = !VerificaPresenzaErroriDigitalSign(true, "", false, 1L);
 
                     // in caso di sospeso o revocato , genera errore.
                     if (crlaStatus != enumCRLStatus.CRL_STATUS_GOOD)
                     {
                         GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderPerGestore, sProcName,
-                            "Il certificato è stato sospeso/revocato; motivazione: " + reason + "Data sospensione/revoca:" + t.ToString(),
+                            "Il certificato è stato sospeso/revocato; motivazione: " + reason + "Data sospensione/revoca:" + dataRevoca.ToString(),
                             Utility.ClsStrutture.enumTipoErrore.ERRORE);
                     }
 
