@@ -81,8 +81,8 @@ namespace GestoreFramework
                 PathAppoggio = Path.Combine(PathApp, NomeCartellaAppoggio);
 
                 //Path Pacchetti
-                ClsRALVENIAParametri f = ClsRALVENIAParametri.GetRecordParametri();
-                if (string.IsNullOrEmpty(f.PathPacchettiVersamento))
+                ClsRALVENIAParametri parametri = ClsRALVENIAParametri.GetRecordParametri();
+                if (string.IsNullOrEmpty(parametri.PathPacchettiVersamento))
                 {
                     Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.PDD_MSG015, new string[] { });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDD_NonCreato, RisultatoOperazione.NonEffettuato, "",
@@ -91,9 +91,9 @@ namespace GestoreFramework
                         GestoreFiles.ClsGestoreFiles.DeleteDirectory(PathAppoggio);
                     return false;
                 }
-                if (!ClsGestoreFiles.EsistenzaCartella(f.PathPacchettiVersamento, true))
+                if (!ClsGestoreFiles.EsistenzaCartella(parametri.PathPacchettiVersamento, true))
                 {
-                    Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.PDD_MSG016, new string[] { f.PathPacchettiVersamento });
+                    Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.PDD_MSG016, new string[] { parametri.PathPacchettiVersamento });
                     ClsAS_LogConservazione.Insert(TipoOperazioneConservazione.PDD_NonCreato, RisultatoOperazione.NonEffettuato, "",
                       Errore, "");
                     if (PathAppoggio != string.Empty)
@@ -104,7 +104,7 @@ namespace GestoreFramework
                 IEnumerable<int> IdLotti = lstDcoumentiSelezionati.GroupBy(i => i.IdLotto).Select(group => group.First()).Select(y => y.IdLotto);
 
                 // Preparo il Path dei lotti
-                string PathDaZippare = f.PathPacchettiVersamento;
+                string PathDaZippare = parametri.PathPacchettiVersamento;
 
                 PdD PdDIndex = new PdD();
                 PdDIndex.DataDistribuzione = DateTime.Now;
