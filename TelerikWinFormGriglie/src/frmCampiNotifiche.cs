@@ -42,8 +42,8 @@ namespace TelerikWinFormGriglie
                 if (!bCaricaAutometicaCategorie)
                     return;
 
-                ClsCampiNotifiche mio = ClsCampiNotifiche.GetByCodiceCategoriaNumCampo(codCategoria,-1);
-                if (mio == null)
+                ClsCampiNotifiche notifica = ClsCampiNotifiche.GetByCodiceCategoriaNumCampo(codCategoria,-1);
+                if (notifica == null)
                 {
                     chkNotificaNuovo.Checked = false;
                     txtOggetto.Text = string.Empty;
@@ -53,13 +53,13 @@ namespace TelerikWinFormGriglie
                 else
                 {
                     chkNotificaNuovo.Checked = true;
-                    txtOggetto.Text = mio.TestoOggetto;
-                    txtTestEmail.Text = mio.TestoEmail;
-                    txtIndirizzoEmail.Text = mio.indirizziEmail;
+                    txtOggetto.Text = notifica.TestoOggetto;
+                    txtTestEmail.Text = notifica.TestoEmail;
+                    txtIndirizzoEmail.Text = notifica.indirizziEmail;
                 }
                 collCampi = ClsCampiNotifiche.GetByCodiceCategoria(codCategoria);
-                ClsCategoria mioc = new ClsCategoria(this);
-                _corpoCategoria = mioc.GetByCodice(codCategoria);
+                ClsCategoria categoria = new ClsCategoria(this);
+                _corpoCategoria = categoria.GetByCodice(codCategoria);
                 codcategoriaCorrente = codCategoria;
                 LoadGrid();
             }
@@ -270,15 +270,15 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    var mio = (ClsCampiNotifiche)row.DataBoundItem;
-                    if (mio != null)
+                    var notifica = (ClsCampiNotifiche)row.DataBoundItem;
+                    if (notifica != null)
                     {
-                        if (mio.Progressivo.HasValue)
-                            return (mio.Update() != -1);
+                        if (notifica.Progressivo.HasValue)
+                            return (notifica.Update() != -1);
                         else
                         {
-                            mio.CodScheda = codcategoriaCorrente;
-                            return (mio.Insert() != -1);
+                            notifica.CodScheda = codcategoriaCorrente;
+                            return (notifica.Insert() != -1);
                         }
                     }
                 }
@@ -298,23 +298,23 @@ namespace TelerikWinFormGriglie
             {
                 string errore = string.Empty;
 
-                ClsCampiNotifiche kMio = ClsCampiNotifiche.GetByCodiceCategoriaNumCampo(codcategoriaCorrente,-1);
-                if (kMio != null)
+                ClsCampiNotifiche notificaEsistente = ClsCampiNotifiche.GetByCodiceCategoriaNumCampo(codcategoriaCorrente,-1);
+                if (notificaEsistente != null)
                 {
-                    kMio.Delete();
+                    notificaEsistente.Delete();
                 }
 
                 if (chkNotificaNuovo.Checked)
                 {
-                    ClsCampiNotifiche mio = new ClsCampiNotifiche();
-                    mio.TestoOggetto = txtOggetto.Text;
-                    mio.TestoEmail = txtTestEmail.Text;
-                    mio.indirizziEmail = txtIndirizzoEmail.Text;
-                    mio.CodScheda = codcategoriaCorrente;
-                    mio.NumCampo = -1;
-                    mio.Progressivo = 0;
-                    mio.ValoreCampo = " ";
-                    mio.Insert();
+                    ClsCampiNotifiche notifica = new ClsCampiNotifiche();
+                    notifica.TestoOggetto = txtOggetto.Text;
+                    notifica.TestoEmail = txtTestEmail.Text;
+                    notifica.indirizziEmail = txtIndirizzoEmail.Text;
+                    notifica.CodScheda = codcategoriaCorrente;
+                    notifica.NumCampo = -1;
+                    notifica.Progressivo = 0;
+                    notifica.ValoreCampo = " ";
+                    notifica.Insert();
                 }
 
                 foreach (var row in grd.MasterView.Rows)
@@ -366,10 +366,10 @@ namespace TelerikWinFormGriglie
             {
                 if (grd.SelectedRows.Count > 0 && grd.MasterView.CurrentRow != null)
                 {
-                    var mio = (ClsCampiNotifiche)grd.MasterView.CurrentRow.DataBoundItem;
-                    if (mio != null)
+                    var notifica = (ClsCampiNotifiche)grd.MasterView.CurrentRow.DataBoundItem;
+                    if (notifica != null)
                     {
-                        mio.Delete();
+                        notifica.Delete();
                         grd.MasterView.CurrentRow.Delete();
                     }
                 }
