@@ -228,23 +228,23 @@ namespace TelerikWinFormGriglie
                 while (bTrovatoDatiNellaRiga)
                 {
                     bTrovatoDatiNellaRiga = false;
-                    List<GestoreFramework.ClsValoriCorpoTabellaBase> lggg = new List<GestoreFramework.ClsValoriCorpoTabellaBase>();
+                    List<GestoreFramework.ClsValoriCorpoTabellaBase> valoriRiga = new List<GestoreFramework.ClsValoriCorpoTabellaBase>();
 
                     nCampiNonGestiti = 0;
 
                     for (int j = 0; j < str_CorpoTB.Count; j++)
                     {
-                        GestoreFramework.ClsValoriCorpoTabellaBase strg = new GestoreFramework.ClsValoriCorpoTabellaBase();
-                        strg.CorpoTabellaBase = str_CorpoTB[j];
+                        GestoreFramework.ClsValoriCorpoTabellaBase valoreCampo = new GestoreFramework.ClsValoriCorpoTabellaBase();
+                        valoreCampo.CorpoTabellaBase = str_CorpoTB[j];
 
                         if (str_CorpoTB[j].Visibile.Equals("S"))
                         {
                             objRange = (Microsoft.Office.Interop.Excel.Range)objWoorksheet.Cells[riga, colonna];
-                            strg.Valore = objRange.Text.ToString();
+                            valoreCampo.Valore = objRange.Text.ToString();
                             
                             // Test di riga bianca, se ne trovo
                             // una visibile esco dal ciclo.
-                            if (strg.Valore != null && !strg.Valore.Equals(string.Empty))
+                            if (valoreCampo.Valore != null && !valoreCampo.Valore.Equals(string.Empty))
                             {
                                 bTrovatoDatiNellaRiga = true;
                             }
@@ -254,13 +254,13 @@ namespace TelerikWinFormGriglie
                         else
                         {
                             // Campo non visibile: se è chiave lo valorizzo con la ditta.
-                            if (strg.CorpoTabellaBase.ChiavePrimaria.Equals("S"))
+                            if (valoreCampo.CorpoTabellaBase.ChiavePrimaria.Equals("S"))
                             {
-                                strg.Valore = codiceDitta; 
+                                valoreCampo.Valore = codiceDitta; 
                             }
                             if (str_CorpoTB[j].Nome.Equals("Importato"))
                             {
-                                strg.Valore = "N";
+                                valoreCampo.Valore = "N";
                             }
 
                         }
@@ -268,7 +268,7 @@ namespace TelerikWinFormGriglie
                         if (!bTrovatoDatiNellaRiga && str_CorpoTB[j].Visibile.Equals("S"))
                             break;
 
-                        lggg.Add(strg);
+                        valoriRiga.Add(valoreCampo);
                     }
 
                     colonna = colonnaIniziale;
@@ -279,13 +279,13 @@ namespace TelerikWinFormGriglie
                         // Inserimento nella tabella di base della riga appena letta.
                         if (str_CampoCorpoTB != null)
                         {
-                            GestoreFramework.ClsValoriCorpoTabellaBase strvc = new GestoreFramework.ClsValoriCorpoTabellaBase();
-                            strvc.CorpoTabellaBase = str_CampoCorpoTB;
-                            strvc.Valore = str_CampoCorpoTB.GetValoreSistemaPerColonnaTabellaBase().ToString();
-                            lggg.Add(strvc);
+                            GestoreFramework.ClsValoriCorpoTabellaBase valoreSistema = new GestoreFramework.ClsValoriCorpoTabellaBase();
+                            valoreSistema.CorpoTabellaBase = str_CampoCorpoTB;
+                            valoreSistema.Valore = str_CampoCorpoTB.GetValoreSistemaPerColonnaTabellaBase().ToString();
+                            valoriRiga.Add(valoreSistema);
                         }
 
-                        clsTabBase.InsertTabDinamicaTabellaBase(lggg, false);
+                        clsTabBase.InsertTabDinamicaTabellaBase(valoriRiga, false);
                     }
                 }
 
