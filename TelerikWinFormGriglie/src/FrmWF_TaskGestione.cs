@@ -547,11 +547,11 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                int iward = (int)cbTask.SelectedValue;
+                int codiceAttivita = (int)cbTask.SelectedValue;
 
-                if (iward > 0)
+                if (codiceAttivita > 0)
                 {
-                    Frm_WF_PermessiAttivitaGruppi oFrm = new Frm_WF_PermessiAttivitaGruppi(iward);
+                    Frm_WF_PermessiAttivitaGruppi oFrm = new Frm_WF_PermessiAttivitaGruppi(codiceAttivita);
                     oFrm.ShowDialog();
                     oFrm.Dispose();
                 }
