@@ -1213,12 +1213,12 @@ namespace TelerikWinFormGriglie
                     {
                         if (clsCat.ValorizzaClasseCategoriaByCodice(Convert.ToInt32(cmbCategoria.SelectedValue)))
                         {
-                            bool allaRiVersionamento = false;
-                            bool elimSostCorrispondenti = false;
-                            bool EliminaDaArchivio = false;
+                            bool cancellaLottiAperti = false;
+                            bool cancellaCatPerArchiviazioneBarcodeGenerici = false;
+                            bool cancellaRecordCategoria = false;
 
 
-                            if (clsCat.EliminaCategoria(allaRiVersionamento, elimSostCorrispondenti, EliminaDaArchivio))
+                            if (clsCat.EliminaCategoria(cancellaLottiAperti, cancellaCatPerArchiviazioneBarcodeGenerici, cancellaRecordCategoria))
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, message, errori.enumTipoErrore.ELIMINAZIONE_AVVENUTA, ClsStrutture.enumTipoErrore.Report);
                                 AbilitaGestioneModificaCategoria();
