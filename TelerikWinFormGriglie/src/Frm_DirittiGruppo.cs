@@ -464,13 +464,13 @@ namespace TelerikWinFormGriglie
                 {
                     this.listaDirittiGruppi = this.GetListaGruppiByGrid(this.grd);
                     ClsDirittiGruppi.senderStatico = this;
-                    bool seti = false;
+                    bool impostati = false;
                     if (this.tipoGestito == ClsStrutture.enumOggettiPerDiritti.TabellaBase)
-                        seti = ClsDirittiGruppi.SetDirittiGruppoDaOggetto(this.listaDirittiGruppi, this.identificatoreTipologia, this.iCodiceTabellaBase);
+                        impostati = ClsDirittiGruppi.SetDirittiGruppoDaOggetto(this.listaDirittiGruppi, this.identificatoreTipologia, this.iCodiceTabellaBase);
                     else if (this.tipoGestito == ClsStrutture.enumOggettiPerDiritti.Categoria)
-                        seti = ClsDirittiGruppi.SetDirittiGruppoDaOggetto(this.listaDirittiGruppi, this.identificatoreTipologia, this.iCodiceCategoria);
+                        impostati = ClsDirittiGruppi.SetDirittiGruppoDaOggetto(this.listaDirittiGruppi, this.identificatoreTipologia, this.iCodiceCategoria);
 
-                    if (!seti)
+                    if (!impostati)
                         ClsGestioneMessaggi.GeneraErrore(this, strChiamante, msgToShow, ClsStrutture.enumTipoErrore.Error);
                 }
                 else if (this.provenienzaChiamata == ClsStrutture.enumProvenienzaChiamataMascheraDirittiAnagrafeCategorie.AnagGruppiUtentiDitteGruppi)
