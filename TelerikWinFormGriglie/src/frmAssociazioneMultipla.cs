@@ -389,24 +389,24 @@ namespace TelerikWinFormGriglie
         {
             cmb.Items.Clear();
 
-           RadListDataItem tuttix = new Telerik.WinControls.UI.RadListDataItem("TUTTI", "");
+           RadListDataItem ele = new Telerik.WinControls.UI.RadListDataItem("TUTTI", "");
 
            if (docCorrente == null || docCorrente.IdDocumento == 0)
            {
-               tuttix.Selected = true;
+               ele.Selected = true;
                cmb.Enabled = false;
            }
 
-           cmb.Items.Add(tuttix);
+           cmb.Items.Add(ele);
 
-            RadListDataItem tutti = new Telerik.WinControls.UI.RadListDataItem("Associati al documento", "true");
+            RadListDataItem eleAss = new Telerik.WinControls.UI.RadListDataItem("Associati al documento", "true");
 
             if (docCorrente != null && docCorrente.IdDocumento > 0)
             {
-                tutti.Selected = true;
+                eleAss.Selected = true;
             }
 
-            cmb.Items.Add(tutti);
+            cmb.Items.Add(eleAss);
 
             cmb.Items.Add(new RadListDataItem("Non associati al documento", "false"));
         }
@@ -637,9 +637,9 @@ namespace TelerikWinFormGriglie
             }
             else if (Tipo.Equals("D"))
             {
-                RadListDataItem iniziasucessivache = new Telerik.WinControls.UI.RadListDataItem("", "");
-                iniziasucessivache.Selected = true;
-                cmb.Items.Add(iniziasucessivache);
+                RadListDataItem predefinito = new Telerik.WinControls.UI.RadListDataItem("", "");
+                predefinito.Selected = true;
+                cmb.Items.Add(predefinito);
                 cmb.Items.Add(new RadListDataItem("=", "="));
                 cmb.Items.Add(new RadListDataItem("<", "<"));
                 cmb.Items.Add(new RadListDataItem("<=", "<="));
@@ -651,9 +651,9 @@ namespace TelerikWinFormGriglie
             else
             {
                 cmb.Items.Add(new RadListDataItem("", ""));
-                RadListDataItem iniziasucessivache = new Telerik.WinControls.UI.RadListDataItem("=", "=");
-                iniziasucessivache.Selected = true;
-                cmb.Items.Add(iniziasucessivache);
+                RadListDataItem predefinito = new Telerik.WinControls.UI.RadListDataItem("=", "=");
+                predefinito.Selected = true;
+                cmb.Items.Add(predefinito);
                 cmb.Items.Add(new RadListDataItem("<", "<"));
                 cmb.Items.Add(new RadListDataItem("<=", "<="));
                 cmb.Items.Add(new RadListDataItem(">=", ">="));

@@ -690,9 +690,9 @@ namespace TelerikWinFormGriglie
             }
             else if (Tipo.Equals("D"))
             {
-                RadListDataItem unoperuno = new RadListDataItem("", "");
-                unoperuno.Selected = true;
-                cmb.Items.Add(unoperuno);
+                RadListDataItem predefinito = new RadListDataItem("", "");
+                predefinito.Selected = true;
+                cmb.Items.Add(predefinito);
                 cmb.Items.Add(new RadListDataItem("=", "="));
                 cmb.Items.Add(new RadListDataItem("<", "<"));
                 cmb.Items.Add(new RadListDataItem("<=", "<="));
@@ -704,9 +704,9 @@ namespace TelerikWinFormGriglie
             else
             {
                 cmb.Items.Add(new RadListDataItem("", ""));
-                RadListDataItem unoperuno = new RadListDataItem("=", "=");
-                unoperuno.Selected = true;
-                cmb.Items.Add(unoperuno);
+                RadListDataItem predefinito = new RadListDataItem("=", "=");
+                predefinito.Selected = true;
+                cmb.Items.Add(predefinito);
                 cmb.Items.Add(new RadListDataItem("<", "<"));
                 cmb.Items.Add(new RadListDataItem("<=", "<="));
                 cmb.Items.Add(new RadListDataItem(">=", ">="));
