@@ -684,16 +684,16 @@ namespace TelerikWinFormGriglie
                         foreach (GridViewRowInfo riga in righeSelezionate)
                         {
                             List<ClsFiltroGenerico> listaFiltriFatture = ClsTabellaBase.ValorizzaFiltriByRecord(ValorizzaListaChiave(riga, grdTabellaBase, Convert.ToInt32(cmbTabBase.SelectedValue)), true);
-                            bool bellaImportataDaProntoStudio = false;
+                            bool rigaImportataDaProntoStudio = false;
                             if (grdTabellaBase.Columns.Contains("Importato"))
                             {
 
                                 if (riga.Cells["Importato"].Value != null && riga.Cells["Importato"].Value.ToString() == "S")
                                 {
-                                    bellaImportataDaProntoStudio = true;
+                                    rigaImportataDaProntoStudio = true;
                                 }
                             }
-                            if (bellaImportataDaProntoStudio)
+                            if (rigaImportataDaProntoStudio)
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.messaggioBloccaTabellaBaseRigaEliminataDaImportatoBF, ClsStrutture.enumTipoErrore.bloccante);
                             }
