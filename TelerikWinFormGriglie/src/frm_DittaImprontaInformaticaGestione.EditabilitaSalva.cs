@@ -106,16 +106,16 @@ namespace TelerikWinFormGriglie
                 {
                     if (bModuloFE)
                     {
-                        bool bCriticandoElettronica = false;
+                        bool bBloccaInserimento = false;
                         string Errori = "";
                         if (DittaFE.IsNew)
                             DittaFE.DittaImprontaInf = Ditta.Codice;
 
-                        if (!DittaFE.Valida(out Errori, out bCriticandoElettronica))
+                        if (!DittaFE.Valida(out Errori, out bBloccaInserimento))
                         {
                             Errori = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ditta_controlli_FE_errori, Errori);
 
-                            if (bCriticandoElettronica)
+                            if (bBloccaInserimento)
                             {
                                 Errori += Environment.NewLine + clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Vuoi_salvare_lo_stesso);
                             }
@@ -124,11 +124,11 @@ namespace TelerikWinFormGriglie
                                 Errori += Environment.NewLine + clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Salvare_Lo_Stesso_No_FE);
                             }
 
-                            if (Ditta.TitContab_FatturazioneElettronica || bCriticandoElettronica)
+                            if (Ditta.TitContab_FatturazioneElettronica || bBloccaInserimento)
                             {
                                 ClsGestioneMessaggi.GeneraErrore(this, Chiamante, Errori, ClsStrutture.enumTipoErrore.Attenzione);
                             }
-                            if (bCriticandoElettronica)
+                            if (bBloccaInserimento)
                                 return false;
                         }
                     }
