@@ -202,32 +202,31 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    GestoreFramework.ClsElencoParametriValori r_API_ATN = new GestoreFramework.ClsElencoParametriValori(this);
-                    r_API_ATN = (GestoreFramework.ClsElencoParametriValori)row.DataBoundItem;
+                    GestoreFramework.ClsElencoParametriValori parametroValore = (GestoreFramework.ClsElencoParametriValori)row.DataBoundItem;
 
-                    if (r_API_ATN == null)
+                    if (parametroValore == null)
                     {
                         strErrore = "Nessun oggetto da salvare";
                     }
                     else
                     {
-                        bool bValida = r_API_ATN.Valida(out strErrore);
+                        bool bValida = parametroValore.Valida(out strErrore);
                         if (!bValida)
                         {
                             return false;
                         }
 
-                        if (r_API_ATN.IsNew)
+                        if (parametroValore.IsNew)
                         {
-                            if (r_API_ATN.Insert())
+                            if (parametroValore.Insert())
                             {
-                                r_API_ATN.IsNew = false;
+                                parametroValore.IsNew = false;
                                 return true;
                             }
 
                             return false;
                         }
-                        return r_API_ATN.Update();
+                        return parametroValore.Update();
                     }
                 }
 
@@ -346,17 +345,17 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    GestoreFramework.ClsElencoParametriValori r_API_ATN = new GestoreFramework.ClsElencoParametriValori(this);
-                    r_API_ATN = (GestoreFramework.ClsElencoParametriValori)row.DataBoundItem;
-                    if (r_API_ATN != null)
+                    GestoreFramework.ClsElencoParametriValori parametroValore = new GestoreFramework.ClsElencoParametriValori(this);
+                    parametroValore = (GestoreFramework.ClsElencoParametriValori)row.DataBoundItem;
+                    if (parametroValore != null)
                     {
-                        if (r_API_ATN.IdParametriValori == 0)
+                        if (parametroValore.IdParametriValori == 0)
                         {
                             row.Delete();
                         }
                         else
                         {
-                            if (r_API_ATN.Delete() != -1)
+                            if (parametroValore.Delete() != -1)
                             {
                                 row.Delete();
                             }
