@@ -345,8 +345,7 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    GestoreFramework.ClsElencoParametriValori parametroValore = new GestoreFramework.ClsElencoParametriValori(this);
-                    parametroValore = (GestoreFramework.ClsElencoParametriValori)row.DataBoundItem;
+                    GestoreFramework.ClsElencoParametriValori parametroValore = (GestoreFramework.ClsElencoParametriValori)row.DataBoundItem;
                     if (parametroValore != null)
                     {
                         if (parametroValore.IdParametriValori == 0)

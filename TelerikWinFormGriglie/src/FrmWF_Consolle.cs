@@ -310,9 +310,7 @@ namespace TelerikWinFormGriglie
 
                 Int32 codFascicolo = ((ClsWF_Attivita)clsWFAttivitaCollectionBindingSource.Current).codiceFascicolo.Value;
 
-                TestaFascicolo fasc = new TestaFascicolo(this);
-
-                fasc = TestaFascicolo.GetByPk(codFascicolo);
+                TestaFascicolo fasc = TestaFascicolo.GetByPk(codFascicolo);
 
                 if (frmVisualizzatoreFascicolo == null)
                 {

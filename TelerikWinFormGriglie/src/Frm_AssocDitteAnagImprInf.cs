@@ -209,9 +209,7 @@ namespace TelerikWinFormGriglie
                 Telerik.WinControls.UI.GridViewCheckBoxColumn predefinito = (Telerik.WinControls.UI.GridViewCheckBoxColumn)this.grd.Columns["Predefinito"];
                 Telerik.WinControls.UI.GridViewComboBoxColumn anagDitta = (Telerik.WinControls.UI.GridViewComboBoxColumn)this.grd.Columns["CodiceAnagrafeDittaImprInf"];
 
-                ClsASImprontaInfAnagrafiDitte_Collection supporto = new ClsASImprontaInfAnagrafiDitte_Collection();
-
-                supporto = ClsASImprontaInfAnagrafiDitte.GetAllCollection();
+                ClsASImprontaInfAnagrafiDitte_Collection supporto = ClsASImprontaInfAnagrafiDitte.GetAllCollection();
                 anagDitta.DataSource = supporto;
 
                 this.grd.MasterTemplate.AutoGenerateColumns = true;

@@ -634,8 +634,7 @@ namespace TelerikWinFormGriglie
                 List<CorpoCategoria> listaAppo = new List<CorpoCategoria>();
                 foreach (GridViewRowInfo row in gridViewSelectedRowsCollection)
                 {
-                    CorpoCategoria rigaAppo = new CorpoCategoria(this);
-                    rigaAppo = GetCorpoCategoriaByInterfaccia(row);
+                    CorpoCategoria rigaAppo = GetCorpoCategoriaByInterfaccia(row);
                     listaAppo.Add(rigaAppo);
                 }
                 return listaAppo;
@@ -656,8 +655,7 @@ namespace TelerikWinFormGriglie
                 List<CorpoCategoria> listaAppo = new List<CorpoCategoria>();
                 foreach (GridViewRowInfo row in gridViewRowCollection)
                 {
-                    CorpoCategoria rigaAppo = new CorpoCategoria(this);
-                    rigaAppo = GetCorpoCategoriaByInterfaccia(row);
+                    CorpoCategoria rigaAppo = GetCorpoCategoriaByInterfaccia(row);
                     listaAppo.Add(rigaAppo);
                 }
                 return listaAppo;
@@ -1492,9 +1490,7 @@ namespace TelerikWinFormGriglie
                         if (grdCategoria.SelectedRows.Count > 0)
                         {
                             // qui devono entrare solo quelle nuove, che non sono state salvate 
-                            List<CorpoCategoria> listaRigheDaCancellare = new List<CorpoCategoria>();
-
-                            listaRigheDaCancellare = GetListaCorpoCategoriaByGridViewRows(grdCategoria.SelectedRows);
+                            List<CorpoCategoria> listaRigheDaCancellare = GetListaCorpoCategoriaByGridViewRows(grdCategoria.SelectedRows);
 
                             // bGridCambiata = true cioè è stata fatta qualche variazione
                             if (clsCat.ValidaEliminazioneListaCorpo(bGridCambiata, listaRigheDaCancellare))
@@ -1541,9 +1537,7 @@ namespace TelerikWinFormGriglie
                         if (grdCategoria.SelectedRows.Count > 0)
                         {
                             // qui può essere la vecchia riga, in ogni caso devo metterla nella bin
-                            List<CorpoCategoria> righeDaCancellare = new List<CorpoCategoria>();
-
-                            righeDaCancellare = GetListaCorpoCategoriaByGridViewRows(grdCategoria.SelectedRows);
+                            List<CorpoCategoria> righeDaCancellare = GetListaCorpoCategoriaByGridViewRows(grdCategoria.SelectedRows);
 
                             if (clsCat.ValidaEliminazioneListaCorpo(bGridCambiata, righeDaCancellare))
                             {

@@ -264,8 +264,7 @@ namespace TelerikWinFormGriglie
                 // ReSharper disable once LoopCanBePartlyConvertedToQuery
                 foreach (GridViewRowInfo riga in gridViewRowCollection)
                 {
-                    CorpoCategoria corpo = new CorpoCategoria(this);
-                    corpo = GetCorpoCategoriaByInterfaccia(riga);
+                    CorpoCategoria corpo = GetCorpoCategoriaByInterfaccia(riga);
                     lstCorpoCategoria.Add(corpo);
                 }
                 return lstCorpoCategoria;

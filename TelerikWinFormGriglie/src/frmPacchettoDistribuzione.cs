@@ -813,8 +813,7 @@ ClsGestioneMessaggi.GeneraErrore(this, NomeMetodoChiamante, exc.ToString());
             }
             else
             {
-                ClsRALVENIAParametri CommonParameters = new ClsRALVENIAParametri(null);
-                CommonParameters = ClsRALVENIAParametri.GetRecordParametri();
+                ClsRALVENIAParametri CommonParameters = ClsRALVENIAParametri.GetRecordParametri();
                 if (string.IsNullOrEmpty(CommonParameters.PathPacchettiVersamento))
                 {
                     ClsGestioneMessaggi.GeneraErrore("", "", clsErrori.enumTipoErrore.esc_PathPacchettiVersamentoNoTrovato);

@@ -315,9 +315,7 @@ namespace TelerikWinFormGriglie
             try
             {
 
-                List<Utility.Documento> documenti = new List<Utility.Documento>();
-
-                documenti = risultatiCorrente.dtCategoria.AsEnumerable().Select(x => new Utility.Documento(idCategoriaCorrente, Convert.ToInt32(x["IdCampo"]))).ToList();
+                List<Utility.Documento> documenti = risultatiCorrente.dtCategoria.AsEnumerable().Select(x => new Utility.Documento(idCategoriaCorrente, Convert.ToInt32(x["IdCampo"]))).ToList();
 
                 UtilityInterfaccia.UtilityForm.ClosedForm(typeof(frm_Visualizzatore));
 

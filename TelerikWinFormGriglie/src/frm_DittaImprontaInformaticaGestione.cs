@@ -85,8 +85,7 @@ namespace TelerikWinFormGriglie
             this.ddlFE_Cedente_Rea_StatoLiquidazione.Items.Add(new RadListDataItem("LN - Non in liqidazione", "LN"));
 
             // combo regime fiscale fattura elettronica
-            ClsFE_Decodifica_Collection oRegimeFiscali = new ClsFE_Decodifica_Collection();
-            oRegimeFiscali = ClsFE_Decodifica.GetAllCollection(FE_TabellaDecodifica.Regime_Fiscale);
+            ClsFE_Decodifica_Collection oRegimeFiscali = ClsFE_Decodifica.GetAllCollection(FE_TabellaDecodifica.Regime_Fiscale);
             this.ddlFE_Cedente_RegimeFiscale.DataSource = oRegimeFiscali;
             this.ddlFE_Cedente_RegimeFiscale.DisplayMember = "Descrizione";
             this.ddlFE_Cedente_RegimeFiscale.ValueMember = "Codice";

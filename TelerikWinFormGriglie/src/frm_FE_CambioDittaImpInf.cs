@@ -66,8 +66,7 @@ namespace TelerikWinFormGriglie
                 if (!FE_Consolle.CodiceCategoria.HasValue)
                     continue;
 
-                ClsDocumento Documento = new ClsDocumento(null);
-                Documento = ClsDocumento.GetDocumentoById(FE_Consolle.CodiceCategoria.Value, FE_Consolle.ChiaveRecordCategoria.Value, false);
+                ClsDocumento Documento = ClsDocumento.GetDocumentoById(FE_Consolle.CodiceCategoria.Value, FE_Consolle.ChiaveRecordCategoria.Value, false);
                 Boolean PossoEliminare = true;
 
                 int IdLotto = 0;

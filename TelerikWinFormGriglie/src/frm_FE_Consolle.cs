@@ -608,8 +608,7 @@ namespace TelerikWinFormGriglie
                 Cursor.Current = Cursors.WaitCursor;
                 for (int i = 0; i < listaDoc.Count; i++)
                 {
-                    ClsDocumento doc = new ClsDocumento(null);
-                    doc = ClsDocumento.GetDocumentoById(listaDoc[i].idCategoria, listaDoc[i].idDocumento, false);
+                    ClsDocumento doc = ClsDocumento.GetDocumentoById(listaDoc[i].idCategoria, listaDoc[i].idDocumento, false);
                     if (doc.IsFirmato)
                     {
                         if (doc.DeleteFirmatoByFE() == false)

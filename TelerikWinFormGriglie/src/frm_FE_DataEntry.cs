@@ -297,8 +297,7 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    GestoreFramework.ClsFE_Entity fe = new ClsFE_Entity(this);
-                    fe = (ClsFE_Entity)row.DataBoundItem;
+                    GestoreFramework.ClsFE_Entity fe = (ClsFE_Entity)row.DataBoundItem;
                     if (fe == null)
                     {
                         strErrore = Utility.clsErrori.GetErrorDescription(Utility.clsErrori.enumTipoErrore.AllineamentoNonValidoOOPS);
@@ -359,8 +358,7 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    GestoreFramework.ClsFE_Entity fe = new ClsFE_Entity(this);
-                    fe = (ClsFE_Entity)row.DataBoundItem;
+                    GestoreFramework.ClsFE_Entity fe = (ClsFE_Entity)row.DataBoundItem;
                     if (fe != null)
                     {
                         if (fe.IsNew)

@@ -390,9 +390,7 @@ namespace TelerikWinFormGriglie
             {
                 if (row != null)
                 {
-                    GestoreFramework.Cls_FE_SoggettiEmittenti ogg = new GestoreFramework.Cls_FE_SoggettiEmittenti();
-                    
-                    ogg = (GestoreFramework.Cls_FE_SoggettiEmittenti)row.DataBoundItem;
+                    GestoreFramework.Cls_FE_SoggettiEmittenti ogg = (GestoreFramework.Cls_FE_SoggettiEmittenti)row.DataBoundItem;
                     if (ogg == null)
                     {
                         strErrore = Utility.clsErrori.GetErrorDescription(Utility.clsErrori.enumTipoErrore.ERRORESALVAGRIGLIARIGA);

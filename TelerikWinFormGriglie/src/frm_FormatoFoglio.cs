@@ -191,9 +191,7 @@ namespace TelerikWinFormGriglie
             try
             {
                 ClsFormatoFogli formatoFoglio = new ClsFormatoFogli();
-                ClsFormatoFogli.FormatiFogli_Collection formatoFoglioCollectionPagination = new ClsFormatoFogli.FormatiFogli_Collection();
-
-                formatoFoglioCollectionPagination = (ClsFormatoFogli.FormatiFogli_Collection)formatoFoglio.GetAllCollection();
+                ClsFormatoFogli.FormatiFogli_Collection formatoFoglioCollectionPagination = formatoFoglio.GetAllCollection();
 
                 grid.DataSource = formatoFoglioCollectionPagination;
 

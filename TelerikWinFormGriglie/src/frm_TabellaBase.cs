@@ -711,9 +711,7 @@ namespace TelerikWinFormGriglie
                 List<CorpoTabellaBase> listaCampi = new List<CorpoTabellaBase>();
                 foreach (GridViewRowInfo riga in gridViewRowCollection)
                 {
-                    CorpoTabellaBase campo = new CorpoTabellaBase();
-
-                    campo = GetCorpoTabellaBaseByInterfaccia(riga);//Valorizzo la clsTabellaBase
+                    CorpoTabellaBase campo = GetCorpoTabellaBaseByInterfaccia(riga);//Valorizzo la clsTabellaBase
                     listaCampi.Add(campo);
                 }
                 return listaCampi;

@@ -140,8 +140,7 @@ namespace TelerikWinFormGriglie
                         List<Utility.Documento> listaDoc = listaDocumenti.FindAll(x => x.idCategoria ==idCat);
                         if (listaDoc != null)
                         {
-                            GestoreFramework.TestaCategoria objCat = new GestoreFramework.TestaCategoria(this);
-                            objCat = GestoreFramework.TestaCategoria.GetByPk(idCat);
+                            GestoreFramework.TestaCategoria objCat = GestoreFramework.TestaCategoria.GetByPk(idCat);
                             mess = mess + "Categoria: " + objCat.Descrizione.ToUpper() + System.Environment.NewLine + "Numero documenti visualizzabili:" + listaDoc.Count + System.Environment.NewLine;
                         }
                     }
