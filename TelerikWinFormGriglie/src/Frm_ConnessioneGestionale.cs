@@ -112,8 +112,8 @@ namespace TelerikWinFormGriglie
             if (bChangeRecord)
             {
                 
-                var revTrue = System.Windows.Forms.MessageBox.Show("Confermi il salvataggio?", "Business file", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question);
-                if (revTrue == DialogResult.Yes)
+                var risposta = System.Windows.Forms.MessageBox.Show("Confermi il salvataggio?", "Business file", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Question);
+                if (risposta == DialogResult.Yes)
                 {
                     if (!Salva(true) || !bRowOK)
                     {
@@ -126,7 +126,7 @@ namespace TelerikWinFormGriglie
                         return;
                     }
                 }
-                else if (revTrue == DialogResult.Cancel)
+                else if (risposta == DialogResult.Cancel)
                     return;
 
             }
@@ -1001,9 +1001,9 @@ namespace TelerikWinFormGriglie
 
                 string messaggioAggiornamenti = "";
 
-                bool revTrue = false;
+                bool bSimulazione = false;
                 Salva(true);
-                bool retSuccess = busConnessioni.AggiornamentoBusiness(codAzBusiness , revTrue, true, ref messaggioAggiornamenti);
+                bool retSuccess = busConnessioni.AggiornamentoBusiness(codAzBusiness , bSimulazione, true, ref messaggioAggiornamenti);
                 
                 if (retSuccess)
                     ClsGestioneMessaggi.GeneraErrore(this, Errore, clsErrori.enumTipoErrore.Messaggio234, ClsStrutture.enumTipoErrore.Errore);
