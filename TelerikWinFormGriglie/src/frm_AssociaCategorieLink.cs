@@ -67,7 +67,6 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                string Larginf = string.Empty;
 
                 int w, h;
                 if (rec.GetRecent(ClsFramework.Login, "FORM_ASSOCIA_CATEGORIE_OGGETTI", out w, out h))

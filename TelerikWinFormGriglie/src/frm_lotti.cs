@@ -394,7 +394,6 @@ namespace TelerikWinFormGriglie
                 e.Row.Cells["DataCreazione"].Value = DateTime.Now; //X192 - 31/10/2017
                 e.Row.Cells["AnnoImpostaImprontaInf"].Value = DateTime.Now.Year; //X193 - 31/10/2017 
                
-                ClsASImprontaInfAnagrafiDitte_Collection colll = new ClsASImprontaInfAnagrafiDitte_Collection(); 
                 
                 ClsASImprontaInfAnagrafiDitte ditta = ClsASImprontaInfAnagrafiDitte.GetByPreferitoAssociato();
                 if(ditta != null)
