@@ -391,8 +391,8 @@ namespace TelerikWinFormGriglie
 
             try
             {
-                e.Row.Cells["DataCreazione"].Value = DateTime.Now; //X192 - 31/10/2017
-                e.Row.Cells["AnnoImpostaImprontaInf"].Value = DateTime.Now.Year; //X193 - 31/10/2017 
+                e.Row.Cells["DataCreazione"].Value = DateTime.Now;
+                e.Row.Cells["AnnoImpostaImprontaInf"].Value = DateTime.Now.Year;
                
                 
                 ClsASImprontaInfAnagrafiDitte ditta = ClsASImprontaInfAnagrafiDitte.GetByPreferitoAssociato();
@@ -604,7 +604,6 @@ namespace TelerikWinFormGriglie
 
                 if (clsMessaggioCustom.showOptionSiNo(clsErrori.enumTipoErrore.err_90, AppoggioTestata.CodDescrittivo) == ClsGestioneMessaggi.DialogResultBF.Yes)
                 {
-                    // X199 INIZIO 08/01/2018 Bridge 
                     string PathFileDocTemp = "";
                     string PathDir = "";
                     bool preparato = true;
@@ -658,7 +657,6 @@ namespace TelerikWinFormGriglie
                     }
                     // Avvio form per la firma FINE
 
-                    // X199 FINE 08/01/2018 Bridge
                     ReloadGrid();
                 }
             }
