@@ -12,8 +12,7 @@ namespace TelerikWinFormGriglie
         public static string NomeMetodo = String.Empty;
         public static string GetChiamante(string NomeClasse, string NomeMetodo)
         {
-            string tmpChiamante = NomeClasse + "." + NomeMetodo;
-            return tmpChiamante;
+            return NomeClasse + "." + NomeMetodo;
         }
     }
 }

@@ -696,9 +696,7 @@ namespace TelerikWinFormGriglie
         /// </summary>
         private List<ClsFiltroGenerico> GetFiltriForm()
         {
-            List<ClsFiltroGenerico> lstFiltri = SetFiltri(grd.FilterDescriptors);
-
-            return lstFiltri;
+            return SetFiltri(grd.FilterDescriptors);
         }
 
         private void frm_Zoom_Load(object sender, EventArgs e)
