@@ -625,9 +625,7 @@ namespace TelerikWinFormGriglie
             {
                 bRicercaMultipla = true;
                 listaDocumentiByRicercaMultipla = null;
-                string DARemovere = "Descrizione";
-                bool DARemovere2 = false;
-                List<TestaCategoria> listaCategoryTesta = ClsCategoria.GetTestateVisibiliOrderBy(DARemovere, DARemovere2, null);
+                List<TestaCategoria> listaCategoryTesta = ClsCategoria.GetTestateVisibiliOrderBy("Descrizione", false, null);
 
                
                 for (int i = 0; i < listaCategoryTesta.Count; i++)
