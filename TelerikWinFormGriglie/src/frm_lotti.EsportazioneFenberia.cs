@@ -313,18 +313,18 @@ namespace TelerikWinFormGriglie
                 }
                 if (String.IsNullOrEmpty(oLottoCorrente.CodiceAnagraficaDittaImprontaInf))
                 {
-                    String ssapLottoFenberia = oLottoCorrente.CodDescrittivo;
+                    String codDescrittivoLotto = oLottoCorrente.CodDescrittivo;
                     // Manca il parametro o parametri necessari.
-                    ClsGestioneMessaggi.GeneraErrore(this, sMetodoChiamante, clsErrori.enumTipoErrore.R2_1842, ClsStrutture.enumTipoErrore.Gestito, ssapLottoFenberia);
+                    ClsGestioneMessaggi.GeneraErrore(this, sMetodoChiamante, clsErrori.enumTipoErrore.R2_1842, ClsStrutture.enumTipoErrore.Gestito, codDescrittivoLotto);
 
                     // Termino.
                     return false;
                 }
                 if (ClsASLottiTestata.GetStatoFenberia(oLottoCorrente.Codice) == "")
                 {
-                    String ssapLottoFenberia = oLottoCorrente.CodDescrittivo;
+                    String codDescrittivoLotto = oLottoCorrente.CodDescrittivo;
                     // Lotto non ancora inviato.
-                    ClsGestioneMessaggi.GeneraErrore(this, sMetodoChiamante, clsErrori.enumTipoErrore.R2_1847, ClsStrutture.enumTipoErrore.Gestito, ssapLottoFenberia);
+                    ClsGestioneMessaggi.GeneraErrore(this, sMetodoChiamante, clsErrori.enumTipoErrore.R2_1847, ClsStrutture.enumTipoErrore.Gestito, codDescrittivoLotto);
 
                     // Termino.
                     return false;
