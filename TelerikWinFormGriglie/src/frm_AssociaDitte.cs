@@ -445,7 +445,7 @@ namespace TelerikWinFormGriglie
                 this.grdBusDitte.EndEdit();
                 foreach (GridViewRowInfo item in this.grdBusDitte.Rows)
                 {
-                    ClsBusDitte cInUpd = new ClsBusDitte();
+                    ClsBusDitte cInUpd;
                     ClsBusDitte cAggiornata;
                     bool isNew;
                     if (AggiornaBusDitta(item, cAggiornata = this.ValorizzaByRecordGriglia(item), out isNew, out cInUpd))
