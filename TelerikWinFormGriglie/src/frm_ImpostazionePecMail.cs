@@ -18,7 +18,7 @@ namespace TelerikWinFormGriglie
 	{
 		private const string NomeClasse = "frm_ImpostazionePecMail";
 		private bool bGestioneAmministratore;
-		private ClsMail_Parametri_Collection mitttentiColl;
+		private ClsMail_Parametri_Collection mittentiColl;
 		public ClsRecent rec = new ClsRecent();		
 
 		public frm_ImpostazionePecMail(bool _bGestioneAmministratore)
@@ -102,14 +102,14 @@ namespace TelerikWinFormGriglie
 
 				if (bGestioneAmministratore)
 				{
-					mitttentiColl = ClsMail_Parametri.GetAllCollection();
+					mittentiColl = ClsMail_Parametri.GetAllCollection();
 				}
 				else
 				{
-					mitttentiColl = ClsMail_Parametri.GetAllCollectionByDitta();
+					mittentiColl = ClsMail_Parametri.GetAllCollectionByDitta();
 				}
 
-				grdMittenti.DataSource = mitttentiColl;
+				grdMittenti.DataSource = mittentiColl;
 			}
 			catch (Exception ex)
 			{
@@ -168,7 +168,7 @@ namespace TelerikWinFormGriglie
 			{
 				grdMittenti.EndEdit();
 
-				ClsMail_Parametri_Collection mitttentiColl = new ClsMail_Parametri_Collection();
+				ClsMail_Parametri_Collection mittentiColl = new ClsMail_Parametri_Collection();
 
 				foreach (GridViewRowInfo tm in grdMittenti.Rows)
 				{
@@ -179,21 +179,21 @@ namespace TelerikWinFormGriglie
 
 						if (bSelected)
 						{
-							mitttentiColl.Add(((ClsMail_Parametri)tm.DataBoundItem));
+							mittentiColl.Add(((ClsMail_Parametri)tm.DataBoundItem));
 						}
 
 					}
 				}
 
-				if (mitttentiColl.Count > 0)
+				if (mittentiColl.Count > 0)
 				{
-					if (clsMessaggioCustom.showOptionSiNo(Utility.clsErrori.enumTipoErrore.DatiPECDaEliminare, mitttentiColl.Count.ToString()) != ClsGestioneMessaggi.DialogResultBF.sì)
+					if (clsMessaggioCustom.showOptionSiNo(Utility.clsErrori.enumTipoErrore.DatiPECDaEliminare, mittentiColl.Count.ToString()) != ClsGestioneMessaggi.DialogResultBF.sì)
 					{
 						return;
 					}
 
 					string errori = "";
-					foreach (ClsMail_Parametri testata in mitttentiColl)
+					foreach (ClsMail_Parametri testata in mittentiColl)
 					{
 						testata.Delete(out errori);
 					}
@@ -214,7 +214,7 @@ namespace TelerikWinFormGriglie
 
 		private void btnElabora_Click(object sender, EventArgs e)
 		{
-			ClsMail_Parametri_Collection mitttentiColl = new ClsMail_Parametri_Collection();
+			ClsMail_Parametri_Collection mittentiColl = new ClsMail_Parametri_Collection();
 			NomeMetodo = NomeClasse;
 			string errMessage = GetChiamante(NomeClasse, NomeMetodo);
 			try
@@ -231,15 +231,15 @@ namespace TelerikWinFormGriglie
 
 						if (bSelected)
 						{
-							mitttentiColl.Add(((ClsMail_Parametri)tm.DataBoundItem));						
+							mittentiColl.Add(((ClsMail_Parametri)tm.DataBoundItem));						
 						}
 
 					}
 
 				}
 
-				if (mitttentiColl.Count == 0)
-					mitttentiColl = null;
+				if (mittentiColl.Count == 0)
+					mittentiColl = null;
 
 				string strDataOra = "";
 				string strDataOra2 = "";
@@ -257,7 +257,7 @@ namespace TelerikWinFormGriglie
 				string strErrore = "";
 
 
-				if (!clsArchiviaEmailPec.ReadMailPec(NomePath, "I", null, null, 0, mitttentiColl, ref Logfile, ref strErrore))
+				if (!clsArchiviaEmailPec.ReadMailPec(NomePath, "I", null, null, 0, mittentiColl, ref Logfile, ref strErrore))
 				{
 					Logfile = "LOG ELABORAZIONE BATCH TERMINATA IN ERRORE" + Environment.NewLine + strDataOra + Environment.NewLine + Logfile;
 					ClsGestoreFiles.ScriviFile(NomePath, pathLogfile, Logfile, true, ref strErrGen);
