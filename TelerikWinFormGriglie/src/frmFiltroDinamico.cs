@@ -667,13 +667,13 @@ namespace TelerikWinFormGriglie
                 {
                     if (e.Row.Cells[e.Column.Index].Value is byte[])
                     {
-                        UserControlViewer_Base wfh = new UserControlViewer_Base();
-                        if (wfh != null)
+                        UserControlViewer_Base visualizzatore = new UserControlViewer_Base();
+                        if (visualizzatore != null)
                         {
                             ClsDocumento objDoc = ClsDocumento.GetDocumentoById(idCategoriaCorrente, codiceDocCorrente.Value, false);
                             if (objDoc != null)
                             {
-                                wfh.LoadFile(objDoc, true);
+                                visualizzatore.LoadFile(objDoc, true);
                                 ClsUtenti clsUtente = new ClsUtenti();
                                 if (clsUtente.GetUtente(ClsFramework.Login, out clsUtente) &&
                                 ClsParametri.getControlloCheckInOut()
@@ -690,16 +690,16 @@ namespace TelerikWinFormGriglie
                                     else
                                         valorePathFile = clsUtente.CartellaEstratti;
 
-                                    wfh.IsAbilitatoCheckInOut = bControllaGraficiCheckin;
-                                    wfh.UtenteFileEstratto = nomeUtente;
-                                    wfh.PathCartellaEstratti = valorePathFile;
+                                    visualizzatore.IsAbilitatoCheckInOut = bControllaGraficiCheckin;
+                                    visualizzatore.UtenteFileEstratto = nomeUtente;
+                                    visualizzatore.PathCartellaEstratti = valorePathFile;
 
                                 }
-                                wfh.ScaricaDocumento();
+                                visualizzatore.ScaricaDocumento();
                             }
                             objDoc = null;
                         }
-                        wfh.Dispose();
+                        visualizzatore.Dispose();
                     }
                 }
             }
