@@ -871,14 +871,14 @@ namespace TelerikWinFormGriglie
 
             listaDocumenti = new List<Documento>();
 
-            List<int> pd = ClsDocumento.GetListaDocumenti(Convert.ToInt32(clsCat.TestataCAT.Codice), lstFiltri);
+            List<int> idDocumenti = ClsDocumento.GetListaDocumenti(Convert.ToInt32(clsCat.TestataCAT.Codice), lstFiltri);
 
-            if (pd != null && pd.Count > 0)
+            if (idDocumenti != null && idDocumenti.Count > 0)
             {
-                for (int i = 0; i < pd.Count; i++)
+                for (int i = 0; i < idDocumenti.Count; i++)
                 {
                     Documento doc = new Documento();
-                    doc.idDocumento = pd[i];
+                    doc.idDocumento = idDocumenti[i];
                     doc.idCategoria = clsCat.TestataCAT.Codice.Value;
 
                     listaDocumenti.Add(doc);
