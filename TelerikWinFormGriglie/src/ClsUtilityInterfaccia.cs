@@ -64,9 +64,7 @@ namespace TelerikWinFormGriglie
             bool msgerrore = false;
             bool bTrovatoDatiNellaRiga = true;
             string nomeTB = string.Empty;
-            List<object> lObj = new List<object>();
             int riga, colonna, colonnaIniziale;
-            int nCampiNonGestiti = 0;
             string msg = string.Empty;
             string extFile = string.Empty;
 
@@ -229,8 +227,6 @@ namespace TelerikWinFormGriglie
                 {
                     bTrovatoDatiNellaRiga = false;
                     List<GestoreFramework.ClsValoriCorpoTabellaBase> valoriRiga = new List<GestoreFramework.ClsValoriCorpoTabellaBase>();
-
-                    nCampiNonGestiti = 0;
 
                     for (int j = 0; j < str_CorpoTB.Count; j++)
                     {

@@ -922,7 +922,6 @@ namespace TelerikWinFormGriglie
         {
             NomeMetodo = "btnVerificaBarcode_Click";
             string Chiamante = GetChiamante(NomeClasse, NomeMetodo);
-            ClsDocumento doc = new ClsDocumento(this);
             ClsDocumento.senderStatico = this;
             CorpoMappaturaBarcode_Collection CMBC = new CorpoMappaturaBarcode_Collection();
             foreach (GridViewRowInfo item in this.grd.Rows)

@@ -1322,7 +1322,6 @@ namespace TelerikWinFormGriglie
         {
             string sTmp = "CheckCorrettezzaAssociazione";
             string sMetodo = GetChiamante(NomeClasse, sTmp);
-            string sApplicazione = "";
             string sAziendaBusinessSelezionata;
             string sCodOggettoSelezionato;
             string sSerie=string.Empty;
