@@ -35,7 +35,7 @@ namespace TelerikWinFormGriglie
         {
             bLoadGriglia = false;
 
-            List<GestoreFramework.ClsUtenti> elenco_utenti = new List<GestoreFramework.ClsUtenti>();
+            List<GestoreFramework.ClsUtenti> elenco_utenti;
             GestoreFramework.ClsUtenti.GetUtenti(out elenco_utenti);
             BindingList<GestoreFramework.ClsUtenti> clsStrutturaBinding = new BindingList<GestoreFramework.ClsUtenti>(elenco_utenti);
             GestoreFramework.ClsUtenti riga_vuota = new GestoreFramework.ClsUtenti();
@@ -50,7 +50,7 @@ namespace TelerikWinFormGriglie
             ddlUtente.SelectedValue = "";
 
 
-            List<GestoreFramework.ClsDitte> elenco_ditte = new List<GestoreFramework.ClsDitte>();
+            List<GestoreFramework.ClsDitte> elenco_ditte;
             new GestoreFramework.ClsDitte().GetDitte(out elenco_ditte);
 
             GestoreFramework.ClsDitte riga_vuota_ditte = new GestoreFramework.ClsDitte();
@@ -301,7 +301,7 @@ namespace TelerikWinFormGriglie
         private void LoadColonne()
         {
             GridViewComboBoxColumn cmbUtente = (GridViewComboBoxColumn)this.grd.Columns["ddlUtente"];
-            List<GestoreFramework.ClsUtenti> elenco_utenti = new List<GestoreFramework.ClsUtenti>();
+            List<GestoreFramework.ClsUtenti> elenco_utenti;
             GestoreFramework.ClsUtenti.GetUtenti(out elenco_utenti);
             BindingList<GestoreFramework.ClsUtenti> clsStrutturaBinding = new BindingList<GestoreFramework.ClsUtenti>(elenco_utenti);
             GestoreFramework.ClsUtenti riga_vuota = new GestoreFramework.ClsUtenti();
@@ -311,7 +311,7 @@ namespace TelerikWinFormGriglie
 
             GridViewComboBoxColumn cmbDitta = (GridViewComboBoxColumn)this.grd.Columns["ddlDitta"];
 
-            List<GestoreFramework.ClsDitte> elenco_ditte_oggetto = new List<GestoreFramework.ClsDitte>();
+            List<GestoreFramework.ClsDitte> elenco_ditte_oggetto;
             new GestoreFramework.ClsDitte().GetDitte(out elenco_ditte_oggetto);
 
             GestoreFramework.ClsDitte riga_vuota_ditte = new GestoreFramework.ClsDitte();

@@ -591,9 +591,9 @@ namespace TelerikWinFormGriglie
             string NomeFunzione = GetChiamante(NomeClasse, NomeMetodo);
 
             bool bOk = false;
-            List<ClsDirittiGruppi> lstDirittiGruppoDaCopiare = new List<ClsDirittiGruppi>();
-            List<ClsDirittiGruppiDitta> lstDirittiGruppoDittaDaCopiare = new List<ClsDirittiGruppiDitta>();
-            List<ClsTipiFileGestiti> lstTipiFileGestitiDaCopiare = new List<ClsTipiFileGestiti>();
+            List<ClsDirittiGruppi> lstDirittiGruppoDaCopiare;
+            List<ClsDirittiGruppiDitta> lstDirittiGruppoDittaDaCopiare;
+            List<ClsTipiFileGestiti> lstTipiFileGestitiDaCopiare;
 
             try
             {

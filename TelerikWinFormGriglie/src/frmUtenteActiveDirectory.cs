@@ -74,7 +74,7 @@ namespace TelerikWinFormGriglie
         {
             string sUtente = string.Empty;
             
-            List<ClsUtenti> utentisistema = new List<ClsUtenti>();
+            List<ClsUtenti> utentisistema;
             if (new ClsUtenti().GetUtentiTranneCorrente(sUtente, out utentisistema))
             {
                 cmb.Width = 200;
@@ -92,7 +92,7 @@ namespace TelerikWinFormGriglie
             LoadGruppi(true);
 
             ClsGruppi g = new ClsGruppi();
-            List<ClsGruppi> listGruppi = new List<ClsGruppi>();
+            List<ClsGruppi> listGruppi;
             g.GetGruppi(out listGruppi);
             listGruppi.Add(new ClsGruppi());
             
@@ -107,7 +107,7 @@ namespace TelerikWinFormGriglie
         {
             cmbGruppi.DataSource = null;
             cmbGruppi.Items.Clear();
-            List<String> lstGruppi = new List<string>();
+            List<String> lstGruppi;
             if (bUtenteCorrente)
             {
                 lstGruppi = clsActiveDirectory.GetElencoGruppo("", "","", true);

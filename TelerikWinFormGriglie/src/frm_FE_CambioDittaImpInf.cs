@@ -101,7 +101,7 @@ namespace TelerikWinFormGriglie
 
         private void frm_FE_CambioDittaImpInf_Load(object sender, EventArgs e)
         {
-            List<ClsImprontaInfDitteBFDitteImpronta> Lst = new List<ClsImprontaInfDitteBFDitteImpronta>();
+            List<ClsImprontaInfDitteBFDitteImpronta> Lst;
             ClsImprontaInfDitteBFDitteImpronta C = new ClsImprontaInfDitteBFDitteImpronta();
             C.GetAssociazione(ClsFramework.CodiceDitta, out Lst);
 

@@ -99,7 +99,7 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                ClsFE_Entity fe = new ClsFE_Entity(this);
+                ClsFE_Entity fe;
                 if (e.Row.DataBoundItem != null)
                 {
                     fe = (ClsFE_Entity)e.Row.DataBoundItem;
@@ -389,7 +389,6 @@ namespace TelerikWinFormGriglie
         {
             try
             {
-                ClsFE_Entity fe = new ClsFE_Entity(this);
                 if (grd.CurrentRow.DataBoundItem != null)
                 {
                     frm_DataEntryDettaglio frm = new frm_DataEntryDettaglio((ClsFE_Entity)grd.CurrentRow.DataBoundItem);
@@ -408,7 +407,6 @@ namespace TelerikWinFormGriglie
         {
             if(e.Column.Name.Trim().ToLower() == "ddlcategoria")
             {
-                ClsFE_Entity fe = new ClsFE_Entity(this);
                 if(grd.CurrentRow.DataBoundItem != null)
                 {
                     ClsFE_Entity curFe = (ClsFE_Entity)grd.CurrentRow.DataBoundItem;

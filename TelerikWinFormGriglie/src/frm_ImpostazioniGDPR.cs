@@ -247,7 +247,7 @@ namespace TelerikWinFormGriglie
         private void LoadGruppi()
         {
             ClsGruppi gruppo = new ClsGruppi();
-            List<ClsGruppi> lstGruppo = new List<ClsGruppi>();
+            List<ClsGruppi> lstGruppo;
             gruppo.GetGruppi(out lstGruppo);
             lstGruppo.Add(new ClsGruppi());
 

@@ -283,7 +283,7 @@ namespace TelerikWinFormGriglie
         /// </summary>
         private void frm_ParametriArchiiviazioneSostitutiva_Load(object sender, EventArgs e)
         {
-            List<ClsGruppi> oListGruppi = new List<ClsGruppi>();
+            List<ClsGruppi> oListGruppi;
             new ClsGruppi().GetGruppi(out oListGruppi);
 
             cmbGruppo.ValueMember = "CodGruppo";
@@ -291,7 +291,7 @@ namespace TelerikWinFormGriglie
             cmbGruppo.DataSource = oListGruppi;
             cmbGruppo.Items.Add(new Telerik.WinControls.UI.RadListDataItem("", ""));
 
-            List<ClsGruppi> oListGruppiNonAmministratori = new List<ClsGruppi>();
+            List<ClsGruppi> oListGruppiNonAmministratori;
             new ClsGruppi().GetGruppiNonAmministratori(out oListGruppiNonAmministratori);
 
             cmbVerificatore.ValueMember = "CodGruppo";
