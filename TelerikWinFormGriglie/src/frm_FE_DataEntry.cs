@@ -221,12 +221,12 @@ namespace TelerikWinFormGriglie
         private void LoadGriglia()
         {
             bEffettuateModifiche = false;
-            GestoreFramework.FE_TabellaDecodifica t = GestoreFramework.FE_TabellaDecodifica.FE_TipiDocumento;
+            GestoreFramework.FE_TabellaDecodifica tabellaDecodifica = GestoreFramework.FE_TabellaDecodifica.FE_TipiDocumento;
             GridViewComboBoxColumn colddlCodFE = (GridViewComboBoxColumn)grd.Columns["ddlCodFE"];
-            ClsFE_Decodifica_Collection hc = ClsFE_Decodifica.GetAllCollection(t);
-            colddlCodFE.DataSource = hc;
+            ClsFE_Decodifica_Collection decodifiche = ClsFE_Decodifica.GetAllCollection(tabellaDecodifica);
+            colddlCodFE.DataSource = decodifiche;
 
-            if (t == GestoreFramework.FE_TabellaDecodifica.FE_TipiDocumento)
+            if (tabellaDecodifica == GestoreFramework.FE_TabellaDecodifica.FE_TipiDocumento)
             {
                 GridViewComboBoxColumn colddlCategoria = (GridViewComboBoxColumn)grd.Columns["ddlCategoria"];
                 GridViewCommandColumn colCommandColumn = (GridViewCommandColumn)grd.Columns["DettaglioCampi"];
@@ -244,9 +244,9 @@ namespace TelerikWinFormGriglie
                 colCommandColumn.IsVisible = false;
             }
 
-            TipoCorrente = t;
+            TipoCorrente = tabellaDecodifica;
 
-            objCorrente = GestoreFramework.ClsFE_Entity.GetAllCollection(t);
+            objCorrente = GestoreFramework.ClsFE_Entity.GetAllCollection(tabellaDecodifica);
             grd.DataSource = objCorrente;
         }
 
