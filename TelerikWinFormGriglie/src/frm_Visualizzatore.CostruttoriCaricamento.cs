@@ -693,18 +693,18 @@ namespace TelerikWinFormGriglie
             {
                 try
                 {
-                    Int32 codiceCategorai = 0;
+                    Int32 codiceCategoria = 0;
 
                     if (objOutlook != null)
                     {
-                        Boolean Setted = false;
+                        Boolean categoriaImpostata = false;
                         if (ForzaCategoriaOutlookAttributiXML)
                         {
                             //Su richiesta dell'operatore forzo a valorizzazione degli attributi dell'xml
                             try
                             {
                                 cmbCambiaCategoria.SelectedValue = codiceCategoriaOutlookAttributiXML;
-                                Setted = true;
+                                categoriaImpostata = true;
                             }
                             catch (Exception)
                             {
@@ -712,17 +712,17 @@ namespace TelerikWinFormGriglie
                             }
                         }
 
-                        if (!Setted)
+                        if (!categoriaImpostata)
                         {
                             Int32? codCategoriaOutlook = GestoreFramework.ClsOutlook_Mappatura_Testata.GetCategoriaDefaultByTipo(objOutlook.Tipo);
                             if (codCategoriaOutlook != null)
                             {
-                                codiceCategorai = codCategoriaOutlook.Value;
+                                codiceCategoria = codCategoriaOutlook.Value;
                             }
 
-                            if (codiceCategorai > 0)
+                            if (codiceCategoria > 0)
                             {
-                                cmbCambiaCategoria.SelectedValue = codiceCategorai;
+                                cmbCambiaCategoria.SelectedValue = codiceCategoria;
                             }
                         }
                     }
