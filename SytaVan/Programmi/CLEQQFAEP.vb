@@ -2736,8 +2736,8 @@ Public Class CLEQQFAEP
 
 			If objFattElettrSDI12.FatturaElettronicaBody.Length >= 1 Then
 				Dim strNumFatt As String = NTSCStr(objFattElettrSDI12.FatturaElettronicaBody(0).DatiGenerali.DatiGeneraliDocumento.Numero)
-				Dim strDataFatt As Date = NTSCDate(objFattElettrSDI12.FatturaElettronicaBody(0).DatiGenerali.DatiGeneraliDocumento.Data)
-				strIntestazioneLog = "Fattura N.: " & strNumFatt & " - Data: " & strDataFatt
+				Dim dataFatt As Date = NTSCDate(objFattElettrSDI12.FatturaElettronicaBody(0).DatiGenerali.DatiGeneraliDocumento.Data)
+				strIntestazioneLog = "Fattura N.: " & strNumFatt & " - Data: " & dataFatt
 			End If
 
 
