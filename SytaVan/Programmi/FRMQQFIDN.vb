@@ -561,10 +561,10 @@ Partial Public Class FRMQQFIDN
             Dim strNomeFiltro As String
             ' With an empty list (as from ResetFiltri) the loop body never runs, so
             ' lstValoriCorpoDocumento is not read even while it is still Nothing.
-            For Each reS As ClsFiltroGenerico In lstFiltriImpostati
+            For Each filtro As ClsFiltroGenerico In lstFiltriImpostati
                 For Each v As GestoreFramework.ValoriCorpoDocumento In lstValoriCorpoDocumento
                     If v.CorpoCat.NascondiAdUtente = False Then
-                        If reS.NomeFiltro = v.CorpoCat.Nome Then
+                        If filtro.NomeFiltro = v.CorpoCat.Nome Then
                             If v.CorpoCat.Visibile Then
                                 strNomeFiltro = oCleVibf.GetNomeFiltro("cmb", v.CorpoCat)
                                 Dim cmb As New SytaVan.NTSComboBox
@@ -574,22 +574,22 @@ Partial Public Class FRMQQFIDN
                                     ' An "IN" operator has no entry of its own in the combo and is
                                     ' shown as the empty selection. "%" wildcards are removed so
                                     ' the user sees the bare value.
-                                    If reS.Operatore.ToString.Trim.ToUpper = "IN" Then cmb.SelectedValue = "" _
-                                        Else cmb.SelectedValue = reS.Operatore.ToString()
+                                    If filtro.Operatore.ToString.Trim.ToUpper = "IN" Then cmb.SelectedValue = "" _
+                                        Else cmb.SelectedValue = filtro.Operatore.ToString()
                                 End If
                                 strNomeFiltro = oCleVibf.GetNomeFiltro("txt", v.CorpoCat)
                                 Dim txtStr As New SytaVan.NTSTextBoxStr
                                 txtStr.Name = strNomeFiltro
                                 If Not Me.pnTop.Controls(txtStr.Name) Is Nothing Then
                                     txtStr = Me.pnTop.Controls(txtStr.Name)
-                                    txtStr.Text = reS.Valore.Replace("%", "")
+                                    txtStr.Text = filtro.Valore.Replace("%", "")
 
                                     strNomeFiltro = oCleVibf.GetNomeFiltro("txtA", v.CorpoCat)
                                     Dim txtStrA As New SytaVan.NTSTextBoxStr
                                     txtStrA.Name = strNomeFiltro
                                     If Not Me.pnTop.Controls(txtStrA.Name) Is Nothing Then
                                         txtStrA = Me.pnTop.Controls(txtStrA.Name)
-                                        If reS.Valore2 IsNot Nothing Then txtStrA.Text = reS.Valore2.Replace("%", "")
+                                        If filtro.Valore2 IsNot Nothing Then txtStrA.Text = filtro.Valore2.Replace("%", "")
                                     End If
                                 End If
                                 ' Stops at the first matching field, so each filter fills at most
@@ -625,10 +625,10 @@ Partial Public Class FRMQQFIDN
                         If Not Me.pnTop.Controls(cmb.Name) Is Nothing Then
                             cmb = Me.pnTop.Controls(cmb.Name)
                             If Not cmb.Text.Trim = String.Empty Then
-                                Dim reS As New ClsFiltroGenerico
-                                reS.NomeFiltro = v.CorpoCat.Nome
-                                reS.Operatore = cmb.Text.Trim
-                                reS.Tipo = Utility.Tipo.GetTipoGenericByLettera(v.CorpoCat.Tipo)
+                                Dim filtro As New ClsFiltroGenerico
+                                filtro.NomeFiltro = v.CorpoCat.Nome
+                                filtro.Operatore = cmb.Text.Trim
+                                filtro.Tipo = Utility.Tipo.GetTipoGenericByLettera(v.CorpoCat.Tipo)
                                 ' Only type "D" reads from the date boxes. Every other type reads
                                 ' the text boxes. Both branches need a non-empty operator, and an
                                 ' entry is added only when Valore or Valore2 is set.
@@ -638,7 +638,7 @@ Partial Public Class FRMQQFIDN
                                     txtStr.Name = strNomeFiltro
                                     If Not Me.pnTop.Controls(txtStr.Name) Is Nothing Then
                                         txtStr = Me.pnTop.Controls(txtStr.Name)
-                                        If Not txtStr.Text = String.Empty Then reS.Valore = txtStr.Text
+                                        If Not txtStr.Text = String.Empty Then filtro.Valore = txtStr.Text
                                         strNomeFiltro = oCleVibf.GetNomeFiltro("txtA", v.CorpoCat)
                                         Dim txtStrA As New SytaVan.NTSTextBoxStr
                                         txtStrA.Name = strNomeFiltro
@@ -647,9 +647,9 @@ Partial Public Class FRMQQFIDN
                                             ' The upper bound counts only while txtA is visible,
                                             ' which is only while the operator is "da". A value
                                             ' left in a hidden txtA is ignored.
-                                            If txtStrA.Visible And Not txtStrA.Text.Trim = String.Empty Then reS.Valore2 = txtStrA.Text
+                                            If txtStrA.Visible And Not txtStrA.Text.Trim = String.Empty Then filtro.Valore2 = txtStrA.Text
                                         End If
-                                        If Not reS.Valore Is Nothing Or Not reS.Valore2 Is Nothing Then lstFiltriImpostati.Add(reS)
+                                        If Not filtro.Valore Is Nothing Or Not filtro.Valore2 Is Nothing Then lstFiltriImpostati.Add(filtro)
                                     End If
                                 Else
                                     strNomeFiltro = oCleVibf.GetNomeFiltro("dt", v.CorpoCat)
@@ -657,16 +657,16 @@ Partial Public Class FRMQQFIDN
                                     txtStr.Name = strNomeFiltro
                                     If Not Me.pnTop.Controls(txtStr.Name) Is Nothing Then
                                         txtStr = Me.pnTop.Controls(txtStr.Name)
-                                        reS.Valore = txtStr.Text
+                                        filtro.Valore = txtStr.Text
                                     End If
                                     strNomeFiltro = oCleVibf.GetNomeFiltro("dtA", v.CorpoCat)
                                     Dim txtStr2 As New SytaVan.NTSTextBoxData
                                     txtStr2.Name = strNomeFiltro
                                     If Not Me.pnTop.Controls(txtStr2.Name) Is Nothing Then
                                         txtStr2 = Me.pnTop.Controls(txtStr2.Name)
-                                        reS.Valore2 = txtStr2.Text
+                                        filtro.Valore2 = txtStr2.Text
                                     End If
-                                    If Not reS.Valore Is Nothing Or Not reS.Valore2 Is Nothing Then lstFiltriImpostati.Add(reS)
+                                    If Not filtro.Valore Is Nothing Or Not filtro.Valore2 Is Nothing Then lstFiltriImpostati.Add(filtro)
                                 End If
                             End If
                         End If
@@ -675,7 +675,7 @@ Partial Public Class FRMQQFIDN
             Next
 
             'Se la check sulle revisioni automatiche è spuntata, rimuovo eventuali filtri sull'ultima revisione
-            If CType(ckFiltroRevisioniAutomatiche, NTSCheckBox).CheckState = CheckState.Checked Then
+            If ckFiltroRevisioniAutomatiche.CheckState = CheckState.Checked Then
                 ' Relies on the category having a field named "Ultima Revisione". With automatic
                 ' revisions checked, any user filter on that field is dropped here, and revisions
                 ' are instead handled by the flag passed to oCleVibf.AggiornaRicerca.
@@ -687,7 +687,7 @@ Partial Public Class FRMQQFIDN
             lstFiltriImpostati.RemoveAll(Function(c As ClsFiltroGenerico) c.NomeFiltro = "FirmaDigitale")
 
             'Se altre check sulle firme sono spuntate, li imposto come nuovi filtri
-            If CType(ckFiltroFileFirmati, NTSCheckBox).CheckState = CheckState.Checked Then
+            If ckFiltroFileFirmati.CheckState = CheckState.Checked Then
                 Dim FiltroSignature As New ClsFiltroGenerico
                 With FiltroSignature
                     .NomeFiltro = "FirmaDigitale"
@@ -698,7 +698,7 @@ Partial Public Class FRMQQFIDN
                 lstFiltriImpostati.Add(FiltroSignature)
             End If
 
-            If CType(ckFiltroFileNonFirmati, NTSCheckBox).CheckState = CheckState.Checked Then
+            If ckFiltroFileNonFirmati.CheckState = CheckState.Checked Then
                 Dim FiltroSignature As New ClsFiltroGenerico
                 With FiltroSignature
                     .NomeFiltro = "FirmaDigitale"
@@ -730,8 +730,7 @@ Partial Public Class FRMQQFIDN
                         If v.CorpoCat.Visibile Then
                             strNomeFiltro = oCleVibf.GetNomeFiltro("cmb", v.CorpoCat)
                             If Not Me.pnTop.Controls(strNomeFiltro) Is Nothing Then
-                                Dim cmb As New SytaVan.NTSComboBox
-                                cmb = Me.pnTop.Controls(strNomeFiltro)
+                                Dim cmb As SytaVan.NTSComboBox = Me.pnTop.Controls(strNomeFiltro)
                                 ' The combo's source is reloaded so the reset default below can be
                                 ' found among its values.
                                 cmb.DataSource = Me.CaricaCombo(v.CorpoCat.Tipo)
