@@ -567,28 +567,28 @@ Partial Public Class FRMQQVIBF
         Try
             Dim strNomeControllo As String = oCleVibf.GetNome("lbl", v.CorpoCat)
             Dim bCreaOggetto As Boolean = True
-            Dim ltx As NTSLabel = Nothing
+            Dim lblDescrizione As NTSLabel = Nothing
             If Me.pnAttributes.Controls(strNomeControllo) Is Nothing Then
                 Dim iLun As Integer = oCleVibf.GetLunghezzaLabel(v.CorpoCat.Descrizione, 0)
-                ltx = New NTSLabel
-                ltx.AutoSize = True
-                ltx.Text = v.CorpoCat.Descrizione
+                lblDescrizione = New NTSLabel
+                lblDescrizione.AutoSize = True
+                lblDescrizione.Text = v.CorpoCat.Descrizione
                 If v.CorpoCat.Obbligatorio Then
                     'Se è obbligatorio allora la label avrà un asterisco subito dopo la descrizione.
-                    ltx.Text = ltx.Text & " *:"
+                    lblDescrizione.Text = lblDescrizione.Text & " *:"
                 Else
-                    ltx.Text = ltx.Text & ":"
+                    lblDescrizione.Text = lblDescrizione.Text & ":"
                 End If
-                ltx.Name = strNomeControllo
-                ltx.Location = New System.Drawing.Point(5, Me.iDistanzaY)
-                ltx.Size = New System.Drawing.Size(iLun, 24)
+                lblDescrizione.Name = strNomeControllo
+                lblDescrizione.Location = New System.Drawing.Point(5, Me.iDistanzaY)
+                lblDescrizione.Size = New System.Drawing.Size(iLun, 24)
             Else
                 ' A reused label keeps its old text. Only the value label is refreshed on reuse.
-                ltx = CType(Me.pnAttributes.Controls(strNomeControllo), NTSLabel)
+                lblDescrizione = CType(Me.pnAttributes.Controls(strNomeControllo), NTSLabel)
                 bCreaOggetto = False
             End If
             If bCreaOggetto Then
-                Me.pnAttributes.Controls.Add(ltx)
+                Me.pnAttributes.Controls.Add(lblDescrizione)
             End If
 
         Catch Exc As Exception
@@ -600,24 +600,24 @@ Partial Public Class FRMQQVIBF
     Public Overridable Sub CreaNtsLabelValue(ByVal v As ValoriCorpoDocumento)
         Try
             Dim bCreaOggetto As Boolean = True
-            Dim ned As NTSLabel = Nothing
+            Dim lblValore As NTSLabel = Nothing
             If Me.pnAttributes.Controls(strNomeControllo) Is Nothing Then
-                ned = New NTSLabel
-                ned.NTSDbField = ""
-                ned.AutoSize = True
-                ned.Name = strNomeControllo
-                ned.Location = New System.Drawing.Point(140, Me.iDistanzaY)
-                ned.Parent = Me.pnAttributes
+                lblValore = New NTSLabel
+                lblValore.NTSDbField = ""
+                lblValore.AutoSize = True
+                lblValore.Name = strNomeControllo
+                lblValore.Location = New System.Drawing.Point(140, Me.iDistanzaY)
+                lblValore.Parent = Me.pnAttributes
             Else
-                ned = CType(Me.pnAttributes.Controls(strNomeControllo), NTSLabel)
+                lblValore = CType(Me.pnAttributes.Controls(strNomeControllo), NTSLabel)
                 bCreaOggetto = False
             End If
             ' Text and tooltip are written on reuse as well, so a reused control shows the current
             ' document's value.
-            ned.Text = v.Valore
-            ned.Tooltip = v.Valore
+            lblValore.Text = v.Valore
+            lblValore.Tooltip = v.Valore
             If bCreaOggetto Then
-                Me.pnAttributes.Controls.Add(ned)
+                Me.pnAttributes.Controls.Add(lblValore)
             End If
         Catch Exc As Exception
             CLN__STD.GestError(Exc, Me, , oApp.InfoError, oApp.ErrorLogFile)
@@ -673,10 +673,10 @@ Partial Public Class FRMQQVIBF
                         Me.lbIconDoc_AssLotto.ForeColor = Color.DarkBlue
                         ' The descriptive lot code is shown when the header has one, otherwise the
                         ' numeric lot id. Nothing is appended when no header is found.
-                        Dim t As ClsASLottiTestata = ClsASLottiTestata.GetByPk(iIDTstLotto)
-                        If t IsNot Nothing Then
-                            If Not String.IsNullOrEmpty(t.CodDescrittivo) Then
-                                strCodDocLotto = t.CodDescrittivo
+                        Dim testataLotto As ClsASLottiTestata = ClsASLottiTestata.GetByPk(iIDTstLotto)
+                        If testataLotto IsNot Nothing Then
+                            If Not String.IsNullOrEmpty(testataLotto.CodDescrittivo) Then
+                                strCodDocLotto = testataLotto.CodDescrittivo
                             End If
                             ' mettiamo il codice comunque se esiste 
 
