@@ -30,10 +30,9 @@ namespace SytaVan
                     this.CreaVociToolbar();
                 }
             }
-            catch (Exception at)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(at);
-                Exception ex = at;
+                ProjectData.SetProjectError(ex);
                 this.GestioneEccezioni(ex);
                 ProjectData.ClearProjectError();
             }
@@ -47,30 +46,25 @@ namespace SytaVan
                 {
                     object obj = NewLateBinding.LateGet(this.oCleCmai, null, "oCleMsg", new object[0], null, null, null);
                     string name = "GestScriptException";
-                    object[] array = new object[1] { expt };
-                    object[] array2 = array;
-                    bool[] array3 = new bool[1] { true };
-                    bool[] array4 = array3;
-                    NewLateBinding.LateCall(obj, null, name, array, null, null, array3, true);
-                    if (array4[0])
+                    object[] argomenti = new object[1] { expt };
+                    bool[] copiaIndietro = new bool[1] { true };
+                    NewLateBinding.LateCall(obj, null, name, argomenti, null, null, copiaIndietro, true);
+                    if (copiaIndietro[0])
                     {
-                        expt = (Exception)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(array2[0]), typeof(Exception));
+                        expt = (Exception)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(argomenti[0]), typeof(Exception));
                     }
                 }
                 else
                 {
-                    Exception expt2 = expt;
-                    object target = (object)this;
-                    CLN__STD.GestError(expt2, ref target, "", this.oApp.InfoError, this.oApp.ErrorLogFile, true);
+                    object target = this;
+                    CLN__STD.GestError(expt, ref target, "", this.oApp.InfoError, this.oApp.ErrorLogFile, true);
                 }
             }
-            catch (Exception at)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(at);
-                Exception ex = at;
-                Exception expt3 = expt;
-                object ob = (object)null;
-                CLN__STD.GestError(expt3, ref ob, "", this.oApp.InfoError, this.oApp.ErrorLogFile, true);
+                ProjectData.SetProjectError(ex);
+                object ob = null;
+                CLN__STD.GestError(expt, ref ob, "", this.oApp.InfoError, this.oApp.ErrorLogFile, true);
                 ProjectData.ClearProjectError();
             }
         }
@@ -83,19 +77,17 @@ namespace SytaVan
                 {
                     object obj = NewLateBinding.LateGet(this.oCleCmai, null, "oCleMsg", new object[0], null, null, null);
                     string name = "GestMessaggi";
-                    object[] array = new object[2] { tipo, messaggio };
-                    object[] array2 = array;
-                    bool[] array3 = new bool[2] { true, true };
-                    bool[] array4 = array3;
-                    NewLateBinding.LateCall(obj, null, name, array, null, null, array3, true);
-                    if (array4[0])
+                    object[] argomenti = new object[2] { tipo, messaggio };
+                    bool[] copiaIndietro = new bool[2] { true, true };
+                    NewLateBinding.LateCall(obj, null, name, argomenti, null, null, copiaIndietro, true);
+                    if (copiaIndietro[0])
                     {
-                        tipo = (string)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(array2[0]), typeof(string));
+                        tipo = (string)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(argomenti[0]), typeof(string));
                     }
 
-                    if (array4[1])
+                    if (copiaIndietro[1])
                     {
-                        messaggio = (string)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(array2[1]), typeof(string));
+                        messaggio = (string)Conversions.ChangeType(RuntimeHelpers.GetObjectValue(argomenti[1]), typeof(string));
                     }
                 }
                 else
@@ -103,21 +95,19 @@ namespace SytaVan
                     this.oApp.MsgBoxInfo(messaggio);
                 }
             }
-            catch (Exception at)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(at);
-                Exception ex = at;
-                Exception expt = ex;
-                object ob = (object)this;
-                CLN__STD.GestError(expt, ref ob, "", this.oApp.InfoError, this.oApp.ErrorLogFile, true);
+                ProjectData.SetProjectError(ex);
+                object ob = this;
+                CLN__STD.GestError(ex, ref ob, "", this.oApp.InfoError, this.oApp.ErrorLogFile, true);
                 ProjectData.ClearProjectError();
             }
         }
 
         public virtual void CreaVociToolbar()
         {
-            NTSBarButtonItem ntsBarButtonItem = (NTSBarButtonItem)null;
-            var dis = default(System.Collections.IEnumerator);
+            NTSBarButtonItem ntsBarButtonItem = null;
+            var enumeratore = default(System.Collections.IEnumerator);
             try
             {
                 if (!this.objBusF.Inizializzazione())
@@ -125,18 +115,18 @@ namespace SytaVan
 
                 try
                 {
-                    dis = this.tlbMain.ItemLinks.GetEnumerator();
-                    while (dis.MoveNext())
+                    enumeratore = this.tlbMain.ItemLinks.GetEnumerator();
+                    while (enumeratore.MoveNext())
                     {
-                        object current = RuntimeHelpers.GetObjectValue(dis.Current);
+                        object current = RuntimeHelpers.GetObjectValue(enumeratore.Current);
                         if (current.GetType() == typeof(DevExpress.XtraBars.BarButtonItemLink) && Operators.CompareString(((DevExpress.XtraBars.BarButtonItemLink)current).Item.Name.ToLower(), "tlbinfodate", false) == 0)
-                            ntsBarButtonItem = (NTSBarButtonItem)NewLateBinding.LateGet(current, (Type)null, "Item", new object[0], (string[])null, (Type[])null, (bool[])null);
+                            ntsBarButtonItem = (NTSBarButtonItem)NewLateBinding.LateGet(current, null, "Item", new object[0], null, null, null);
                     }
                 }
                 finally
                 {
-                    if (dis is IDisposable)
-                        (dis as IDisposable).Dispose();
+                    if (enumeratore is IDisposable)
+                        (enumeratore as IDisposable).Dispose();
                 }
                 if (this.objBusF.IsModuloIntegrazioneAbilitato & this.objBusF.IsModuloArchiviazioneEmailAbilitato)
                 {
@@ -170,11 +160,10 @@ namespace SytaVan
 
                 this.tlbMain.NTSSetToolTip();
             }
-            catch (Exception at)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(at);
-                Exception expt = at;
-                this.GestioneEccezioni(expt);
+                ProjectData.SetProjectError(ex);
+                this.GestioneEccezioni(ex);
                 ProjectData.ClearProjectError();
             }
         }
@@ -186,16 +175,15 @@ namespace SytaVan
                 CLEHHBUSF objBusF = this.objBusF;
                 NTSXXVMAI oForm = this.ceXxvmai;
                 NTSXXVMAI ceForm;
-                System.Windows.Forms.WebBrowser local = (ceForm = this.ceXxvmai).wbEmail;
-                objBusF.ConsoleEmail_ArchiviazioneDaToolbar(ref oForm, ref local);
-                ceForm.wbEmail = (CybeRioBrowser)(object)local;
+                System.Windows.Forms.WebBrowser browser = (ceForm = this.ceXxvmai).wbEmail;
+                objBusF.ConsoleEmail_ArchiviazioneDaToolbar(ref oForm, ref browser);
+                ceForm.wbEmail = (CybeRioBrowser)browser;
                 this.ceXxvmai = oForm;
             }
-            catch (Exception at)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(at);
-                Exception expt = at;
-                this.GestioneEccezioni(expt);
+                ProjectData.SetProjectError(ex);
+                this.GestioneEccezioni(ex);
                 ProjectData.ClearProjectError();
             }
         }
@@ -206,10 +194,9 @@ namespace SytaVan
             {
                 this.objBusF.ConsoleEmail_VisualizzazioneDaToolbar(this.ceXxvmai);
             }
-            catch (Exception at)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(at);
-                Exception ex = at;
+                ProjectData.SetProjectError(ex);
                 this.GestioneEccezioni(ex);
                 ProjectData.ClearProjectError();
             }
