@@ -113,9 +113,8 @@ namespace SytaVan
             }
             catch (Exception ex)
             {
-                Exception e = ex;
                 object oThis = this;
-                throw (new NTSException(CLN__STD.GestError(e, ref oThis, strCallerName, this.oApp.InfoError, "", false)));
+                throw (new NTSException(CLN__STD.GestError(ex, ref oThis, strCallerName, this.oApp.InfoError, "", false)));
             }
 
             return SplitBloccoScript;
@@ -153,9 +152,8 @@ namespace SytaVan
             }
             catch (Exception ex)
             {
-                Exception e = ex;
                 object oThis = this;
-                throw new NTSException(CLN__STD.GestError(e, ref oThis, strSql, this.oApp.InfoError, "", false));
+                throw new NTSException(CLN__STD.GestError(ex, ref oThis, strSql, this.oApp.InfoError, "", false));
             }
             return LeggiEsistenzaTabellaFERelease;
         }
@@ -180,9 +178,8 @@ namespace SytaVan
             }
             catch (Exception ex)
             {
-                Exception e = ex;
                 object oThis = this;
-                throw (new NTSException(CLN__STD.GestError(e, ref oThis, strSql, this.oApp.InfoError, "", false)));
+                throw (new NTSException(CLN__STD.GestError(ex, ref oThis, strSql, this.oApp.InfoError, "", false)));
             }
             return LeggiProgrScript;
         }
@@ -210,9 +207,8 @@ namespace SytaVan
             }
             catch (Exception ex)
             {
-                Exception e = ex;
                 object oThis = this;
-                throw new NTSException(CLN__STD.GestError(e, ref oThis, strSql, this.oApp.InfoError, "", false));
+                throw new NTSException(CLN__STD.GestError(ex, ref oThis, strSql, this.oApp.InfoError, "", false));
             }
 
             return LeggiVersioneDll;

@@ -44,9 +44,8 @@ namespace SytaVan
             }
             catch (Exception ex)
             {
-                Exception err = ex;
                 object objErr = this;
-                throw new NTSException(CLN__STD.GestError(err, ref objErr, "", oApp.InfoError, "", false));
+                throw new NTSException(CLN__STD.GestError(ex, ref objErr, "", oApp.InfoError, "", false));
             }
         }
     }

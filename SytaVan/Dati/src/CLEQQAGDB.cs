@@ -66,14 +66,13 @@ namespace SytaVan
 			}
 			catch (Exception ex)
 			{
-				Exception e = ex;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
+					throw new NTSException(CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
 				}
-				NTSEventArgs ex2 = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
-				ThrowRemoteEvent(ref ex2);
+				NTSEventArgs evento = new NTSEventArgs("", CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
+				ThrowRemoteEvent(ref evento);
 			}
 			return functionReturnValue;
 		}
@@ -96,14 +95,13 @@ namespace SytaVan
 			}
 			catch (Exception ex)
 			{
-				Exception e = ex;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
+					throw new NTSException(CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
 				}
-				NTSEventArgs ex2 = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
-				ThrowRemoteEvent(ref ex2);
+				NTSEventArgs evento = new NTSEventArgs("", CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
+				ThrowRemoteEvent(ref evento);
 			}
 			return functionReturnValue;
 		}
@@ -118,14 +116,13 @@ namespace SytaVan
 			}
 			catch (Exception ex)
 			{
-				Exception e = ex;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
+					throw new NTSException(CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
 				}
-				NTSEventArgs ex2 = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
-				ThrowRemoteEvent(ref ex2);
+				NTSEventArgs evento = new NTSEventArgs("", CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
+				ThrowRemoteEvent(ref evento);
 			}
 			return functionReturnValue;
 		}
@@ -185,14 +182,13 @@ namespace SytaVan
 			}
 			catch (Exception ex)
 			{
-				Exception e = ex;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
+					throw new NTSException(CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
 				}
-				NTSEventArgs ex2 = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
-				ThrowRemoteEvent(ref ex2);
+				NTSEventArgs evento = new NTSEventArgs("", CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
+				ThrowRemoteEvent(ref evento);
 			}
 			return functionReturnValue;
 		}
@@ -295,14 +291,13 @@ namespace SytaVan
 			}
 			catch (Exception ex)
 			{
-				Exception e = ex;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
+					throw new NTSException(CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
 				}
-				NTSEventArgs ex2 = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
-				ThrowRemoteEvent(ref ex2);
+				NTSEventArgs evento = new NTSEventArgs("", CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
+				ThrowRemoteEvent(ref evento);
 			}
 			return functionReturnValue;
 		}
@@ -327,14 +322,13 @@ namespace SytaVan
 			}
 			catch (Exception ex)
 			{
-				Exception e = ex;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
+					throw new NTSException(CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
 				}
-				NTSEventArgs ex2 = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", oApp.InfoError, "", false));
-				ThrowRemoteEvent(ref ex2);
+				NTSEventArgs evento = new NTSEventArgs("", CLN__STD.GestError(ex, ref oThis, "", oApp.InfoError, "", false));
+				ThrowRemoteEvent(ref evento);
 			}
 			return functionReturnValue;
 		}

@@ -145,15 +145,13 @@ using System.Runtime.CompilerServices;
                 return true;
                 //
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex1 = ex;
                     object objThis = this;
-                    throw new NTSException(CLN__STD.GestError(ex1, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
@@ -193,15 +191,13 @@ using System.Runtime.CompilerServices;
                 //
                 return bSalva;
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex1 = ex;
                     object objThis = this;
-                    throw new NTSException(CLN__STD.GestError(ex1, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
@@ -222,15 +218,13 @@ using System.Runtime.CompilerServices;
                 bHasChanges = true;
                 //
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex1 = ex;
                     object objThis = this;
-                    throw new NTSException(CLN__STD.GestError(ex1, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
@@ -250,10 +244,9 @@ using System.Runtime.CompilerServices;
                 bHasChanges = false;
                 return true;
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 ProjectData.ClearProjectError();
             }
             return false;
@@ -292,15 +285,13 @@ using System.Runtime.CompilerServices;
                 ds.Tables["HHNTSPJ_FE_StatiContabili_Visibilita"].Columns["ditta"].DefaultValue = strDittaCorrente;
 
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex1 = ex;
                     object objThis = this;
-                    throw new NTSException(CLN__STD.GestError(ex1, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
@@ -336,15 +327,13 @@ using System.Runtime.CompilerServices;
                 }
                 //
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex1 = ex;
                     object objThis = this;
-                    throw new NTSException(CLN__STD.GestError(ex1, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
@@ -381,15 +370,13 @@ using System.Runtime.CompilerServices;
                 }
                 //
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex1 = ex;
                     object objThis = this;
-                    throw new NTSException(CLN__STD.GestError(ex1, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
@@ -461,21 +448,18 @@ using System.Runtime.CompilerServices;
                 return true;
                 //
             }
-            catch (Exception exc)
+            catch (Exception ex)
             {
-                ProjectData.SetProjectError(exc);
-                Exception ex1 = exc;
+                ProjectData.SetProjectError(ex);
                 if (CLN__STD.GestErrorCallThrow())
                 {
-                    Exception ex2 = ex1;
                     objThis = this;
-                    throw new NTSException(SytaVan.CLN__STD.GestError(ex2, ref objThis, "", oApp.InfoError, "", false));
+                    throw new NTSException(SytaVan.CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                 }
                 else
                 {
-                    Exception ex3 = ex1;
                     objThis = this;
-                    ntsEvent = new NTSEventArgs("", SytaVan.CLN__STD.GestError(ex3, ref objThis, "", oApp.InfoError, "", false));
+                    ntsEvent = new NTSEventArgs("", SytaVan.CLN__STD.GestError(ex, ref objThis, "", oApp.InfoError, "", false));
                     base.ThrowRemoteEvent(ref ntsEvent);
                     ProjectData.ClearProjectError();
                     return false;

@@ -35,14 +35,13 @@ namespace SytaVan {
 				functionReturnValue = true;
 			} catch (Exception e) {
 				ProjectData.SetProjectError(e);
-				Exception Err = e;
-				object tmpOgg0;
+				object oThis;
 				if (CLN__STD.GestErrorCallThrow()) {
-  					tmpOgg0 = this;
-					throw new NTSException(CLN__STD.GestError(Err, ref tmpOgg0, "", this.oApp.InfoError, "", false));
+  					oThis = this;
+					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", this.oApp.InfoError, "", false));
 				} else {
-					tmpOgg0 = this;
-					NTSEventArgs gaEvent = new NTSEventArgs("", CLN__STD.GestError(Err, ref tmpOgg0, "", this.oApp.InfoError, "", false));
+					oThis = this;
+					NTSEventArgs gaEvent = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", this.oApp.InfoError, "", false));
 					base.ThrowRemoteEvent(ref gaEvent);
 				}
 				ProjectData.ClearProjectError();
@@ -120,9 +119,8 @@ namespace SytaVan {
 				//istanzio l'oggetto per eseguire il check integrazione
 				try {
 					IstanziaObjBusf();
-				} catch (Exception exx) {
-					ProjectData.SetProjectError(exx);
-					Exception ex = exx;
+				} catch (Exception ex) {
+					ProjectData.SetProjectError(ex);
 					System.IO.File.AppendAllText(strNomeFilePresenti, "\r\n" + "Oggetto BEHHBUSF non creato, check integrazione non completato" + "\r\n");
 					ProjectData.ClearProjectError();
 					return;
@@ -134,14 +132,13 @@ namespace SytaVan {
 				return;
 			} catch (Exception e) {
 				ProjectData.SetProjectError(e);
-				Exception Err = e;
-				object tmpOgg0;
+				object oThis;
 				if (CLN__STD.GestErrorCallThrow()) {
-  					tmpOgg0 = this;
-					throw new NTSException(CLN__STD.GestError(Err, ref tmpOgg0, "", this.oApp.InfoError, "", false));
+  					oThis = this;
+					throw new NTSException(CLN__STD.GestError(e, ref oThis, "", this.oApp.InfoError, "", false));
 				} else {
-					tmpOgg0 = this;
-					NTSEventArgs gaEvent = new NTSEventArgs("", CLN__STD.GestError(Err, ref tmpOgg0, "", this.oApp.InfoError, "", false));
+					oThis = this;
+					NTSEventArgs gaEvent = new NTSEventArgs("", CLN__STD.GestError(e, ref oThis, "", this.oApp.InfoError, "", false));
 					base.ThrowRemoteEvent(ref gaEvent);
 				}
 				ProjectData.ClearProjectError();
@@ -152,9 +149,8 @@ namespace SytaVan {
 				// scarico l'oggetto
 				try {
 					this.ocleBusF = null;
-				} catch (Exception exx) {
-					ProjectData.SetProjectError(exx);
-					Exception ex = exx;
+				} catch (Exception ex) {
+					ProjectData.SetProjectError(ex);
 					ProjectData.ClearProjectError();
 				}
   
@@ -184,8 +180,8 @@ namespace SytaVan {
 			string strEstrErrore = "";
 			object objDll_Object = null;
 			if (!CLN__STD.NTSIstanziaDll(this.oApp.ServerDir, this.oApp.NetDir, "***", "BEHHBUSF", ref objDll_Object, ref strEstrErrore, false, "", "")) {
-				object tmpOgg0 = this;
-				throw new NTSException(this.oApp.Tr(ref tmpOgg0, 128607611686875000L, "ERRORE in fase di creazione Entity BEHHBUSF:\r\n|" + strEstrErrore + "|"));
+				object oThis = this;
+				throw new NTSException(this.oApp.Tr(ref oThis, 128607611686875000L, "ERRORE in fase di creazione Entity BEHHBUSF:\r\n|" + strEstrErrore + "|"));
 			}
 			this.ocleBusF = ((CLEHHBUSF)(objDll_Object));
 			this.ocleBusF.RemoteEvent -= GestioneEccezioniBF;
