@@ -2023,7 +2023,7 @@ Public Class CLDQQCOFE
 
             strSQL = "SELECT hh_azione cod, hh_descr val FROM HHNTSPJ_FE_TabAzioni WHERE hh_tipo IN " & condAzioniProv
 
-            If statoPartenza.Trim.ToString <> "" Then
+            If statoPartenza.Trim <> "" Then
                 strSQL = strSQL & " AND hh_stato = " & CStrSQL(statoPartenza)
             End If
 

@@ -594,7 +594,7 @@ Public Partial Class FRMHHZOOM
                     ' Each entry has the form "column|caption". An entry whose name matches but
                     ' has no "|" fails when it reads arrDescr(1).
                     arrDescr = Split(arrDescrizioniColonnePersonalizzate(k), "|")
-                    If NameCol.ToLower = arrDescr(0).ToString.ToLower Then
+                    If NameCol.ToLower = arrDescr(0).ToLower Then
                         Me.ArrCol(i).Caption = arrDescr(1).ToString
                     End If
                 Next

@@ -536,7 +536,7 @@ Public Class FRMIMPORT
 
             ' Select and deselect are enabled only when there are valid rows and the
             ' valid-documents tab is active. The tab is matched by lowercase Name.
-            If Not dsRicerca Is Nothing AndAlso dsRicerca.Tables(IMP_RICERCA).Rows.Count > 0 AndAlso tbImport.SelectedTabPage.Name.ToString.ToLower = "tbpRisultato".ToLower Then
+            If Not dsRicerca Is Nothing AndAlso dsRicerca.Tables(IMP_RICERCA).Rows.Count > 0 AndAlso tbImport.SelectedTabPage.Name.ToLower = "tbpRisultato".ToLower Then
                 GctlSetVisEnab(tlbSelezTutto, False)
                 GctlSetVisEnab(tlbDeselezTutto, False)
                 cmdSelezionaTutto.Enabled = True
@@ -557,7 +557,7 @@ Public Class FRMIMPORT
 
             ' On the rejected tab, selection is always disabled, even if the first branch enabled
             ' it.
-            If tbImport.SelectedTabPage.Name.ToString.ToLower = "tbpScarto".ToLower Then
+            If tbImport.SelectedTabPage.Name.ToLower = "tbpScarto".ToLower Then
                 cmdSelezionaTutto.Enabled = False
                 cmdDeselezionaTutto.Enabled = False
 

@@ -574,8 +574,8 @@ Partial Public Class FRMQQFIDN
                                     ' An "IN" operator has no entry of its own in the combo and is
                                     ' shown as the empty selection. "%" wildcards are removed so
                                     ' the user sees the bare value.
-                                    If filtro.Operatore.ToString.Trim.ToUpper = "IN" Then cmb.SelectedValue = "" _
-                                        Else cmb.SelectedValue = filtro.Operatore.ToString()
+                                    If filtro.Operatore.Trim.ToUpper = "IN" Then cmb.SelectedValue = "" _
+                                        Else cmb.SelectedValue = filtro.Operatore
                                 End If
                                 strNomeFiltro = oCleVibf.GetNomeFiltro("txt", v.CorpoCat)
                                 Dim txtStr As New SytaVan.NTSTextBoxStr

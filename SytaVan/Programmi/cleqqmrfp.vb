@@ -755,7 +755,7 @@ Public Class CLEQQMRFP
 
             ' mi_flcee is copied only for tb_rilanacq "M" or "S"; any other value leaves mi_flcee
             ' as it was.
-            If CLN__STD.NTSCStr(ris.Rows(0)("tb_rilanacq")).ToString.ToUpper = "M" Or CLN__STD.NTSCStr(ris.Rows(0)("tb_rilanacq")).ToString.ToUpper = "S" Then
+            If CLN__STD.NTSCStr(ris.Rows(0)("tb_rilanacq")).ToUpper = "M" Or CLN__STD.NTSCStr(ris.Rows(0)("tb_rilanacq")).ToUpper = "S" Then
                 e.Row("mi_flcee") = ris.Rows(0)("tb_rilanacq")
             End If
         Catch ex As Exception

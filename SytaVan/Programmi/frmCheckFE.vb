@@ -715,7 +715,7 @@ Public Class FRMCHECKFE
             ' If GetDbVer leaves them unchanged, both versions show as "0".
             oCleCofe.GetDbVer(strVerClientBNL, strVerEntityBNL)
             oApp.MsgBoxInfo("Versione Programma: " & Me.ProductVersion.ToString & vbCrLf & _
-                            "Versione Database: " & strVerClientBNL.ToString.Trim & " / " & strVerEntityBNL.ToString & vbCrLf)
+                            "Versione Database: " & strVerClientBNL.Trim & " / " & strVerEntityBNL.ToString & vbCrLf)
         Catch ex As Exception
             GestErr(ex, Me)
         End Try

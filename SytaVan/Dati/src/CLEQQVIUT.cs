@@ -418,7 +418,7 @@ using System.Runtime.CompilerServices;
                         return false;
                     }
                     //
-                    if (Operators.CompareString(Conversions.ToString(CLN__STD.NTSCStr(RuntimeHelpers.GetObjectValue(dRows[i]["utente"]))).Trim(), "", false) == 0)
+                    if (Operators.CompareString(CLN__STD.NTSCStr(RuntimeHelpers.GetObjectValue(dRows[i]["utente"])).Trim(), "", false) == 0)
                     {
                         objThis = this;
                         ntsEvent = new NTSEventArgs("", oApp.Tr(ref objThis, 128187923353143134L, "Utente obbligatorio."));
@@ -428,7 +428,7 @@ using System.Runtime.CompilerServices;
                     //
                     string strCampoDescr = "Opnome";
                     DataTable dttOut = null;
-                    if (!oCldViut.ValCodiceDb(Conversions.ToString(CLN__STD.NTSCStr(RuntimeHelpers.GetObjectValue(dRows[i]["utente"]))), strDittaCorrente, "OPERAT", "A", ref strCampoDescr, ref dttOut, "Opinuso='S'", "", ""))
+                    if (!oCldViut.ValCodiceDb(CLN__STD.NTSCStr(RuntimeHelpers.GetObjectValue(dRows[i]["utente"])), strDittaCorrente, "OPERAT", "A", ref strCampoDescr, ref dttOut, "Opinuso='S'", "", ""))
                     {
                         objThis = this;
                         ntsEvent = new NTSEventArgs("", oApp.Tr(ref objThis, 131926273198673535L, "Utente non esistente"));
