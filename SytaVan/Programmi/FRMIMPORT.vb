@@ -281,8 +281,7 @@ Public Class FRMIMPORT
     ''' yields an empty last part.
     ''' </summary>
     Public Overridable Function countString(ByVal inputString As String, ByVal stringToBeSearchedInsideTheInputString As String) As Integer
-        Dim counter = Regex.Split(inputString, stringToBeSearchedInsideTheInputString).Length - 1
-        Return counter
+        Return Regex.Split(inputString, stringToBeSearchedInsideTheInputString).Length - 1
     End Function
 
 
