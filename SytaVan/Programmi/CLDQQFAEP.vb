@@ -1306,7 +1306,7 @@ Public Class CLDQQFAEP
                     ' When the batch was already accepted, the invoice returns to state 'A' and
                     ' accepted. This also keeps it out of the outcome-sending list, which requires
                     ' ie_accettatoDaSdi = 'N'.
-                    If IIf(NTSCStr(dt.Rows(0)("lo_accettatoDaSdi")).ToUpper = "S", True, False) Then
+                    If NTSCStr(dt.Rows(0)("lo_accettatoDaSdi")).ToUpper = "S" Then
                         ' salvo che lo stato della fattura è ora già ok
                         Sql = "UPDATE HHNTSPJ_FEPA_Fatture SET ie_stato='A', ie_accettatoDaSdi='S' WHERE ie_nome_fattura=" & CStrSQL(nomeFattura) & " COLLATE SQL_Latin1_General_CP1_CS_AS  AND ie_id_sdi=" & CStrSQL(idSdi)
                         If Execute(Sql, DBTIPO.DBAZI, dbConn) = -1 Then

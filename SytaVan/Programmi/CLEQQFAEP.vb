@@ -314,9 +314,9 @@ Public Class CLEQQFAEP
 			strScelta = NTSCStr(oCldFaep.GetSettingBus("BNQQFAEP", "OPZIONI", ".", "CodMastroFiltro", "0", " ", "0"))
 			codMastroFiltro = NTSCInt(strScelta)
 			strScelta = NTSCStr(oCldFaep.GetSettingBus("BNQQFAEP", "OPZIONI", ".", "GestioneProviderDocEasy", "0", " ", "N"))
-			bGestioneProviderDocEasy = CBool(IIf(strScelta.ToUpper = "S", True, False))
+			bGestioneProviderDocEasy = (strScelta.ToUpper = "S")
 			strScelta = NTSCStr(oCldFaep.GetSettingBus("BNQQFAEP", "OPZIONI", ".", "HHNTSPJ_GestioneProvider", "0", " ", "N"))
-			bGestioneProvider = CBool(IIf(strScelta.ToUpper = "S", True, False))
+			bGestioneProvider = (strScelta.ToUpper = "S")
 			strScelta = NTSCStr(oCldFaep.GetSettingBus("BNQQFAEP", "OPZIONI", ".", "HHNTSPJ_DittaCorrentePA", "", " ", "N"))
 			If Not String.IsNullOrEmpty(strScelta) AndAlso strScelta.ToUpper = "S" Then bDittaCorrentePA = True
 
@@ -1538,7 +1538,7 @@ Public Class CLEQQFAEP
 				End If
 
 
-				If Not InviaNotificaAttivaASdiTramitePec(nomeFattLotto, NTSCStr(riga("idSdi")), NTSCStr(riga("numFattLotto")), NTSCInt(riga("annoFattLotto")), NTSCInt(riga("posizFattLotto")), CBool(IIf(NTSCStr(riga("stato")) = "A", True, False)), NTSCStr(riga("motiviRifiuto")), nomeFileXmlOriginale, pathXmlNotifica, msgIdCommittente, uniqueMessageIdPerPec, notificaSdiNotScartate) Then
+				If Not InviaNotificaAttivaASdiTramitePec(nomeFattLotto, NTSCStr(riga("idSdi")), NTSCStr(riga("numFattLotto")), NTSCInt(riga("annoFattLotto")), NTSCInt(riga("posizFattLotto")), (NTSCStr(riga("stato")) = "A"), NTSCStr(riga("motiviRifiuto")), nomeFileXmlOriginale, pathXmlNotifica, msgIdCommittente, uniqueMessageIdPerPec, notificaSdiNotScartate) Then
 					strWarning = strWarning &
 								vbCrLf & "-------------------------------------" &
 								vbCrLf & "--> Nome fattura: " & NTSCStr(riga("nomeFattura")) & " - id SDI: " & NTSCStr(riga("idSdi")) & " - stato: " & NTSCStr(IIf(NTSCStr(riga("stato")) = "A", "Accettata", "Rifiutata")) &
@@ -2888,7 +2888,7 @@ Public Class CLEQQFAEP
 				End If
 
 				' A row is marked as sent only after DocEasy accepted the post.
-				If Not InviaNotificaDocumentoPassivoDocEasy(authorizationToken, NTSCStr(riga("idDocProvider")), CBool(IIf(NTSCStr(riga("stato")) = "A", True, False)), NTSCStr(riga("motiviRifiuto")), notificaSdiNotScartate) Then
+				If Not InviaNotificaDocumentoPassivoDocEasy(authorizationToken, NTSCStr(riga("idDocProvider")), (NTSCStr(riga("stato")) = "A"), NTSCStr(riga("motiviRifiuto")), notificaSdiNotScartate) Then
 					strWarning &= vbCrLf & "-------------------------------------" &
 					vbCrLf & "--> Nome fattura: " & NTSCStr(riga("nomeFattura")) & " - id SDI: " & NTSCStr(riga("idSdi")) & " - stato: " & NTSCStr(IIf(NTSCStr(riga("stato")) = "A", "Accettata", "Rifiutata")) &
 					vbCrLf & notificaSdiNotScartate
