@@ -71,16 +71,16 @@ Public Class CLEQQNOIN
 
     Public Overridable Function IstanziaObjUtilityIntegrazione() As Boolean
         Dim strErrore As String = ""
-        Dim OggX As Object = Nothing
+        Dim oTmp As Object = Nothing
         Try
             ' Created once and reused. Later calls return True without reloading the DLL.
             If Not (_oCleBfut Is Nothing) Then Return True
 
-            If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQNOIN", "BEQQBFUT", OggX, strErrore, False, "", "") Then
+            If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQNOIN", "BEQQBFUT", oTmp, strErrore, False, "", "") Then
                 Throw New NTSException(oApp.Tr(Me, 128607611686875000, "ERRORE in fase di creazione Entity:" & vbCrLf & "|" & strErrore & "|"))
             End If
 
-            _oCleBfut = CType(OggX, CLEQQBFUT)
+            _oCleBfut = CType(oTmp, CLEQQBFUT)
             ' Removing before adding keeps exactly one subscription, so each event is forwarded
             ' once.
             RemoveHandler _oCleBfut.RemoteEvent, AddressOf GestisciEventiEntityBfut

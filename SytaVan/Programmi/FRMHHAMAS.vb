@@ -30,14 +30,14 @@ Partial Public Class FRMHHAMAS
 
         Dim bRet As Boolean
         Dim sErrore As String = ""
-        Dim espRet As Object = Nothing
+        Dim oTmp As Object = Nothing
 
-        If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNHHAMAS", "BEHHAMAS", espRet, sErrore, False, "", "") Then
+        If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNHHAMAS", "BEHHAMAS", oTmp, sErrore, False, "", "") Then
             oApp.MsgBoxErr("ERRORE in fase di creazione Entity:" & vbCrLf & "|" & sErrore & "|")
             bRet = False
         Else
 
-            oClehhAmas = CType(espRet, CLEHHAMAS)
+            oClehhAmas = CType(oTmp, CLEHHAMAS)
 
             ' The handler is attached before oClehhAmas.Init, so events raised during Init already
             ' reach GestisciEventiEntity.

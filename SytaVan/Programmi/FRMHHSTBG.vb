@@ -33,19 +33,19 @@ Public Class FRMHHSTBG
 
         '------------------- Creazione Business Entity -------------------
         sErrore = ""
-        Dim ooClehhStbg As Object = Nothing
+        Dim oTmp As Object = Nothing
         ' The entity is loaded by name at run time. The pipes around sErrore keep an empty or
         ' space-padded message visible.
         If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, _
          "BNHHSTBG", "BEHHSTBG", _
-         ooClehhStbg, sErrore, False, "", "") Then
+         oTmp, sErrore, False, "", "") Then
             oApp.MsgBoxErr("ERRORE in fase di creazione Entity:" & vbCrLf & _
             "|" & sErrore & "|")
             Init = False
             Exit Function
         End If
         ' CType throws InvalidCastException if the loaded object is not a CLEHHSTBG.
-        oClehhStbg = CType(ooClehhStbg, CLEHHSTBG)
+        oClehhStbg = CType(oTmp, CLEHHSTBG)
         ' The handler is attached before oClehhStbg.Init, so events raised during Init (such as
         ' MSG_INIT) already reach GestisciEventiEntity.
         AddHandler oClehhStbg.RemoteEvent, AddressOf GestisciEventiEntity
