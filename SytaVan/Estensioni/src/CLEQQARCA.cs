@@ -46,12 +46,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -83,12 +81,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -215,12 +211,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -245,9 +239,9 @@ namespace SytaVan
 		        //----------------------------------------------
 		        //Invia evento di modifica a runtime
 		        //----------------------------------------------
-		        var _with1 = new NTSEventArgs("GRIAGG",e.Column.Table.TableName + "§" + e.Column.ColumnName);
+		        var eventoModifica = new NTSEventArgs("GRIAGG",e.Column.Table.TableName + "§" + e.Column.ColumnName);
 		        
-		        ThrowRemoteEvent(ref _with1);
+		        ThrowRemoteEvent(ref eventoModifica);
 		        
 		        e.Row.EndEdit();
 		        
@@ -266,12 +260,10 @@ namespace SytaVan
 		         }
 		    catch(Exception exc)
 		    {
-		        NTSException myExc = null;
 		        object oThis = this;
 		        if (CLN__STD.GestErrorCallThrow())
 		        {
-		            myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-		            throw (myExc);
+		            throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 		        }
 		        else
 		        {
@@ -293,12 +285,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -332,12 +322,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -376,12 +364,10 @@ namespace SytaVan
 				}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -410,12 +396,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -463,12 +447,10 @@ namespace SytaVan
 				}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -496,12 +478,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
@@ -551,12 +531,10 @@ namespace SytaVan
 			}
 			catch(Exception exc)
 			{
-				NTSException myExc = null;
 				object oThis = this;
 				if (CLN__STD.GestErrorCallThrow())
 				{
-					myExc = new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
-					throw (myExc);
+					throw new NTSException(CLN__STD.GestError(exc, ref oThis, "", oApp.InfoError, "", false));
 				}
 				else
 				{
