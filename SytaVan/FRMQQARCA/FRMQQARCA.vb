@@ -61,7 +61,6 @@ Partial Public Class FRMQQARCA
     End Function
 
     Public Overridable Sub InitControls()
-        Dim dtInstallati As DataTable = New DataTable()
         Try
             Me.Cursor = Cursors.WaitCursor
 
