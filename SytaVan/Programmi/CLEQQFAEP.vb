@@ -931,8 +931,8 @@ Public Class CLEQQFAEP
 
 
 	Public Overridable Function AnalizzaFatture(objFattElettr As FattElettr_1_2.FatturaElettronicaType, nomeFattura As String, bLotto As Boolean, streamFile As Byte(), pathFile As String, notifica As ZalvoLia.DatiNotificheSdi, serieDoc As String, ByRef numFattImportate As Integer, ByRef strErrore As String, idSdi As String, versioneTracciato As String, dataArrivoMail As Date, fatturaPassivaNote As String, idProvider As String, idDocProvider As String) As Boolean
-		Dim il As Integer = 0
-		Return AnalizzaFatture(objFattElettr, nomeFattura, bLotto, streamFile, pathFile, notifica, serieDoc, numFattImportate, strErrore, idSdi, versioneTracciato, dataArrivoMail, fatturaPassivaNote, idProvider, idDocProvider, il)
+		Dim idDatiGenerali As Integer = 0
+		Return AnalizzaFatture(objFattElettr, nomeFattura, bLotto, streamFile, pathFile, notifica, serieDoc, numFattImportate, strErrore, idSdi, versioneTracciato, dataArrivoMail, fatturaPassivaNote, idProvider, idDocProvider, idDatiGenerali)
 	End Function
 
 
