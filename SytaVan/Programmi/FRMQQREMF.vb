@@ -71,14 +71,14 @@ Public Class FRMQQREMF
         Me.MinimumSize = Me.Size
 
         Dim ErrMsg As String = ""
-        Dim oSql As Object = Nothing
+        Dim oTmp As Object = Nothing
         Dim bResult As Boolean = False
 
-        If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNQQREMF", "BEQQREMF", oSql, ErrMsg) Then
+        If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BNQQREMF", "BEQQREMF", oTmp, ErrMsg) Then
             oApp.MsgBoxErr(oApp.Tr(Me, 128490899411166000, "ERRORE in fase di creazione Entity:" & vbCrLf & "|" & ErrMsg & "|"))
             bResult = False
         Else
-            oCleRemf = oSql
+            oCleRemf = oTmp
             ' The handler is attached before oCleRemf.Init, so events raised during its
             ' initialisation already reach this form.
             AddHandler oCleRemf.RemoteEvent, AddressOf Me.GestisciEventiEntity
