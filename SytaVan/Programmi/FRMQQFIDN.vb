@@ -90,7 +90,7 @@ Partial Public Class FRMQQFIDN
         If Not NTSIstanziaDll(Me.oApp.ServerDir, oApp.NetDir, "BNQQFIDN", "BEQQVIBF",
                               CollegamentoEntity, sErr, False, "", "") Then
 
-            oApp.MsgBoxErr(oApp.Tr(Me, 128265803653608595, "ERRORE in fase di creazione Entity:" + Chr(13) + Chr(10) + "|" + sErr + "|"))
+            oApp.MsgBoxErr(oApp.Tr(Me, 128265803653608595, "ERRORE in fase di creazione Entity:" + vbCrLf + "|" + sErr + "|"))
             Return False
         End If
 
