@@ -380,14 +380,14 @@ Public Class CLEHHAMAS
     Public Overridable Function GetPARAMETRI_ELABORAZIONE(ByRef elabObject As PARAMETRI_ELABORAZIONE) As Boolean
 
         Try
-            Dim str As String = oApp.AvvioProgrammaParametri
+            Dim percorsoParametri As String = oApp.AvvioProgrammaParametri
             Dim readerParamXML As System.IO.StreamReader = Nothing
-            readerParamXML = New System.IO.StreamReader(str)
+            readerParamXML = New System.IO.StreamReader(percorsoParametri)
 
-            Dim x As System.Xml.Serialization.XmlSerializer = Nothing
-            x = New System.Xml.Serialization.XmlSerializer(GetType(PARAMETRI_ELABORAZIONE))
+            Dim serializzatore As System.Xml.Serialization.XmlSerializer = Nothing
+            serializzatore = New System.Xml.Serialization.XmlSerializer(GetType(PARAMETRI_ELABORAZIONE))
             Try
-                elabObject = DirectCast(x.Deserialize(readerParamXML), PARAMETRI_ELABORAZIONE)
+                elabObject = DirectCast(serializzatore.Deserialize(readerParamXML), PARAMETRI_ELABORAZIONE)
             Catch ex As Exception
                 readerParamXML.Close()
                 Throw New NTSException(GestError(ex, Me, "Errore nella lettura dei parametri dal file xml.", Me.oApp.InfoError, "", False))
@@ -406,7 +406,7 @@ Public Class CLEHHAMAS
     Public Overridable Function AggiornaDataElaborazione(ByRef dataElab As String)
 
         Try
-            Dim str As String = oApp.AvvioProgrammaParametri
+            Dim percorsoParametri As String = oApp.AvvioProgrammaParametri
             Dim elabObjec As PARAMETRI_ELABORAZIONE = Nothing
             If (Not GetPARAMETRI_ELABORAZIONE(elabObjec)) Then
                 Return False
@@ -415,13 +415,13 @@ Public Class CLEHHAMAS
             ' both in the current culture. Running the batch under another culture can misread or
             ' reject it.
             elabObjec.DA_DATA_AGGIORNAMENTO = DateTime.Now.ToShortDateString
-            Dim x As New XmlSerializer(GetType(PARAMETRI_ELABORAZIONE))
+            Dim serializzatore As New XmlSerializer(GetType(PARAMETRI_ELABORAZIONE))
 
             ' The whole file is rewritten from the deserialized object. Elements that
             ' PARAMETRI_ELABORAZIONE does not map are ignored by XmlSerializer on reading, so they
             ' are lost here.
-            Dim writer As New StreamWriter(str)
-            x.Serialize(writer, elabObjec)
+            Dim writer As New StreamWriter(percorsoParametri)
+            serializzatore.Serialize(writer, elabObjec)
             writer.Close()
 
         Catch ex As Exception

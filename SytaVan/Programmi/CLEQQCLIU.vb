@@ -181,9 +181,9 @@ Public Class CLEQQCLIU
             Else
                 'controlli base comuni a tutte le colonne, come lunghezza max della stringa, patch nomi tabelle ecc.
                 If Not CheckCellaShort(e, Res) Then Throw New NTSException(Res)
-                Dim str As String = "BeforeColUpdate_" & e.Column.ColumnName.ToLower
+                Dim nomeMetodo As String = "BeforeColUpdate_" & e.Column.ColumnName.ToLower
                 'cerco nome impostato dall'utilizzatore
-                Dim meth As MethodInfo = Me.GetType.GetMethod(str)
+                Dim meth As MethodInfo = Me.GetType.GetMethod(nomeMetodo)
                 If meth IsNot Nothing Then
                     'Poi viene lanciata la specializzazione se esiste
                     meth.Invoke(Me, New Object() {sender, e})
@@ -353,9 +353,9 @@ Public Class CLEQQCLIU
                 ThrowRemoteEvent(New NTSEventArgs("GRIAGG", e.Column.Table.TableName & "§" & e.Column.ColumnName))
                 e.Row.EndEdit()
                 e.Row.EndEdit()
-                Dim str As String = "AfterColUpdate_" & e.Column.ColumnName.ToLower
+                Dim nomeMetodo As String = "AfterColUpdate_" & e.Column.ColumnName.ToLower
                 'cerco nome impostato dall'utilizzatore 
-                Dim meth As MethodInfo = Me.GetType.GetMethod(str)
+                Dim meth As MethodInfo = Me.GetType.GetMethod(nomeMetodo)
                 If meth IsNot Nothing Then
                     'Poi viene lanciata la specializzazione se esiste
                     meth.Invoke(Me, New Object() {sender, e})

@@ -250,17 +250,17 @@ Public Class FRMIMPORT
     Public Overridable Sub grvScarto_CalcRowHeight(ByVal sender As Object, ByVal e As DevExpress.XtraGrid.Views.Grid.RowHeightEventArgs) Handles grvScarto.CalcRowHeight
 
         Dim RowHeight As Integer = 0
-        Dim str As String = ""
+        Dim testoScarto As String = ""
 
         Try
             ' Rows are sized only after the flag is set. It starts False and is set only by
             ' cmdRicerca_Click, so grids filled before the first Ricerca click keep the default
             ' height.
             If Me.bAutoSizeRowHeight Then
-                str = grvScarto.GetDataRow(e.RowHandle).Item("ic_ScartoDesc").ToString
+                testoScarto = grvScarto.GetDataRow(e.RowHandle).Item("ic_ScartoDesc").ToString
                 ' Height grows by one base row per line feed in the reason text. For example, a
                 ' reason with two line feeds gives (2 + 1) * MinRowHeight, so three base rows.
-                RowHeight = (countString(str, vbLf) + 1) * grvScarto.MinRowHeight
+                RowHeight = (countString(testoScarto, vbLf) + 1) * grvScarto.MinRowHeight
                 ' This holds the height of the last row measured, not the largest one.
                 intMaxRowHeight = RowHeight
                 e.RowHeight = intMaxRowHeight
