@@ -248,7 +248,6 @@ namespace TorroTia {
               {
                   if (ClsFramework.AziendaBusiness.Length == 0)
                   { throw new Exception("TAbella BUS_Ditte non valorizzata!"); }
-                  lstCauc = new List<ClsTabcauc>();
                   lstCauc = ClsTabcauc.GetListTabCauc(ClsFramework.AziendaBusiness);
                   lstCodOggettiInterna.DisplayMember = "tb_Descauc"; 
                   lstCodOggettiInterna.ValueMember = "tb_Codcauc";
@@ -258,7 +257,6 @@ namespace TorroTia {
               }
               else
               {
-                  lst = new List<ClsBus_CodificaInternaOggetti>();
                   lst = ClsBus_CodificaInternaOggetti.GetByCodOggetto(codOggetto);
                   lstCodOggettiInterna.DisplayMember = "DescrizioneEstesa";
                   lstCodOggettiInterna.ValueMember = "CodiceOggetto";

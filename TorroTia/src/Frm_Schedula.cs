@@ -237,14 +237,12 @@ namespace TorroTia
 
             if (tipoOggetto == "PRIMA_NOTA")
             {
-                lstCauc = new List<ClsTabcauc>();
                 lstCauc = ClsTabcauc.GetListTabCauc();
 
                 lstCodOggettiInterna.DisplayMember = "tb_Descauc";
                 lstCodOggettiInterna.ValueMember = "tb_Codcauc";
                 lstCodOggettiInterna.DataSource = lstCauc;
 
-                lstCauc = new List<ClsTabcauc>();
                 lstCauc = ClsTabcauc.GetListTabCauc();
 
                 lstCodOggettiInternaadd.DisplayMember = "tb_Descauc";
@@ -254,14 +252,12 @@ namespace TorroTia
             }
             else
             {
-                lst = new List<ClsBus_CodificaInternaOggetti>();
                 lst = ClsBus_CodificaInternaOggetti.GetByCodOggetto(tipoOggetto);
 
                 lstCodOggettiInterna.DisplayMember = "DescrizioneEstesa";
                 lstCodOggettiInterna.ValueMember = "TipologiaOggetto";
                 lstCodOggettiInterna.DataSource = lst;
 
-                lst = new List<ClsBus_CodificaInternaOggetti>();
                 lst = ClsBus_CodificaInternaOggetti.GetByCodOggetto(tipoOggetto);
 
                 lstCodOggettiInternaadd.DisplayMember = "DescrizioneEstesa";

@@ -104,8 +104,7 @@ namespace TorroTia
 
                 cmbDitteBusiness.DataSource = null;
 
-                List<ClsBusDitte> lstDitteBusiness = new List<ClsBusDitte>();
-                lstDitteBusiness = new ClsBusDitte().GetAllCollection();
+                List<ClsBusDitte> lstDitteBusiness = new ClsBusDitte().GetAllCollection();
 
                 if (lstDitteBusiness !=null)
                 {
