@@ -32,8 +32,7 @@ namespace Alias.Braviro.WSG.COMProxy
             _binding.TextEncoding = Encoding.UTF8;
             _binding.TransferMode = TransferMode.Buffered;
             _binding.UseDefaultWebProxy = true;
-            WSGatewayClient _client = new WSGatewayClient(_binding, new EndpointAddress(WSGUrl));
-            return _client;
+            return new WSGatewayClient(_binding, new EndpointAddress(WSGUrl));
         }
         public string WSGUrl { get; set; }
     }

@@ -65,8 +65,7 @@ namespace WelreNia.DoceasyWS {
 
         public WSGRispostaGenerica fatturaPASalvaDocumento(string SessioneID, byte[] Fattura, int CartellaID, System.Nullable<int> FatturaID, bool Invia, bool Archivia, string NomeFile)
         {
-            var tmp = base.Channel.fatturaPASalvaDocumento(SessioneID, Fattura, CartellaID, FatturaID, Invia, Archivia, NomeFile);
-            return tmp;
+            return base.Channel.fatturaPASalvaDocumento(SessioneID, Fattura, CartellaID, FatturaID, Invia, Archivia, NomeFile);
         }
         
         public WSGRispostaGenerica fatturaPAInviaDocumento(string SessioneID, int FatturaID) {
