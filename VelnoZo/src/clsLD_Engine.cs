@@ -351,21 +351,21 @@ namespace VelnoZo
                                                 strTipoOgg = rw["tm_tipork"].ToString();
                                                 ClsMovmag owkClsMovmag = new ClsMovmag();
                                                 //Ricerco articoli
-                                                if (!owkClsMovmag.DocMag_DistinctArticoli_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtDocBus, out strErrore))
+                                                if (!owkClsMovmag.DocMag_DistinctArticoli_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtDocBus, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E35", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco commesse
-                                                if (!owkClsMovmag.DocMag_DistinctCommesse_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtCommesse, out strErrore))
+                                                if (!owkClsMovmag.DocMag_DistinctCommesse_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtCommesse, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco centri di costo
-                                                if (!owkClsMovmag.DocMag_DistinctCentri_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtCdc, out strErrore))
+                                                if (!owkClsMovmag.DocMag_DistinctCentri_movmag(rw["codditt"].ToString(), rw["tm_tipork"].ToString(), Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], out dtCdc, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -381,7 +381,7 @@ namespace VelnoZo
                                                 listInfoSalvataggio = oclsBusAssFile2.ListaInfoSalvataggio;
                                                 lstIdCF.Add(vIdNumCF);
 
-                                                if (SytaVan.CLEHHCRAR.DocMag_CreazioneChiaviSalvataggio(ClsFramework.AziendaBusiness, rw["codditt"].ToString(), rw["tm_tipork"].ToString(), (short)Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], (int)rw["tm_conto"], lstIdCF, dtDocBus, dtCommesse, dtCdc, (int)rw["tm_numregef"], (rw["tm_datregef"].ToString().Length == 0 ? (DateTime)Convert.ToDateTime("01/01/1900") : (DateTime)rw["tm_datregef"]), false, false, false, false, false, ref listInfoSalvataggio))
+                                                if (SytaVan.CLEHHCRAR.DocMag_CreazioneChiaviSalvataggio(ClsFramework.AziendaBusiness, rw["codditt"].ToString(), rw["tm_tipork"].ToString(), Convert.ToInt16(rw["tm_anno"]), rw["tm_serie"].ToString(), (int)rw["tm_numdoc"], (int)rw["tm_conto"], lstIdCF, dtDocBus, dtCommesse, dtCdc, (int)rw["tm_numregef"], (rw["tm_datregef"].ToString().Length == 0 ? Convert.ToDateTime("01/01/1900") : (DateTime)rw["tm_datregef"]), false, false, false, false, false, ref listInfoSalvataggio))
                                                 { }
                                                 else
                                                 {
@@ -396,21 +396,21 @@ namespace VelnoZo
                                                 strTipoOgg = rw["td_tipork"].ToString();
                                                 ClsMovord owkClsMovord = new ClsMovord();
                                                 //Ricerco articoli
-                                                if (!owkClsMovord.Ordini_DistinctArticoli(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtDocBus, out strErrore))
+                                                if (!owkClsMovord.Ordini_DistinctArticoli(rw["codditt"].ToString(), rw["td_tipork"].ToString(), Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtDocBus, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E35", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco commesse
-                                                if (!owkClsMovord.Ordini_DistinctCommesse(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtCommesse, out strErrore))
+                                                if (!owkClsMovord.Ordini_DistinctCommesse(rw["codditt"].ToString(), rw["td_tipork"].ToString(), Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtCommesse, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
                                                     continue;
                                                 }
                                                 //ricerco centri di costo
-                                                if (!owkClsMovord.Ordini_DistinctCentri(rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtCdc, out strErrore))
+                                                if (!owkClsMovord.Ordini_DistinctCentri(rw["codditt"].ToString(), rw["td_tipork"].ToString(), Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], out dtCdc, out strErrore))
                                                 {
                                                     oclsGestDiffLog.appendE("E36", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, idCatFound, tipoElaborazione, arValues);
                                                     cntDocErrati++;
@@ -427,7 +427,7 @@ namespace VelnoZo
                                                 listInfoSalvataggio = oclsBusAssFile2.ListaInfoSalvataggio;
                                                 lstIdCF.Add(vIdNumCF);
 
-                                                if (SytaVan.CLEHHCRAR.Ordini_CreazioneChiaviSalvataggio(ClsFramework.AziendaBusiness, rw["codditt"].ToString(), rw["td_tipork"].ToString(), (short)Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], (int)rw["td_conto"], lstIdCF, false, false, false, false, false, dtDocBus, dtCommesse, dtCdc, ref listInfoSalvataggio))
+                                                if (SytaVan.CLEHHCRAR.Ordini_CreazioneChiaviSalvataggio(ClsFramework.AziendaBusiness, rw["codditt"].ToString(), rw["td_tipork"].ToString(), Convert.ToInt16(rw["td_anno"]), rw["td_serie"].ToString(), (int)rw["td_numOrd"], (int)rw["td_conto"], lstIdCF, false, false, false, false, false, dtDocBus, dtCommesse, dtCdc, ref listInfoSalvataggio))
                                                 { }
                                                 else
                                                 {
