@@ -328,7 +328,7 @@ namespace LorneLin
         }
         private void grdCompatibilita_RowFormatting(object sender, RowFormattingEventArgs e)
         {
-            if ((bool)e.RowElement.RowInfo.Cells["AggiornamentoBloccato"].Value == true || (bool)e.RowElement.RowInfo.Cells["AggiornamentoBloccato"].Value == true)
+            if ((bool)e.RowElement.RowInfo.Cells["AggiornamentoBloccato"].Value == true)
             {
                 e.RowElement.ForeColor = Color.Red;
             }
