@@ -768,7 +768,7 @@ namespace VELTADEX.Dll
 
                                     if ((processErroRetValue != null && processErroRetValue.Length > 0) || exitCode == EnumExitCode.ERRORE)
                                     {
-                                        if (exitCode == 0 || exitCode == EnumExitCode.ERRORE)
+                                        if (exitCode == EnumExitCode.ANNULLATO || exitCode == EnumExitCode.ERRORE)
                                         {
                                             ScriviLog(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.SA12_4049, processErroRetValue));
                                             if (GetWindowStateNormal)
@@ -1370,8 +1370,7 @@ namespace VELTADEX.Dll
             err = null;
             try
             {
-                RisultatoWs esito = RisultatoWs.RESULT_ERROR;
-                esito = (RisultatoWs)Convert.ToInt32(xmlNode.SelectSingleNode("//Risultato/@esito").InnerXml);
+                RisultatoWs esito = (RisultatoWs)Convert.ToInt32(xmlNode.SelectSingleNode("//Risultato/@esito").InnerXml);
                 if (esito == RisultatoWs.RESULT_SUCCESS)
                 {
                     string param1 = null;
@@ -1419,8 +1418,7 @@ namespace VELTADEX.Dll
             err = null;
             try
             {
-                RisultatoWs esito = RisultatoWs.RESULT_ERROR;
-                esito = (RisultatoWs)Convert.ToInt32(xmlNode.SelectSingleNode("//Risultato/@esito").InnerXml);
+                RisultatoWs esito = (RisultatoWs)Convert.ToInt32(xmlNode.SelectSingleNode("//Risultato/@esito").InnerXml);
                 if (esito == RisultatoWs.RESULT_SUCCESS)
                 {
                     string xml1 = "<?xml version=\"1.0\" encoding=\"ISO-8859-1\"?>";
@@ -1472,8 +1470,7 @@ namespace VELTADEX.Dll
             err = null;
             try
             {
-                RisultatoWs esito = RisultatoWs.RESULT_ERROR;
-                esito = (RisultatoWs)Convert.ToInt32(xmlNode.SelectSingleNode("//Risultato/@esito").InnerXml);
+                RisultatoWs esito = (RisultatoWs)Convert.ToInt32(xmlNode.SelectSingleNode("//Risultato/@esito").InnerXml);
                 if (esito == RisultatoWs.RESULT_SUCCESS)
                 {
                     string xml1 = "<?xml version=\"1.0\" encoding=\"ISO-8859-1\"?>";
