@@ -581,27 +581,27 @@ namespace VelnoZo
                                     {
                                         #region ASSOCIAZIONE ARCHIVIAZIONE per file attraverso file neutro di riferimento
 
-                                        string sSwitchOgg = UtilityBF.get_ListFildsOggettiBus(oOggetti,
+                                        string sChiaveNull = UtilityBF.get_ListFildsOggettiBus(oOggetti,
                                                                     UtilityBF.TypeSep.ComaQuote,
                                                                     UtilityBF.TypeOperat.NoSign,
                                                                     rw,
                                                                     ClsFramework.AziendaBusiness,
                                                                     "codditt");
 
-                                        string sSameCategory = UtilityBF.get_ListFildsOggettiBus(oOggetti,
+                                        string sChiaveRicerca = UtilityBF.get_ListFildsOggettiBus(oOggetti,
                                                                     UtilityBF.TypeSep.ComaQuote,
                                                                     UtilityBF.TypeOperat.Where,
                                                                     rw,
                                                                     ClsFramework.AziendaBusiness);
 
-                                        string sKillerField = UtilityBF.get_ListFildsOggettiBus(oOggetti,
+                                        string sGroupBy = UtilityBF.get_ListFildsOggettiBus(oOggetti,
                                                                     UtilityBF.TypeSep.OnlyComa,
                                                                     UtilityBF.TypeOperat.BlackList,
                                                                     rw,
                                                                     ClsFramework.AziendaBusiness,
                                                                     "codditt");
 
-                                        int iRetAssociation = AccessoDB.LinkDiff.clsLD_Engine.set_NAssocSuArchivioBF(sSameCategory, sSwitchOgg, sKillerField, oOggetti.Codice.ToString(),
+                                        int iRetAssociation = AccessoDB.LinkDiff.clsLD_Engine.set_NAssocSuArchivioBF(sChiaveRicerca, sChiaveNull, sGroupBy, oOggetti.Codice.ToString(),
                                             idCatFound, vIdDocBF, dtrz_DocLostWK1, ClsFramework.AziendaBusiness);
                                         switch (iRetAssociation)
                                         {
