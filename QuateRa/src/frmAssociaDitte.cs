@@ -189,12 +189,12 @@ namespace QuateRa
                     if (coll == null)
                         coll = new GestoreFramework.ClsDitte.Ditte_Collection();
 
-                    GestoreFramework.ClsDitte ipsilon = new GestoreFramework.ClsDitte("#", " *** Nuova Ditta *** ");
+                    GestoreFramework.ClsDitte dittaNuova = new GestoreFramework.ClsDitte("#", " *** Nuova Ditta *** ");
 
-                    coll.Insert(0, ipsilon);
-                    GestoreFramework.ClsDitte ivuota = new GestoreFramework.ClsDitte("", "");                    
+                    coll.Insert(0, dittaNuova);
+                    GestoreFramework.ClsDitte dittaVuota = new GestoreFramework.ClsDitte("", "");                    
 
-                    coll.Insert(0, ivuota);
+                    coll.Insert(0, dittaVuota);
                     cmbDittaBF.Items.Clear();
                     cmbDittaBF.DataSource = coll;                
                     cmbDittaBF.DisplayMember = "Descrizione";
