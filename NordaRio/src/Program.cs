@@ -55,12 +55,12 @@ namespace NordaRio
                         return;
                     }
                     var elencodit = ClsFE_Consolle.GetByDittaInformaticaAttiva();
-                    int ngirni = ClsParametri.getNumeroGiorniRecuperoEmail();
-                    if (ngirni == 0)
+                    int nGiorni = ClsParametri.getNumeroGiorniRecuperoEmail();
+                    if (nGiorni == 0)
                     {
-                        ngirni = 15;
+                        nGiorni = 15;
                     }
-                    System.DateTime dtinizio = System.DateTime.Today.AddDays(-ngirni);
+                    System.DateTime dtinizio = System.DateTime.Today.AddDays(-nGiorni);
                     if (elencodit != null && elencodit.Count > 0)
                     {
                         string messaggioErrore = "";
