@@ -1194,10 +1194,10 @@ namespace TorroTia
         {
             if (cmbOggettiBusiness.SelectedValue != null)
             {
-                ClsBusOggetti edo = ClsBusOggetti.GetByPK(cmbOggettiBusiness.SelectedValue);
-                if (edo != null)
+                ClsBusOggetti oggettoBusiness = ClsBusOggetti.GetByPK(cmbOggettiBusiness.SelectedValue);
+                if (oggettoBusiness != null)
                 {
-                    lblNomeTabella.Text = edo.TabellaGestionale.ToString();
+                    lblNomeTabella.Text = oggettoBusiness.TabellaGestionale.ToString();
                 }
             }
 
