@@ -681,34 +681,34 @@ namespace ElroZo
                                 grdControlli.Controls.Add(namelbl);
                             }
 
-                            Telerik.WinControls.UI.RadDropDownList serchattributes = new Telerik.WinControls.UI.RadDropDownList();
+                            Telerik.WinControls.UI.RadDropDownList ddlTipoDoc = new Telerik.WinControls.UI.RadDropDownList();
 
                             if (oggetto.Codice.ToUpper() == "PRIMA_NOTA")
                             {
-                                serchattributes.ValueMember = "tb_codcauc";
-                                serchattributes.DisplayMember = "tb_descauc";
-                                serchattributes.DataSource = ClsTabcauc.GetListTabCauc(ClsFramework.AziendaBusiness);
+                                ddlTipoDoc.ValueMember = "tb_codcauc";
+                                ddlTipoDoc.DisplayMember = "tb_descauc";
+                                ddlTipoDoc.DataSource = ClsTabcauc.GetListTabCauc(ClsFramework.AziendaBusiness);
                             }
                             else
                             {
-                                serchattributes.ValueMember = "TipologiaOggetto";
-                                serchattributes.DisplayMember = "DescrizioneEstesa";
-                                serchattributes.DataSource = ClsBus_CodificaInternaOggetti.GetByCodOggetto(oggetto.Codice);
+                                ddlTipoDoc.ValueMember = "TipologiaOggetto";
+                                ddlTipoDoc.DisplayMember = "DescrizioneEstesa";
+                                ddlTipoDoc.DataSource = ClsBus_CodificaInternaOggetti.GetByCodOggetto(oggetto.Codice);
                             }
 
 
-                            serchattributes.Location = new Point(140, incremento);
-                            serchattributes.Name = oggetto.CampoTipoDoc;
-                            serchattributes.Size = new System.Drawing.Size(160, 25);
+                            ddlTipoDoc.Location = new Point(140, incremento);
+                            ddlTipoDoc.Name = oggetto.CampoTipoDoc;
+                            ddlTipoDoc.Size = new System.Drawing.Size(160, 25);
 
-                            serchattributes.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDownList;
+                            ddlTipoDoc.DropDownStyle = Telerik.WinControls.RadDropDownStyle.DropDownList;
 
 
-                            serchattributes.ThemeName = "ThemeBF";
-                            serchattributes.SelectedIndexChanged += new Telerik.WinControls.UI.Data.PositionChangedEventHandler(ddl_SelectedIndexChanged);
+                            ddlTipoDoc.ThemeName = "ThemeBF";
+                            ddlTipoDoc.SelectedIndexChanged += new Telerik.WinControls.UI.Data.PositionChangedEventHandler(ddl_SelectedIndexChanged);
 
-                            serchattributes.Tag = "B";
-                            grdControlli.Controls.Add(serchattributes);
+                            ddlTipoDoc.Tag = "B";
+                            grdControlli.Controls.Add(ddlTipoDoc);
                         }
                         incremento = incremento + 25;
                     }
