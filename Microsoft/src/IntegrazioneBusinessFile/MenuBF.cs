@@ -158,8 +158,8 @@ namespace IntegrazioneBusinessFile
                     string msgPathNome = strMsgID;
                     char[] invalidFileChars = System.IO.Path.GetInvalidFileNameChars();
                     char[] invalidPathChars = System.IO.Path.GetInvalidPathChars();
-                    string messedUpStuff = new String(invalidFileChars) + new String(invalidPathChars);
-                    foreach (char c in messedUpStuff)
+                    string invalidChars = new String(invalidFileChars) + new String(invalidPathChars);
+                    foreach (char c in invalidChars)
                     {
                         msgPathNome = msgPathNome.Replace(c.ToString(), "");
                     }
