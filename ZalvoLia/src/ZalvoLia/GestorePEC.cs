@@ -515,8 +515,8 @@ namespace ZalvoLia
                     xmlNode = doc.DocumentElement.SelectSingleNode("/postacert");
                     if (xmlNode != null)
                     {
-                        string tipoPagoAvv = xmlNode.Attributes["tipo"].InnerText.ToLower();
-                        switch (tipoPagoAvv)
+                        string tipoAvviso = xmlNode.Attributes["tipo"].InnerText.ToLower();
+                        switch (tipoAvviso)
                         {
                             case "accettazione":
                                 recPec.tipo = DatiNotificaPec.TipoAvviso.ACCETTAZIONE;
@@ -541,7 +541,7 @@ namespace ZalvoLia
                                 }
                                 break;
                             default:
-                                strErrori = "Tipo notifica PEC non gestita: " + tipoPagoAvv;
+                                strErrori = "Tipo notifica PEC non gestita: " + tipoAvviso;
                                 return false;
                         }
 
