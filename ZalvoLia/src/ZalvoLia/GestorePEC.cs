@@ -1271,12 +1271,12 @@ namespace ZalvoLia
 
         private string SerializeXmlToString(object obj, Type tipo)
         {
-            MemoryStream textWriter = new MemoryStream();
-            StreamWriter xmlTextWriter2 = new StreamWriter(textWriter, Encoding.UTF8);
+            MemoryStream stream = new MemoryStream();
+            StreamWriter writer = new StreamWriter(stream, Encoding.UTF8);
             XmlSerializer serializerResult = new XmlSerializer(tipo);
-            serializerResult.Serialize(xmlTextWriter2, obj);
-            textWriter.Seek(0, SeekOrigin.Begin);
-            return (new StreamReader(textWriter).ReadToEnd());
+            serializerResult.Serialize(writer, obj);
+            stream.Seek(0, SeekOrigin.Begin);
+            return (new StreamReader(stream).ReadToEnd());
         }
 
         private string FindChilkatAssemblyPath()
