@@ -848,7 +848,7 @@ namespace ZalvoLia
                     dati.idSdi = notificaDecorrenza.IdentificativoSdI;
                     dati.nomeFileFattura = notificaDecorrenza.NomeFile;
                     dati.descrizione = notificaDecorrenza.Descrizione;
-                    dati.bRiferimentiFattura = notificaDecorrenza.RiferimentoFattura != null ? true : false;
+                    dati.bRiferimentiFattura = notificaDecorrenza.RiferimentoFattura != null;
                     if (dati.bRiferimentiFattura)
                     {
                         dati.numeroRiferimFattura = notificaDecorrenza.RiferimentoFattura.NumeroFattura;
