@@ -285,7 +285,7 @@ namespace ZalvoLia
                     {
                         EmailWrapper em = bundle.GetEmail(bb);
                         string subject = em.Subject;
-                        DateTime d = em.LocalDate;
+                        DateTime dataMail = em.LocalDate;
                         if (!String.IsNullOrEmpty(em.From) && !mittenti.Contains(em.From.Trim()))
                         {
                             mittenti.Add(em.From.Trim());
@@ -302,7 +302,7 @@ namespace ZalvoLia
 
                                 if (!AnalizzaMail(bAttive, fileXML, dominioMittenteNotificheSdi, filtroRicercaNotificheSdi_AttachmentName, ownCodDestinatario, em, objZip, cartellaLavoro, cartellaCopiaFileNotifiche, testoPreavvisoIsNonConsegna, bLoggaNotificaSdiNonCorretta, ref tipoNotifica, ref datiNotifica, ref strErrori))
                                 {
-                                    mailNonCorrettamenteTrattate += "\n--- Mail con oggetto: " + subject + " e data: " + d.ToString("dd/MM/yyyy") + "\n\t" + strErrori;
+                                    mailNonCorrettamenteTrattate += "\n--- Mail con oggetto: " + subject + " e data: " + dataMail.ToString("dd/MM/yyyy") + "\n\t" + strErrori;
                                 }
                                 else
                                 {
