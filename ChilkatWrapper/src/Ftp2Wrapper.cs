@@ -147,8 +147,7 @@ namespace ChilkatWrapper
 			if (_classDinamicInvoc != null) {
 				object[] param = new object[1];
 				param [0] = index;
-				SFtpFileWrapper res = (SFtpFileWrapper)DynaInvoke.InvokeMethod (_classDinamicInvoc, "GetFileObject", param);
-				return res;
+				return (SFtpFileWrapper)DynaInvoke.InvokeMethod (_classDinamicInvoc, "GetFileObject", param);
 			}
 			return null;
 		}

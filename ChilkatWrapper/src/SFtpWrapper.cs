@@ -103,8 +103,7 @@ namespace ChilkatWrapper
 			if (_classDinamicInvoc != null) {
 				object[] param = new object[1];
 				param [0] = path;
-				string res = (string)DynaInvoke.InvokeMethod (_classDinamicInvoc, "OpenDir", param);
-				return res;
+				return (string)DynaInvoke.InvokeMethod (_classDinamicInvoc, "OpenDir", param);
 			}
 			return "";
 		}
@@ -114,8 +113,7 @@ namespace ChilkatWrapper
 			if (_classDinamicInvoc != null) {
 				object[] param = new object[1];
 				param [0] = handle;
-				SFtpDirWrapper res = (SFtpDirWrapper)DynaInvoke.InvokeMethod (_classDinamicInvoc, "ReadDir", param);
-				return res;
+				return (SFtpDirWrapper)DynaInvoke.InvokeMethod (_classDinamicInvoc, "ReadDir", param);
 			}
 			return null;
 		}
