@@ -98,12 +98,12 @@ namespace GestoreMessaggi
         public static List<ClsErrore> AddErrore(string chiamante, string messaggio)
         {
             
-                ClsErrore lst = new ClsErrore();
-                lst.Data = DateTime.Now;
-                lst.Chiamante = chiamante;
-                lst.Descrizione = messaggio;
+                ClsErrore errore = new ClsErrore();
+                errore.Data = DateTime.Now;
+                errore.Chiamante = chiamante;
+                errore.Descrizione = messaggio;
 
-            lstErrore.Add(lst);
+            lstErrore.Add(errore);
 
             return lstErrore;
         }
