@@ -113,7 +113,7 @@ namespace GestoreMessaggi
         }
 
         private static ClsStrutture.enumMessaggeType _TipoMessaggioCorrente = ClsStrutture.enumMessaggeType.UILibrary;
-        private static bool _ViewoMessaggioCorrente = true;
+        private static bool _VisualizzaMessaggioCorrente = true;
         public static void SetMessaggiArray(bool bResetArrayList)
         {
                 _TipoMessaggioCorrente = TipoMessaggio;
@@ -123,7 +123,7 @@ namespace GestoreMessaggi
                 {
                     AzzeraListaMessaggiErrore();
                 }
-                _ViewoMessaggioCorrente = VisualizzaMessaggio;
+                _VisualizzaMessaggioCorrente = VisualizzaMessaggio;
                 VisualizzaMessaggio = false;
         }
 
@@ -131,7 +131,7 @@ namespace GestoreMessaggi
         {
             
                 TipoMessaggio = _TipoMessaggioCorrente;
-                VisualizzaMessaggio = _ViewoMessaggioCorrente;
+                VisualizzaMessaggio = _VisualizzaMessaggioCorrente;
                 TipoMessaggioAttuale = _TipoMessaggioCorrente;
                 List<ClsErrore> lst = GetListaMessaggiErrore();
                 string str = "";
