@@ -107,8 +107,6 @@ namespace Utility
         /// <param name="tipoDb"></param>
         public static string ConvertiTipoDbInTipoDiSistema(string tipoDb)
         {
-            string temp = "";
-
             switch (tipoDb)
             {
                 case "bigint":
@@ -179,7 +177,7 @@ namespace Utility
 
 
                 default:
-                    return temp;
+                    return "";
             }
         }
 
