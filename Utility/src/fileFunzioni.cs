@@ -53,7 +53,6 @@ namespace Utility {
         public static List<queryXml> ReadXml(string[] filePaths) {
             List<queryXml> xmlData = null;
             var orderedFiles = filePaths.OrderBy(s => s);
-            XDocument queries = new XDocument();
             foreach (var filePath in orderedFiles) {
                 List<queryXml> xmlData2 =
                       (from query in XDocument.Load(filePath).Descendants("Query")
