@@ -30,20 +30,20 @@ namespace Utility
 
         public static List<Tipo> GetTipoGeneric()
         {
-            Tipo a = new Tipo("A", "Alfanumerico");
-            Tipo c = new Tipo("N", "Numerico");
-            Tipo d = new Tipo("D", "Data");
-            Tipo e = new Tipo("V", "Float");
-            return new List<Tipo>() { a, c, d, e };
+            Tipo alfanumerico = new Tipo("A", "Alfanumerico");
+            Tipo numerico = new Tipo("N", "Numerico");
+            Tipo data = new Tipo("D", "Data");
+            Tipo virgolaMobile = new Tipo("V", "Float");
+            return new List<Tipo>() { alfanumerico, numerico, data, virgolaMobile };
         }
 
         public static List<Tipo> GetTipoGenericForAS()
         {
-            Tipo a = new Tipo("A", "Alfanumerico");
-            Tipo c = new Tipo("N", "Numerico intero");
-            Tipo d = new Tipo("D", "Data");
-            Tipo e = new Tipo("V", "Numerico con virgola");
-            return new List<Tipo>() { a, c, d, e };
+            Tipo alfanumerico = new Tipo("A", "Alfanumerico");
+            Tipo numerico = new Tipo("N", "Numerico intero");
+            Tipo data = new Tipo("D", "Data");
+            Tipo virgolaMobile = new Tipo("V", "Numerico con virgola");
+            return new List<Tipo>() { alfanumerico, numerico, data, virgolaMobile };
         }
 
         public static Tipo.TipoOperatore GetTipoOperatoreByLettera(string strLettera)
