@@ -195,7 +195,7 @@ namespace Utility
 
         public static short GetDefaultLunghezza()
         {
-            return (short)100;
+            return 100;
         }
 
         public enum TipoOperatore
