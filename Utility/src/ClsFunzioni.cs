@@ -14,7 +14,7 @@ namespace Utility
             dlg.SelectedPath = cartella;
             if (dlg.ShowDialog() == DialogResult.OK)
             {
-                return cartella = dlg.SelectedPath;
+                return dlg.SelectedPath;
             }
             else
             {
