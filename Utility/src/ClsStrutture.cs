@@ -29,10 +29,10 @@ namespace Utility
         {
             FieldInfo fi = value.GetType().GetField(value.ToString());
 
-            System.ComponentModel.DescriptionAttribute attributes =
+            System.ComponentModel.DescriptionAttribute attribute =
                 (System.ComponentModel.DescriptionAttribute)fi.GetCustomAttributes(typeof(System.ComponentModel.DescriptionAttribute), false).SingleOrDefault();
-            if (attributes != null)
-                return attributes.Description;
+            if (attribute != null)
+                return attribute.Description;
             return value.ToString();
         }
 
