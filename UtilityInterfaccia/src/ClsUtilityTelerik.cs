@@ -53,11 +53,11 @@ namespace UtilityInterfaccia
 
         public static int GetLunghezzaLabel(string descrizione, int maxConsentito)
             {
-            int r = descrizione.Length * 5;
-            if (maxConsentito > 0 && r > maxConsentito)
-                r = maxConsentito;
+            int lunghezza = descrizione.Length * 5;
+            if (maxConsentito > 0 && lunghezza > maxConsentito)
+                lunghezza = maxConsentito;
             //
-            return r;
+            return lunghezza;
             }
 
 
@@ -91,7 +91,7 @@ namespace UtilityInterfaccia
         //
         public static bool ValidaCampoCorrente(RadGridView grd, string strNomeCampoGriglia, out string corrente)
             {
-            bool r = false;
+            bool bValido = false;
             corrente = string.Empty;
             try
                 {
@@ -100,7 +100,7 @@ namespace UtilityInterfaccia
                     grd.CurrentRow.Cells[strNomeCampoGriglia].Value.ToString() != string.Empty)
                     {
                     corrente = grd.CurrentRow.Cells[strNomeCampoGriglia].Value.ToString();
-                    r = true;
+                    bValido = true;
                     }
                 else
                     ClsGestioneMessaggi.GeneraErrore(ClsUtilityTelerik.senderStatico, "", "Selezionare un record nella griglia.", Utility.ClsStrutture.enumTipoErrore.WARNING);
@@ -110,7 +110,7 @@ namespace UtilityInterfaccia
                 {
                 ClsGestioneMessaggi.GeneraErrore(ClsUtilityTelerik.senderStatico, "", ex.ToString(), Utility.ClsStrutture.enumTipoErrore.ERRORE_GENERICO);
                 }
-            return r;
+            return bValido;
             }
         //
         public static void ImpostaCommandBarDefault(CommandBarStripElement commandBar)
