@@ -77,19 +77,19 @@ namespace ZalvoLia
 
         public void AddFatturaPassiva(string pathFile, string formato, string note, string cartellaLavoro)
         {
-            FatturePassive ff = new FatturePassive();
-            ff.pathFile = pathFile;
-            ff.nomeFileNoExt = System.IO.Path.GetFileNameWithoutExtension(pathFile);
+            FatturePassive fattura = new FatturePassive();
+            fattura.pathFile = pathFile;
+            fattura.nomeFileNoExt = System.IO.Path.GetFileNameWithoutExtension(pathFile);
 
-            if (System.IO.Path.GetExtension(ff.nomeFileNoExt).ToLower() == ".xml")
+            if (System.IO.Path.GetExtension(fattura.nomeFileNoExt).ToLower() == ".xml")
             {
-                ff.nomeFileNoExt = System.IO.Path.GetFileNameWithoutExtension(ff.nomeFileNoExt);
+                fattura.nomeFileNoExt = System.IO.Path.GetFileNameWithoutExtension(fattura.nomeFileNoExt);
             }
 
-            ff.formato = formato;
-            ff.note = note;
+            fattura.formato = formato;
+            fattura.note = note;
 
-            this.fatturaPassiva = ff;
+            this.fatturaPassiva = fattura;
         }
     }
 
