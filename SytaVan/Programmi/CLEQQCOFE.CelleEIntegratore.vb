@@ -240,8 +240,8 @@ Partial Public Class CLEQQCOFE
         _ocleBusF = CType(ocleBf, CLEHHBUSF)
         ' Removing the handler before adding it keeps a single subscription of
         ' GestioneEccezioniBF.
-        RemoveHandler _ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
-        AddHandler _ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
+        RemoveHandler CType(_ocleBusF, CLE__BASN).RemoteEvent, AddressOf GestioneEccezioniBF
+        AddHandler CType(_ocleBusF, CLE__BASN).RemoteEvent, AddressOf GestioneEccezioniBF
 
         If Not _ocleBusF.Init(oApp, oScript, oCleComm) Then Return False
         ' Entity is set only after Init succeeds.

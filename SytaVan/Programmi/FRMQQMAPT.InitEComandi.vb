@@ -54,25 +54,25 @@ Partial Public Class FRMQQMAPT
             ' throws) does not stop the grid and combo setup below. The first failure skips every
             ' glyph after it, so the order here decides which buttons keep an image.
             Try
-                With Me.tlbNuovo
+                With CType(Me.tlbNuovo, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\new.png")
                 End With
-                With Me.tlbSalva
+                With CType(Me.tlbSalva, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\save.png")
                 End With
-                With Me.tlbCancella
+                With CType(Me.tlbCancella, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\delete.png")
                 End With
-                With Me.tlbRipristina
+                With CType(Me.tlbRipristina, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\restore.png")
                 End With
-                With Me.tlbZoom
+                With CType(Me.tlbZoom, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\zoom.png")
                 End With
-                With Me.tlbGuida
+                With CType(Me.tlbGuida, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\help.png")
                 End With
-                With Me.tlbEsci
+                With CType(Me.tlbEsci, DevExpress.XtraBars.BarButtonItem)
                     .Glyph = Image.FromFile(oApp.ChildImageDir & "\exit.png")
                 End With
 

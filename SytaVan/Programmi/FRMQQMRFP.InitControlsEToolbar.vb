@@ -8,26 +8,26 @@ Partial Public Class FRMQQMRFP
     Public Overridable Sub InitControls()
 
         'LAYOUT
-        InitControlsBeginEndInit(Me, False)
+        InitControlsBeginEndInit(CType(Me, Control), False)
         ' Missing or unreadable icon files are swallowed here, so the toolbar shows without glyphs
         ' and the rest of the initialisation still runs.
         Try
             Try
-                Me.tlbNuovo.Glyph = Image.FromFile(oApp.ChildImageDir & "\new.png")
-                Me.tlbApri.Glyph = Image.FromFile(oApp.ChildImageDir & "\open.png")
-                Me.tlbSalva.Glyph = Image.FromFile(oApp.ChildImageDir & "\save.png")
-                Me.tlbRipristina.Glyph = Image.FromFile(oApp.ChildImageDir & "\restore.png")
-                Me.tlbCancella.Glyph = Image.FromFile(oApp.ChildImageDir & "\delete.png")
-                Me.tlbZoom.Glyph = Image.FromFile(oApp.ChildImageDir & "\zoom.png")
-                Me.tlbPrimo.Glyph = Image.FromFile(oApp.ChildImageDir & "\movefirst.png")
-                Me.tlbPrecedente.Glyph = Image.FromFile(oApp.ChildImageDir & "\moveprevious.png")
-                Me.tlbSuccessivo.Glyph = Image.FromFile(oApp.ChildImageDir & "\movenext.png")
-                Me.tlbUltimo.Glyph = Image.FromFile(oApp.ChildImageDir & "\movelast.png")
-                Me.tlbRecAggiorna.Glyph = Image.FromFile(oApp.ChildImageDir & "\recagg.png")
-                Me.tlbRecRipristina.Glyph = Image.FromFile(oApp.ChildImageDir & "\recrestore.png")
-                Me.tlbGuida.Glyph = Image.FromFile(oApp.ChildImageDir & "\help.png")
-                Me.tlbEsci.Glyph = Image.FromFile(oApp.ChildImageDir & "\exit.png")
-                Me.tlbCancellaRiga.Glyph = Image.FromFile(oApp.ChildImageDir & "\recdelete.png")
+                CType(Me.tlbNuovo, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\new.png")
+                CType(Me.tlbApri, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\open.png")
+                CType(Me.tlbSalva, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\save.png")
+                CType(Me.tlbRipristina, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\restore.png")
+                CType(Me.tlbCancella, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\delete.png")
+                CType(Me.tlbZoom, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\zoom.png")
+                CType(Me.tlbPrimo, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\movefirst.png")
+                CType(Me.tlbPrecedente, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\moveprevious.png")
+                CType(Me.tlbSuccessivo, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\movenext.png")
+                CType(Me.tlbUltimo, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\movelast.png")
+                CType(Me.tlbRecAggiorna, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\recagg.png")
+                CType(Me.tlbRecRipristina, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\recrestore.png")
+                CType(Me.tlbGuida, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\help.png")
+                CType(Me.tlbEsci, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\exit.png")
+                CType(Me.tlbCancellaRiga, DevExpress.XtraBars.BarButtonItem).Glyph = Image.FromFile(oApp.ChildImageDir & "\recdelete.png")
             Catch ex As Exception
 
             End Try
@@ -53,9 +53,9 @@ Partial Public Class FRMQQMRFP
             edtb_causale.NTSSetParamTabe(oMenu, "Causale Contabile", 86)
 
             edtb_operat.NTSSetParam(oMenu, "Operatore Ultima Modifica", 20)
-            edtb_operat.NTSSetParamZoom("ZOOMOPERAT")
+            CType(edtb_operat, NTSTextBox).NTSSetParamZoom("ZOOMOPERAT")
             edtb_ultagg.NTSSetParam(oMenu, "Ultimo Aggiornamento", 20)
-            edtb_ultagg.NTSForzaVisZoom = False
+            CType(edtb_ultagg, NTSTextBox).NTSForzaVisZoom = False
             edtb_dtfinval.NTSSetParam(oMenu, "Inizio Validità", False)
             edtb_dtinival.NTSSetParam(oMenu, "Fine Validità", False)
 
@@ -194,7 +194,7 @@ Partial Public Class FRMQQMRFP
             grvIva.NTSAllowInsert = True
             grvIva.NTSAllowDelete = True
 
-            edLista.NTSForzaVisZoom = False
+            CType(edLista, NTSTextBox).NTSForzaVisZoom = False
             tb_descrmodello.NTSSetParamSTR(oMenu, "Descr.Modello", 50)
             tb_codmodello.NTSSetParamNUM(oMenu, "Cod.Modello", "0", 9999999)
 
@@ -205,7 +205,7 @@ Partial Public Class FRMQQMRFP
             grvContro.Enabled = True
 
             ' The footer is hidden on the contropartite grid.
-            grvContro.OptionsView.ShowFooter = False
+            CType(grvContro, DevExpress.XtraGrid.Views.Grid.GridView).OptionsView.ShowFooter = False
 
             ' griglia fornitori
             grvFornitori.NTSAllowDelete = True
@@ -227,7 +227,7 @@ Partial Public Class FRMQQMRFP
         End Try
         ' Placed outside the Try, so the end-of-init call always runs, even when the setup above
         ' fails.
-        InitControlsBeginEndInit(Me, True)
+        InitControlsBeginEndInit(CType(Me, Control), True)
 
     End Sub
 
@@ -248,13 +248,13 @@ Partial Public Class FRMQQMRFP
 
             ' With no templates on file, the form opens directly on a new one. Otherwise it starts
             ' in state 1.
-            If dsMrfp.Tables(oCleMrfp.strNomeTabella).Rows.Count = 0 Then
+            If dsMrfp.Tables(CType(oCleMrfp, CLE__BASN).strNomeTabella).Rows.Count = 0 Then
                 tlbNuovo_ItemClick(tlbNuovo, Nothing)
             Else
                 SetStato(1)
             End If
 
-            tsGriglie.SelectedTabPageIndex = 0
+            CType(tsGriglie, DevExpress.XtraTab.XtraTabControl).SelectedTabPageIndex = 0
 
             If Not oCallParams Is Nothing Then
                 If Microsoft.VisualBasic.Left(oCallParams.strParam, 5) = "NUOV;" Then
@@ -342,12 +342,12 @@ Partial Public Class FRMQQMRFP
                     ' deletion throws.
                     If dsMrfp.Tables(oCleMrfp.strTabModelli).Rows.Count = 1 Then
                         bRemoveBinding = True
-                        NTSFormClearDataBinding(Me)
+                        NTSFormClearDataBinding(CType(Me, Control))
                     End If
 
                     ' The grid rows of the template are deleted before the template row itself. If
                     ' that step fails, the template is kept and nothing else runs.
-                    If Not oCleMrfp.CancellaGriglie(NTSCInt(edtb_codmodello.Text)) Then
+                    If Not oCleMrfp.CancellaGriglie(NTSCInt(CType(edtb_codmodello, NTSTextBox).Text)) Then
                         oApp.MsgBoxErr("Errore cancellazione griglie")
                         Exit Sub
                     End If
@@ -362,7 +362,7 @@ Partial Public Class FRMQQMRFP
                     Exit Sub
             End Select
         Catch ex As Exception
-            If bRemoveBinding Then NTSFormAddDataBinding(dcModelli, Me)
+            If bRemoveBinding Then NTSFormAddDataBinding(dcModelli, CType(Me, Control))
             GestErr(ex, Me, "")
         Finally
             ' bDelete is reset here as well, so it is cleared on every exit, including Exit Sub
@@ -381,16 +381,16 @@ Partial Public Class FRMQQMRFP
             Dim arrTmp() As String
 
             If Not ctrlTmp Is Nothing Then
-                SetFastZoom(ctrlTmp.Text, oParam)
+                SetFastZoom(CType(ctrlTmp, NTSTextBox).Text, oParam)
                 oParam.bVisGriglia = True
                 oParam.bTipoProposto = False
-                NTSZOOM.strIn = ctrlTmp.Text
+                NTSZOOM.strIn = CType(ctrlTmp, NTSTextBox).Text
                 NTSZOOM.ZoomStrIn("ZOOMANAGRAF", DittaCorrente, oParam)
-                If NTSZOOM.strIn <> ctrlTmp.Text Then ctrlTmp.NTSTextDB = NTSZOOM.strIn
+                If NTSZOOM.strIn <> CType(ctrlTmp, NTSTextBox).Text Then CType(ctrlTmp, NTSTextBox).NTSTextDB = NTSZOOM.strIn
             End If
 
             If grIva.Focused Then
-                Select Case grvIva.FocusedColumn.Name.ToString
+                Select Case CType(grvIva, DevExpress.XtraGrid.Views.Base.ColumnView).FocusedColumn.Name.ToString
                     Case "mi_natura"
                         ' Natura uses its own lookup. The code is aliased as codicents so the zoom
                         ' returns "code|description" in strOut.
@@ -398,7 +398,7 @@ Partial Public Class FRMQQMRFP
                         oFrmZoom.b_MultiSelezione = False
                         oFrmZoom.arrDescrizioniColonnePersonalizzate = New String() {"codicents|Natura", "Descrizione|Descrizione"}
                         oFrmZoom.Init(oMenu, " ", oParam, strSQL, "", "codicents", "", "", "ZOOM", "", Nothing, False)
-                        oFrmZoom.ShowDialog()
+                        CType(oFrmZoom, FRM__CHIL).ShowDialog()
 
                         ' An empty strOut means the zoom was closed without a choice, and the row
                         ' is left untouched.
@@ -481,19 +481,19 @@ Partial Public Class FRMQQMRFP
         Try
             ' Only the grid that has focus loses its current row. With no grid focused, the button
             ' does nothing.
-            If grIva.IsFocused Then
+            If CType(grIva, DevExpress.XtraGrid.GridControl).IsFocused Then
                 If grvIva.NTSGetCurrentDataRow Is Nothing Then Exit Sub
                 If Not grvIva.NTSDeleteRigaCorrente(dcIva, True, Nothing) Then Exit Sub
                 ' The model is flagged as changed so that the next save or close picks up the
                 ' removed row.
                 oCleMrfp.bHasChanges = True
 
-            ElseIf grContro.IsFocused Then
+            ElseIf CType(grContro, DevExpress.XtraGrid.GridControl).IsFocused Then
                 If grvContro.NTSGetCurrentDataRow Is Nothing Then Exit Sub
                 If Not grvContro.NTSDeleteRigaCorrente(dcControp, True, Nothing) Then Exit Sub
                 oCleMrfp.bHasChanges = True
 
-            ElseIf grFornitori.IsFocused Then
+            ElseIf CType(grFornitori, DevExpress.XtraGrid.GridControl).IsFocused Then
                 If grvFornitori.NTSGetCurrentDataRow Is Nothing Then Exit Sub
                 If Not grvFornitori.NTSDeleteRigaCorrente(dcFornitori, True, Nothing) Then Exit Sub
                 oCleMrfp.bHasChanges = True

@@ -43,7 +43,7 @@ Partial Public Class FRMQQMRFP
         oCleMrfp = CType(objEnt, CLEQQMRFP) 'Mi assicuro la comunicazione tra la form e le business
         ' Subscribed before the component's Init so that remote events raised during Init already
         ' reach GestisciEventiEntity.
-        AddHandler oCleMrfp.RemoteEvent, AddressOf GestisciEventiEntity
+        AddHandler CType(oCleMrfp, CLE__BASN).RemoteEvent, AddressOf GestisciEventiEntity
 
         With oCleMrfp
             ' The model table name passed in is the component's own strTabModelli, read only after

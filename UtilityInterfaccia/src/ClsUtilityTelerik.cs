@@ -241,7 +241,7 @@ namespace UtilityInterfaccia
         private static void TextBoxElement_ValueChanging(object sender, CancelEventArgs e)
             {
             ValueChangingEventArgs arg = e as ValueChangingEventArgs;
-            if (arg != null)
+            if ((object)arg != null)
                 {
                 arg.Cancel = true;
                 }
