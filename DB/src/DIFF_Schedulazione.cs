@@ -42,7 +42,7 @@ namespace DB
             DIFF_Schedulazione_Collection Coll = new DIFF_Schedulazione_Collection();
             string strsql = "select * from DIFF_Schedulazione";
             SqlCommand cmd = new SqlCommand(strsql);
-            DataTable dtb = (DataTable)TnetSql.ExecuteReader(cmd);
+            DataTable dtb = TnetSql.ExecuteReader(cmd);
             DIFF_Schedulazione Istanza = null;
             if (dtb != null)
             {

@@ -60,13 +60,13 @@ namespace DB
                     foreach (AS_Lotti_Testata dr in coll1)
                     {
                         SqlCommand command7 = new SqlCommand();
-                        SqlParameter param7 = new SqlParameter("@Codice", (object)dr.Codice);
+                        SqlParameter param7 = new SqlParameter("@Codice", dr.Codice);
                         param7.SqlDbType = SqlDbType.Int;
                         command7.Parameters.Add(param7);
                         command7.CommandText = "DELETE AS_Lotti_Corpo WHERE CodLotto = @Codice";
                         cmdColl.AddCommand(command7);
                         SqlCommand command8 = new SqlCommand();
-                        SqlParameter param8 = new SqlParameter("@Codice", (object)dr.Codice);
+                        SqlParameter param8 = new SqlParameter("@Codice", dr.Codice);
                         param7.SqlDbType = SqlDbType.Int;
                         command8.Parameters.Add(param8);
                         command8.CommandText = "DELETE AS_DirittiLotti WHERE CodiceLotto = @Codice";
@@ -81,7 +81,7 @@ namespace DB
                     foreach (Tabelle dr in coll)
                     {
                         SqlCommand command8 = new SqlCommand();
-                        SqlParameter param8 = new SqlParameter("@Codice", (object)this.Codice.ToString());
+                        SqlParameter param8 = new SqlParameter("@Codice", this.Codice.ToString());
                         param8.SqlDbType = SqlDbType.VarChar;
                         command8.Parameters.Add(param8);
                         command8.CommandText = " DELETE [" + Utility.ClsStrutture.Prefisso.AS_ + dr.Descrizione + "] Where CodiceDitta= @Codice";
@@ -247,11 +247,11 @@ namespace DB
                 TnetSqlCommandCollection cmdColl = new TnetSqlCommandCollection();
                 SqlCommand cmd = new SqlCommand();
                 SqlParameter param = new SqlParameter("@CodiceOrigine",
-                    (object)codicedittaMaster);
+                    codicedittaMaster);
                 param.SqlDbType = SqlDbType.VarChar;
                 cmd.Parameters.Add(param);
                 SqlParameter param1 = new SqlParameter("@CodiceDittaDestinazione",
-                    (object)CodiceDittaDestinazione);
+                    CodiceDittaDestinazione);
                 param1.SqlDbType = SqlDbType.VarChar;
                 cmd.Parameters.Add(param1);
                 cmd.CommandText = " insert into[DirittiDitta] ( [Ditta],[Tipo],[Codice],[Lettura],[Scrittura])  " +
@@ -262,11 +262,11 @@ namespace DB
                 
                 SqlCommand cmd1 = new SqlCommand();
                 SqlParameter param2 = new SqlParameter("@CodiceOrigine",
-                   (object)codicedittaMaster);
+                   codicedittaMaster);
                 param2.SqlDbType = SqlDbType.VarChar;
                 cmd1.Parameters.Add(param2);
                 SqlParameter param3 = new SqlParameter("@CodiceDittaDestinazione",
-                    (object)CodiceDittaDestinazione);
+                    CodiceDittaDestinazione);
                 param3.SqlDbType = SqlDbType.VarChar;
                 cmd1.Parameters.Add(param3);
                 cmd1.CommandText = " INSERT INTO [DirittiGruppiDitta]     ([CodiceDitta]  ,[CodGruppo]      ,[Lettura]      " +

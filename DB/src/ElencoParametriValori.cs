@@ -512,8 +512,8 @@ namespace DB
                 "isnull(max( IdParametriValori ),0) AS massimo" +
                 " FROM  ElencoParametriValori";
 
-            System.Data.DataTable dtApp = (DataTable)TnetSql.ExecuteReader(query);
-            return Convert.ToInt32(dtApp.Rows[0].Field<int>(0).ToString());
+            System.Data.DataTable dtApp = TnetSql.ExecuteReader(query);
+            return dtApp.Rows[0].Field<int>(0);
 
         }
 

@@ -746,13 +746,13 @@ namespace DB
 
         #region NULL Management
 
-        public DateTime NN_Cedente_DataIscrizioneAlbo { get { try { return Convert.ToDateTime((object)_Cedente_DataIscrizioneAlbo); } catch { return new DateTime(1900, 1, 1); } } }
-        public bool NN_Cedente_Organiz_Presente { get { try { return Convert.ToBoolean((object)_Cedente_Organiz_Presente); } catch { return false; } } }
-        public bool NN_Cedente_Rea_Presente { get { try { return Convert.ToBoolean((object)_Cedente_Rea_Presente); } catch { return false; } } }
-        public decimal NN_Cedente_Rea_Capitale { get { try { return Convert.ToDecimal((object)_Cedente_Rea_Capitale); } catch { return 0m; } } }
-        public bool NN_Cedente_Contatti_Presente { get { try { return Convert.ToBoolean((object)_Cedente_Contatti_Presente); } catch { return false; } } }
-        public bool NN_Rappresent_Presente { get { try { return Convert.ToBoolean((object)_Rappresent_Presente); } catch { return false; } } }
-        public bool NN_Terzo_Presente { get { try { return Convert.ToBoolean((object)_Terzo_Presente); } catch { return false; } } }
+        public DateTime NN_Cedente_DataIscrizioneAlbo { get { try { return Convert.ToDateTime(_Cedente_DataIscrizioneAlbo); } catch { return new DateTime(1900, 1, 1); } } }
+        public bool NN_Cedente_Organiz_Presente { get { try { return Convert.ToBoolean(_Cedente_Organiz_Presente); } catch { return false; } } }
+        public bool NN_Cedente_Rea_Presente { get { try { return Convert.ToBoolean(_Cedente_Rea_Presente); } catch { return false; } } }
+        public decimal NN_Cedente_Rea_Capitale { get { try { return Convert.ToDecimal(_Cedente_Rea_Capitale); } catch { return 0m; } } }
+        public bool NN_Cedente_Contatti_Presente { get { try { return Convert.ToBoolean(_Cedente_Contatti_Presente); } catch { return false; } } }
+        public bool NN_Rappresent_Presente { get { try { return Convert.ToBoolean(_Rappresent_Presente); } catch { return false; } } }
+        public bool NN_Terzo_Presente { get { try { return Convert.ToBoolean(_Terzo_Presente); } catch { return false; } } }
         public int NN_maxDimInBytes { get { try { return Convert.ToInt32(_maxDimInBytes); } catch { return 0; } } }
         public int NN_NumeroGiorniRecuperoEmail { get { try { return Convert.ToInt32(_NumeroGiorniRecuperoEmail); } catch { return 0; } } }
         public int NN_ProtSMTP { get { try { return Convert.ToInt32(_ProtSMTP); } catch { return 0; } } }

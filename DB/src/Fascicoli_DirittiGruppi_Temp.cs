@@ -45,7 +45,7 @@ namespace DB
             {
                 try
                 {
-                    return (int)Convert.ToInt32(_instid);
+                    return Convert.ToInt32(_instid);
                 }
                 catch 
                 {
@@ -59,7 +59,7 @@ namespace DB
             {
                 try
                 {
-                    return (int)Convert.ToInt32(_CodFascicolo);
+                    return Convert.ToInt32(_CodFascicolo);
                 }
                 catch 
                 {

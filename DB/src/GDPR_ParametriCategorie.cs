@@ -121,7 +121,7 @@ namespace DB
 			{
 				try
 				{
-					return ((int)(Convert.ToInt32(_CodiceCategoria)));
+					return Convert.ToInt32(_CodiceCategoria);
 				}
 				catch
 				{

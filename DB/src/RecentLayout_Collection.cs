@@ -25,7 +25,7 @@ namespace DB
         public int TotaleRighePerPaginazione
         {
             get { return this._totaleRighePerPaginazione; }
-            set { this._totaleRighePerPaginazione = (Int32)value; }
+            set { this._totaleRighePerPaginazione = value; }
         }
 
 

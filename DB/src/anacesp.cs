@@ -815,378 +815,378 @@ namespace DB
 
 				SqlParameter par_codditt;
 				if (_codditt == null) par_codditt = new SqlParameter("@codditt", DBNull.Value);
-				else par_codditt = new SqlParameter("@codditt", (object)_codditt);
+				else par_codditt = new SqlParameter("@codditt", _codditt);
 
 				par_codditt.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_codditt);
 
 				SqlParameter par_ae_codcesp;
 				if (_ae_codcesp == null) par_ae_codcesp = new SqlParameter("@ae_codcesp", DBNull.Value);
-				else par_ae_codcesp = new SqlParameter("@ae_codcesp", (object)_ae_codcesp);
+				else par_ae_codcesp = new SqlParameter("@ae_codcesp", _ae_codcesp);
 
 				par_ae_codcesp.SqlDbType = SqlDbType.Int;
 				cmd.Parameters.Add(par_ae_codcesp);
 
 				SqlParameter par_ae_descr1;
 				if (_ae_descr1 == null) par_ae_descr1 = new SqlParameter("@ae_descr1", DBNull.Value);
-				else par_ae_descr1 = new SqlParameter("@ae_descr1", (object)_ae_descr1);
+				else par_ae_descr1 = new SqlParameter("@ae_descr1", _ae_descr1);
 
 				par_ae_descr1.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_descr1);
 
 				SqlParameter par_ae_descr2;
 				if (_ae_descr2 == null) par_ae_descr2 = new SqlParameter("@ae_descr2", DBNull.Value);
-				else par_ae_descr2 = new SqlParameter("@ae_descr2", (object)_ae_descr2);
+				else par_ae_descr2 = new SqlParameter("@ae_descr2", _ae_descr2);
 
 				par_ae_descr2.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_descr2);
 
 				SqlParameter par_ae_descr3;
 				if (_ae_descr3 == null) par_ae_descr3 = new SqlParameter("@ae_descr3", DBNull.Value);
-				else par_ae_descr3 = new SqlParameter("@ae_descr3", (object)_ae_descr3);
+				else par_ae_descr3 = new SqlParameter("@ae_descr3", _ae_descr3);
 
 				par_ae_descr3.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_descr3);
 
 				SqlParameter par_ae_codcace;
 				if (_ae_codcace == null) par_ae_codcace = new SqlParameter("@ae_codcace", DBNull.Value);
-				else par_ae_codcace = new SqlParameter("@ae_codcace", (object)_ae_codcace);
+				else par_ae_codcace = new SqlParameter("@ae_codcace", _ae_codcace);
 
 				par_ae_codcace.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_codcace);
 
 				SqlParameter par_ae_speseman;
 				if (_ae_speseman == null) par_ae_speseman = new SqlParameter("@ae_speseman", DBNull.Value);
-				else par_ae_speseman = new SqlParameter("@ae_speseman", (object)_ae_speseman);
+				else par_ae_speseman = new SqlParameter("@ae_speseman", _ae_speseman);
 
 				par_ae_speseman.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_speseman);
 
 				SqlParameter par_ae_ammtok;
 				if (_ae_ammtok == null) par_ae_ammtok = new SqlParameter("@ae_ammtok", DBNull.Value);
-				else par_ae_ammtok = new SqlParameter("@ae_ammtok", (object)_ae_ammtok);
+				else par_ae_ammtok = new SqlParameter("@ae_ammtok", _ae_ammtok);
 
 				par_ae_ammtok.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_ammtok);
 
 				SqlParameter par_ae_ammant;
 				if (_ae_ammant == null) par_ae_ammant = new SqlParameter("@ae_ammant", DBNull.Value);
-				else par_ae_ammant = new SqlParameter("@ae_ammant", (object)_ae_ammant);
+				else par_ae_ammant = new SqlParameter("@ae_ammant", _ae_ammant);
 
 				par_ae_ammant.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_ammant);
 
 				SqlParameter par_ae_ammacc;
 				if (_ae_ammacc == null) par_ae_ammacc = new SqlParameter("@ae_ammacc", DBNull.Value);
-				else par_ae_ammacc = new SqlParameter("@ae_ammacc", (object)_ae_ammacc);
+				else par_ae_ammacc = new SqlParameter("@ae_ammacc", _ae_ammacc);
 
 				par_ae_ammacc.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_ammacc);
 
 				SqlParameter par_ae_ammrid;
 				if (_ae_ammrid == null) par_ae_ammrid = new SqlParameter("@ae_ammrid", DBNull.Value);
-				else par_ae_ammrid = new SqlParameter("@ae_ammrid", (object)_ae_ammrid);
+				else par_ae_ammrid = new SqlParameter("@ae_ammrid", _ae_ammrid);
 
 				par_ae_ammrid.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_ammrid);
 
 				SqlParameter par_ae_fisdim;
 				if (_ae_fisdim == null) par_ae_fisdim = new SqlParameter("@ae_fisdim", DBNull.Value);
-				else par_ae_fisdim = new SqlParameter("@ae_fisdim", (object)_ae_fisdim);
+				else par_ae_fisdim = new SqlParameter("@ae_fisdim", _ae_fisdim);
 
 				par_ae_fisdim.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_fisdim);
 
 				SqlParameter par_ae_cividim;
 				if (_ae_cividim == null) par_ae_cividim = new SqlParameter("@ae_cividim", DBNull.Value);
-				else par_ae_cividim = new SqlParameter("@ae_cividim", (object)_ae_cividim);
+				else par_ae_cividim = new SqlParameter("@ae_cividim", _ae_cividim);
 
 				par_ae_cividim.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_cividim);
 
 				SqlParameter par_ae_alminis;
 				if (_ae_alminis == null) par_ae_alminis = new SqlParameter("@ae_alminis", DBNull.Value);
-				else par_ae_alminis = new SqlParameter("@ae_alminis", (object)_ae_alminis);
+				else par_ae_alminis = new SqlParameter("@ae_alminis", _ae_alminis);
 
 				par_ae_alminis.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_alminis);
 
 				SqlParameter par_ae_alantic;
 				if (_ae_alantic == null) par_ae_alantic = new SqlParameter("@ae_alantic", DBNull.Value);
-				else par_ae_alantic = new SqlParameter("@ae_alantic", (object)_ae_alantic);
+				else par_ae_alantic = new SqlParameter("@ae_alantic", _ae_alantic);
 
 				par_ae_alantic.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_alantic);
 
 				SqlParameter par_ae_alamacc;
 				if (_ae_alamacc == null) par_ae_alamacc = new SqlParameter("@ae_alamacc", DBNull.Value);
-				else par_ae_alamacc = new SqlParameter("@ae_alamacc", (object)_ae_alamacc);
+				else par_ae_alamacc = new SqlParameter("@ae_alamacc", _ae_alamacc);
 
 				par_ae_alamacc.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_alamacc);
 
 				SqlParameter par_ae_alamrid;
 				if (_ae_alamrid == null) par_ae_alamrid = new SqlParameter("@ae_alamrid", DBNull.Value);
-				else par_ae_alamrid = new SqlParameter("@ae_alamrid", (object)_ae_alamrid);
+				else par_ae_alamrid = new SqlParameter("@ae_alamrid", _ae_alamrid);
 
 				par_ae_alamrid.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_alamrid);
 
 				SqlParameter par_ae_civalminis;
 				if (_ae_civalminis == null) par_ae_civalminis = new SqlParameter("@ae_civalminis", DBNull.Value);
-				else par_ae_civalminis = new SqlParameter("@ae_civalminis", (object)_ae_civalminis);
+				else par_ae_civalminis = new SqlParameter("@ae_civalminis", _ae_civalminis);
 
 				par_ae_civalminis.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_civalminis);
 
 				SqlParameter par_ae_civalantic;
 				if (_ae_civalantic == null) par_ae_civalantic = new SqlParameter("@ae_civalantic", DBNull.Value);
-				else par_ae_civalantic = new SqlParameter("@ae_civalantic", (object)_ae_civalantic);
+				else par_ae_civalantic = new SqlParameter("@ae_civalantic", _ae_civalantic);
 
 				par_ae_civalantic.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_civalantic);
 
 				SqlParameter par_ae_civalamacc;
 				if (_ae_civalamacc == null) par_ae_civalamacc = new SqlParameter("@ae_civalamacc", DBNull.Value);
-				else par_ae_civalamacc = new SqlParameter("@ae_civalamacc", (object)_ae_civalamacc);
+				else par_ae_civalamacc = new SqlParameter("@ae_civalamacc", _ae_civalamacc);
 
 				par_ae_civalamacc.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_civalamacc);
 
 				SqlParameter par_ae_civalamrid;
 				if (_ae_civalamrid == null) par_ae_civalamrid = new SqlParameter("@ae_civalamrid", DBNull.Value);
-				else par_ae_civalamrid = new SqlParameter("@ae_civalamrid", (object)_ae_civalamrid);
+				else par_ae_civalamrid = new SqlParameter("@ae_civalamrid", _ae_civalamrid);
 
 				par_ae_civalamrid.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_civalamrid);
 
 				SqlParameter par_ae_nuousa;
 				if (_ae_nuousa == null) par_ae_nuousa = new SqlParameter("@ae_nuousa", DBNull.Value);
-				else par_ae_nuousa = new SqlParameter("@ae_nuousa", (object)_ae_nuousa);
+				else par_ae_nuousa = new SqlParameter("@ae_nuousa", _ae_nuousa);
 
 				par_ae_nuousa.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_nuousa);
 
 				SqlParameter par_ae_status;
 				if (_ae_status == null) par_ae_status = new SqlParameter("@ae_status", DBNull.Value);
-				else par_ae_status = new SqlParameter("@ae_status", (object)_ae_status);
+				else par_ae_status = new SqlParameter("@ae_status", _ae_status);
 
 				par_ae_status.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_status);
 
 				SqlParameter par_ae_percindfisc;
 				if (_ae_percindfisc == null) par_ae_percindfisc = new SqlParameter("@ae_percindfisc", DBNull.Value);
-				else par_ae_percindfisc = new SqlParameter("@ae_percindfisc", (object)_ae_percindfisc);
+				else par_ae_percindfisc = new SqlParameter("@ae_percindfisc", _ae_percindfisc);
 
 				par_ae_percindfisc.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_percindfisc);
 
 				SqlParameter par_ae_maxdedfisc;
 				if (_ae_maxdedfisc == null) par_ae_maxdedfisc = new SqlParameter("@ae_maxdedfisc", DBNull.Value);
-				else par_ae_maxdedfisc = new SqlParameter("@ae_maxdedfisc", (object)_ae_maxdedfisc);
+				else par_ae_maxdedfisc = new SqlParameter("@ae_maxdedfisc", _ae_maxdedfisc);
 
 				par_ae_maxdedfisc.SqlDbType = SqlDbType.Decimal;
 				cmd.Parameters.Add(par_ae_maxdedfisc);
 
 				SqlParameter par_ae_annoacq;
 				if (_ae_annoacq == null) par_ae_annoacq = new SqlParameter("@ae_annoacq", DBNull.Value);
-				else par_ae_annoacq = new SqlParameter("@ae_annoacq", (object)_ae_annoacq);
+				else par_ae_annoacq = new SqlParameter("@ae_annoacq", _ae_annoacq);
 
 				par_ae_annoacq.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_annoacq);
 
 				SqlParameter par_ae_aniniz;
 				if (_ae_aniniz == null) par_ae_aniniz = new SqlParameter("@ae_aniniz", DBNull.Value);
-				else par_ae_aniniz = new SqlParameter("@ae_aniniz", (object)_ae_aniniz);
+				else par_ae_aniniz = new SqlParameter("@ae_aniniz", _ae_aniniz);
 
 				par_ae_aniniz.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_aniniz);
 
 				SqlParameter par_ae_codcepr;
 				if (_ae_codcepr == null) par_ae_codcepr = new SqlParameter("@ae_codcepr", DBNull.Value);
-				else par_ae_codcepr = new SqlParameter("@ae_codcepr", (object)_ae_codcepr);
+				else par_ae_codcepr = new SqlParameter("@ae_codcepr", _ae_codcepr);
 
 				par_ae_codcepr.SqlDbType = SqlDbType.Int;
 				cmd.Parameters.Add(par_ae_codcepr);
 
 				SqlParameter par_ae_civstatus;
 				if (_ae_civstatus == null) par_ae_civstatus = new SqlParameter("@ae_civstatus", DBNull.Value);
-				else par_ae_civstatus = new SqlParameter("@ae_civstatus", (object)_ae_civstatus);
+				else par_ae_civstatus = new SqlParameter("@ae_civstatus", _ae_civstatus);
 
 				par_ae_civstatus.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_civstatus);
 
 				SqlParameter par_ae_tipoamm;
 				if (_ae_tipoamm == null) par_ae_tipoamm = new SqlParameter("@ae_tipoamm", DBNull.Value);
-				else par_ae_tipoamm = new SqlParameter("@ae_tipoamm", (object)_ae_tipoamm);
+				else par_ae_tipoamm = new SqlParameter("@ae_tipoamm", _ae_tipoamm);
 
 				par_ae_tipoamm.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_tipoamm);
 
 				SqlParameter par_ae_civtipoamm;
 				if (_ae_civtipoamm == null) par_ae_civtipoamm = new SqlParameter("@ae_civtipoamm", DBNull.Value);
-				else par_ae_civtipoamm = new SqlParameter("@ae_civtipoamm", (object)_ae_civtipoamm);
+				else par_ae_civtipoamm = new SqlParameter("@ae_civtipoamm", _ae_civtipoamm);
 
 				par_ae_civtipoamm.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_civtipoamm);
 
 				SqlParameter par_ae_matric;
 				if (_ae_matric == null) par_ae_matric = new SqlParameter("@ae_matric", DBNull.Value);
-				else par_ae_matric = new SqlParameter("@ae_matric", (object)_ae_matric);
+				else par_ae_matric = new SqlParameter("@ae_matric", _ae_matric);
 
 				par_ae_matric.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_matric);
 
 				SqlParameter par_ae_locaz;
 				if (_ae_locaz == null) par_ae_locaz = new SqlParameter("@ae_locaz", DBNull.Value);
-				else par_ae_locaz = new SqlParameter("@ae_locaz", (object)_ae_locaz);
+				else par_ae_locaz = new SqlParameter("@ae_locaz", _ae_locaz);
 
 				par_ae_locaz.SqlDbType = SqlDbType.Int;
 				cmd.Parameters.Add(par_ae_locaz);
 
 				SqlParameter par_ae_tipoce;
 				if (_ae_tipoce == null) par_ae_tipoce = new SqlParameter("@ae_tipoce", DBNull.Value);
-				else par_ae_tipoce = new SqlParameter("@ae_tipoce", (object)_ae_tipoce);
+				else par_ae_tipoce = new SqlParameter("@ae_tipoce", _ae_tipoce);
 
 				par_ae_tipoce.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_tipoce);
 
 				SqlParameter par_ae_punto;
 				if (_ae_punto == null) par_ae_punto = new SqlParameter("@ae_punto", DBNull.Value);
-				else par_ae_punto = new SqlParameter("@ae_punto", (object)_ae_punto);
+				else par_ae_punto = new SqlParameter("@ae_punto", _ae_punto);
 
 				par_ae_punto.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_punto);
 
 				SqlParameter par_ae_tipbene;
 				if (_ae_tipbene == null) par_ae_tipbene = new SqlParameter("@ae_tipbene", DBNull.Value);
-				else par_ae_tipbene = new SqlParameter("@ae_tipbene", (object)_ae_tipbene);
+				else par_ae_tipbene = new SqlParameter("@ae_tipbene", _ae_tipbene);
 
 				par_ae_tipbene.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_tipbene);
 
 				SqlParameter par_ae_alsim;
 				if (_ae_alsim == null) par_ae_alsim = new SqlParameter("@ae_alsim", DBNull.Value);
-				else par_ae_alsim = new SqlParameter("@ae_alsim", (object)_ae_alsim);
+				else par_ae_alsim = new SqlParameter("@ae_alsim", _ae_alsim);
 
 				par_ae_alsim.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_alsim);
 
 				SqlParameter par_ae_civalsim;
 				if (_ae_civalsim == null) par_ae_civalsim = new SqlParameter("@ae_civalsim", DBNull.Value);
-				else par_ae_civalsim = new SqlParameter("@ae_civalsim", (object)_ae_civalsim);
+				else par_ae_civalsim = new SqlParameter("@ae_civalsim", _ae_civalsim);
 
 				par_ae_civalsim.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_civalsim);
 
 				SqlParameter par_ae_alorig;
 				if (_ae_alorig == null) par_ae_alorig = new SqlParameter("@ae_alorig", DBNull.Value);
-				else par_ae_alorig = new SqlParameter("@ae_alorig", (object)_ae_alorig);
+				else par_ae_alorig = new SqlParameter("@ae_alorig", _ae_alorig);
 
 				par_ae_alorig.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_alorig);
 
 				SqlParameter par_ae_usoprom;
 				if (_ae_usoprom == null) par_ae_usoprom = new SqlParameter("@ae_usoprom", DBNull.Value);
-				else par_ae_usoprom = new SqlParameter("@ae_usoprom", (object)_ae_usoprom);
+				else par_ae_usoprom = new SqlParameter("@ae_usoprom", _ae_usoprom);
 
 				par_ae_usoprom.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_usoprom);
 
 				SqlParameter par_ae_codlmup;
 				if (_ae_codlmup == null) par_ae_codlmup = new SqlParameter("@ae_codlmup", DBNull.Value);
-				else par_ae_codlmup = new SqlParameter("@ae_codlmup", (object)_ae_codlmup);
+				else par_ae_codlmup = new SqlParameter("@ae_codlmup", _ae_codlmup);
 
 				par_ae_codlmup.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_codlmup);
 
 				SqlParameter par_ae_spesab;
 				if (_ae_spesab == null) par_ae_spesab = new SqlParameter("@ae_spesab", DBNull.Value);
-				else par_ae_spesab = new SqlParameter("@ae_spesab", (object)_ae_spesab);
+				else par_ae_spesab = new SqlParameter("@ae_spesab", _ae_spesab);
 
 				par_ae_spesab.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_spesab);
 
 				SqlParameter par_ae_civspesab;
 				if (_ae_civspesab == null) par_ae_civspesab = new SqlParameter("@ae_civspesab", DBNull.Value);
-				else par_ae_civspesab = new SqlParameter("@ae_civspesab", (object)_ae_civspesab);
+				else par_ae_civspesab = new SqlParameter("@ae_civspesab", _ae_civspesab);
 
 				par_ae_civspesab.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_civspesab);
 
 				SqlParameter par_ae_conto;
 				if (_ae_conto == null) par_ae_conto = new SqlParameter("@ae_conto", DBNull.Value);
-				else par_ae_conto = new SqlParameter("@ae_conto", (object)_ae_conto);
+				else par_ae_conto = new SqlParameter("@ae_conto", _ae_conto);
 
 				par_ae_conto.SqlDbType = SqlDbType.Int;
 				cmd.Parameters.Add(par_ae_conto);
 
 				SqlParameter par_ae_percmr;
 				if (_ae_percmr == null) par_ae_percmr = new SqlParameter("@ae_percmr", DBNull.Value);
-				else par_ae_percmr = new SqlParameter("@ae_percmr", (object)_ae_percmr);
+				else par_ae_percmr = new SqlParameter("@ae_percmr", _ae_percmr);
 
 				par_ae_percmr.SqlDbType = SqlDbType.Float;
 				cmd.Parameters.Add(par_ae_percmr);
 
 				SqlParameter par_ae_soggcanm;
 				if (_ae_soggcanm == null) par_ae_soggcanm = new SqlParameter("@ae_soggcanm", DBNull.Value);
-				else par_ae_soggcanm = new SqlParameter("@ae_soggcanm", (object)_ae_soggcanm);
+				else par_ae_soggcanm = new SqlParameter("@ae_soggcanm", _ae_soggcanm);
 
 				par_ae_soggcanm.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_soggcanm);
 
 				SqlParameter par_ae_investim;
 				if (_ae_investim == null) par_ae_investim = new SqlParameter("@ae_investim", DBNull.Value);
-				else par_ae_investim = new SqlParameter("@ae_investim", (object)_ae_investim);
+				else par_ae_investim = new SqlParameter("@ae_investim", _ae_investim);
 
 				par_ae_investim.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_investim);
 
 				SqlParameter par_ae_agev388;
 				if (_ae_agev388 == null) par_ae_agev388 = new SqlParameter("@ae_agev388", DBNull.Value);
-				else par_ae_agev388 = new SqlParameter("@ae_agev388", (object)_ae_agev388);
+				else par_ae_agev388 = new SqlParameter("@ae_agev388", _ae_agev388);
 
 				par_ae_agev388.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_agev388);
 
 				SqlParameter par_ae_ricavstu;
 				if (_ae_ricavstu == null) par_ae_ricavstu = new SqlParameter("@ae_ricavstu", DBNull.Value);
-				else par_ae_ricavstu = new SqlParameter("@ae_ricavstu", (object)_ae_ricavstu);
+				else par_ae_ricavstu = new SqlParameter("@ae_ricavstu", _ae_ricavstu);
 
 				par_ae_ricavstu.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_ae_ricavstu);
 
 				SqlParameter par_ae_coce;
 				if (_ae_coce == null) par_ae_coce = new SqlParameter("@ae_coce", DBNull.Value);
-				else par_ae_coce = new SqlParameter("@ae_coce", (object)_ae_coce);
+				else par_ae_coce = new SqlParameter("@ae_coce", _ae_coce);
 
 				par_ae_coce.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_coce);
 
 				SqlParameter par_ae_codtpce;
 				if (_ae_codtpce == null) par_ae_codtpce = new SqlParameter("@ae_codtpce", DBNull.Value);
-				else par_ae_codtpce = new SqlParameter("@ae_codtpce", (object)_ae_codtpce);
+				else par_ae_codtpce = new SqlParameter("@ae_codtpce", _ae_codtpce);
 
 				par_ae_codtpce.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_codtpce);
 
 				SqlParameter par_ae_dataacq;
 				if (_ae_dataacq == null) par_ae_dataacq = new SqlParameter("@ae_dataacq", DBNull.Value);
-				else par_ae_dataacq = new SqlParameter("@ae_dataacq", (object)_ae_dataacq);
+				else par_ae_dataacq = new SqlParameter("@ae_dataacq", _ae_dataacq);
 
 				par_ae_dataacq.SqlDbType = SqlDbType.DateTime;
 				cmd.Parameters.Add(par_ae_dataacq);
 
 				SqlParameter par_ae_datainiz;
 				if (_ae_datainiz == null) par_ae_datainiz = new SqlParameter("@ae_datainiz", DBNull.Value);
-				else par_ae_datainiz = new SqlParameter("@ae_datainiz", (object)_ae_datainiz);
+				else par_ae_datainiz = new SqlParameter("@ae_datainiz", _ae_datainiz);
 
 				par_ae_datainiz.SqlDbType = SqlDbType.DateTime;
 				cmd.Parameters.Add(par_ae_datainiz);
 
 				SqlParameter par_ae_mincalcut;
 				if (_ae_mincalcut == null) par_ae_mincalcut = new SqlParameter("@ae_mincalcut", DBNull.Value);
-				else par_ae_mincalcut = new SqlParameter("@ae_mincalcut", (object)_ae_mincalcut);
+				else par_ae_mincalcut = new SqlParameter("@ae_mincalcut", _ae_mincalcut);
 
 				par_ae_mincalcut.SqlDbType = SqlDbType.SmallInt;
 				cmd.Parameters.Add(par_ae_mincalcut);
@@ -1427,14 +1427,14 @@ namespace DB
                 SqlCommand cmd = new SqlCommand();
 				SqlParameter par_codditt;
 				if (_codditt == null) par_codditt = new SqlParameter("@codditt", DBNull.Value);
-				else par_codditt = new SqlParameter("@codditt", (object)_codditt);
+				else par_codditt = new SqlParameter("@codditt", _codditt);
 
 				par_codditt.SqlDbType = SqlDbType.VarChar;
 				cmd.Parameters.Add(par_codditt);
 
 				SqlParameter par_ae_codcesp;
 				if (_ae_codcesp == null) par_ae_codcesp = new SqlParameter("@ae_codcesp", DBNull.Value);
-				else par_ae_codcesp = new SqlParameter("@ae_codcesp", (object)_ae_codcesp);
+				else par_ae_codcesp = new SqlParameter("@ae_codcesp", _ae_codcesp);
 
 				par_ae_codcesp.SqlDbType = SqlDbType.Int;
 				cmd.Parameters.Add(par_ae_codcesp);
