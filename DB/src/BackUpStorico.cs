@@ -1294,7 +1294,7 @@ namespace DB {
 				+"\tFROM INFORMATION_SCHEMA.columns " 
 				+" WHERE table_name =@nomeTabella ";
 			SqlCommand cmdInformation = new SqlCommand(sqlInformation);
-			SqlParameter paramTabella = new SqlParameter("@nomeTabella", (object)NomeTabella ?? "");
+			SqlParameter paramTabella = new SqlParameter("@nomeTabella", NomeTabella ?? "");
 			paramTabella.SqlDbType = SqlDbType.NVarChar;
 			cmdInformation.Parameters.Add(paramTabella);
 			dt = TnetSql.ExecuteReader(cmdInformation,TnetSql._strConnBackUp);
@@ -1847,7 +1847,7 @@ namespace DB {
 				LogBackUpLotti = LogBackUpLotti + "Storicizzati numero lotti:" + dtLottiTesta.Rows.Count.ToString() + " in AS_Lotti_Testata.  " + Environment.NewLine;
 				//lettura path pfirmati
 				string PathBaseFirmati = RALVENIA_Parametri.GetPathBaseLottiFirmati();
-				bool imp = Parametri.GetSicurezzaAbilitata();
+				bool sicurezzaAbilitata = Parametri.GetSicurezzaAbilitata();
 
 				foreach (DataRow dr in dtLottiTesta.Rows)
 				{
@@ -1870,7 +1870,7 @@ namespace DB {
 					//impersonifico per lotti con sicurezza
 					string LottiPath=  PathBaseFirmati + "\\Lotto_" + dr["CodDescrittivo"];
 					WindowsImpersonationContext ctUTente = null;
-					if (imp)
+					if (sicurezzaAbilitata)
 					{
 						if (!utilityImpesonate.ImpersonateValidUser(Parametri.GetSicurezzaUtente(), Parametri.GetSicurezzaDominio(), Parametri.GetSicurezzaPassword(), ref ctUTente))
 						{
