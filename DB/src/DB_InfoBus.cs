@@ -329,11 +329,11 @@ namespace DB
             SqlCommand cmd = new SqlCommand();
             cmd.CommandText = query;
 
-            SqlParameter parFiltroAziendaBusiness = new SqlParameter("@AziendaBusiness", (object)aziendaBus ?? string.Empty);
+            SqlParameter parFiltroAziendaBusiness = new SqlParameter("@AziendaBusiness", aziendaBus ?? string.Empty);
             parFiltroAziendaBusiness.SqlDbType = SqlDbType.NVarChar;
             cmd.Parameters.Add(parFiltroAziendaBusiness);
 
-            SqlParameter parFiltrocodditt = new SqlParameter("@codditt", (object)codditt ?? string.Empty);
+            SqlParameter parFiltrocodditt = new SqlParameter("@codditt", codditt ?? string.Empty);
             parFiltrocodditt.SqlDbType = SqlDbType.NVarChar;
             cmd.Parameters.Add(parFiltrocodditt);
 
@@ -511,7 +511,7 @@ namespace DB
                     " WHERE table_name LIKE 'BUS_SalvataggioDoc' " +
                     " and column_name=@campo";
 
-            SqlParameter parCampo = new SqlParameter("@campo", (object)campo ?? string.Empty);
+            SqlParameter parCampo = new SqlParameter("@campo", campo ?? string.Empty);
             parCampo.SqlDbType = SqlDbType.NVarChar;
             cmd.Parameters.Add(parCampo);
 
@@ -530,7 +530,7 @@ namespace DB
             cmd.CommandText =
                  "SELECT 1 FROM INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = @tableName";
 
-            SqlParameter parTableName = new SqlParameter("@tableName", (object)tableName ?? string.Empty);
+            SqlParameter parTableName = new SqlParameter("@tableName", tableName ?? string.Empty);
             parTableName.SqlDbType = SqlDbType.NVarChar;
             cmd.Parameters.Add(parTableName);
 
@@ -870,8 +870,7 @@ namespace DB
             where = EntityDinamica.EstraiWhereVisibilitaEstesa(utente, categoria, false);
             if (where != string.Empty)
             {
-                string sql = "select *  from [P_" + QuotaIdentificatore(testata.Descrizione) + "]  WHERE " + where;
-                return sql;
+                return "select *  from [P_" + QuotaIdentificatore(testata.Descrizione) + "]  WHERE " + where;
             }
             
             return "";
