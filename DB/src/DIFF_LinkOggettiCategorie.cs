@@ -533,17 +533,16 @@ namespace DB
                                + " AND Serie = @Serie"
                                 + " AND Registro = @Registro"
                         );
-                DeleteDiff.Parameters.AddWithValue("@AziendaBusiness", (object)this.AziendaBusiness ?? "");
-                DeleteDiff.Parameters.AddWithValue("@CodOggetto", (object)this.CodOggetto ?? "");
+                DeleteDiff.Parameters.AddWithValue("@AziendaBusiness", this.AziendaBusiness ?? "");
+                DeleteDiff.Parameters.AddWithValue("@CodOggetto", this.CodOggetto ?? "");
                 DeleteDiff.Parameters.AddWithValue("@CodCategoria", (object)this.CodCategoria ?? DBNull.Value);
-                DeleteDiff.Parameters.AddWithValue("@TipologiaOggetto", (object)this.TipologiaOggetto ?? "");
-                DeleteDiff.Parameters.AddWithValue("@Serie", (object)this.Serie ?? "");
-                DeleteDiff.Parameters.AddWithValue("@Registro", (object)this.Registro ?? "");
+                DeleteDiff.Parameters.AddWithValue("@TipologiaOggetto", this.TipologiaOggetto ?? "");
+                DeleteDiff.Parameters.AddWithValue("@Serie", this.Serie ?? "");
+                DeleteDiff.Parameters.AddWithValue("@Registro", this.Registro ?? "");
 
                 coll_1.AddCommand(DeleteDiff);
 
-                var toto = GetDeleteCommand();
-                coll_1.AddCommand(toto);
+                coll_1.AddCommand(GetDeleteCommand());
 
                 TnetSql.ExecuteTransaction(coll_1);
 
