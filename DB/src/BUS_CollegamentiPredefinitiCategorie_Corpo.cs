@@ -259,15 +259,15 @@ namespace DB
             SqlDataReader rd = null;
             cmd.Connection = Conn;
             Conn.Open();
-            bool one = true;
+            bool first = true;
             try
             {
                 rd = cmd.ExecuteReader();
                 while (rd.Read())
                 {
-                    if (one)
+                    if (first)
                     {
-                        one = false;
+                        first = false;
                         try
                         {
                             result.TotaleRighePerPaginazione = (int)rd["totaleRigheQuery"];

@@ -132,15 +132,15 @@ namespace DB
             SqlDataReader rd = null;
             cmd.Connection = conn;
             conn.Open();
-            bool Th = true;
+            bool first = true;
             try
             {
                 rd = cmd.ExecuteReader();
                 while (rd.Read())
                 {
-                    if (Th)
+                    if (first)
                     {
-                        Th = false;
+                        first = false;
                         try
                         {
                             classColl.TotaleRighePerPaginazione = (int)rd["totaleRigheQuery"];
