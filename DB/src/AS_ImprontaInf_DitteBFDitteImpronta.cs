@@ -379,8 +379,7 @@ namespace DB {
         public int Insert()
         {
             SqlCommand cmd = GetInsertCommand();
-            int cnt = TnetSql.ExecuteNonQuery(cmd);
-            return cnt;
+            return TnetSql.ExecuteNonQuery(cmd);
         }
 
         public SqlCommand GetUpdateCommand()
@@ -399,8 +398,7 @@ namespace DB {
         public int Update()
         {
             SqlCommand cmd = GetUpdateCommand();
-            int cnt = TnetSql.ExecuteNonQuery(cmd);
-            return cnt;
+            return TnetSql.ExecuteNonQuery(cmd);
         }
 
         public SqlCommand GetDeleteCommand()
@@ -441,8 +439,7 @@ namespace DB {
         public int Delete()
         {
             SqlCommand cmd = GetDeleteCommand();
-            int cnt = TnetSql.ExecuteNonQuery(cmd);
-            return cnt;
+            return TnetSql.ExecuteNonQuery(cmd);
         }
 
         public void Save()

@@ -15,8 +15,7 @@ namespace DB
         {
             try {
 
-                DataTable res = TnetSql.ExecuteReader(sql);
-                return res;
+                return TnetSql.ExecuteReader(sql);
             }
             catch (Exception)
             {

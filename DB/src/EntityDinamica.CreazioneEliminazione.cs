@@ -47,8 +47,7 @@ namespace DB {
                 sCampiChiave = sCampiChiave + ") ON [PRIMARY] )";
             }
             sCreateTable = sCreateTable + sCampi + sCampiChiave + sDefaultConstraints;
-            SqlCommand cmdTable=new SqlCommand(sCreateTable);
-            return cmdTable;
+            return new SqlCommand(sCreateTable);
         }
         /// <summary>
         /// Formatta la lista StrutturaProspettive e genera il comando
@@ -74,8 +73,7 @@ namespace DB {
             }
             sCampi = sCampi.TrimEnd(',');
             sCreateTable = sCreateTable + sCampi + ")";
-            SqlCommand cmdTable = new SqlCommand(sCreateTable);
-            return cmdTable;
+            return new SqlCommand(sCreateTable);
         }
         /// <summary>
         /// Salva una nuova tabella base e la valorizza a DB

@@ -1265,12 +1265,11 @@ namespace DB
 		/// </summary>
 		public artico()
 		{
-			int un = 1;
 			this._IsNew = true;
 			this._ar_descr = " ";
 			this._ar_unmis = " ";
 			this._ar_conver = 0;
-			this._ar_qtacon2 = un;		// default 1;
+			this._ar_qtacon2 = 1;		// default 1;
 			this._ar_forn = 0;
 			this._ar_forn2 = 0;
 			this._ar_codiva = 0;
@@ -1318,7 +1317,7 @@ namespace DB
 			this._ar_critico = "N";
 			this._ar_nummisure = 0;
 			this._ar_contros = 0;
-			this._ar_pesoca = un;  // default=1;
+			this._ar_pesoca = 1;  // default=1;
 			this._ar_gestmatr = "N";
 			this._ar_umdapr = "P"; // default=P
 			this._ar_magstock = 0;
@@ -1328,7 +1327,7 @@ namespace DB
 			this._ar_codappr = 0;
 			this._ar_codmarc = 0;
 			this._ar_tipokit = " ";
-			this._ar_perqta = un; // default=1
+			this._ar_perqta = 1; // default=1
 			this._ar_fcorrlt = 0; // default=0
 			this._ar_magnoconf = 0;
 			this._ar_codtipa = 1;

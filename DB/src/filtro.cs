@@ -657,8 +657,7 @@ namespace DB
             scmd.Parameters.Add("@AziendaBusiness", SqlDbType.VarChar ).Value = DbAzienza;            
             scmd.Parameters.Add("@CodiceCategoria", SqlDbType.Int).Value = IdCategoria;
             scmd.Parameters.Add("@co_comme", SqlDbType.Int).Value = CodCommessa;
-            DataTable dt = TnetSql.ExecuteReader(scmd);
-            return dt;
+            return TnetSql.ExecuteReader(scmd);
         }
 
         public static List<Documento> GetListaDocumentiByCodAlafnumericoLotto(string par_CodiceDitta, string par_CodAlfanumericoLotto, int parCodCategoria)
