@@ -1676,7 +1676,6 @@ namespace DB
 		/// <param name="cmd">SqlCommand</param>
 		private void AddParameters(System.Data.SqlClient.SqlCommand cmd)
 		{
-			var _with1 = cmd;
 			System.Data.SqlClient.SqlParameter parCodFascicolo;
 			if ((_CodFascicolo == null))
 			{
@@ -1687,7 +1686,7 @@ namespace DB
 				parCodFascicolo = new System.Data.SqlClient.SqlParameter("@CodFascicolo", _CodFascicolo);
 			}
 			parCodFascicolo.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parCodFascicolo);
+			cmd.Parameters.Add(parCodFascicolo);
 			System.Data.SqlClient.SqlParameter parcodditt;
 			if ((_codditt == null))
 			{
@@ -1698,7 +1697,7 @@ namespace DB
 				parcodditt = new System.Data.SqlClient.SqlParameter("@codditt", _codditt);
 			}
 			parcodditt.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parcodditt);
+			cmd.Parameters.Add(parcodditt);
 			System.Data.SqlClient.SqlParameter partm_tipork;
 			if ((_tm_tipork == null))
 			{
@@ -1709,7 +1708,7 @@ namespace DB
 				partm_tipork = new System.Data.SqlClient.SqlParameter("@tm_tipork", _tm_tipork);
 			}
 			partm_tipork.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(partm_tipork);
+			cmd.Parameters.Add(partm_tipork);
 			System.Data.SqlClient.SqlParameter partm_anno;
 			if ((_tm_anno == null))
 			{
@@ -1720,7 +1719,7 @@ namespace DB
 				partm_anno = new System.Data.SqlClient.SqlParameter("@tm_anno", _tm_anno);
 			}
 			partm_anno.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(partm_anno);
+			cmd.Parameters.Add(partm_anno);
 			System.Data.SqlClient.SqlParameter partm_serie;
 			if ((_tm_serie == null))
 			{
@@ -1731,7 +1730,7 @@ namespace DB
 				partm_serie = new System.Data.SqlClient.SqlParameter("@tm_serie", _tm_serie);
 			}
 			partm_serie.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(partm_serie);
+			cmd.Parameters.Add(partm_serie);
 			System.Data.SqlClient.SqlParameter partm_numdoc;
 			if ((_tm_numdoc == null))
 			{
@@ -1742,7 +1741,7 @@ namespace DB
 				partm_numdoc = new System.Data.SqlClient.SqlParameter("@tm_numdoc", _tm_numdoc);
 			}
 			partm_numdoc.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(partm_numdoc);
+			cmd.Parameters.Add(partm_numdoc);
 			System.Data.SqlClient.SqlParameter parAziendaBusiness;
 			if ((_AziendaBusiness == null))
 			{
@@ -1753,7 +1752,7 @@ namespace DB
 				parAziendaBusiness = new System.Data.SqlClient.SqlParameter("@AziendaBusiness", _AziendaBusiness);
 			}
 			parAziendaBusiness.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parAziendaBusiness);
+			cmd.Parameters.Add(parAziendaBusiness);
 			System.Data.SqlClient.SqlParameter parar_codart;
 			if ((_ar_codart == null))
 			{
@@ -1764,7 +1763,7 @@ namespace DB
 				parar_codart = new System.Data.SqlClient.SqlParameter("@ar_codart", _ar_codart);
 			}
 			parar_codart.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parar_codart);
+			cmd.Parameters.Add(parar_codart);
 			System.Data.SqlClient.SqlParameter parmo_tipork;
 			if ((_mo_tipork == null))
 			{
@@ -1775,7 +1774,7 @@ namespace DB
 				parmo_tipork = new System.Data.SqlClient.SqlParameter("@mo_tipork", _mo_tipork);
 			}
 			parmo_tipork.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parmo_tipork);
+			cmd.Parameters.Add(parmo_tipork);
 			System.Data.SqlClient.SqlParameter parmo_anno;
 			if ((_mo_anno == null))
 			{
@@ -1786,7 +1785,7 @@ namespace DB
 				parmo_anno = new System.Data.SqlClient.SqlParameter("@mo_anno", _mo_anno);
 			}
 			parmo_anno.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(parmo_anno);
+			cmd.Parameters.Add(parmo_anno);
 			System.Data.SqlClient.SqlParameter parmo_serie;
 			if ((_mo_serie == null))
 			{
@@ -1797,7 +1796,7 @@ namespace DB
 				parmo_serie = new System.Data.SqlClient.SqlParameter("@mo_serie", _mo_serie);
 			}
 			parmo_serie.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parmo_serie);
+			cmd.Parameters.Add(parmo_serie);
 			System.Data.SqlClient.SqlParameter parmo_numord;
 			if ((_mo_numord == null))
 			{
@@ -1808,7 +1807,7 @@ namespace DB
 				parmo_numord = new System.Data.SqlClient.SqlParameter("@mo_numord", _mo_numord);
 			}
 			parmo_numord.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parmo_numord);
+			cmd.Parameters.Add(parmo_numord);
 			System.Data.SqlClient.SqlParameter parmo_riga;
 			if ((_mo_riga == null))
 			{
@@ -1819,7 +1818,7 @@ namespace DB
 				parmo_riga = new System.Data.SqlClient.SqlParameter("@mo_riga", _mo_riga);
 			}
 			parmo_riga.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parmo_riga);
+			cmd.Parameters.Add(parmo_riga);
 			System.Data.SqlClient.SqlParameter parmm_tipork;
 			if ((_mm_tipork == null))
 			{
@@ -1830,7 +1829,7 @@ namespace DB
 				parmm_tipork = new System.Data.SqlClient.SqlParameter("@mm_tipork", _mm_tipork);
 			}
 			parmm_tipork.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parmm_tipork);
+			cmd.Parameters.Add(parmm_tipork);
 			System.Data.SqlClient.SqlParameter parmm_anno;
 			if ((_mm_anno == null))
 			{
@@ -1841,7 +1840,7 @@ namespace DB
 				parmm_anno = new System.Data.SqlClient.SqlParameter("@mm_anno", _mm_anno);
 			}
 			parmm_anno.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(parmm_anno);
+			cmd.Parameters.Add(parmm_anno);
 			System.Data.SqlClient.SqlParameter parmm_serie;
 			if ((_mm_serie == null))
 			{
@@ -1852,7 +1851,7 @@ namespace DB
 				parmm_serie = new System.Data.SqlClient.SqlParameter("@mm_serie", _mm_serie);
 			}
 			parmm_serie.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parmm_serie);
+			cmd.Parameters.Add(parmm_serie);
 			System.Data.SqlClient.SqlParameter parmm_numdoc;
 			if ((_mm_numdoc == null))
 			{
@@ -1863,7 +1862,7 @@ namespace DB
 				parmm_numdoc = new System.Data.SqlClient.SqlParameter("@mm_numdoc", _mm_numdoc);
 			}
 			parmm_numdoc.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parmm_numdoc);
+			cmd.Parameters.Add(parmm_numdoc);
 			System.Data.SqlClient.SqlParameter parmm_riga;
 			if ((_mm_riga == null))
 			{
@@ -1874,7 +1873,7 @@ namespace DB
 				parmm_riga = new System.Data.SqlClient.SqlParameter("@mm_riga", _mm_riga);
 			}
 			parmm_riga.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parmm_riga);
+			cmd.Parameters.Add(parmm_riga);
 			System.Data.SqlClient.SqlParameter parmo_vers;
 			if ((_mo_vers == null))
 			{
@@ -1885,7 +1884,7 @@ namespace DB
 				parmo_vers = new System.Data.SqlClient.SqlParameter("@mo_vers", _mo_vers);
 			}
 			parmo_vers.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parmo_vers);
+			cmd.Parameters.Add(parmo_vers);
 			System.Data.SqlClient.SqlParameter partd_tipork;
 			if ((_td_tipork == null))
 			{
@@ -1896,7 +1895,7 @@ namespace DB
 				partd_tipork = new System.Data.SqlClient.SqlParameter("@td_tipork", _td_tipork);
 			}
 			partd_tipork.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(partd_tipork);
+			cmd.Parameters.Add(partd_tipork);
 			System.Data.SqlClient.SqlParameter partd_anno;
 			if ((_td_anno == null))
 			{
@@ -1907,7 +1906,7 @@ namespace DB
 				partd_anno = new System.Data.SqlClient.SqlParameter("@td_anno", _td_anno);
 			}
 			partd_anno.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(partd_anno);
+			cmd.Parameters.Add(partd_anno);
 			System.Data.SqlClient.SqlParameter partd_serie;
 			if ((_td_serie == null))
 			{
@@ -1918,7 +1917,7 @@ namespace DB
 				partd_serie = new System.Data.SqlClient.SqlParameter("@td_serie", _td_serie);
 			}
 			partd_serie.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(partd_serie);
+			cmd.Parameters.Add(partd_serie);
 			System.Data.SqlClient.SqlParameter partd_numord;
 			if ((_td_numord == null))
 			{
@@ -1929,7 +1928,7 @@ namespace DB
 				partd_numord = new System.Data.SqlClient.SqlParameter("@td_numord", _td_numord);
 			}
 			partd_numord.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(partd_numord);
+			cmd.Parameters.Add(partd_numord);
 			System.Data.SqlClient.SqlParameter paran_conto;
 			if ((_an_conto == null))
 			{
@@ -1940,7 +1939,7 @@ namespace DB
 				paran_conto = new System.Data.SqlClient.SqlParameter("@an_conto", _an_conto);
 			}
 			paran_conto.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(paran_conto);
+			cmd.Parameters.Add(paran_conto);
 			System.Data.SqlClient.SqlParameter parpn_datreg;
 			if ((_pn_datreg == null))
 			{
@@ -1951,7 +1950,7 @@ namespace DB
 				parpn_datreg = new System.Data.SqlClient.SqlParameter("@pn_datreg", _pn_datreg);
 			}
 			parpn_datreg.SqlDbType = System.Data.SqlDbType.DateTime;
-			_with1.Parameters.Add(parpn_datreg);
+			cmd.Parameters.Add(parpn_datreg);
 			System.Data.SqlClient.SqlParameter parpn_numreg;
 			if ((_pn_numreg == null))
 			{
@@ -1962,7 +1961,7 @@ namespace DB
 				parpn_numreg = new System.Data.SqlClient.SqlParameter("@pn_numreg", _pn_numreg);
 			}
 			parpn_numreg.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parpn_numreg);
+			cmd.Parameters.Add(parpn_numreg);
 			System.Data.SqlClient.SqlParameter partd_numrda;
 			if ((_td_numrda == null))
 			{
@@ -1973,7 +1972,7 @@ namespace DB
 				partd_numrda = new System.Data.SqlClient.SqlParameter("@td_numrda", _td_numrda);
 			}
 			partd_numrda.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(partd_numrda);
+			cmd.Parameters.Add(partd_numrda);
 			System.Data.SqlClient.SqlParameter parto_rdotipork;
 			if ((_to_rdotipork == null))
 			{
@@ -1984,7 +1983,7 @@ namespace DB
 				parto_rdotipork = new System.Data.SqlClient.SqlParameter("@to_rdotipork", _to_rdotipork);
 			}
 			parto_rdotipork.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parto_rdotipork);
+			cmd.Parameters.Add(parto_rdotipork);
 			System.Data.SqlClient.SqlParameter parto_rdoanno;
 			if ((_to_rdoanno == null))
 			{
@@ -1995,7 +1994,7 @@ namespace DB
 				parto_rdoanno = new System.Data.SqlClient.SqlParameter("@to_rdoanno", _to_rdoanno);
 			}
 			parto_rdoanno.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(parto_rdoanno);
+			cmd.Parameters.Add(parto_rdoanno);
 			System.Data.SqlClient.SqlParameter parto_rdoserie;
 			if ((_to_rdoserie == null))
 			{
@@ -2006,7 +2005,7 @@ namespace DB
 				parto_rdoserie = new System.Data.SqlClient.SqlParameter("@to_rdoserie", _to_rdoserie);
 			}
 			parto_rdoserie.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parto_rdoserie);
+			cmd.Parameters.Add(parto_rdoserie);
 			System.Data.SqlClient.SqlParameter parto_rdonum;
 			if ((_to_rdonum == null))
 			{
@@ -2017,7 +2016,7 @@ namespace DB
 				parto_rdonum = new System.Data.SqlClient.SqlParameter("@to_rdonum", _to_rdonum);
 			}
 			parto_rdonum.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parto_rdonum);
+			cmd.Parameters.Add(parto_rdonum);
 			System.Data.SqlClient.SqlParameter parco_comme;
 			if ((_co_comme == null))
 			{
@@ -2028,7 +2027,7 @@ namespace DB
 				parco_comme = new System.Data.SqlClient.SqlParameter("@co_comme", _co_comme);
 			}
 			parco_comme.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parco_comme);
+			cmd.Parameters.Add(parco_comme);
 			System.Data.SqlClient.SqlParameter partb_codcage;
 			if ((_tb_codcage == null))
 			{
@@ -2039,7 +2038,7 @@ namespace DB
 				partb_codcage = new System.Data.SqlClient.SqlParameter("@tb_codcage", _tb_codcage);
 			}
 			partb_codcage.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(partb_codcage);
+			cmd.Parameters.Add(partb_codcage);
 			System.Data.SqlClient.SqlParameter partd_numrda1;
 			if ((_td_numrda1 == null))
 			{
@@ -2050,7 +2049,7 @@ namespace DB
 				partd_numrda1 = new System.Data.SqlClient.SqlParameter("@td_numrda1", _td_numrda1);
 			}
 			partd_numrda1.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(partd_numrda1);
+			cmd.Parameters.Add(partd_numrda1);
 			System.Data.SqlClient.SqlParameter parto_rdotipork1;
 			if ((_to_rdotipork1 == null))
 			{
@@ -2061,7 +2060,7 @@ namespace DB
 				parto_rdotipork1 = new System.Data.SqlClient.SqlParameter("@to_rdotipork1", _to_rdotipork1);
 			}
 			parto_rdotipork1.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parto_rdotipork1);
+			cmd.Parameters.Add(parto_rdotipork1);
 			System.Data.SqlClient.SqlParameter parto_rdoanno1;
 			if ((_to_rdoanno1 == null))
 			{
@@ -2072,7 +2071,7 @@ namespace DB
 				parto_rdoanno1 = new System.Data.SqlClient.SqlParameter("@to_rdoanno1", _to_rdoanno1);
 			}
 			parto_rdoanno1.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(parto_rdoanno1);
+			cmd.Parameters.Add(parto_rdoanno1);
 			System.Data.SqlClient.SqlParameter parto_rdoserie1;
 			if ((_to_rdoserie1 == null))
 			{
@@ -2083,7 +2082,7 @@ namespace DB
 				parto_rdoserie1 = new System.Data.SqlClient.SqlParameter("@to_rdoserie1", _to_rdoserie1);
 			}
 			parto_rdoserie1.SqlDbType = System.Data.SqlDbType.VarChar;
-			_with1.Parameters.Add(parto_rdoserie1);
+			cmd.Parameters.Add(parto_rdoserie1);
 			System.Data.SqlClient.SqlParameter parto_rdonum1;
 			if ((_to_rdonum1 == null))
 			{
@@ -2094,7 +2093,7 @@ namespace DB
 				parto_rdonum1 = new System.Data.SqlClient.SqlParameter("@to_rdonum1", _to_rdonum1);
 			}
 			parto_rdonum1.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parto_rdonum1);
+			cmd.Parameters.Add(parto_rdonum1);
 			System.Data.SqlClient.SqlParameter parco_comme1;
 			if ((_co_comme1 == null))
 			{
@@ -2105,7 +2104,7 @@ namespace DB
 				parco_comme1 = new System.Data.SqlClient.SqlParameter("@co_comme1", _co_comme1);
 			}
 			parco_comme1.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parco_comme1);
+			cmd.Parameters.Add(parco_comme1);
 			System.Data.SqlClient.SqlParameter partb_codcage1;
 			if ((_tb_codcage1 == null))
 			{
@@ -2116,7 +2115,7 @@ namespace DB
 				partb_codcage1 = new System.Data.SqlClient.SqlParameter("@tb_codcage1", _tb_codcage1);
 			}
 			partb_codcage1.SqlDbType = System.Data.SqlDbType.SmallInt;
-			_with1.Parameters.Add(partb_codcage1);
+			cmd.Parameters.Add(partb_codcage1);
 			System.Data.SqlClient.SqlParameter parle_codlead;
 			if ((_le_codlead == null))
 			{
@@ -2127,7 +2126,7 @@ namespace DB
 				parle_codlead = new System.Data.SqlClient.SqlParameter("@le_codlead", _le_codlead);
 			}
 			parle_codlead.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parle_codlead);
+			cmd.Parameters.Add(parle_codlead);
 			System.Data.SqlClient.SqlParameter parop_codoppo;
 			if ((_op_codoppo == null))
 			{
@@ -2138,7 +2137,7 @@ namespace DB
 				parop_codoppo = new System.Data.SqlClient.SqlParameter("@op_codoppo", _op_codoppo);
 			}
 			parop_codoppo.SqlDbType = System.Data.SqlDbType.Int;
-			_with1.Parameters.Add(parop_codoppo);
+			cmd.Parameters.Add(parop_codoppo);
 		}
 		/// <summary>
 		/// Restsituisce il comando sql di tipo <see langword="INSERT"/> relativo
@@ -2162,8 +2161,7 @@ namespace DB
 		public int Insert()
 		{
 			System.Data.SqlClient.SqlCommand cmd = GetInsertCommand();
-			int ret = TnetSql.ExecuteNonQuery(cmd);
-			return ret;
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		/// <summary>
@@ -2229,8 +2227,7 @@ namespace DB
 		public int Update()
 		{
 			System.Data.SqlClient.SqlCommand cmd = GetUpdateCommand();
-			int ret = TnetSql.ExecuteNonQuery(cmd);
-			return ret;
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		/// <summary>
@@ -2263,8 +2260,7 @@ namespace DB
 		public int Delete()
 		{
 			System.Data.SqlClient.SqlCommand cmd = GetDeleteCommand();
-			int ret = TnetSql.ExecuteNonQuery((cmd));
-			return ret;
+			return TnetSql.ExecuteNonQuery(cmd);
 		}
 
 		/// <summary>
