@@ -120,16 +120,16 @@ namespace DB
 		{
 			get
 			{
-				int d;
+				int valore;
 				 try 
 				{
-					d = Convert.ToInt32(_ProgressivoTipo);
+					valore = Convert.ToInt32(_ProgressivoTipo);
 				}
 				catch
 				{
-					d = 0;
+					valore = 0;
 				}
-				return d;
+				return valore;
 			}
 		}
 
@@ -140,16 +140,16 @@ namespace DB
 		{
 			get
 			{
-				int d;
+				int valore;
 				 try 
 				{
-					d = Convert.ToInt32(_CodCategoria);
+					valore = Convert.ToInt32(_CodCategoria);
 				}
 				catch
 				{
-					d = 0;
+					valore = 0;
 				}
-				return d;
+				return valore;
 			}
 		}
 

@@ -382,14 +382,14 @@ namespace DB
         {
             Ditte_Collection l = DB.Ditte.GetAllCollection();
             bool ritorno = true;
-            string errordustro = "";
+            string erroreDitta = "";
             foreach (Ditte d in l)
             {
-                errordustro = "";
-                if (!AggiornaScadenzaCertificatoByCategoria(d.Codice, par_CodCategoria, DEscrizioneCategoria,ref errordustro))
+                erroreDitta = "";
+                if (!AggiornaScadenzaCertificatoByCategoria(d.Codice, par_CodCategoria, DEscrizioneCategoria,ref erroreDitta))
                 {
                     ritorno = false;
-                    Error = Error + errordustro;
+                    Error = Error + erroreDitta;
                 }
             }
             return ritorno;
@@ -475,7 +475,7 @@ namespace DB
         {
             try
             {
-                bool onli = true;
+                bool ritorno = true;
                 string sql = @" SELECT    distinct    TestataProspettiva.Codice as CodiceCateg, TestataProspettiva.Descrizione as DescrizioneCateg,AS_Lotti_Testata.CodiceDitta as CodiceDitta  FROM            AS_Lotti_Corpo INNER JOIN                            AS_Lotti_Testata ON AS_Lotti_Corpo.CodLotto = AS_Lotti_Testata.Codice INNER JOIN                            TestataProspettiva ON AS_Lotti_Corpo.CodCategoria = TestataProspettiva.Codice   WHERE        (AS_Lotti_Testata.Codice = @codiceLotto)";
                 SqlCommand cmdC = new SqlCommand();
                 cmdC.CommandText = sql;
@@ -493,12 +493,12 @@ namespace DB
                             if (!AggiornaScadenzaCertificatoByCategoria(riga["CodiceDitta"], riga["CodiceCateg"], riga["DescrizioneCateg"],ref Err))
                             {
                                 Error = Error +  Err + Environment.NewLine;
-                                onli = false;
+                                ritorno = false;
                             }
                         }
                     }
                 }
-                return onli;
+                return ritorno;
             }
             catch (Exception ex)
             {

@@ -2145,14 +2145,14 @@ namespace DB
 
     public static DB.movord_Collection GetAllCollection()
 		{
-			System.Data.SqlClient.SqlCommand d = new System.Data.SqlClient.SqlCommand("SELECT * FROM movord ");
-			return GetByDataReader(d);
+			System.Data.SqlClient.SqlCommand cmd = new System.Data.SqlClient.SqlCommand("SELECT * FROM movord ");
+			return GetByDataReader(cmd);
 		}
 
     public static DB.movord_Collection GetAllCollection_Ord(string ColsOrder)
 		{
-			System.Data.SqlClient.SqlCommand d = new System.Data.SqlClient.SqlCommand("SELECT * FROM movord ORDER BY " + VerificaColsOrder(ColsOrder) + " ");
-			return GetByDataReader(d);
+			System.Data.SqlClient.SqlCommand cmd = new System.Data.SqlClient.SqlCommand("SELECT * FROM movord ORDER BY " + VerificaColsOrder(ColsOrder) + " ");
+			return GetByDataReader(cmd);
 		}
 
     public static System.Data.DataTable GetAllDatatable()
