@@ -3266,7 +3266,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
         }
         AS_Lotti_Testata_Collection coll;
 
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
 
         return coll.Count == 0;
@@ -3278,7 +3277,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
         //colonne del campo where
         query.AddWhereUguale("ClasseRaggruppamento",par_CodClasseRaggruppamento);
         AS_Lotti_Testata_Collection coll;
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
         return coll.Count != 0;
     }
@@ -3301,7 +3299,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
 
         AS_Lotti_Testata_Collection coll;
 
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
         return coll.Count == 0;
 
@@ -3437,7 +3434,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
 
         AS_Lotti_Testata_Collection coll;
 
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
 
         if (coll.Count > 0)
@@ -3471,7 +3467,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
 
         AS_Lotti_Testata_Collection coll;
 
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
 
         if (coll.Count > 0)
@@ -3496,7 +3491,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
 
         AS_Lotti_Testata_Collection coll;
 
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
 
         if (coll.Count > 0)
@@ -3730,7 +3724,6 @@ GROUP BY AS_Lotti_Testata.Codice, AS_Lotti_Testata.CodDescrittivo, AS_ClassiRagg
 
         AS_Lotti_Testata_Collection coll;
 
-        coll = new AS_Lotti_Testata_Collection();
         coll = query.GetCollection();
 
         if (coll.Count > 0)
