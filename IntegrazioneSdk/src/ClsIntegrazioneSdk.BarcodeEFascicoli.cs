@@ -208,8 +208,7 @@ namespace IntegrazioneSdk
                         {
                             using (ClsDocumento objDocumento = new ClsDocumento(this))
                             {
-                                CorpoMappaturaBarcode_Collection corpMappatura = new CorpoMappaturaBarcode_Collection();
-                                corpMappatura = CorpoMappaturaBarcode.GetByCategoriaTestata(ltTestateCateg[z].Codice.Value, testMappaturaBarcode.Codice.Value);
+                                CorpoMappaturaBarcode_Collection corpMappatura = CorpoMappaturaBarcode.GetByCategoriaTestata(ltTestateCateg[z].Codice.Value, testMappaturaBarcode.Codice.Value);
 
                                 if (ClsDocumento.VerificaMappaturaBarcode(
                                                         ltTestateCateg[z].Codice.Value,

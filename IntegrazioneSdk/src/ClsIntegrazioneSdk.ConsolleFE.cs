@@ -227,8 +227,7 @@ namespace IntegrazioneSdk
                     {
                         int idCategoria = objConsolle.CodiceCategoria.Value;
                         int iddocumento = objConsolle.ChiaveRecordCategoria.Value;
-                        ClsDocumento objDoc = new ClsDocumento();
-                        objDoc = ClsDocumento.GetDocumentoById(idCategoria, iddocumento, false);
+                        ClsDocumento objDoc = ClsDocumento.GetDocumentoById(idCategoria, iddocumento, false);
                         if (!objDoc.IsFirmato)
                         {
                             result = false;

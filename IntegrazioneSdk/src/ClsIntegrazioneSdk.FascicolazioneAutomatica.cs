@@ -526,8 +526,7 @@ namespace IntegrazioneSdk
         public bool ChekConnessione(string CodAziendaBusiness, out string MsgErrore)
         {
             MsgErrore = "";
-            ClsBusConnessioni conn = new ClsBusConnessioni();
-            conn = ClsBusConnessioni.GetByPK(CodAziendaBusiness);
+            ClsBusConnessioni conn = ClsBusConnessioni.GetByPK(CodAziendaBusiness);
             bool BTestata = false;
             if (conn != null)
             {

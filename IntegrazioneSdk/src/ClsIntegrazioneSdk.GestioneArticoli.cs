@@ -79,7 +79,6 @@ namespace IntegrazioneSdk
             {
                 ClsDocumento docTrovato = ClsDocumento.GetDocumentoById(CodCategoria, lstDocRet[0]);
                 MemoryStream m = (MemoryStream)docTrovato.StreamFile;
-                bytesFileStream = new byte[m.Length];
                 bytesFileStream = m.ToArray();
 
                 nomeFile = docTrovato.PathCompletoFile;
@@ -397,8 +396,7 @@ namespace IntegrazioneSdk
                 List<Documento> lstDoc = new List<Documento>();
                 foreach (string ar_codart in ListCodArticolo)
                 {
-                    List<Documento> lDoc = new List<Documento>();
-                    lDoc = ClsFiltro.GetListaDocumentiByCodArticolo(BUS_Azienda, BUS_Ditta, ar_codart, bDocEstesi);
+                    List<Documento> lDoc = ClsFiltro.GetListaDocumentiByCodArticolo(BUS_Azienda, BUS_Ditta, ar_codart, bDocEstesi);
                     if (lDoc != null && lDoc.Count > 0)
                     {
                         for (int i = 0; i < lDoc.Count; i++)
@@ -617,8 +615,7 @@ namespace IntegrazioneSdk
                     return false;
                 }
 
-                List<Documento> lstDoc = new List<Documento>();
-                lstDoc = ClsFiltro.GetListaDocumentiByCodAlafnumericoLotto(AziendaBusiness, DittaBusiness, CodiceAlfanumerico, codCategoria, ref lstArticoli);
+                List<Documento> lstDoc = ClsFiltro.GetListaDocumentiByCodAlafnumericoLotto(AziendaBusiness, DittaBusiness, CodiceAlfanumerico, codCategoria, ref lstArticoli);
                 if (lstDoc == null)
                 {
                     Errore = "Nessun documento trovato";
@@ -692,8 +689,7 @@ namespace IntegrazioneSdk
                     return false;
                 }
 
-                List<Documento> lstDoc = new List<Documento>();
-                lstDoc = ClsFiltro.GetListaDocumentiByOrdini(BUS_Ditta, Tipork, Anno, Serie, Numero, versione);
+                List<Documento> lstDoc = ClsFiltro.GetListaDocumentiByOrdini(BUS_Ditta, Tipork, Anno, Serie, Numero, versione);
                 if (lstDoc == null)
                 {
                     Errore = "Nessun documento trovato";
@@ -774,8 +770,7 @@ namespace IntegrazioneSdk
                     return false;
                 }
 
-                List<Documento> lstDoc = new List<Documento>();
-                lstDoc = ClsFiltro.GetListaDocumentiByDocMagazzino(BUS_Ditta, Tipork, Anno, Serie, Numero);
+                List<Documento> lstDoc = ClsFiltro.GetListaDocumentiByDocMagazzino(BUS_Ditta, Tipork, Anno, Serie, Numero);
                 if (lstDoc == null)
                 {
                     Errore = "Nessun documento trovato";

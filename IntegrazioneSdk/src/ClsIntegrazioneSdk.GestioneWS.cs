@@ -430,7 +430,6 @@ namespace IntegrazioneSdk
             {
                 //Recupero eventuale documento
                 MemoryStream stmp = (MemoryStream)ClsDocumento.GetDocumentoById(CodCategoria, lstIdDocRicerca[0], false).StreamFile;
-                bytesFileStream = new byte[stmp.Length];
                 bytesFileStream = stmp.ToArray();
 
                 return true;
@@ -501,9 +500,7 @@ namespace IntegrazioneSdk
                 {
                     //Recupero eventuale documento
                     MemoryStream stmp = (MemoryStream)ClsDocumento.GetDocumentoById(CodCategoria, idDoc, false).StreamFile;
-                    byte[] bfs = null;
-                    bfs = new byte[stmp.Length];
-                    bfs = stmp.ToArray();
+                    byte[] bfs = stmp.ToArray();
                     bytesFileStream.Add(bfs);
                     bEsito = true;
                 }
