@@ -560,9 +560,9 @@ namespace IntegrazioneSdk
         /// <returns></returns>
         public string SDK_Gestione_TestScrittura(string path)
         {
-            string ErrStrate = "Test ok";
-            ClsGestoreFiles.ScriviFile(path, "test.txt", "ciao", false, ref ErrStrate);
-            return ErrStrate;
+            string esito = "Test ok";
+            ClsGestoreFiles.ScriviFile(path, "test.txt", "ciao", false, ref esito);
+            return esito;
         }
         public string SDK_Gestione_testCK()
         {

@@ -795,15 +795,15 @@ namespace IntegrazioneSdk
                 conDocOrig.BusSalvataggio.ListCampiCategoriaValore = elencoTagValoriAssociazione;
                 conDocOrig.LoadStreamFromfile(pathFileDaArchiviare, false);
                 conDocOrig.PathCompletoFile = pathFileDaArchiviare;
-                string nomeFii = ClsGestoreFiles.GetNomeFilesFromPath(pathFileDaArchiviare);
-                conDocOrig.SetNomeFile(nomeFii);
+                string nomeFile = ClsGestoreFiles.GetNomeFilesFromPath(pathFileDaArchiviare);
+                conDocOrig.SetNomeFile(nomeFile);
                 conDocOrig.MantieniFileOriginale = true;
 
                 //ORA LO ARCHVIA
                 string errori = string.Empty;
                 if (!conDocOrig.AggiornaAtributiDaMappatura(out errori)) { return false; }
 
-                var OldMessaggeTipe = ClsGestioneMessaggi.TipoMessaggio;
+                var tipoMessaggioPrecedente = ClsGestioneMessaggi.TipoMessaggio;
                 ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.LogErrori;
                 
                 ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
@@ -818,12 +818,12 @@ namespace IntegrazioneSdk
                         }
                     }
                     ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
-                    ClsGestioneMessaggi.TipoMessaggio = OldMessaggeTipe;
+                    ClsGestioneMessaggi.TipoMessaggio = tipoMessaggioPrecedente;
 
                     return false;
                 }
                 ClsGestioneMessaggi.AzzeraListaMessaggiErrore();
-                ClsGestioneMessaggi.TipoMessaggio = OldMessaggeTipe;
+                ClsGestioneMessaggi.TipoMessaggio = tipoMessaggioPrecedente;
                 bool esito = ClsFE_Consolle.AggiornaConsolle(DittaBf, dittaImprontaInf, conf, conDocOrig, ref idConsolle, ref strErrori);
                 //se la fattura archiviata è da aggiornare allora metto obsole le notifiche di quella precedente eventualmente gia archiviate
                 //una fattura per essere "notificata" deve esistere osolametne una volta
