@@ -49,7 +49,7 @@ Public Class FRMQQAGDB
 
         ' Attached before oCleAgdb.Init so any RemoteEvent raised during Init reaches
         ' GestisciEventiEntity.
-        AddHandler oCleAgdb.RemoteEvent, AddressOf GestisciEventiEntity
+        AddHandler CType(oCleAgdb, CLE__BASN).RemoteEvent, AddressOf GestisciEventiEntity
         If Not oCleAgdb.Init(oApp, oScript, oMenu.oCleComm, "", False, "", "") Then Return False
 
         Return True
