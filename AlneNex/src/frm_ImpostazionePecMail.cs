@@ -16,7 +16,7 @@ namespace AlneNex
     public partial class frm_ImpostazionePecMail : TelerikBase
     {
         private const string NomeClasse = "frm_ImpostazionePecMail";
-        ClsMail_Parametri_Collection mitttentiColl;
+        ClsMail_Parametri_Collection mittentiColl;
 
         public ClsRecent rec = new ClsRecent();
 
@@ -75,8 +75,8 @@ namespace AlneNex
                 c.WrapText = true;
                 c.DataSource = ClsCategoria.GetTestateOrderBy("Descrizione");
 
-                mitttentiColl = ClsMail_Parametri.GetAllCollection();
-                grdMittenti.DataSource = mitttentiColl;
+                mittentiColl = ClsMail_Parametri.GetAllCollection();
+                grdMittenti.DataSource = mittentiColl;
             }
             catch (Exception ex)
             {

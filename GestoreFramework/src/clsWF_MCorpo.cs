@@ -283,7 +283,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo GetByPk_cod(object Codice)
         {
             string methodName = "GetByPK";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Corpo dbEnt = DB.WF_Mod_Corpo.GetByPk(Codice);
@@ -295,7 +295,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -303,7 +303,7 @@ namespace GestoreFramework
         public static List<clsWF_MCorpo> GetByPk(int Codice)
         {
             string methodName = "GetByPK";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Corpo_Collection dbEnt = DB.WF_Mod_Corpo.GetByPk(Codice);
@@ -315,7 +315,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -323,7 +323,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo GetByPk(object par_wmc_nRiga, object idTestata)
         {
             string methodName = "GetByPK";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Corpo dbEnt = DB.WF_Mod_Corpo.GetByPk((int)par_wmc_nRiga, (int)idTestata);
@@ -335,7 +335,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -343,7 +343,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo GetDB(WF_Mod_Corpo db)
         {
             string methodName = "GetDB";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 clsWF_MCorpo rVal = new clsWF_MCorpo();
@@ -366,7 +366,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -374,7 +374,7 @@ namespace GestoreFramework
         private static List<clsWF_MCorpo> GetDB(DB.WF_Mod_Corpo_Collection db)
         {
             string methodName = "GetDB";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 List<clsWF_MCorpo> rVal = new List<clsWF_MCorpo>();
@@ -414,7 +414,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -426,7 +426,7 @@ namespace GestoreFramework
                 return new List<string>();
             }
             string methodName = "GetGruppiByWF";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 List<string> rVal = new List<string>();
@@ -445,7 +445,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return new List<string>();
             }
         }
@@ -454,7 +454,7 @@ namespace GestoreFramework
         public int Insert()
         {
             string methodName = "Insert";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 if (!testPreSalva())
@@ -467,7 +467,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return -1;
             }
         }
@@ -475,7 +475,7 @@ namespace GestoreFramework
         public int Update()
         {
             string methodName = "Update";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 if (!testPreSalva())
@@ -487,7 +487,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return -1;
             }
         }
@@ -495,7 +495,7 @@ namespace GestoreFramework
         public int Delete()
         {
             string methodName = "Delete";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 if (ValidaCancellazione())
@@ -507,7 +507,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return -1;
             }
         }
@@ -517,7 +517,7 @@ namespace GestoreFramework
         public DB.WF_Mod_Corpo ValorizzaRecordByDB()
         {
             string methodName = "ValorizzaRecordByDB";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Corpo risVal =
@@ -543,7 +543,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(base.senderPerGestore, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -639,7 +639,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo_Collection GetAll()
         {
             string methodName = "GetAll";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             clsWF_MCorpo_Collection rVal = new clsWF_MCorpo_Collection();
             try
             {
@@ -655,7 +655,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return rVal;
             }
         }
@@ -669,7 +669,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo_Collection GetAll(int idFlusso)
         {
             string methodName = "GetAll";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             clsWF_MCorpo_Collection rVal = new clsWF_MCorpo_Collection();
             try
             {
@@ -685,7 +685,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return rVal;
             }
         }
@@ -697,7 +697,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo_Collection GetAllByCodiceEmail(string codEmail)
         {
             string methodName = "GetAllByCodiceEmail";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             clsWF_MCorpo_Collection rVal = new clsWF_MCorpo_Collection();
             try
             {
@@ -713,7 +713,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return rVal;
             }
         }
@@ -721,7 +721,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo_Collection GetAll_Attivita_LibereAttive()
         {
             string methodName = "GetAll";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             clsWF_MCorpo_Collection rVal = new clsWF_MCorpo_Collection();
             try
             {
@@ -737,7 +737,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return rVal;
             }
         }
@@ -748,7 +748,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo GetPrimaAttivitaByPk(object idTestata)
         {
             string methodName = "GetPrimaAttivitaByPk";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             try
             {
                 DB.WF_Mod_Corpo dbEnt = DB.WF_Mod_Corpo.GetPrimaAttivitaByPk((int)idTestata);
@@ -760,7 +760,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return null;
             }
         }
@@ -768,7 +768,7 @@ namespace GestoreFramework
         public static clsWF_MCorpo_Collection GetAttivitaSuccessive(object idTestata, object idPadre)
         {
             string methodName = "GetPrimaAttivitaByPk";
-            string numeroRigaStr = GetChiamante(NomeClasse, methodName);
+            string chiamante = GetChiamante(NomeClasse, methodName);
             clsWF_MCorpo_Collection rVal = new clsWF_MCorpo_Collection();
             try
             {
@@ -784,7 +784,7 @@ namespace GestoreFramework
             }
             catch (Exception exc)
             {
-                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, numeroRigaStr, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
+                GestoreMessaggi.ClsGestioneMessaggi.GeneraErrore(senderStatico, chiamante, exc.ToString(), Utility.ClsStrutture.enumTipoErrore.Bloccante);
                 return rVal;
             }
         }
