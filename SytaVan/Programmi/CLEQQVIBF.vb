@@ -536,16 +536,18 @@ Public Class CLEQQVIBF
 
             'AGGIUNGO SEMPRE IL FILTRO SUL CORPO ULTIMA REVISIONE = SI
             corpoFiltroUltimaRevisione = New Utility.ClsFiltroGenerico
-            ' Here the result of Find is used without a check: a category with no "Ultima
-            ' Revisione" field makes the next line raise, and the error path runs.
+            ' When the category has no "Ultima Revisione" field, the revision filter is simply
+            ' not added.
             corpoCatFiltro = oCategoria.CorpoCAT.Find(Function(c) c.Nome = "Ultima Revisione")
 
-            corpoFiltroUltimaRevisione.NomeFiltro = corpoCatFiltro.Nome
-            corpoFiltroUltimaRevisione.Tipo = Utility.Tipo.GetTipoGenericByLettera(corpoCatFiltro.Tipo)
-            corpoFiltroUltimaRevisione.Operatore = "="
-            corpoFiltroUltimaRevisione.Valore = "S"
+            If Not corpoCatFiltro Is Nothing Then
+                corpoFiltroUltimaRevisione.NomeFiltro = corpoCatFiltro.Nome
+                corpoFiltroUltimaRevisione.Tipo = Utility.Tipo.GetTipoGenericByLettera(corpoCatFiltro.Tipo)
+                corpoFiltroUltimaRevisione.Operatore = "="
+                corpoFiltroUltimaRevisione.Valore = "S"
 
-            lstFiltriImpostati.Add(corpoFiltroUltimaRevisione)
+                lstFiltriImpostati.Add(corpoFiltroUltimaRevisione)
+            End If
 
             ' Fields A and B give "A,B".
             strCampiFiltro = String.Join(",", lstElencoCampi.ToArray())

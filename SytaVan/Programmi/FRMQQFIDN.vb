@@ -676,11 +676,10 @@ Partial Public Class FRMQQFIDN
 
             'Se la check sulle revisioni automatiche è spuntata, rimuovo eventuali filtri sull'ultima revisione
             If ckFiltroRevisioniAutomatiche.CheckState = CheckState.Checked Then
-                ' Relies on the category having a field named "Ultima Revisione". With automatic
-                ' revisions checked, any user filter on that field is dropped here, and revisions
-                ' are instead handled by the flag passed to oCleVibf.AggiornaRicerca.
-                lstFiltriImpostati.RemoveAll(Function(c As ClsFiltroGenerico) c.NomeFiltro _
-                                                = oCleVibf.oCategoria.CorpoCAT.Find(Function(x As GestoreFramework.CorpoCategoria) x.Nome = "Ultima Revisione").Nome)
+                ' With automatic revisions checked, any user filter on the "Ultima Revisione" field
+                ' is dropped here, and revisions are instead handled by the flag passed to
+                ' oCleVibf.AggiornaRicerca.
+                lstFiltriImpostati.RemoveAll(Function(c As ClsFiltroGenerico) c.NomeFiltro = "Ultima Revisione")
             End If
 
             'Rimuovo eventuali filtri sulla firma digitale
