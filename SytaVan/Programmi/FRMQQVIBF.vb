@@ -41,6 +41,7 @@ Partial Public Class FRMQQVIBF
     Protected iDistanzaY As Integer = 15
     Protected iTotPaginePdf As Integer = 0
     Protected iPaginaPdf As Short = 0
+    Private msAnteprima As Stream = Nothing
 
     Public Overloads Function Init(ByRef Menu As CLE__MENU, ByRef Param As CLE__CLDP, Optional ByVal Ditta As String = "", Optional ByRef SharedControls As CLE__EVNT = Nothing) As Boolean
         oMenu = Menu
@@ -389,6 +390,7 @@ Partial Public Class FRMQQVIBF
         Me.Cursor = Cursors.WaitCursor
         Try
             Dim img As System.Drawing.Image = Nothing
+            Dim msNuovo As Stream = Nothing
             Me.picAnteprima.Dock = DockStyle.Fill
             Me.picAnteprima.BackColor = Color.White
             Me.picAnteprima.ToolTip = String.Empty
@@ -435,11 +437,16 @@ Partial Public Class FRMQQVIBF
                     ms = oCleVibf.GeneraThumbDocNonVisualizzabile(strEstFile, Me.picAnteprima.Width, Me.picAnteprima.Height)
                     img = Image.FromStream(ms)
                 End If
+                msNuovo = ms
             End If
 
             ' img is still Nothing when there is no current document or its stream is empty, so
             ' the preview is cleared.
+            Dim imgPrec As System.Drawing.Image = Me.picAnteprima.Image
             Me.picAnteprima.Image = img
+            If imgPrec IsNot Nothing Then imgPrec.Dispose()
+            If msAnteprima IsNot Nothing Then msAnteprima.Dispose()
+            msAnteprima = msNuovo
 
         Catch Exc As Exception
             CLN__STD.GestError(Exc, Me, , oApp.InfoError, oApp.ErrorLogFile)
@@ -513,6 +520,7 @@ Partial Public Class FRMQQVIBF
             Me.lbNumMassDoc.Text = String.Format(" di {0}", oCleVibf.iNumDocTrovati)
 
             Me.edNumeroDoc.Text = oCleVibf.iNumDocEdit.ToString()
+            bRefreshEd = True
 
 
         Catch Exc As Exception
@@ -707,13 +715,13 @@ Partial Public Class FRMQQVIBF
             ' A Nothing StreamFile throws here. The Catch reports it and the function returns
             ' False.
             If oCleVibf.oDocCorrente IsNot Nothing AndAlso oCleVibf.oDocCorrente.StreamFile.Length > 0 Then
-                ' Example: a 25,000,000-byte stream gives 2500, above C_MAXFILESIZEKB (1000), so
-                ' the user is asked first. 5,000,000 bytes gives 500 and opens without asking. The
-                ' limit is crossed just above 10,000,000 bytes.
-                Dim lgrandezzaKB As Long = CLng(oCleVibf.oDocCorrente.StreamFile.Length / 10000)
+                ' Example: a 2,000,000-byte stream gives 1953, above C_MAXFILESIZEKB (1000), so
+                ' the user is asked first. 500,000 bytes gives 488 and opens without asking. The
+                ' limit is crossed just above 1,024,000 bytes.
+                Dim lgrandezzaKB As Long = CLng(oCleVibf.oDocCorrente.StreamFile.Length / 1024)
                 If lgrandezzaKB > C_MAXFILESIZEKB Then
                     ' Cancel is the default button and returns False.
-                    If oApp.MsgBoxInfoOkCancel_DefCancel(String.Format("Le dimensioni del file da scaricare sono {0} MB. Procedo? ", lgrandezzaKB)) = DialogResult.OK Then
+                    If oApp.MsgBoxInfoOkCancel_DefCancel(String.Format("Le dimensioni del file da scaricare sono {0:0.##} MB. Procedo? ", lgrandezzaKB / 1024)) = DialogResult.OK Then
                         ControlloGrandezzaFile = True
                         Exit Function
                     Else
