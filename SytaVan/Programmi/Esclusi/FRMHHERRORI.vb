@@ -107,10 +107,12 @@ Public Class FRMHHERRORI
 
         ' Only this one page is drawn and HasMorePages stays False, so output is a single page;
         ' text that does not fit inside the margin rectangle is cut off.
-        e.Graphics.DrawString(Me.edMessage.Text, _
-                           New System.Drawing.Font("Verdana", 8, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point), _
-                           System.Drawing.Brushes.Black, _
-                           New System.Drawing.RectangleF(e.MarginBounds.X, e.MarginBounds.Y, e.MarginBounds.Width, e.MarginBounds.Height))
+        Using fntPrint As New System.Drawing.Font("Verdana", 8, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point)
+            e.Graphics.DrawString(Me.edMessage.Text, _
+                               fntPrint, _
+                               System.Drawing.Brushes.Black, _
+                               New System.Drawing.RectangleF(e.MarginBounds.X, e.MarginBounds.Y, e.MarginBounds.Width, e.MarginBounds.Height))
+        End Using
 
     End Sub
 
