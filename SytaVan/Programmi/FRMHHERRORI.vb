@@ -65,14 +65,19 @@ Partial Public Class FRMHHERRORI
                 Me.Cursor = Cursors.Default
             End If
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.ToString, MsgBoxStyle.Critical, Me.oApp.NomeProcedura)
+        Finally
+            printDialog.Dispose()
         End Try
     End Sub
 
     Overridable Sub simplePrintDoc_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles simplePrintDoc.PrintPage
         ' No HasMorePages is set, so one page is printed, with text clipped to the margin
         ' rectangle.
-        e.Graphics.DrawString(Me.edMessage.Text, New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point), Brushes.Black, New RectangleF(e.MarginBounds.X, e.MarginBounds.Y, e.MarginBounds.Width, e.MarginBounds.Height))
+        Using printFont As New Font("Verdana", 8, FontStyle.Regular, GraphicsUnit.Point)
+            e.Graphics.DrawString(Me.edMessage.Text, printFont, Brushes.Black, New RectangleF(e.MarginBounds.X, e.MarginBounds.Y, e.MarginBounds.Width, e.MarginBounds.Height))
+        End Using
     End Sub
 
     Public Overridable Sub lbCopia_LinkClicked(ByVal sender As System.Object, ByVal e As System.Windows.Forms.LinkLabelLinkClickedEventArgs) Handles lbCopia.LinkClicked

@@ -98,7 +98,10 @@ Public Class FRMHHERRORI
                 Me.Cursor = Cursors.Default
             End If
         Catch ex As Exception
+            Me.Cursor = Cursors.Default
             MsgBox(ex.ToString, MsgBoxStyle.Critical, oApp.NomeProcedura)
+        Finally
+            PrintDialog1.Dispose()
         End Try
 
     End Sub
