@@ -152,7 +152,10 @@ Partial Public Class CLEHHBUSF
         Dim strErrore As String = ""
         Try
             oCleFdin = CType(Entity, CLEVEFDIN)
+            If oCleFdin.dsShared Is Nothing OrElse oCleFdin.dsShared.Tables.Count = 0 OrElse oCleFdin.dsShared.Tables("TESTMAG").Rows.Count = 0 Then Return
+
             If Not IsModuloIntegrazioneAbilitato Then Return
+            If Not FattDiffInterattiva_TestEventiBusinessFilePossibili(False) Then Return
 
             If Not objSdk.TrovaCodInternaOggetto("DOC_MAG", NTSCStr(oCleFdin.dsShared.Tables("TESTMAG").Rows(0)!tm_tipork), colCodificaOggetti) Then Return
 
@@ -271,6 +274,7 @@ Partial Public Class CLEHHBUSF
                         ' fails, the save fails, even though the document link above has already
                         ' been made.
                         If dtPrimaNota IsNot Nothing AndAlso dtPrimaNota.Rows.Count > 0 AndAlso Not ocldHhBusF.PrimaNota_LegameConFatturaElettrPassiva(True, NTSCStr(oCleFdin.strDittaCorrente), dtDatregef, nNumregef, nomeFattElettrPass, idSdiFattElettrPass, strErrPrimaNota) Then
+                            strErrore = strErrPrimaNota
                             Return False
                         End If
                     End If
