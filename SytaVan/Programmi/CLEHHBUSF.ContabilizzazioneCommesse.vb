@@ -157,6 +157,7 @@ Partial Class CLEHHBUSF
                     ' same names in AscDir. A caller must take the files before the next call
                     ' writes over them.
                     percorsoCompletoFilePDF = System.IO.Path.Combine(oApp.AscDir, "BNVEFADI_" & nCntReportAux & ".pdf")
+                    If System.IO.File.Exists(percorsoCompletoFilePDF) Then System.IO.File.Delete(percorsoCompletoFilePDF)
                     ' PDF mode is on only around the export of a single report and is turned off
                     ' before the next one.
                     _oMenu.ReportbPDF = True

@@ -120,6 +120,7 @@ Partial Public Class CLEHHBUSF
                         ' nInd in the file name gives each report of the same run its own PDF path
                         ' under AscDir.
                         strFileName = IO.Path.Combine(oApp.AscDir, "BNCRGSOF_" & nInd & ".pdf")
+                        If IO.File.Exists(strFileName) Then IO.File.Delete(strFileName)
                         ' PDF mode is switched on only around the export of this one report and
                         ' reset right after.
                         oMenu.ReportbPDF = True

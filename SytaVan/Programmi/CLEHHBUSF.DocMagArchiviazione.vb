@@ -278,6 +278,7 @@ Partial Public Class CLEHHBUSF
                     ' The file name depends only on the column index, e.g. the second report is
                     ' written as "BNVEBOLL_2.pdf" in AscDir.
                     pathTempFile = System.IO.Path.Combine(oApp.AscDir, "BNVEBOLL_" & CStr(ww) & ".pdf")
+                    If File.Exists(pathTempFile) Then File.Delete(pathTempFile)
                     ' ReportbPDF is True only around this export sequence: target file, run,
                     ' close, then reset to False.
                     objMenu.ReportbPDF = True

@@ -171,6 +171,7 @@ Partial Public Class CLEHHBUSF
                         ' File names depend only on the column index, so every run reuses
                         ' BNVEFDIN_1.pdf, BNVEFDIN_2.pdf and so on in AscDir.
                         nomeFile = System.IO.Path.Combine(oApp.AscDir, "BNVEFDIN_" & i & ".pdf")
+                        If File.Exists(nomeFile) Then File.Delete(nomeFile)
                         oMenu.ReportbPDF = True
                         oMenu.ReportPDF(NTSCInt(vntRitorno(0, i)), nomeFile)
                         oMenu.ReportPEVaiPDF(NTSCInt(vntRitorno(0, i)))

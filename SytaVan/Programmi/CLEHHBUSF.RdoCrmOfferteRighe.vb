@@ -100,6 +100,7 @@ Partial Public Class CLEHHBUSF
                         ' Files go to AscDir with the row index in the name, for example row 1
                         ' gives BNRAGRDA1.pdf. The same names are used on every call.
                         pdfPath = System.IO.Path.Combine(oApp.AscDir, "BNRAGRDA" & myRow & ".pdf")
+                        If System.IO.File.Exists(pdfPath) Then System.IO.File.Delete(pdfPath)
                         oMenu.ReportbPDF = True
                         oMenu.ReportPDF(NTSCInt(myArray.GetValue(0, myRow)), pdfPath)
                         oMenu.ReportPEVaiPDF(NTSCInt(myArray.GetValue(0, myRow)))
@@ -375,6 +376,7 @@ Partial Public Class CLEHHBUSF
 
                     ' Row 1 gives BNRAGSRO_1.pdf in AscDir. The names are the same on every call.
                     pdfPath = System.IO.Path.Combine(oApp.AscDir, "BNRAGSRO_" & myRow & ".pdf")
+                    If System.IO.File.Exists(pdfPath) Then System.IO.File.Delete(pdfPath)
                     oMenu.ReportbPDF = True
                     oMenu.ReportPDF(NTSCInt(myArray.GetValue(0, myRow)), pdfPath)
                     oMenu.ReportPEVaiPDF(NTSCInt(myArray.GetValue(0, myRow)))
