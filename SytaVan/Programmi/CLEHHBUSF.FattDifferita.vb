@@ -337,7 +337,7 @@ Partial Public Class CLEHHBUSF
             For Each myRow In dRow
 
                 ' The keys for each selected row are rebuilt before its archived data is deleted.
-                Me.FattDifferita_CreaArrayValoriChiavi(False, informazioniSalvataggio, myRow)
+                If Not Me.FattDifferita_CreaArrayValoriChiavi(False, informazioniSalvataggio, myRow) Then Continue For
 
                 Me.CancellaDati("DOC_MAG", informazioniSalvataggio)
 
