@@ -527,6 +527,7 @@ Partial Public Class CLEHHBUSF
         While sr.Peek <> -1
             letto &= sr.ReadLine()
         End While
+        sr.Close()
 
         If letto.Trim <> "" Then
             nomeKey = letto.Trim
@@ -759,6 +760,7 @@ Partial Public Class CLEHHBUSF
             Flds.strPar1 = strBarcode
             objForm.Init(CType(oApp.oMenu, CLE__MENU), Flds, codditt)
             objForm.ShowDialog()
+            objForm.Dispose()
             bBarcodeInserito = Flds.bPar1
             bBarcodeMantieniFile = Flds.bPar2
             ' strBarcode is overwritten only when the dialog reports a barcode was inserted;
