@@ -357,9 +357,9 @@ Partial Public Class CLEHHBUSF
                 ArchiviazioneTramiteBarcodeGenerici(True, bBarcordeMantieniFile, strBarcodeGenerico, "CRM_OFFERTE", NTSCStr(CFRM.dsShared.Tables("TESTA").Rows(0)("et_tipork")), NTSCStr(CFRM.dsShared.Tables("TESTA").Rows(0)("et_serie")), "*", infoSalvataggio)
             End If
 
-            ' The old number passed here is numOff. For an existing quote that is already the
-            ' current number, so only the version can differ from the new keys.
-            If bRighe Then CRM_OfferteRighe_FascicolazioneAutomaticaAggiornamentoVersione(NTSCInt(CFRM.dsShared.Tables("TESTA").Rows(0)("et_numdoc")), NTSCInt(CFRM.dsShared.Tables("TESTA").Rows(0)("et_vers")), numOff, Me.RevPreSalvataggioOffertaCRM)
+            ' The old number and version passed here are the pre-save ones, so both can differ
+            ' from the new keys.
+            If bRighe Then CRM_OfferteRighe_FascicolazioneAutomaticaAggiornamentoVersione(NTSCInt(CFRM.dsShared.Tables("TESTA").Rows(0)("et_numdoc")), NTSCInt(CFRM.dsShared.Tables("TESTA").Rows(0)("et_vers")), Me.NumPreSalvataggioOffertaCRM, Me.RevPreSalvataggioOffertaCRM)
 
             'se è abilitata la fascicolazione automatica allora vado a fascicolare il documento 
             Me.CRM_Offerte_FascicolazioneAutomaticaAggiornamentoVersione()
