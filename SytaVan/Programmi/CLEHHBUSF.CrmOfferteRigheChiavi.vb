@@ -64,10 +64,9 @@ Partial Public Class CLEHHBUSF
 
             dtRigheCRM = Me.ocldHhBusF.CRM_Offerte_GetRighe(NTSCStr(ocoCRM_OfferteRighe.dsShared.Tables("TESTA").Rows(0)("codditt")), NTSCStr(ocoCRM_OfferteRighe.dsShared.Tables("TESTA").Rows(0)("et_tipork")), NTSCInt(ocoCRM_OfferteRighe.dsShared.Tables("TESTA").Rows(0)("et_anno")), NTSCStr(ocoCRM_OfferteRighe.dsShared.Tables("TESTA").Rows(0)("et_serie")), numOfferta, versOfferta)
 
-            ' If the offer has no lines left, this returns True with both outputs Nothing. Callers
-            ' then remove nothing and refresh nothing, even though archive records exist.
-            If dtRigheCRM Is Nothing OrElse dtRigheCRM.Rows.Count = 0 Then
-                Return True
+            ' If the offer has no lines left, every archived line is treated as deleted.
+            If dtRigheCRM Is Nothing Then
+                dtRigheCRM = tabellaGestRig.Clone
             End If
 
             ReDim colonneDistinct(5)
