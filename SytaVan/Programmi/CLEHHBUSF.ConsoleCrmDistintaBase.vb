@@ -245,6 +245,7 @@ Partial Public Class CLEHHBUSF
         Finally
 
             RestoreDefaultForceNoViewFormMultireport()
+            If Not oMenu Is Nothing Then oMenu.ReportbPDF = False
 
         End Try
 

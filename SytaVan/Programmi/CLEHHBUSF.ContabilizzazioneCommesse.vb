@@ -187,6 +187,7 @@ Partial Class CLEHHBUSF
             GestException(ex)
         Finally
             RestoreDefaultForceNoViewFormMultireport()
+            If Not _oMenu Is Nothing Then _oMenu.ReportbPDF = False
         End Try
 
     End Function

@@ -152,6 +152,7 @@ Partial Public Class CLEHHBUSF
             ' Runs on every exit, including Return False and exceptions thrown by ReportPEInit.
             ' The forced no-view flag set before ReportPEInit never outlives this call.
             Me.RestoreDefaultForceNoViewFormMultireport()
+            If Not oMenu Is Nothing Then oMenu.ReportbPDF = False
         End Try
     End Function
 
@@ -569,6 +570,7 @@ Partial Public Class CLEHHBUSF
     ''' </summary>
     Public Overridable Function CRM_Opportunita_Salvataggio(ByVal bNew As Boolean) As Boolean
         Dim informazioniSalvataggio As Utility.ClsBusSalvataggio = Nothing
+        Dim informazioniFascicolazione As Utility.ClsBusSalvataggio = Nothing
         Dim objEntity As CLECROPPO = Nothing
 
         Try
@@ -599,7 +601,7 @@ Partial Public Class CLEHHBUSF
                 '3023_1
                 'spostata "prima" dell'archiviazione da archiviare come allegato!
                 If Not CRM_Opportunita_FascicolazioneAutomatica(objEntity.dsShared.Tables("OPPORTUN").Rows(0)("codditt").ToString,
-                                                              CInt(objEntity.dsShared.Tables("OPPORTUN").Rows(0)("op_codoppo")), False, informazioniSalvataggio, False) Then
+                                                              CInt(objEntity.dsShared.Tables("OPPORTUN").Rows(0)("op_codoppo")), False, informazioniFascicolazione, False) Then
                     Return False
                 End If
 

@@ -304,6 +304,7 @@ Partial Public Class CLEHHBUSF
             GestException(Err)
         Finally
             RestoreDefaultForceNoViewFormMultireport()
+            If Not objMenu Is Nothing Then objMenu.ReportbPDF = False
         End Try
     End Function
 

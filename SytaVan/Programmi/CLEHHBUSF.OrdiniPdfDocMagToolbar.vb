@@ -145,6 +145,7 @@ Partial Public Class CLEHHBUSF
 
         Finally
             RestoreDefaultForceNoViewFormMultireport()
+            If Not objMenuReport Is Nothing Then objMenuReport.ReportbPDF = False
         End Try
 
     End Function

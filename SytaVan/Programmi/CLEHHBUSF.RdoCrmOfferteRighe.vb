@@ -130,6 +130,7 @@ Partial Public Class CLEHHBUSF
             ' anything after it, cannot leave the forced no-view setting active. The early return
             ' for a missing form happens before the flag is set.
             Call RestoreDefaultForceNoViewFormMultireport()
+            If Not oMenu Is Nothing Then oMenu.ReportbPDF = False
         End Try
     End Function
 
@@ -399,6 +400,7 @@ Partial Public Class CLEHHBUSF
             ' Restored again for the same reason as in RDA_GeneraPDF: an exception after the flag
             ' was set must not leave it changed.
             Call RestoreDefaultForceNoViewFormMultireport()
+            If Not oMenu Is Nothing Then oMenu.ReportbPDF = False
         End Try
     End Function
 
