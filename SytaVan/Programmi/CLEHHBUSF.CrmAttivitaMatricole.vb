@@ -160,6 +160,7 @@ Partial Public Class CLEHHBUSF
     ''' </summary>
     Public Overridable Function CRM_Attivita_Salvataggio() As Boolean
         Dim informazioniSalvataggio As Utility.ClsBusSalvataggio = Nothing
+        Dim informazioniFascicolazione As Utility.ClsBusSalvataggio = Nothing
         Dim c As CLECRCRAC = Nothing
 
         Try
@@ -180,7 +181,7 @@ Partial Public Class CLEHHBUSF
             ' Both flags are False here, so this save path asks FascicolazioneAutomaticaPossibile
             ' for no message. ca_codcrac is read as an object and converted to Integer for the
             ' call.
-            If Not CRM_Attivita_FascicolazioneAutomatica(c.dsShared.Tables("CRACT").Rows(0)("codditt").ToString(), c.dsShared.Tables("CRACT").Rows(0)("ca_codcrac"), False, informazioniSalvataggio, False) Then Return False
+            If Not CRM_Attivita_FascicolazioneAutomatica(c.dsShared.Tables("CRACT").Rows(0)("codditt").ToString(), c.dsShared.Tables("CRACT").Rows(0)("ca_codcrac"), False, informazioniFascicolazione, False) Then Return False
 
             'lancio chiamata blocco salvataggio a sdk
             AggiornaDati("CRM_ATTIVITA", informazioniSalvataggio)
