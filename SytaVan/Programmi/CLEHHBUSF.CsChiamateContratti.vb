@@ -209,9 +209,9 @@ Partial Public Class CLEHHBUSF
 
             ' Test di inizializzazione: controlla la presenza delle informazioni di base per attivare la funzione.
             If Not Me.IsModuloIntegrazioneAbilitato() Or Not Me.IsModuloArchiviazioneAbilitato() Then Exit Sub
-            ' Rows(0) is read with no row-count check. If ATTIVIT has no rows, it throws before
-            ' the Nothing test can run, GestException handles it, and nothing is archived.
-            If Not CS_GestChiamate_ATTIVIT_TestEventiBusinessFilePossibili(oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows(0)) Then Exit Sub
+            ' If ATTIVIT has no rows, Nothing is passed, so the test shows the message about
+            ' selecting an activity and nothing is archived.
+            If Not CS_GestChiamate_ATTIVIT_TestEventiBusinessFilePossibili(If(oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows.Count > 0, oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows(0), Nothing)) Then Exit Sub
 
             ' Acquisizione record corrente su cui operare, in relazione al loop.
             If Not Me.CS_GestChiamate_ATTIVIT_CreaArrayValoriChiavi(informazioniSalvataggio, oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows(0)) Then Exit Sub
@@ -239,7 +239,7 @@ Partial Public Class CLEHHBUSF
 
             ' Test di inizializzazione: controlla la presenza delle informazioni di base per attivare la funzione.
             If Not Me.IsModuloIntegrazioneAbilitato() Then Exit Sub
-            If Not CS_GestChiamate_ATTIVIT_TestEventiBusinessFilePossibili(oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows(0)) Then Exit Sub
+            If Not CS_GestChiamate_ATTIVIT_TestEventiBusinessFilePossibili(If(oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows.Count > 0, oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows(0), Nothing)) Then Exit Sub
 
             ' Acquisizione record corrente su cui operare, in relazione al loop.
             If Not Me.CS_GestChiamate_ATTIVIT_CreaArrayValoriChiavi(informazioniSalvataggio, oclebusfCoclifor.dsShared.Tables("ATTIVIT").Rows(0)) Then Exit Sub
