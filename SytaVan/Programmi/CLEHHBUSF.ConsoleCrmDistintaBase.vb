@@ -219,6 +219,7 @@ Partial Public Class CLEHHBUSF
                         ' The file name depends only on the report index, so every call reuses the
                         ' same paths in AscDir.
                         strFilePDF = Path.Combine(oApp.AscDir, "BNCSGSCO_" & inti & ".pdf")
+                        File.Delete(strFilePDF)
                         ' ReportbPDF is switched on only around the export and then switched off
                         ' again.
                         oMenu.ReportbPDF = True
