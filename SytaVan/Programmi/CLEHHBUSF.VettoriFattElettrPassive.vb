@@ -519,7 +519,7 @@ Partial Public Class CLEHHBUSF
             Return strXML
 
         Catch ex As Exception
-
+            GestException(ex)
             Return Nothing
         End Try
 
@@ -582,6 +582,11 @@ Partial Public Class CLEHHBUSF
             strFileName = Path.GetTempPath() & NomeFile
             System.IO.File.WriteAllBytes(strFileName, streamAllegato)
 
+            If IsEstensioneEseguibile(strFileName) Then
+                GestMessaggi("MSG_INFO", True, "Allegato salvato in " & strFileName & " ma non aperto: tipo di file non visualizzabile")
+                Return False
+            End If
+
             If IsSBC() Then
                 VisualizzaFileSuSbc(strFileName)
             Else
@@ -594,6 +599,12 @@ Partial Public Class CLEHHBUSF
             Return False
         End Try
 
+    End Function
+
+    Private Function IsEstensioneEseguibile(ByVal strFileName As String) As Boolean
+        Dim strEstensione As String = Path.GetExtension(strFileName.TrimEnd("."c, " "c)).ToLowerInvariant()
+        Dim arrEseguibili() As String = {".exe", ".com", ".bat", ".cmd", ".scr", ".pif", ".vbs", ".vbe", ".js", ".jse", ".wsf", ".wsh", ".ps1", ".msi", ".msp", ".hta", ".lnk", ".cpl", ".reg", ".jar", ".msc", ".scf", ".url", ".inf", ".dll", ".application", ".appref-ms"}
+        Return Array.IndexOf(arrEseguibili, strEstensione) >= 0
     End Function
 
 #End Region
