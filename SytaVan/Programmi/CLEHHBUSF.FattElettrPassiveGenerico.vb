@@ -70,11 +70,18 @@ Partial Public Class CLEHHBUSF
                 If Not FattElettr_GetFattElettrFromP7m(strFileTrovato, objFattElettr, streamXml, versione, strErrore) Then Return False
             ElseIf strEstensione.ToLower = ".xml" Then
 
-                If Not Utility.ClsVersione.GetVersioneXmlFatturaElettr(strFileTrovato, versione) Then Return False
+                If Not Utility.ClsVersione.GetVersioneXmlFatturaElettr(strFileTrovato, versione) Then
+                    strErrore = "Impossibile determinare la versione della fattura elettronica " & nomeFattura
+                    Return False
+                End If
 
                 ' The file is read fully into memory here because the Finally below removes its
-                ' folder before the caller can use it.
-                streamXml = GetUTF8ByteArray(File.ReadAllText(strFileTrovato))
+                ' folder before the caller can use it. It is decoded with the encoding that its
+                ' byte order mark or XML declaration names, then passed on as UTF-8.
+                Using lettoreXml As New XmlTextReader(strFileTrovato) With {.XmlResolver = Nothing}
+                    lettoreXml.Read()
+                    streamXml = GetUTF8ByteArray(File.ReadAllText(strFileTrovato, lettoreXml.Encoding))
+                End Using
                 If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, strErrore) Then Return False
 
             Else
@@ -206,11 +213,16 @@ Partial Public Class CLEHHBUSF
                     ' before being combined with the folder.
                     Dim strFile As String = Path.Combine(strCartellaFattura, ValidaNomeFile(CStr(allegato.NomeAttachment)))
                     ' The folder was emptied above, so a name clash can only come from two
-                    ' attachments of this invoice with the same cleaned name; the later one gets a
-                    ' "_yyyyMMddhhmmss" suffix.
+                    ' attachments of this invoice with the same cleaned name; the later ones get a
+                    ' "_yyyyMMddhhmmss" suffix, plus a counter when that name is taken too.
                     If File.Exists(strFile) Then
                         Dim strNomeFile As String = Path.GetFileNameWithoutExtension(strFile) & "_" & String.Format("{0:yyyyMMddhhmmss}", Date.Now) & Path.GetExtension(strFile)
                         strFile = Path.Combine(strCartellaFattura, strNomeFile)
+                        Dim nProgressivo As Integer = 1
+                        While File.Exists(strFile)
+                            nProgressivo += 1
+                            strFile = Path.Combine(strCartellaFattura, Path.GetFileNameWithoutExtension(strNomeFile) & "_" & nProgressivo & Path.GetExtension(strNomeFile))
+                        End While
                     End If
                     File.WriteAllBytes(strFile, allegato.Attachment)
                 Next

@@ -99,8 +99,6 @@ Partial Public Class CLEHHBUSF
     ''' Fetches the archived invoice XML, detects its format version and deserializes it into
     ''' objFattElettr. objFattElettr is reset first, so on any failure the caller gets Nothing. When
     ''' the XML fetch fails, that call shows its own message and strErrore is left untouched.
-    ''' strErrore is also left untouched when the version cannot be detected, so it can be empty
-    ''' when False is returned.
     ''' </summary>
     Public Overridable Function FattElettr_GetFatturaArchiviata(ByVal strDittaBus As String _
                                                               , ByVal idBusinessFile As Integer _
@@ -118,13 +116,20 @@ Partial Public Class CLEHHBUSF
 
                 Dim versioneTrovataFatt As Utility.ClsVersione.VersioneFatturaElettronica
                 If Not Utility.ClsVersione.GetVersioneXmlFatturaElettr(strPathFileXml, versioneTrovataFatt) Then
+                    strErrore = "Impossibile determinare la versione della fattura elettronica " & nomeDocumento
                     Return False
                 End If
 
-                ' The whole file is loaded into memory as text and then converted to a byte array
-                ' for deserialization.
+                ' The whole file is loaded into memory as text, decoded with the encoding that its
+                ' byte order mark or XML declaration names, and then converted to a UTF-8 byte
+                ' array for deserialization.
+                Dim strTestoXml As String
+                Using lettoreXml As New XmlTextReader(strPathFileXml) With {.XmlResolver = Nothing}
+                    lettoreXml.Read()
+                    strTestoXml = File.ReadAllText(strPathFileXml, lettoreXml.Encoding)
+                End Using
                 If Not FattElettr_GetObjFattElettrStreamXml(versioneTrovataFatt _
-                                                       , GetUTF8ByteArray(File.ReadAllText(strPathFileXml)) _
+                                                       , GetUTF8ByteArray(strTestoXml) _
                                                        , objFattElettr _
                                                        , strErrore) Then
                     Return False
