@@ -634,7 +634,7 @@ Partial Public Class CLEHHBUSF
             ' The folder lies under oApp.AscDir and is named "Email" followed by day, month,
             ' two-digit year, hour, minute and second. Two archivings started in the same second
             ' share one folder, and an existing folder is reused rather than emptied.
-            pathCartellaFiles = IO.Path.Combine(oApp.AscDir, "Email" & Date.Now.ToString("ddMMyyhhmmss"))
+            pathCartellaFiles = IO.Path.Combine(oApp.AscDir, "Email" & Date.Now.ToString("ddMMyyHHmmss"))
             pathFileDest = ""
 
             If Not IO.Directory.Exists(pathCartellaFiles) Then
