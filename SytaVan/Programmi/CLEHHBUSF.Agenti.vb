@@ -124,7 +124,7 @@ Partial Public Class CLEHHBUSF
                 Exit Sub
             End If
 
-            Call Me.VisualizzaFascicoloAutomatico("ANAGRAFE_MAG", informazioniFascicolazione)
+            Call Me.VisualizzaFascicoloAutomatico("AGENTI", informazioniFascicolazione)
 
         Catch ex As Exception
             Me.GestException(ex)
