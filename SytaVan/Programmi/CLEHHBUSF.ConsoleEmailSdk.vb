@@ -536,7 +536,6 @@ Partial Public Class CLEHHBUSF
             If Not EseguiInserimentoDaSdk(Me.objSdk, oApp.User.Nome, CType(oApp.Db, CLA__DBAS).Nome, _
                                             Me.Entity.strDittaCorrente, oggetto, tipoOggetto, serie, registro, dataRowPerMappatura, informazioniSalvataggio, _
                                             nHandleForm, strErrori) Then
-                GestMessaggi("", True, strErrori)
                 Return False
             End If
 
@@ -594,7 +593,7 @@ Partial Public Class CLEHHBUSF
     Public Overridable Function VisualizzazioneDaSdk(ByVal oggetto As String, ByVal tipoOggetto As String, ByVal serie As String, ByVal registro As String, _
                                                                         ByVal dataRowPerMappatura As DataRow, ByRef informazioniSalvataggio As Utility.ClsBusSalvataggio) As Boolean
 
-        Return Me.VisualizzazioneDaSdk(oggetto, tipoOggetto, Me.Entity.strDittaCorrente, serie, registro, Nothing, informazioniSalvataggio)
+        Return Me.VisualizzazioneDaSdk(oggetto, tipoOggetto, Me.Entity.strDittaCorrente, serie, registro, dataRowPerMappatura, informazioniSalvataggio)
 
     End Function
 
