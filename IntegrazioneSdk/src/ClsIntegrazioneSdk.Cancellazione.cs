@@ -241,6 +241,13 @@ namespace IntegrazioneSdk
                                 foreach (int IdDocumento in dInfo.Value)
                                 {
                                     ListaIdDocumenti.Add(IdDocumento);
+                                    //Controllo se il documento è associato a un lotto chiuso o firmato
+                                    int codLotto;
+                                    if (GestoreFramework.ClsArchiviazSostitutiva.IsRecordAssociatoALotto(dInfo.Key, IdDocumento, out codLotto) &&
+                                        GestoreFramework.ClsArchiviazSostitutiva.GetStatoLotto(codLotto) != ClsStrutture.enumStatoLotto.Aperto)
+                                    {
+                                        bEsistonoFileAssociatiALottiNonAperti = true;
+                                    }
                                 }
                             }
                         }

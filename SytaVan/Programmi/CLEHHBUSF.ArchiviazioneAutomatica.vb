@@ -636,6 +636,7 @@ Partial Public Class CLEHHBUSF
                 Exit Function
             End If
 
+            ' The callers' file arrays end with one empty slot, so UBound is the number of files.
             numCategorie = UBound(nomeFile)
 
 
