@@ -364,8 +364,6 @@ Partial Public Class CLEHHBUSF
             ) As Boolean
 
 
-        Dim msg As String = ""
-
         Try
             'Verifica preventiva invocazione BF
             If Not IsModuloIntegrazioneAbilitato Then Return False
@@ -379,7 +377,7 @@ Partial Public Class CLEHHBUSF
             informazioniSalvataggio.Registro = registro
 
             If Not objSdk.SDKRicerca(informazioniSalvataggio, CodCategoria, ListaFiltri, PathFile, bTutti, bPrimo, bCreaZip, ListaFile, strErrore) Then
-                GestMessaggi("", True, msg)
+                GestMessaggi("", True, strErrore)
                 Return False
             End If
             Return True
