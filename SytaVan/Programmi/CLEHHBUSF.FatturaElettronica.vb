@@ -138,6 +138,8 @@ Partial Public Class CLEHHBUSF
                 Return False
             End If
 
+            Return True
+
         Catch ex As Exception
             GestException(ex)
         End Try
