@@ -47,6 +47,8 @@ Partial Public Class CLEHHBUSF
                     FattElettr_RenderizzaFatturaElettronica(bytesMinisteriale, True, oWebBrowser)
             End Select
 
+            Return True
+
         Catch ex As Exception
             GestException(ex)
             Return False
@@ -585,12 +587,12 @@ Partial Public Class CLEHHBUSF
             ' se la partita iva o il cod fiscale cedente prestatrore sono diversi rispetto a quelli della ditta bs non si importa il documento
             entro = False
             ' Tried first; the tax code below is compared only if the VAT number did not match.
-            If Not entro And Not strAzi_IVA Is Nothing Then
+            If Not entro And Not String.IsNullOrEmpty(strAzi_IVA) Then
                 If strAzi_IVA = strCedPres_IVA Then
                     entro = True
                 End If
             End If
-            If Not entro And Not strAzi_CF Is Nothing Then
+            If Not entro And Not String.IsNullOrEmpty(strAzi_CF) Then
                 If strAzi_CF = strCedPres_CF Then
                     entro = True
                 End If
