@@ -452,7 +452,7 @@ Partial Public Class CLEHHBUSF
                 Return False
             End If
 
-            datUltMod = IntegrazioneSdk.ClsIntegrazioneSdk.GetDataUltMod(DirectCast(oApp.Db, CLA__DBAS).Nome _
+            datUltMod = IntegrazioneSdk.ClsIntegrazioneSdk.GetDataUltMod(oApp.User.Nome _
                                                                           , dittaBus _
                                                                           , DirectCast(oApp.Db, CLA__DBAS).Nome _
                                                                           , nCategoria _
