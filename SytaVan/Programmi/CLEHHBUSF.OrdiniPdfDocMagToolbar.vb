@@ -119,6 +119,7 @@ Partial Public Class CLEHHBUSF
                         ' file is listed only if it exists after export, so a failed export just
                         ' leaves it out.
                         stringaNomefilePdfConPercorso = IO.Path.Combine(oApp.AscDir, "BNORGSOR_" & loop1 & ".pdf")
+                        IO.File.Delete(stringaNomefilePdfConPercorso)
                         objMenuReport.ReportbPDF = True
                         objMenuReport.ReportPDF(NTSCInt(RetPE.GetValue(0, loop1)), stringaNomefilePdfConPercorso)
                         objMenuReport.ReportPEVaiPDF(NTSCInt(RetPE.GetValue(0, loop1)))
