@@ -264,9 +264,9 @@ Partial Public Class CLEHHBUSF
 
             dtRighePresBus = ocldHhBusF.DocMag_GetRighe(NTSCStr(cleVeBoll.dsShared.Tables("TESTA").Rows(0)("codditt")), NTSCStr(cleVeBoll.dsShared.Tables("TESTA").Rows(0)("et_tipork")), CLN__STD.NTSCInt(cleVeBoll.dsShared.Tables("TESTA").Rows(0)("et_anno")), NTSCStr(cleVeBoll.dsShared.Tables("TESTA").Rows(0)("et_serie")), DocMag_Ordini_Testa_GetCampoNumero(cleVeBoll.dsShared.Tables("TESTA").Rows(0)))
 
-            ' With no lines left in the document, both output tables stay Nothing and no archived
-            ' line is treated as removed.
-            If dtRighePresBus Is Nothing OrElse dtRighePresBus.Rows.Count = 0 Then Return True
+            ' When the document lines cannot be read, both output tables stay Nothing. With no
+            ' lines left in the document, every archived line is treated as removed.
+            If dtRighePresBus Is Nothing Then Return True
 
             ' The distinct runs on these five key fields, so a line with several archived records
             ' is classified only once.
