@@ -65,6 +65,7 @@ Public Class CLEHHAMAS
 
         Try
             ' A failure to attach the assembly resolver is ignored, so Init still returns True.
+            RemoveHandler System.AppDomain.CurrentDomain.AssemblyResolve, New System.ResolveEventHandler(AddressOf CLEHHBUSF.ResolveEventHandler)
             AddHandler System.AppDomain.CurrentDomain.AssemblyResolve, New System.ResolveEventHandler(AddressOf CLEHHBUSF.ResolveEventHandler)
         Catch ex As Exception
 

@@ -99,7 +99,7 @@ Partial Public Class CLEHHBUSF
                 IO.File.AppendAllText(pathLogCheckIntegrazione, "---------------------------------------------------------------------------" & vbCrLf & "CHECK PATH DLL BUSINESSFILE" & vbCrLf)
             End If
             For Each asr As Reflection.AssemblyName In System.Reflection.Assembly.GetExecutingAssembly.GetReferencedAssemblies
-                If asr.FullName.Substring(0, asr.FullName.IndexOf(",")) = args.Name.Substring(0, args.Name.IndexOf(",")) Then
+                If asr.FullName.Split(","c)(0) = args.Name.Split(","c)(0) Then
                     Dim sKeyPath As String = ""
                     Dim sBusinessFileAttivo As String = ""
                     Dim sPath As String = ""
@@ -152,7 +152,7 @@ Partial Public Class CLEHHBUSF
                     'salvo il path in cui trovare anche le dll internazionali
                     pathBF = sPath
                     'istanzio il riferimento specifico
-                    Dim assemblyPath As String = Path.Combine(sPath, args.Name.Substring(0, args.Name.IndexOf(",")) & ".dll")
+                    Dim assemblyPath As String = Path.Combine(sPath, args.Name.Split(","c)(0) & ".dll")
                     If bLogCheckIntegrazione Then
                         IO.File.AppendAllText(pathLogCheckIntegrazione, "Assembly path: " & assemblyPath & vbCrLf)
                     End If
@@ -199,10 +199,11 @@ Partial Public Class CLEHHBUSF
 #Region "Procedure Standard"
     ''' <summary>
     ''' The resolver is hooked in the constructor so SDK types from IntegrazioneSdk can be found
-    ''' before they are first used. Each new instance adds another subscription to the shared event,
-    ''' and all of them share one static cache.
+    ''' before they are first used. The handler is subscribed at most once to the shared event,
+    ''' and all instances share one static cache.
     ''' </summary>
     Public Sub New()
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf ResolveEventHandler
     End Sub
 

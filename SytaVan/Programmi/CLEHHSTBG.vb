@@ -36,6 +36,7 @@ Public Class CLEHHSTBG
         Dim clsBF As Object = Nothing
 
         If ocleBusF IsNot Nothing Then Return True
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         If NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEHHSTBG", "BEHHBUSF", clsBF, strErrore, False, "", "") = False Then
             Throw New NTSException(oApp.Tr(Me, 128607611686875000, "ERRORE in fase di creazione Entity BEHHBUSF:" & vbCrLf & "|" & strErrore & "|"))

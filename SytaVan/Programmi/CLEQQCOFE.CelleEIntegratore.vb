@@ -230,6 +230,7 @@ Partial Public Class CLEQQCOFE
         ' The module object is created once and then reused by later calls.
         If Not _ocleBusF Is Nothing Then Return True
 
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "***", "BEHHBUSF", ocleBf, strError) Then
             ' This flag tells callers that the module could not be loaded.

@@ -208,6 +208,7 @@ Public Class CLEQQFAEP
 		Dim strErrore As String = ""
 		Dim obj As Object = Nothing
 		Try
+			RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 			AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 
 			If Not CLN__STD.NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQFAEP", "BEHHBUSF", obj, strErrore, False, "", "") Then

@@ -43,6 +43,7 @@ Public Class CLEQQFEPA
         Dim clsBF As Object = Nothing
 
         If ocleBusF IsNot Nothing Then Return True
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         If NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQFEPA", "BEHHBUSF", clsBF, strErrore, False, "", "") = False Then
             bBusinessFileNonTrovato = True

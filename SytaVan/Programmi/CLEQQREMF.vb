@@ -110,6 +110,7 @@ Public Class CLEQQREMF
         Try
             ' Registered before the eFattura entity is loaded so its dependent assemblies can be
             ' resolved.
+            RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
             AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
             If Not NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQFAEP", "BEHHBUSF", oEntity, errore, False, "", "") Then
                 ThrowRemoteEvent(New NTSEventArgs("", "ERRORE in fase di creazione Entity busf:" & vbCrLf & "|" & errore & "|"))

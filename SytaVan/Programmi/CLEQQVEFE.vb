@@ -41,6 +41,7 @@ Public Class CLEQQVEFE
         Dim clsBF As Object = Nothing
 
         If ocleBusF IsNot Nothing Then Return True
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         If NTSIstanziaDll(oApp.ServerDir, oApp.NetDir, "BEQQVEFE", "BEHHBUSF", clsBF, strErrore, False, "", "") = False Then
             bBusinessFileNonTrovato = True

@@ -38,6 +38,7 @@ Public Class CLEQQVIBF
         oCldQQBF = ocldBase
         oCldQQBF.Init(Me.oApp)
         ' The resolve handler is registered before BEHHBUSF is loaded below.
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         ' IstanziaBusinessFile uses oCleBusF, so it must run after the interface object is
         ' created.

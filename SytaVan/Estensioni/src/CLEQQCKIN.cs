@@ -113,6 +113,7 @@ namespace SytaVan {
   
 				CLEHHBUSF.bResolveEventHandlerTestato = true;
 				//registro il resolvEventHandler per intercettare l'evento di caricamento delle dll fuori dal path della bl
+				AppDomain.CurrentDomain.AssemblyResolve -= CLEHHBUSF.ResolveEventHandler;
 				AppDomain.CurrentDomain.AssemblyResolve += CLEHHBUSF.ResolveEventHandler;
   
   
