@@ -97,7 +97,7 @@ Public Class FRMHHBARCODE
         Else
           ' This pads the code to nine digits after the prefix. For example, "123" becomes
           ' "NTSP#000000123".
-          Me.edBarcode.Text = "NTSP#" & New String("0"c, 9 - Me.edBarcode.Text.Length) & CStr(CInt(Me.edBarcode.Text))
+          Me.edBarcode.Text = "NTSP#" & CStr(CInt(Me.edBarcode.Text)).PadLeft(9, "0"c)
         End If
       End If
 
