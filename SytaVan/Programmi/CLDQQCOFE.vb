@@ -384,7 +384,7 @@ Public Class CLDQQCOFE
         Catch ex As Exception
 
             If Me.IsInTrans Then AnnullaTrans()
-            If myConn.State = ConnectionState.Open Then myConn.Close()
+            If myConn IsNot Nothing AndAlso myConn.State = ConnectionState.Open Then myConn.Close()
 
             Throw New NTSException(CLN__STD.GestError(ex, Me, "", oApp.InfoError))
 
@@ -1537,7 +1537,7 @@ Public Class CLDQQCOFE
         Catch ex As Exception
 
             If Me.IsInTrans Then AnnullaTrans()
-            If dbConn.State = ConnectionState.Open Then dbConn.Close()
+            If dbConn IsNot Nothing AndAlso dbConn.State = ConnectionState.Open Then dbConn.Close()
             Throw New NTSException(CLN__STD.GestError(ex, Me, "", oApp.InfoError))
 
         End Try
@@ -1941,6 +1941,8 @@ Public Class CLDQQCOFE
                 For Each file As String In listaAllegati
 
                     If Not GetStreamFile(file, content, strErrore) Then
+                        If Me.IsInTrans Then AnnullaTrans()
+                        If myConn.State = ConnectionState.Open Then myConn.Close()
                         Return False
                     End If
 
@@ -1997,6 +1999,8 @@ Public Class CLDQQCOFE
 
         Catch ex As Exception
             msgErrore = ex.ToString
+        Finally
+            If fs IsNot Nothing Then fs.Dispose()
         End Try
 
     End Function
@@ -2830,7 +2834,7 @@ Public Class CLDQQCOFE
 
         Catch ex As Exception
             If Me.IsInTrans Then AnnullaTrans()
-            If dbConn.State = ConnectionState.Open Then
+            If dbConn IsNot Nothing AndAlso dbConn.State = ConnectionState.Open Then
                 dbConn.Close()
             End If
             Throw New NTSException(CLN__STD.GestError(ex, Me, "", oApp.InfoError))
@@ -3132,7 +3136,7 @@ Public Class CLDQQCOFE
                         "   CKC.cc_instid = " & instid & " " & vbCrLf & _
                         "   and (" & vbCrLf & _
                         "   TM.codditt is null " & vbCrLf & _
-                        "   or PN.codditt is null " & vbCrLf & _
+                        "   or (PN.codditt is null and " & CStrSQL(IIf(bModuloCogeAttivo, "1", "0")) & "=" & CStrSQL("1") & ") " & vbCrLf & _
                         "   ) " & vbCrLf & _
                         vbCrLf
                 Me.Execute(strSQL, , dbConn)
