@@ -276,9 +276,10 @@ Partial Public Class FRMQQVEFE
 
 
             grdTestata.DataSource = tabTestata
+            Return True
 
         Catch ex As Exception
-
+            CLN__STD.GestErr(ex, Me, "")
         End Try
     End Function
     Public Function SetNumDocBus(ByVal numDocBus As String) As Boolean
