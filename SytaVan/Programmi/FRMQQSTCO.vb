@@ -154,6 +154,7 @@ Public Class FRMQQSTCO
 
             If Not Me.oCleStco.Apri(Me.DittaCorrente, Me.dsStco) Then
                 Me.Close()
+                Exit Sub
             End If
             Me.dcStco.DataSource = Me.dsStco.Tables("HHNTSPJ_FE_StatoContabile")
 
@@ -359,6 +360,8 @@ Public Class FRMQQSTCO
 
         Catch err As Exception
             CLN__STD.GestErr(err, Me, "")
+        Finally
+            If Not ColorDlg Is Nothing Then ColorDlg.Dispose()
         End Try
     End Sub
 
