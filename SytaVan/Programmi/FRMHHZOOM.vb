@@ -297,7 +297,7 @@ Public Partial Class FRMHHZOOM
             Select Case strNomeZoom
                 Case "ZOOMANAGPC"
                     If Me.grvZoom.RowCount = 0 Then
-                        strParam = "NUOV" & ";" & oParam.strCodPdc.PadRight(12) & "0"
+                        strParam = "NUOV" & ";" & oParam.strCodPdc.PadRight(12) & ";0"
                     Else
                         ' The account code is padded to 12 characters and the record code to 9
                         ' digits. Code 42 gives "APRI;<code padded to 12>;000000042".
@@ -498,7 +498,7 @@ Public Partial Class FRMHHZOOM
             ArrCol.SetValue(Me.NtsCol40, 39)
             ' Columns are added from last to first. AggiungiColonna puts each one at VisibleIndex
             ' 0, so the grid ends up in the same order as the table.
-            For i = Me.dsHltb.Tables(0).Columns.Count - 1 To 0 Step -1
+            For i = Math.Min(Me.dsHltb.Tables(0).Columns.Count, 40) - 1 To 0 Step -1
                 AggiungiColonna(Me.dsHltb.Tables(0).Columns(i).ColumnName, i, Me.dsHltb.Tables(0).Columns.Count)
 
                 If i <> 0 Then
