@@ -777,7 +777,7 @@ Public Class CLDQQFAEP
                                                                     ", ie_datreg=" & CDataSQL(NTSCDate(drRow("ie_datreg"))) & _
                                                                     ",ie_numreg=" & NTSCInt(drRow("ie_numreg")) & _
                                                                     ", ie_statoContabile=" & IIf(NTSCInt(drRow("ie_statocontabile")) > 0, NTSCInt(drRow("ie_statocontabile")).ToString, "Null").ToString & _
-                                                                    ", ie_operatoreAssegnato=" & CStrSQL(IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", NTSCStr(drRow("ie_operatoreAssegnato")), "Null")) & _
+                                                                    ", ie_operatoreAssegnato=" & IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", CStrSQL(NTSCStr(drRow("ie_operatoreAssegnato"))), "Null").ToString & _
                                                                     ", ie_codModelloContabile=" & IIf(NTSCInt(drRow("ie_codModelloContabile")) > 0, NTSCInt(drRow("ie_codModelloContabile")).ToString, "Null").ToString & _
                                                                     ", ie_modelloAutomatico=" & CStrSQL(drRow("ie_modelloAutomatico")) & _
                                                                     ", ie_docStampato=" & CStrSQL(drRow("ie_docStampato")) & _
@@ -812,7 +812,7 @@ Public Class CLDQQFAEP
                   " SET ie_motivo_rif=" & CStrSQL_Pers(NTSCStr(drRow("ie_motivo_rif"))) & _
                       ",ie_noteManuali=" & CStrSQL_Pers(NTSCStr(drRow("ie_noteManuali"))) & _
                       ",ie_statoContabile=" & IIf(NTSCInt(drRow("ie_statocontabile")) > 0, NTSCInt(drRow("ie_statocontabile")).ToString, "Null").ToString & _
-                      ", ie_operatoreAssegnato=" & CStrSQL(IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", NTSCStr(drRow("ie_operatoreAssegnato")), "Null")) & _
+                      ", ie_operatoreAssegnato=" & IIf(NTSCStr(drRow("ie_operatoreAssegnato")) <> "", CStrSQL(NTSCStr(drRow("ie_operatoreAssegnato"))), "Null").ToString & _
                       " WHERE ie_nome_fattura=" & CStrSQL(drRow("ie_nome_fattura")) & _
                       " AND ie_id_sdi=" & CStrSQL(drRow("ie_id_sdi")) & _
                       " AND codditt=" & CStrSQL(drRow("codditt"))
