@@ -87,7 +87,7 @@ Partial Public Class FRMAPRIPRIMANOTA
         '
         'edDataRegistrazione
         '
-        Me.edDataRegistrazione.Cursor = System.Windows.Forms.Cursors.SizeNWSE
+        Me.edDataRegistrazione.Cursor = System.Windows.Forms.Cursors.Default
         Me.edDataRegistrazione.EditValue = "01/01/1900"
         Me.edDataRegistrazione.Location = New System.Drawing.Point(142, 48)
         Me.edDataRegistrazione.Name = "edDataRegistrazione"

@@ -1080,7 +1080,7 @@ Partial Public Class FRMQQFAEP
         '
         'ed_DataRegistrazioneDef
         '
-        Me.ed_DataRegistrazioneDef.Cursor = System.Windows.Forms.Cursors.SizeNWSE
+        Me.ed_DataRegistrazioneDef.Cursor = System.Windows.Forms.Cursors.Default
         Me.ed_DataRegistrazioneDef.EditValue = ""
         Me.ed_DataRegistrazioneDef.Location = New System.Drawing.Point(152, 96)
         Me.ed_DataRegistrazioneDef.Name = "ed_DataRegistrazioneDef"
