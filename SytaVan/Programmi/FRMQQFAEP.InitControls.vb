@@ -143,7 +143,7 @@ Partial Public Class FRMQQFAEP
             ie_note.NTSSetParamSTR(oMenu, "Note", 0)
             ie_notificaInviata.NTSSetParamCHK(oMenu, "Notifica inviata", "S", "N")
             ie_msgIdComm.NTSSetParamSTR(oMenu, "msg id committente", 20)
-            ie_numAllegati.NTSSetParamNUM(oMenu, "msg id committente", "0", 9, 0, 999999999)
+            ie_numAllegati.NTSSetParamNUM(oMenu, "Numero allegati", "0", 9, 0, 999999999)
             ie_legataMano.NTSSetParamCHK(oMenu, "Legata manualmente", "S", "N")
             ie_noteManuali.NTSSetParamSTR(oMenu, "Note manuali", 1000, True)
 
