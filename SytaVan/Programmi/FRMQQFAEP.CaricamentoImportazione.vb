@@ -185,7 +185,8 @@ Partial Public Class FRMQQFAEP
             oCleFaep.EsecuzioneSchedulata()
             Me.Close()
         Catch ex As Exception
-
+            GestErr(ex, Me)
+            Me.Close()
         End Try
     End Sub
 
@@ -354,50 +355,61 @@ Partial Public Class FRMQQFAEP
         Dim testoErrore As String = ""
         Dim testoWarning As String = ""
         Dim nomeFile As String = ""
-        ' This variant writes the start line even in interactive runs, not only in batch.
-        ScriviFileSchedulazioni("Inizio sched. import fatt. elettr. passive - ora: " & _
-                                 DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
-        If Not oApp.Batch Then
+        Try
+            ' This variant writes the start line even in interactive runs, not only in batch.
+            ScriviFileSchedulazioni("Inizio sched. import fatt. elettr. passive - ora: " & _
+                                     DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
+            If Not oApp.Batch Then
 
-            Me.Cursor = Cursors.WaitCursor
-        End If
-        lblStato.Text = "Importazione in corso"
-        ' DoEvents lets the label repaint before the long synchronous import blocks the UI thread.
-        Application.DoEvents()
-
-        oCleFaep.EsecuzioneImportFE_PassiveManuale(True, testoErrore)
-
-        If Not oApp.Batch Then
-
-            If testoErrore.Trim <> "" Then
-                '================================
-                ' Messaggio di errore
-                '================================
-                oApp.MsgBoxErr(testoErrore)
-            Else
-                oApp.MsgBoxInfo("Procedura terminata")
+                Me.Cursor = Cursors.WaitCursor
             End If
+            lblStato.Text = "Importazione in corso"
+            ' DoEvents lets the label repaint before the long synchronous import blocks the UI thread.
+            Application.DoEvents()
 
-            ' Here the error text itself is saved to the file as well as shown.
-            If testoErrore.Trim <> "" Then
-                '================================
-                ' Da visualizzare file
-                '================================
-                nomeFile = Path.Combine(oApp.AscDir, "ImportFattElettrMassiva.txt")
-                File.WriteAllText(nomeFile, testoErrore)
-                If oCleFaep.IsSbc Then
-                    IS_ShowFileOnSbc(nomeFile)
+            oCleFaep.EsecuzioneImportFE_PassiveManuale(True, testoErrore)
+
+            If Not oApp.Batch Then
+
+                If testoErrore.Trim <> "" Then
+                    '================================
+                    ' Messaggio di errore
+                    '================================
+                    oApp.MsgBoxErr(testoErrore)
                 Else
-                    Process.Start(nomeFile)
+                    oApp.MsgBoxInfo("Procedura terminata")
                 End If
+
+                ' Here the error text itself is saved to the file as well as shown.
+                If testoErrore.Trim <> "" Then
+                    '================================
+                    ' Da visualizzare file
+                    '================================
+                    nomeFile = Path.Combine(oApp.AscDir, "ImportFattElettrMassiva.txt")
+                    File.WriteAllText(nomeFile, testoErrore)
+                    If oCleFaep.IsSbc Then
+                        IS_ShowFileOnSbc(nomeFile)
+                    Else
+                        Process.Start(nomeFile)
+                    End If
+                End If
+                Apri()
             End If
-            Apri()
-        End If
-        If oApp.Batch = True Then
-            ScriviFileSchedulazioni("Fine sched. import fatt. elettr. passive - ora: " & _
-                                 DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
-            Me.Close()
-        End If
+            If oApp.Batch = True Then
+                ScriviFileSchedulazioni("Fine sched. import fatt. elettr. passive - ora: " & _
+                                     DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss"))
+                Me.Close()
+            End If
+        Catch ex As Exception
+            GestErr(ex, Me)
+        Finally
+            If Not oApp.Batch Then
+                lblStato.Text = ""
+                Application.DoEvents()
+
+                Me.Cursor = Cursors.Default
+            End If
+        End Try
 
     End Sub
 
