@@ -58,7 +58,7 @@ Partial Public Class FRMQQFAEP
                 sSQL = sSQL.Replace("tb_codmodello,", "tb_codmodello AS codicents,").Replace(" tb_regauto,", " CASE WHEN tb_regauto='S' THEN 'Sì' ELSE 'No' END AS tb_regauto, ")
                 oZoom.b_MultiSelezione = False
                 oZoom.NomeDLL = "BNQQMRFP"
-                oZoom.arrDescrizioniColonnePersonalizzate = New String() {"tb_codmodello|Cod.Modello",
+                oZoom.arrDescrizioniColonnePersonalizzate = New String() {"codicents|Cod.Modello",
                                                                            "tb_descrmodello|Descrizione",
                                                                            "tb_causale|Causale",
                                                                            "tb_tipodocumento|Tipo Doc.",
