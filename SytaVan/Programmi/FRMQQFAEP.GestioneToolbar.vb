@@ -64,6 +64,7 @@ Partial Public Class FRMQQFAEP
             frmNotifiche.Init(oMenu, oVetrina, DittaCorrente)
             frmNotifiche.InitExt(oCleFaep, sTitoloVetr, NTSCStr(grvFatt.NTSGetCurrentDataRow()("ie_nome_fattura")), NTSCStr(grvFatt.NTSGetCurrentDataRow()("ie_id_sdi")))
             frmNotifiche.ShowDialog()
+            frmNotifiche.Dispose()
         Catch ex As Exception
             GestErr(ex, Me)
         End Try
@@ -223,7 +224,7 @@ Partial Public Class FRMQQFAEP
                     Dim sFiltroExtClause As String = "select * from (" & _
                                "   select prinot.pn_numreg as CodiceNts, prinot.pn_datreg as [Data reg.],  " & _
                                "  case when pn_darave = 'A' Then 'Fattura' else 'Nota credito' end + ' num. ' + case when rtrim(ltrim(pn_alfdoc))<> '' Then pn_alfdoc + '-' else '' end +" + _
-                               " cast(pn_numdoc as varchar(50))    + ' del ' + CONVERT(varchar, pn_datdoc, 103)    + case when rtrim(ltrim(isnull(pn_alfdoc,'')))<> '' Then ' (' + pnnote.py_numdocex + ')' Else '' End    + ' Totale doc. € ' +" + _
+                               " cast(pn_numdoc as varchar(50))    + ' del ' + CONVERT(varchar, pn_datdoc, 103)    + case when rtrim(ltrim(isnull(pnnote.py_numdocex,'')))<> '' Then ' (' + pnnote.py_numdocex + ')' Else '' End    + ' Totale doc. € ' +" + _
                                " cast(ABS(prinot.pn_importo) as varchar(20)) as [Fattura\Nota credito]  " & _
                                " From prinot" & _
                                " Left Join pnnote On prinot.codditt = pnnote.codditt" & _
@@ -529,11 +530,12 @@ Partial Public Class FRMQQFAEP
 
             If Not dsFaep Is Nothing Then
                 If sFiltroAggiuntivo <> "" Then
-                    sFiltro = sFiltro & sFiltroAggiuntivo & " AND "
+                    sFiltro = sFiltro & sFiltroAggiuntivo
                 End If
 
                 Select Case pSelType
                     Case "S", "N"
+                        If sFiltro <> "" Then sFiltro = sFiltro & " AND "
                         sFiltro = sFiltro & "xx_sel=" & CStrSQL(pSelType)
                 End Select
                 rows = dsFaep.Tables(NOME_TAB).Select(sFiltro)
