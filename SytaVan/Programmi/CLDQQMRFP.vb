@@ -126,8 +126,8 @@ Public Class CLDQQMRFP
 
         Try
 
-            strSQL = "SELECT hh.* " & _
-                     pNomeTab & " WHERE codditt = " & CStrSQL(strDitta)
+            strSQL = "SELECT hh.* FROM " & _
+                     pNomeTab & " hh WHERE codditt = " & CStrSQL(strDitta)
 
             Me.OpenRecordset(strSQL, CLE__APP.DBTIPO.DBAZI, pNomeTab, dsOut)
             Return True
