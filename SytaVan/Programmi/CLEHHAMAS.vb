@@ -500,6 +500,7 @@ Public Class CLEHHAMAS
                 codOggetto = "C"
             Else
                 MyBase.ThrowRemoteEvent(New NTSEventArgs("", "Cod oggetto non valorizzato correrttamente valori ammessi:" & "ORDINI" & " , " & "DOC_MAG" & " , " & "CRM_OFFERTE" & " ."))
+                Return False
             End If
 
             'filtri.tipork
