@@ -130,7 +130,7 @@ Partial Public Class CLDHHBUSF
                 dt = Me.OpenRecordset(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
                 ' Only one or two distinct protocols are handled. With none, both stay 0. With
                 ' more than two, the extra rows are ignored.
-                If dt.Rows.Count = 2 Then
+                If dt.Rows.Count >= 2 Then
                     prot1 = NTSCInt(dt.Rows(0)("mi_numpro"))
                     serieProt1 = NTSCStr(dt.Rows(0)("mi_alfpro")).Trim
                     prot2 = NTSCInt(dt.Rows(1)("mi_numpro"))
