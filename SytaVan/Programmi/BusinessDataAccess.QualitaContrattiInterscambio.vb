@@ -469,7 +469,10 @@ Partial Public Class CLDHHBUSF
                 ' Ciclo per inserire le Causali se più di una e potrebbe essere anche il valore nullo
                 If objFattElettrBody.DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale IsNot Nothing Then
                     For ixCassaPrevidenziale = 0 To objFattElettr.FatturaElettronicaBody(bodyIndex).DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale.Length - 1
-                        Insert_DatiCassaPrevedenziale(objFattElettr.FatturaElettronicaBody(bodyIndex).DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(ixCassaPrevidenziale), oConn, idDatiGenerali, Errore)
+                        If Not Insert_DatiCassaPrevedenziale(objFattElettr.FatturaElettronicaBody(bodyIndex).DatiGenerali.DatiGeneraliDocumento.DatiCassaPrevidenziale(ixCassaPrevidenziale), oConn, idDatiGenerali, Errore) Then
+                            AnnullaTrans()
+                            Return False
+                        End If
                     Next
                 End If
 
