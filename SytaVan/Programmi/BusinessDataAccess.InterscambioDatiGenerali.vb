@@ -194,7 +194,7 @@ Partial Public Class CLDHHBUSF
                      "SELECT " & idDatiGenerali & ", " +
                       "isnull(max([ID_ScontoMaggiorazioneTesta]),0) + 1, " &
                       StandardConversions.CStrSQL(StandardConversions.NTSCStr(objScontoMaggiorazione.Tipo)) & "," &
-                      StandardConversions.CDblSQL(objScontoMaggiorazione.Percentuale) & "," &
+                      StandardConversions.CDblSQL(percentualePerm) & "," &
                       StandardConversions.CDblSQL(StandardConversions.NTSCDec(objScontoMaggiorazione.Importo)) & " FROM HHNTSPJ_FE_ScontoMaggTesta WHERE ID_DatiGenerali = " & idDatiGenerali
 
             Me.Execute(strSQL, , conn)
