@@ -351,18 +351,18 @@ Partial Public Class CLDHHBUSF
                             & ", NULL, @allegato FROM HHNTSPJ_FE_Allegati WHERE ID_DatiGenerali = " & idDatiGenerali
             ' This bypasses Me.Execute and needs conn to be a SqlConnection; any other
             ' DbConnection fails the cast, which is caught and returned as False with the message.
-            Dim cmd As New SqlCommand(sSQL, CType(conn, SqlConnection))
+            Using cmd As New SqlCommand(sSQL, CType(conn, SqlConnection))
 
-            ' SqlClient rejects a command on a connection with a pending local transaction unless
-            ' the command is given that transaction, so traDb must be the transaction open on
-            ' conn.
-            cmd.Transaction = CType(traDb, SqlTransaction)
-            ' The attachment bytes go in as a VarBinary parameter rather than in the SQL text, so
-            ' any content and length is passed unchanged; a Nothing Attachment would be sent as a
-            ' parameter with no value.
-            cmd.Parameters.Add("@allegato", SqlDbType.VarBinary).Value = objAllegati.Attachment
-            cmd.ExecuteNonQuery()
-            cmd.Dispose()
+                ' SqlClient rejects a command on a connection with a pending local transaction unless
+                ' the command is given that transaction, so traDb must be the transaction open on
+                ' conn.
+                cmd.Transaction = CType(traDb, SqlTransaction)
+                ' The attachment bytes go in as a VarBinary parameter rather than in the SQL text, so
+                ' any content and length is passed unchanged; a Nothing Attachment would be sent as a
+                ' parameter with no value.
+                cmd.Parameters.Add("@allegato", SqlDbType.VarBinary).Value = objAllegati.Attachment
+                cmd.ExecuteNonQuery()
+            End Using
 
             Return True
         Catch ex As Exception

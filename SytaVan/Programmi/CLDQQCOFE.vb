@@ -1954,10 +1954,10 @@ Public Class CLDQQCOFE
                     ' The content goes in as a VarBinary parameter because binary data cannot be
                     ' concatenated into the SQL text. New SqlCommand needs myConn to be a
                     ' SqlConnection and must join the open transaction traDb.
-                    Dim command = New SqlCommand(strSQL, myConn) With {.Transaction = traDb}
-                    command.Parameters.Add("@ImageData", SqlDbType.VarBinary).Value = content
-                    command.ExecuteNonQuery()
-                    command.Dispose()
+                    Using command As New SqlCommand(strSQL, myConn) With {.Transaction = traDb}
+                        command.Parameters.Add("@ImageData", SqlDbType.VarBinary).Value = content
+                        command.ExecuteNonQuery()
+                    End Using
 
                 Next
             End If
