@@ -5,7 +5,7 @@ Partial Public Class CLDHHBUSF
   Public Overridable Function PrimaNota_NuovoProgCA(strDitta As String, nProgr As Integer) As Integer
     Dim strMsgErr As String = String.Empty
 
-    ' This stays -1 if reading the counter throws, because exceptions are swallowed.
+    ' This stays -1 until the counter is read; errors are passed on to the caller.
     Dim nValore As Integer = -1
     Try
       nValore = LegNuma(strDitta, "PA", "", 0, True)
@@ -15,6 +15,7 @@ Partial Public Class CLDHHBUSF
       End If
       AggNuma(strDitta, "PA", "", 0, nValore, False, False, "", Nothing)
     Catch Ex As Exception
+      Throw
     End Try
 
     PrimaNota_NuovoProgCA = nValore

@@ -558,12 +558,13 @@ Partial Public Class CLEHHBUSF
     End Function
 
     ''' <summary>
-    ''' An exception is swallowed and the result is 0.
+    ''' An exception is passed on to the caller.
     ''' </summary>
     Public Overridable Function PrimaNota_NuovoProgCA(ByVal nProgr As Integer) As Integer
         Try
             Return ocldHhBusF.PrimaNota_NuovoProgCA(strDittaCorrente, nProgr)
         Catch ex As Exception
+            Throw
         End Try
 
     End Function
