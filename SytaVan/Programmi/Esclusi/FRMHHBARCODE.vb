@@ -86,7 +86,7 @@ Public Class FRMHHBARCODE
                     Exit Sub
                 End If
                 ' For example, "123" becomes "NTSP#000000123".
-                edBarcode.Text = "NTSP#" & New String("0"c, 9 - edBarcode.Text.Length) & CInt(edBarcode.Text)
+                edBarcode.Text = "NTSP#" & CInt(edBarcode.Text).ToString().PadLeft(9, "0"c)
             End If
 
             oPar.bPar1 = True
