@@ -225,7 +225,7 @@ Partial Public Class CLEHHBUSF
         ocldHhBusF = CType(ocldBase, CLDHHBUSF)
         Call ocldHhBusF.Init(oApp)
 
-        Call IstanziaObjUtilityIntegrazione()
+        If Not IstanziaObjUtilityIntegrazione() Then Return False
         Call IstanziaObjUtilityAggiornamentoDb()
 #If Not SBC Then
         ' The registry keys are read here only in builds without the SBC symbol. IsSBC is a
@@ -273,7 +273,11 @@ Partial Public Class CLEHHBUSF
             _oCleBfut = CType(oTmp, CLEQQBFUT)
             RemoveHandler _oCleBfut.RemoteEvent, AddressOf GestisciEventiEntityBfut
             AddHandler _oCleBfut.RemoteEvent, AddressOf GestisciEventiEntityBfut
-            If Not CType(_oCleBfut, CLE__BASN).Init(oApp, oScript, oCleComm, "", False, "", "") Then Return False
+            If Not CType(_oCleBfut, CLE__BASN).Init(oApp, oScript, oCleComm, "", False, "", "") Then
+                RemoveHandler _oCleBfut.RemoteEvent, AddressOf GestisciEventiEntityBfut
+                _oCleBfut = Nothing
+                Return False
+            End If
             Return True
         Catch ex As Exception
             If CLN__STD.GestErrorCallThrow() Then

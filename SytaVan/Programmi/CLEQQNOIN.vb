@@ -55,7 +55,7 @@ Public Class CLEQQNOIN
             ocldHhNoin = CType(ocldBase, CLDQQNOIN)
             ocldHhNoin.Init(oApp)
 
-            IstanziaObjUtilityIntegrazione()
+            If Not IstanziaObjUtilityIntegrazione() Then Return False
 
             Return True
         Catch ex As Exception
@@ -87,7 +87,11 @@ Public Class CLEQQNOIN
             AddHandler _oCleBfut.RemoteEvent, AddressOf GestisciEventiEntityBfut
 
             ' An Init failure returns False without throwing, unlike a failed DLL load.
-            If Not _oCleBfut.Init(oApp, oScript, oCleComm, "", False, "", "") Then Return False
+            If Not _oCleBfut.Init(oApp, oScript, oCleComm, "", False, "", "") Then
+                RemoveHandler _oCleBfut.RemoteEvent, AddressOf GestisciEventiEntityBfut
+                _oCleBfut = Nothing
+                Return False
+            End If
 
             Return True
 

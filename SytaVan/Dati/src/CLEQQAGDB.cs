@@ -30,7 +30,10 @@ namespace SytaVan
 			oCldAgdb = (CLDQQAGDB) ocldBase;
 			oCldAgdb.Init(oApp);
 
-			IstanziaObjUtilityIntegrazione();
+			if (!IstanziaObjUtilityIntegrazione())
+			{
+				return false;
+			}
 
 			return true;
 		}
@@ -60,6 +63,8 @@ namespace SytaVan
 
 				if (! oCleBfut.Init(ref oApp, ref oScript, ref oCleComm, "", false, "", ""))
 				{
+					oCleBfut.RemoteEvent -= GestisciEventiEntityBfut;
+					oCleBfut = null;
 					return false;
 				}
 				return true;
