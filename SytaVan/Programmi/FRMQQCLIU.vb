@@ -648,6 +648,7 @@ Public Class FRMQQCLIU
             '---------------------------------------------------------------------------------------
             If Not Me.oCleCliU.LoadDati(Me.DittaCorrente, NTSCInt(Me.edDaConto.Text), NTSCInt(Me.edAConto.Text), NTSCStr(cmbTipoCliente.SelectedValue), NTSCStr(cmbStato.SelectedValue), Me.dsCliu) Then
                 Me.Close()
+                Exit Sub
             End If
 
             ' In console mode an empty result means there is nothing to fix, so the form closes

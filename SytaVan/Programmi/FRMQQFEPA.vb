@@ -398,6 +398,7 @@ Public Class FRMQQFEPA
             'recupero i dati dall'entity e li carico nel dataset utilizzato come datasource della griglia
             If Not oCleFepa.LoadDati(DittaCorrente, dsFepa, intParam_Anno, strParam_Gruppo) Then
                 Me.Close()
+                Exit Sub
             End If
 
             'se sono in Data controllo che sia stata chiamate da dentro un prg
