@@ -118,6 +118,7 @@ Partial Public Class FRMQQARCA
             'apre le tabelle principali
             If oCleRegu.Apri(DittaCorrente, dsRegu) = False Then
                 Me.Close()
+                Exit Sub
             End If
 
             dcRegu.DataSource = dsRegu.Tables(oCleRegu.strNomeTabella)
