@@ -39,10 +39,12 @@ Public Class CLEQQMAPT
     End Function
 
     Overridable Function AggiornaDatabaseBusiness(ByRef lProgRelease As Integer, ByRef lProgReleaseDll As Integer) As Boolean
+        If ObjBusf Is Nothing Then Return False
         AggiornaDatabaseBusiness = ObjBusf.AggiornaDatabaseBusiness(lProgRelease, lProgReleaseDll)
     End Function
 
     Overridable Function VerificaVersioneDll(ByVal strNomeDll As String, ByVal strVersioneDll As String, ByRef strNuovaVersioneDll As String, ByRef bEseguiRiavvio As Boolean) As Boolean
+        If ObjBusf Is Nothing Then Return False
         VerificaVersioneDll = ObjBusf.VerificaVersioneDll(strNomeDll, strVersioneDll, strNuovaVersioneDll, bEseguiRiavvio)
     End Function
 
@@ -68,6 +70,7 @@ Public Class CLEQQMAPT
         If ocleBusF IsNot Nothing Then Return True
 
         ' Resolve evento di tipo sottoscrizione
+        RemoveHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
         AddHandler AppDomain.CurrentDomain.AssemblyResolve, AddressOf CLEHHBUSF.ResolveEventHandler
 
         ' Instanzia oggetto CLE
@@ -82,7 +85,10 @@ Public Class CLEQQMAPT
         RemoveHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
         AddHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
 
-        If ocleBusF.Init(oApp, oScript, oCleComm, "", False, "", "") = False Then Return False
+        If ocleBusF.Init(oApp, oScript, oCleComm, "", False, "", "") = False Then
+            ocleBusF = Nothing
+            Return False
+        End If
 
         ' Passa il riferimento all'entità
         ocleBusF.Entity = Me
@@ -223,10 +229,10 @@ Public Class CLEQQMAPT
                     ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 0, "Codice pagamento non corretto.")))
                     Exit Sub
                 End If
-                e.Row.Item("xx_descrpagamento") = strDescr
                 ' The payment type comes from the found code's tb_tippaga. Setting it raises the
                 ' column events again for ID_TipoPagamento.
                 e.Row.Item("ID_TipoPagamento") = NTSCShort(dt.Rows(0).Item("tb_tippaga"))
+                e.Row.Item("xx_descrpagamento") = strDescr
             End If
         Catch ex As Exception
             GestErr(ex, Me, "")
