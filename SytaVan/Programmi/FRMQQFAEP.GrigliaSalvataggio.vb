@@ -148,6 +148,8 @@ Partial Public Class FRMQQFAEP
 
         Catch ex As Exception
             Call GestErr(ex, Me, "")
+        Finally
+            oZoom.Dispose()
         End Try
     End Sub
 

@@ -201,6 +201,8 @@ Partial Public Class FRMQQMAPT
             End If
         Catch ex As Exception
             GestErr(ex, Me, "")
+        Finally
+            frmz.Dispose()
         End Try
     End Sub
 
