@@ -125,7 +125,7 @@ Partial Public Class FRMAZIONI
             ' The action code AGGIO skips confirmation; every other code needs Yes on a prompt
             ' that defaults to Yes.
             If NTSCStr(cmbAzione.SelectedValue) <> "AGGIO" Then
-                If oApp.MsgBoxInfoYesNo_DefYes("Confermi l'operazione di " + cmbAzione.SelectedItem.ToString.ToLower + "?") = Windows.Forms.DialogResult.No Then
+                If oApp.MsgBoxInfoYesNo_DefYes("Confermi l'operazione di " + NTSCStr(cmbAzione.Text).ToLower + "?") = Windows.Forms.DialogResult.No Then
                     Exit Sub
                 End If
             End If
