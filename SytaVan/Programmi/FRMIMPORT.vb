@@ -497,6 +497,7 @@ Public Class FRMIMPORT
             ' On this path the form closes without asking for confirmation. If Ricerca fails, it
             ' returns False and the form stays open.
             Me.Close()
+            Return True
 
         Catch ex As Exception
             GestErr(ex, Me, "")
