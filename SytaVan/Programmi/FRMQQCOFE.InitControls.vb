@@ -186,11 +186,11 @@ Partial Public Class FRMQQCOFE
             Dim dttImportoBollo As New DataTable
             dttImportoBollo.Columns.Add("cod", GetType(Decimal))
             dttImportoBollo.Columns.Add("val", GetType(String))
-            ' The cod column is Decimal, so these strings are converted when the rows are added.
-            dttImportoBollo.Rows.Add("2,0000", "2,00")
-            dttImportoBollo.Rows.Add("0,0000", "0,00")
+            ' The cod column is Decimal, so the amounts are given as Decimal values.
+            dttImportoBollo.Rows.Add(2D, "2,00")
+            dttImportoBollo.Rows.Add(0D, "0,00")
             ' A -1 amount is shown as an empty entry, distinct from a real zero stamp.
-            dttImportoBollo.Rows.Add("-1,0000", "")
+            dttImportoBollo.Rows.Add(-1D, "")
             dttImportoBollo.AcceptChanges()
             hh_xxbollo.NTSSetParamCMB(oMenu, "Importo Bollo", dttImportoBollo, "val", "cod")
 
