@@ -553,7 +553,7 @@ Partial Public Class FRMQQCOFE
             ' SDI and DocEasy are handled together. The DocEasy column below follows the opposite
             ' rule, and both appear in the joint case.
             If Not oCleCofe.GestioneDocEasy Or oCleCofe.bGestioneSdiDocEasyCongiunta Then
-                GctlSetVisEnab(tlbScaricoNotifiche, True)
+                If Not oCleCofe.bFatturazioneSemplificata Then GctlSetVisEnab(tlbScaricoNotifiche, True)
                 GctlSetVisEnab(tlbViewNotifiche, True)
                 GctlSetVisEnab(xx_stato_sdi, True)
                 GctlSetVisEnab(xx_stato_pa, True)
