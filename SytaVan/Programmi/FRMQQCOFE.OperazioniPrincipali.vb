@@ -56,6 +56,8 @@ Partial Public Class FRMQQCOFE
 
             strMsg &= "---> Documento: " & Path.GetFileName(strFileNames(i)) & vbCrLf
 
+            Try
+
             strFileSpostamento = ""
 
             If Not oCleCofe.AggiuntaManualeDocumento(strFileNames(i), strMsgErr, strMsgAvvisi, False) Then
@@ -98,6 +100,10 @@ Partial Public Class FRMQQCOFE
 
             End If
 
+            Catch exFile As Exception
+               strMsg &= exFile.Message & vbCrLf
+            End Try
+
             strMsg &= vbCrLf & vbCrLf
 
          Next
@@ -108,7 +114,7 @@ Partial Public Class FRMQQCOFE
          Return True
 
       Catch ex As Exception
-         ' An exception stops the remaining files and replaces the whole accumulated log with the
+         ' An exception outside a single file's import replaces the whole accumulated log with the
          ' exception message.
          strMsg = ex.Message
          Return False
@@ -214,12 +220,13 @@ Partial Public Class FRMQQCOFE
          ' With no archived rows the refresh stops before LetturaStatoDocEasy is called.
          If rows.Length = 0 Then
             oApp.MsgBoxInfo("Nessun sono presenti documenti da aggiornare")
-            Return False
+            Return True
          End If
 
-         oCleCofe.LetturaStatoDocEasy(rows)
+         If Not oCleCofe.LetturaStatoDocEasy(rows) Then Return False
 
          oApp.MsgBoxInfo("Operazione completata")
+         Return True
 
       Catch ex As Exception
          GestErr(ex, Me, "")
@@ -534,6 +541,8 @@ Partial Public Class FRMQQCOFE
 
          Catch ex As Exception
             Return False
+         Finally
+            folderDlg.Dispose()
          End Try
 
          If strPath.Trim = "" Then
@@ -635,11 +644,11 @@ Partial Public Class FRMQQCOFE
             If oApp.MsgBoxInfoYesNo_DefYes("Prima di proseguire è necessario eseguire l'allineamento completo degli stati DocEasy" & vbCrLf & _
                                     "Questa operazione verrà eseguita una tantum e potrebbe richiedere alcuni minuti, procedere?") = DialogResult.Yes Then
 
-               AggiornamentoMassivoStatiDocEasy()
-
-               ' The realignment is marked as done whatever the mass update returned, including
+               ' The realignment is marked as done only when the mass update succeeded, including
                ' when no ARC rows were found.
-               oCleCofe.SetAggiornamentoEseguito()
+               If AggiornamentoMassivoStatiDocEasy() Then
+                  oCleCofe.SetAggiornamentoEseguito()
+               End If
 
                ' EseguiAzioni is not run on this branch, so the user has to start the actions
                ' again after the realignment. If the user declines, the actions run anyway and the
