@@ -271,6 +271,7 @@ Partial Public Class FRMQQCOFE
         End If
       End If
     Catch ex As Exception
+      GestError(ex, Me, "", oApp.InfoError, oApp.ErrorLogFile, True)
     Finally
       Me.Cursor = Cursors.Default
       lblStatoAzione.Text = ""
