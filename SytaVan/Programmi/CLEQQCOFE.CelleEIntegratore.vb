@@ -200,6 +200,7 @@ Partial Public Class CLEQQCOFE
             ' Accepting here stops SalvaRiga from saving the amounts and selection flags a second
             ' time, because it only picks up added or modified rows.
             dsShared.Tables(TESTA).AcceptChanges()
+            Return True
         Catch ex As Exception
             If CLN__STD.GestErrorCallThrow() Then
                 Throw New NTSException(CLN__STD.GestError(ex, Me, , oApp.InfoError))
@@ -244,7 +245,11 @@ Partial Public Class CLEQQCOFE
         RemoveHandler CType(_ocleBusF, CLE__BASN).RemoteEvent, AddressOf GestioneEccezioniBF
         AddHandler CType(_ocleBusF, CLE__BASN).RemoteEvent, AddressOf GestioneEccezioniBF
 
-        If Not _ocleBusF.Init(oApp, oScript, oCleComm) Then Return False
+        If Not _ocleBusF.Init(oApp, oScript, oCleComm) Then
+            RemoveHandler CType(_ocleBusF, CLE__BASN).RemoteEvent, AddressOf GestioneEccezioniBF
+            _ocleBusF = Nothing
+            Return False
+        End If
         ' Entity is set only after Init succeeds.
         _ocleBusF.Entity = Me
         Return True
@@ -325,7 +330,7 @@ Partial Public Class CLEQQCOFE
 
             '-- Salvo le singole righe nel business file
             For Each dr As DataRow In ar
-                SalvaRigaSpecifica(dr)
+                If Not SalvaRigaSpecifica(dr) Then Return False
             Next
 
             '-- Accetto le modifiche

@@ -50,7 +50,10 @@ Public Class CLEQQVEFE
         ocleBusF = clsBF
         RemoveHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
         AddHandler ocleBusF.RemoteEvent, AddressOf GestioneEccezioniBF
-        If ocleBusF.Init(oApp, oScript, oCleComm, "", False, "", "") = False Then Return False
+        If ocleBusF.Init(oApp, oScript, oCleComm, "", False, "", "") = False Then
+            ocleBusF = Nothing
+            Return False
+        End If
         ocleBusF.Entity = Me
         Return True
     End Function
