@@ -160,7 +160,7 @@ Partial Public Class CLEQQCOFE
                 Return False
             End If
 
-            If oCldCofe.ImportFatture(Me.sStringaDescrRigaVuota, Me.bModuloCOGEAttivo, Me.bModuloCOGEAttivo, Me.bForzaScadSaldate, Me.bPopolAutomaticoBeneficiario, Me.bAddNoteADescrRiga, drRows, l_idDatiGenerali) = False Then
+            If oCldCofe.ImportFatture(Me.sStringaDescrRigaVuota, Me.bModuloCOGEAttivo, Me.bModuloCONAIAttivo, Me.bForzaScadSaldate, Me.bPopolAutomaticoBeneficiario, Me.bAddNoteADescrRiga, drRows, l_idDatiGenerali) = False Then
                 Return False
             End If
 
