@@ -1044,7 +1044,7 @@ Partial Public Class CLEQQCOFE
                         fatturaSingola.DatiBeniServizi.DettaglioLinee(i).AliquotaIVA = NTSCDec(FormatNumber((NTSCDec(0)), 2, TriState.UseDefault, TriState.UseDefault, TriState.UseDefault))
                     End If
 
-                    If NTSCStr("Ritenuta").ToUpper = "SI" Then
+                    If NTSCStr(rowDatiLinee("Ritenuta")).ToUpper = "SI" Then
                         fatturaSingola.DatiBeniServizi.DettaglioLinee(i).Ritenuta = FattElettrScambio.RitenutaType.SI
                         fatturaSingola.DatiBeniServizi.DettaglioLinee(i).RitenutaSpecified = True
                     End If

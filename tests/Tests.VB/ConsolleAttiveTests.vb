@@ -44,8 +44,8 @@ Public Class ConsolleAttiveTests
 
     ''' <summary>
     ''' Invoice A 17/2024 of customer 10010001 as the import leaves it in the console's tables: two lines (the first with an item code
-    ''' and a discount), the order with its CIG, the delivery note, the VAT summary and the payment; the document kinds, the states of
-    ''' Business File and DocEasy, the release of the ERP with 3-character series.
+    ''' and a discount, the second subject to withholding), the order with its CIG, the delivery note, the VAT summary and the payment;
+    ''' the document kinds, the states of Business File and DocEasy, the release of the ERP with 3-character series.
     ''' </summary>
     Public Shared Sub FatturaImportata(ByVal database As DatabaseSytaVan)
         TabelleErp.CreaConsolleAttiva(database)
@@ -67,8 +67,8 @@ Public Class ConsolleAttiveTests
                         "ClienteDenominazione, SedeIndirizzo, SedeNumeroCivico, SedeCap, SedeComune, SedeProvincia, SedeNazione, TipoDocumento, Divisa, DataDocumento, NumeroDocumento, " &
                         "ImportoTotaleDocumento, Causale, Art73) VALUES (@p0, 'S', 'ABC1234', 'IT', '09876543210', '09876543210', 'Rossi Srl', 'Via Verdi', '2', '10100', 'Torino', 'TO', 'IT', " &
                         "'TD01', 'EUR', @p1, 'A/17', 246.00, 'Vendita materiale|Consegna marzo', 'NO')", IdFattura, New Date(2024, 3, 15))
-        database.Esegui("INSERT INTO HHNTSPJ_FE_DettLinee (Id_DatiGenerali, Id_DettaglioLinee, NumeroLinea, Descrizione, Quantita, UnitaMisura, PrezzoUnitario, PrezzoTotale, AliquotaIva) " &
-                        "VALUES (@p0, 1, '1', 'Tubo acciaio', 10, 'PZ', 11.00, 100.00, 22.00), (@p0, 2, '2', 'Posa in opera', 1, NULL, 101.64, 101.64, 22.00)", IdFattura)
+        database.Esegui("INSERT INTO HHNTSPJ_FE_DettLinee (Id_DatiGenerali, Id_DettaglioLinee, NumeroLinea, Descrizione, Quantita, UnitaMisura, PrezzoUnitario, PrezzoTotale, AliquotaIva, Ritenuta) " &
+                        "VALUES (@p0, 1, '1', 'Tubo acciaio', 10, 'PZ', 11.00, 100.00, 22.00, NULL), (@p0, 2, '2', 'Posa in opera', 1, NULL, 101.64, 101.64, 22.00, 'SI')", IdFattura)
         database.Esegui("INSERT INTO HHNTSPJ_FE_CodiceArticolo (Id_DatiGenerali, Id_DettaglioLinee, CodiceTipo, CodiceValore) VALUES (@p0, 1, 'INTERNO', 'TUB-10')", IdFattura)
         database.Esegui("INSERT INTO HHNTSPJ_FE_ScontoMaggRighe (Id_DatiGenerali, Id_DettaglioLinee, Tipo, Percentuale, Importo) VALUES (@p0, 1, 'SC', NULL, 10.00)", IdFattura)
         database.Esegui("INSERT INTO HHNTSPJ_FE_DatiRiepilogo (Id_DatiGenerali, AliquotaIva, ImponibileImporto, Imposta, EsigibilitaIVA) VALUES (@p0, 22.00, 201.64, 44.36, 'I')", IdFattura)
@@ -208,7 +208,7 @@ Public Class ConsolleAttiveTests
                 Assert.Equal({"DettaglioLinee", "DettaglioLinee", "DatiRiepilogo"}, Figli(beni))
                 Dim linee As XElement() = beni.Elements("DettaglioLinee").ToArray()
                 Assert.Equal({"NumeroLinea", "CodiceArticolo", "Descrizione", "Quantita", "UnitaMisura", "PrezzoUnitario", "ScontoMaggiorazione", "PrezzoTotale", "AliquotaIVA"}, Figli(linee(0)))
-                Assert.Equal({"NumeroLinea", "Descrizione", "Quantita", "PrezzoUnitario", "PrezzoTotale", "AliquotaIVA"}, Figli(linee(1)))
+                Assert.Equal({"NumeroLinea", "Descrizione", "Quantita", "PrezzoUnitario", "PrezzoTotale", "AliquotaIVA", "Ritenuta"}, Figli(linee(1)))
                 Dim riepilogo As XElement = beni.Element("DatiRiepilogo")
                 Assert.Equal({"AliquotaIVA", "ImponibileImporto", "Imposta", "EsigibilitaIVA"}, Figli(riepilogo))
                 Assert.Equal({"22.00", "201.64", "44.36", "I"}, riepilogo.Elements().Select(Function(x) x.Value).ToArray())

@@ -139,7 +139,7 @@ Public Module TabelleErp
                 "Causale VARCHAR(1000)", "Art73 VARCHAR(2)", "NumeroFatturaPrincipale VARCHAR(20)", "DataFatturaPrincipale DATETIME", "DataImmVeicolo DATETIME", "TotalePercorso VARCHAR(15)")
         Tabella(database, "HHNTSPJ_FE_DettLinee", "Id_DatiGenerali, Id_DettaglioLinee", ID, LINEA, "NumeroLinea VARCHAR(4)", "TipoCessionePrestazione VARCHAR(2)", "Descrizione VARCHAR(1000)",
                 "Quantita DECIMAL(18,8)", "UnitaMisura VARCHAR(10)", "DataInizioPeriodo DATETIME", "DataFinePeriodo DATETIME", "PrezzoUnitario DECIMAL(18,8)", "PrezzoTotale DECIMAL(18,8)",
-                "AliquotaIva DECIMAL(18,2)", "Natura VARCHAR(4) DEFAULT ''", "RiferimentoAmministrazione VARCHAR(20)")
+                "AliquotaIva DECIMAL(18,2)", "Ritenuta VARCHAR(2)", "Natura VARCHAR(4) DEFAULT ''", "RiferimentoAmministrazione VARCHAR(20)")
         Tabella(database, "HHNTSPJ_FE_CodiceArticolo", "", ID, LINEA, "CodiceTipo VARCHAR(35)", "CodiceValore VARCHAR(35)")
         Tabella(database, "HHNTSPJ_FE_ScontoMaggRighe", "", ID, LINEA, "Tipo VARCHAR(2)", "Percentuale DECIMAL(18,2)", "Importo DECIMAL(18,2)")
         Tabella(database, "HHNTSPJ_FE_AltriDatiGest", "", ID, LINEA, "TipoDato VARCHAR(10)", "RiferimentoTesto VARCHAR(60)", "RiferimentoNumero DECIMAL(18,8)", "RiferimentoData DATETIME")
