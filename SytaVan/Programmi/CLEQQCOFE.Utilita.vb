@@ -268,6 +268,8 @@ Partial Public Class CLEQQCOFE
                                                          ByRef dtJoined As DataTable) As Boolean
 
         Dim dttStati As New DataTable
+        Dim bRinominata As Boolean = False
+        Dim colRightAlias As String
 
         Try
             GetStatiInvioProvider(EnumProviderInvio.Tutti, dttStati)
@@ -276,8 +278,6 @@ Partial Public Class CLEQQCOFE
                 ThrowRemoteEvent(New NTSEventArgs("", "Uno dei 2 datatable su cui fare la join è vuoto"))
                 Return False
             End If
-
-            Dim colRightAlias As String
 
             'Preparo le colonne
             For Each col As DataColumn In dtRight.Columns
@@ -313,15 +313,14 @@ Partial Public Class CLEQQCOFE
             'Se nel datatable di destra e in quello di sinistra è presente una colonna con lo stesso nome rinonimo quella di destra
             colRightAlias = colRight & "_2"
             ' This renames the column inside the caller's dtRight table, not a copy; the original
-            ' name is set back near the end.
-            If dtRight.Columns.Contains(colRight) Then dtRight.Columns.Item(colRight).ColumnName = colRightAlias
+            ' name is set back before returning.
+            If dtRight.Columns.Contains(colRight) Then dtRight.Columns.Item(colRight).ColumnName = colRightAlias : bRinominata = True
 
             'Clono il datatable dtLeft, il risultato deve avere la stessa struttura
             Dim dt3 As DataTable = dtLeft.Clone
 
-            'Escludo la colonna right alias dal clone che fa da identica di dtLeft
+            'Aggiungo al clone tutte le colonne di dtRight, compresa la colonna right alias (rimossa alla fine)
             dt3.Columns.AddRange((From dc As DataColumn In dtRight.Columns
-                                  Where dc.ColumnName <> colRightAlias
                                   Select New DataColumn(dc.ColumnName, dc.DataType, dc.Expression, dc.ColumnMapping)).ToArray)
 
             'Controllo che sia presente la colonna in entrambi i datatable
@@ -410,6 +409,7 @@ Partial Public Class CLEQQCOFE
             ' dtRight belongs to the caller, so its key column gets its original name back before
             ' returning.
             dtRight.Columns.Item(colRightAlias).ColumnName = colRight
+            bRinominata = False
             dt3.Columns.Remove(colRightAlias)
 
 
@@ -418,6 +418,8 @@ Partial Public Class CLEQQCOFE
         Catch ex As Exception
             If GestErrorCallThrow() Then Throw New NTSException(GestError(ex, Me))
             ThrowRemoteEvent(New NTSEventArgs("", GestError(ex, Me)))
+        Finally
+            If bRinominata Then dtRight.Columns.Item(colRightAlias).ColumnName = colRight
         End Try
     End Function
 

@@ -221,6 +221,29 @@ Public Class ConsolleAttiveTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub IDocumentiDellErpSiUnisconoAlloStatoInBusinessFileELaSuaTabellaRestaComEra()
+        Dim messaggio As String = ""
+        Using frm As FRMQQCOFE = ConsolleRifiutata(database.Menu(), messaggio)
+            Dim erp As New DataTable(CLEQQCOFE.TESTA)
+            erp.Columns.Add("hh_Id_DatiGenerali", GetType(Integer))
+            erp.Columns.Add("hh_Id_BusinessFile", GetType(Integer))
+            erp.Columns.Add("hh_note_descr", GetType(String))
+            erp.Rows.Add(IdFattura, 7, "")
+            erp.Rows.Add(18, 0, "nota ERP")
+            Dim bf As New DataTable()
+            bf.Columns.Add("ID_Record", GetType(Integer))
+            bf.Columns.Add("xx_stato", GetType(String))
+            bf.Columns.Add("xx_note_bf", GetType(String))
+            bf.Rows.Add(7, "ARC", "nota BF")
+
+            Dim unite As DataTable = Nothing
+            Assert.True(frm.oCleCofe.JoinTwoDataTablesOnOneColumn(erp, bf, "hh_Id_BusinessFile", "ID_Record", CLEQQCOFE.EnumJoinType.LEFT, CLEQQCOFE.STATO_TUTTI_COD, "", "", unite))
+            Assert.Equal({"ARC nota BF", "IMP nota ERP"}, unite.Rows.Cast(Of DataRow)().Select(Function(r) CStr(r("xx_stato")) & " " & CStr(r("hh_note_descr"))).ToArray())
+            Assert.Equal({"ID_Record", "xx_stato", "xx_note_bf"}, bf.Columns.Cast(Of DataColumn)().Select(Function(c) c.ColumnName).ToArray())
+        End Using
+    End Sub
+
     ''' <summary>The console's documents as its list hands them to the actions: id, state, selection, id in Business File, CIG required.</summary>
     Private Shared Function Documenti(ByVal ParamArray righe As Object()()) As DataTable
         Dim dt As New DataTable(CLEQQCOFE.TESTA)
