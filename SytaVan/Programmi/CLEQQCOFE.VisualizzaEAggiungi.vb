@@ -379,6 +379,8 @@ Partial Public Class CLEQQCOFE
                 Return True
             End If
         Catch ex As Exception
+            strError = ex.Message
+            Return False
         End Try
     End Function
 
