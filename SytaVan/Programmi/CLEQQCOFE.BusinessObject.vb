@@ -38,6 +38,7 @@ Partial Public Class CLEQQCOFE
             ' A Nothing or empty array returns True without opening a connection.
             If ((Not dtRorw Is Nothing) AndAlso (dtRorw.Length > 0)) Then
                 cnCon = oCldCofe.ApriDB(CLE__APP.DBTIPO.DBAZI)
+                bCanc = True
                 ' Only the first row's table is checked for the autofattura column, so all rows
                 ' are expected to come from one table.
                 bUtilizzoScadenzarioEsterno = dtRorw(0).Table.Columns.Contains("autofattura")
@@ -70,6 +71,7 @@ Partial Public Class CLEQQCOFE
                                                 NTSCStr(.Item("tm_serie")),
                                                       NTSCInt(.Item("tm_numdoc")), cnCon, strChiave)
 
+                                nNumScad = 0
                                 '.. Reinserimento scadenze
                                 For nRat = 1 To 8
                                     ' The first zero amount ends the list, so any later slots are
