@@ -93,7 +93,9 @@ Public Class CLEQQREMF
 
             Return True
         Catch ex As Exception
-            oLog.PutLog(LogHandler.LogTypeEnum.LOGMSG_WAR, ex.Message, TipoOperazioneEnum.REGISTRAZIONE.ToString, _currentDoc)
+            If oLog IsNot Nothing Then
+                oLog.PutLog(LogHandler.LogTypeEnum.LOGMSG_WAR, ex.Message, TipoOperazioneEnum.REGISTRAZIONE.ToString, _currentDoc)
+            End If
             GestErr(ex, Me)
         End Try
     End Function
@@ -461,11 +463,10 @@ Public Class CLEQQREMF
 
                 'Lettura tabanaz per datretr
                 Dim dttTabAnaz As New DataTable
-                ' TABANAZ is read again for every document. On failure oClePrin is cleared, so
-                ' this object has no posting entity for later calls.
+                ' TABANAZ is read again for every document. On failure the run stops, and the
+                ' posting entity is kept for later calls.
                 If Not ocldBase.ValCodiceDb(strDitta, strDitta, "TABANAZ", "S", "", dttTabAnaz, "", "", "") Then
                     ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 128244110439910996, "ERRORE in fase di lettura ditta:" & vbCrLf & "|" & strDitta)))
-                    oClePrin = Nothing
                     Return False
                 End If
 
@@ -973,7 +974,7 @@ Public Class CLEQQREMF
                         .edNumpro1_Validated(.NUMERO_DOCUMENTO, .NUMPRO1_DOCUMENTO)
                     End If
                     If .dTiporelProtNum2 = 1 Then
-                        .edNumpro2_Validated(.NUMERO_DOCUMENTO, .NUMPRO1_DOCUMENTO)
+                        .edNumpro2_Validated(.NUMERO_DOCUMENTO, .NUMPRO2_DOCUMENTO)
                     End If
                 End If
 
