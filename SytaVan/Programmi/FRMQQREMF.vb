@@ -117,7 +117,7 @@ Public Class FRMQQREMF
             edAData.Text = Date.Today.ToString("dd/MM/yyyy")
             edAOra.NTSSetParam(oMenu, "Da Ora", 8)
             edAOra.Text = "24.00.00"
-            edAOra.NTSSetParam(oMenu, "Riferimenti", 50, True)
+            edRiferimenti.NTSSetParam(oMenu, "Riferimenti", 50, True)
 
             'Carica Utenti business
             oCleRemf.GetBusinessUsers(dttTmp)
