@@ -978,7 +978,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 127989227666562500, "Codice commessa non valido")))
                 End If
-                e.ProposedValue = e.Row("mc_commessa")
+                e.Row("mc_commessa") = 0
                 e.Row("xx_commessa") = ""
                 Exit Sub
             Else
@@ -1005,7 +1005,7 @@ Public Class CLEQQMRFP
                 If CLN__STD.NTSCInt(e.ProposedValue) <> 0 Then
                     ThrowRemoteEvent(New NTSEventArgs("", oApp.Tr(Me, 127989227666562500, "Codice conto non valido")))
                 End If
-                e.ProposedValue = e.Row("mc_contoana")
+                e.Row("mc_contoana") = 0
                 e.Row("xx_contoana") = ""
                 Exit Sub
             Else
