@@ -369,6 +369,8 @@ Partial Public Class FRMQQFAEP
             End If
         Catch ex As Exception
             GestErr(ex, Me)
+        Finally
+            parentForm.Dispose()
         End Try
     End Sub
 

@@ -346,9 +346,10 @@ Partial Public Class FRMQQMRFP
                     End If
 
                     ' The grid rows of the template are deleted before the template row itself. If
-                    ' that step fails, the template is kept and nothing else runs.
+                    ' that step fails, the template is kept and only the bindings are restored.
                     If Not oCleMrfp.CancellaGriglie(NTSCInt(CType(edtb_codmodello, NTSTextBox).Text)) Then
                         oApp.MsgBoxErr("Errore cancellazione griglie")
+                        If bRemoveBinding Then NTSFormAddDataBinding(dcModelli, CType(Me, Control))
                         Exit Sub
                     End If
 
@@ -419,6 +420,8 @@ Partial Public Class FRMQQMRFP
             End If
         Catch ex As Exception
             GestErr(ex, Me, "")
+        Finally
+            oFrmZoom.Dispose()
         End Try
     End Sub
 
