@@ -35,19 +35,19 @@ Partial Public Class FRMQQMRFP
 
                 ' Operator and time are written into the current row before SalvaModello, so they
                 ' are saved with the header.
-                dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_operat") = oApp.User.Nome
-                dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_ultagg") = Now.ToString
+                CType(dcModelli.Current, DataRowView).Row.Item("tb_operat") = oApp.User.Nome
+                CType(dcModelli.Current, DataRowView).Row.Item("tb_ultagg") = Now.ToString
 
                 If valrit = DialogResult.Yes Then
-                    Select Case dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).RowState
+                    Select Case CType(dcModelli.Current, DataRowView).Row.RowState
                         Case DataRowState.Modified, DataRowState.Added
                     End Select
                     If Not oCleMrfp.SalvaModello(False) Then
                         Return False
                     Else
-                        SalvaIva()
-                        SalvaContropartite()
-                        SalvaFornitori()
+                        If Not SalvaIva() Then Return False
+                        If Not SalvaContropartite() Then Return False
+                        If Not SalvaFornitori() Then Return False
                         bDuplica = False
                         bNew = False
 
@@ -114,6 +114,7 @@ Partial Public Class FRMQQMRFP
             Return bSalva
 
         Catch ex As Exception
+            bSalva = False
             GestErr(ex, Me, "")
         Finally
             ' The change flag is cleared only when the row save did not fail.
@@ -146,8 +147,8 @@ Partial Public Class FRMQQMRFP
             If grvLista.NTSGetCurrentDataRow Is Nothing Then Return True
 
             ' Grids are loaded for the current template code and its causale.
-            oCleMrfp.ApriGriglie(dsMrfp, NTSCInt(dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_codmodello")), _
-                                 NTSCInt(dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_causale").ToString))
+            oCleMrfp.ApriGriglie(dsMrfp, NTSCInt(CType(dcModelli.Current, DataRowView).Row.Item("tb_codmodello")), _
+                                 NTSCInt(CType(dcModelli.Current, DataRowView).Row.Item("tb_causale").ToString))
 
             dcIva.DataSource = dsMrfp.Tables(oCleMrfp.strTabIva)
             dcFornitori.DataSource = dsMrfp.Tables(oCleMrfp.strTabFornitori)
@@ -209,9 +210,9 @@ Partial Public Class FRMQQMRFP
             edtb_codmodello.Text = intnewnumdoc.ToString
             ' The row is set directly as well as the textbox, so the new code is there even if the
             ' binding has not pushed it yet.
-            dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_codmodello") = edtb_codmodello.Text
+            CType(dcModelli.Current, DataRowView).Row.Item("tb_codmodello") = edtb_codmodello.Text
             ' Here tb_ultagg gets only the date, while Salva writes the full date and time.
-            dsMrfp.Tables(oCleMrfp.strTabModelli).Rows(dcModelli.Position).Item("tb_ultagg") = Now.ToShortDateString
+            CType(dcModelli.Current, DataRowView).Row.Item("tb_ultagg") = Now.ToShortDateString
             ' Marks the template as changed so the new number is treated as an edit.
             oCleMrfp.bHasChanges = True
 

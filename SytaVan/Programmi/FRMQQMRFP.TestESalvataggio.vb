@@ -299,7 +299,7 @@ Partial Public Class FRMQQMRFP
             ' Pushes the value still in the active editor into the row before it is checked.
             ValidaLastControl()
             If TestPreSalvaFornitori() = False Then Return False
-            If oCleMrfp.SalvaFornitori = False Then SalvaFornitori = False
+            Return oCleMrfp.SalvaFornitori
         Catch ex As Exception
             GestErr(ex, Me)
         End Try
@@ -309,7 +309,7 @@ Partial Public Class FRMQQMRFP
         Try
             ValidaLastControl()
             If TestPreSalvaIva() = False Then Return False
-            If oCleMrfp.SalvaIva = False Then SalvaIva = False
+            Return oCleMrfp.SalvaIva
         Catch ex As Exception
             GestErr(ex, Me)
         End Try
@@ -318,7 +318,7 @@ Partial Public Class FRMQQMRFP
         Try
             ValidaLastControl()
             If TestPreControPartite() = False Then Return False
-            If oCleMrfp.SalvaContropartite = False Then SalvaContropartite = False
+            Return oCleMrfp.SalvaContropartite
         Catch ex As Exception
             GestErr(ex, Me)
         End Try
