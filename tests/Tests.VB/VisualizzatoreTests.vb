@@ -139,6 +139,11 @@ Public Class VisualizzatoreTests
 
             ' l'anteprima è del documento corrente (l'immagine no: serve la licenza)
             Assert.Contains(clienti(2) & "_", Membro(Of NTSPictureBox)(frm, "picAnteprima").ToolTip)
+
+            ' dopo un aggiornamento della barra che lascia lo stesso numero, il numero scritto porta ancora a quel documento
+            frm.cmdUltimoDoc_Click(frm, EventArgs.Empty)
+            Membro(Of Control)(frm, "edNumeroDoc").Text = "1"
+            Assert.Equal(clienti(0), Cliente(frm))
         End Using
     End Sub
 
