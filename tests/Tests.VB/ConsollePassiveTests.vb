@@ -144,4 +144,18 @@ Public Class ConsollePassiveTests
         End Using
     End Sub
 
+    ''' <summary>Behind the licence: the attachments of a received invoice are saved in its folder, each one also when several share a name.</summary>
+    <Fact>
+    Public Sub GliAllegatiConLoStessoNomeSiSalvanoTutti()
+        Dim menu As CLE__MENU = database.Menu()
+        Dim cartella As String = Path.Combine(Path.GetTempPath(), "AllegatiPassive")
+        Using frm As FRMQQFAEP = ApriConsolle(menu, New CLE__CLDP())
+            Dim fattura As New FattElettr_1_2.FatturaElettronicaType With {.FatturaElettronicaBody = {New FattElettr_1_2.FatturaElettronicaBodyType With {
+                .Allegati = {"uno", "due", "tre"}.Select(Function(t) New FattElettr_1_2.AllegatiType With {.NomeAttachment = "ordine.txt", .Attachment = Text.Encoding.UTF8.GetBytes(t)}).ToArray()}}}
+            Dim errore As String = ""
+            Assert.True(frm.oCleFaep.ocleBusf.ScaricaAllegati("IT11111111111_0001", fattura, errore, cartella, False), errore)
+            Assert.Equal({"due", "tre", "uno"}, Directory.GetFiles(Path.Combine(cartella, "IT11111111111_0001")).Select(Function(f) File.ReadAllText(f)).OrderBy(Function(t) t).ToArray())
+        End Using
+    End Sub
+
 End Class
