@@ -154,6 +154,12 @@ Public Class HookTests
         Assert.Equal({":DocumentoErp.RunQueryBeforePrint: programma dell'ERP non disponibile nell'host"}, eventi)
     End Sub
 
+    <Fact>
+    Public Sub UnaLibreriaChiestaColSoloNomeNonEDelHook_IlRuntimeDaIlSuoErrore()
+        ' il hook ha registrato il suo resolver: per un nome senza versione, che non è tra i suoi riferimenti, risponde Nothing
+        Assert.Throws(Of IO.FileNotFoundException)(Sub() Reflection.Assembly.Load("LibreriaCheNonCe"))
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         CLEHHBUSF.TipoMessaggio = tipoMessaggio
         CLEHHBUSF.AzzeraListaMessaggiErrore()
