@@ -84,6 +84,19 @@ Public Class ConsollePassiveTests
         Assert.Equal("", TestoLog(log))
     End Sub
 
+    ''' <summary>An invoice saved from the console with no operator assigned keeps no operator (NULL), not the text "Null".</summary>
+    <Fact>
+    Public Sub UnaFatturaSalvataSenzaOperatoreRestaSenzaOperatore()
+        Dim menu As CLE__MENU = database.Menu()
+        Using frm As FRMQQFAEP = ApriConsolle(menu, New CLE__CLDP())
+            frm.Apri()
+            frm.dsFaep.Tables(FRMQQFAEP.NOME_TAB).Select("ie_nome_fattura = 'IT22222222222_0002'")(0)("ie_noteManuali") = "Da verificare"
+            Assert.True(frm.Save())
+            Assert.Equal("Da verificare", CStr(TnetSql.ExecuteScalar("SELECT ie_noteManuali FROM HHNTSPJ_FEPA_Fatture WHERE ie_nome_fattura = 'IT22222222222_0002'")))
+            Assert.Equal(DBNull.Value, TnetSql.ExecuteScalar("SELECT ie_operatoreAssegnato FROM HHNTSPJ_FEPA_Fatture WHERE ie_nome_fattura = 'IT22222222222_0002'"))
+        End Using
+    End Sub
+
     ''' <summary>Without the licence Business File gives no PEC or DocEasy parameters: both imports stop before reading anything.</summary>
     <Fact>
     Public Sub SenzaLicenzaLeImportazioniDaPecEDaDocEasySiFermanoSuiParametri()
