@@ -177,4 +177,17 @@ Public Class ModelliRegistrazioneTests
                                        Conta("HHNTSPJ_FEPA_MODELLI_IVA", "mi_codmodello", 2), Conta("HHNTSPJ_FEPA_MODELLI_CONTROP", "mc_codmodello", 2), Conta("HHNTSPJ_FEPA_ModelliFornitori", "mf_codmodello", 2)})
     End Sub
 
+    <Fact>
+    Public Sub UnModelloTrovatoConLaRicercaMostraLeSueRighe()
+        database.Esegui("INSERT INTO HHNTSPJ_FEPA_ModelliRegistrazione (codditt, tb_codmodello, tb_descrmodello, tb_causale, tb_tipodocumento, tb_regauto) VALUES (@p0, 1, 'Consulenze', 10, 'F', 'N'), (@p0, 2, 'Affitti', 10, 'F', 'N')", DatabaseSytaVan.Ditta)
+        database.Esegui("INSERT INTO HHNTSPJ_FEPA_MODELLI_CONTROP (codditt, mc_codmodello, mc_riga, mc_codcontocontr, mc_percentuale) VALUES (@p0, 1, 1, 60010001, 100), (@p0, 2, 1, 60010001, 40), (@p0, 2, 2, 60010001, 60)", DatabaseSytaVan.Ditta)
+        Using frm As FRMQQMRFP = Apri(database.Menu())
+            ' The list narrowed to the second model: its counterparts are loaded, not those of the table's first row
+            Membro(Of Control)(frm, "edLista").Text = "affitti"
+            frm.FiltraModelli()
+            Assert.Equal("Affitti", Membro(Of Control)(frm, "edtb_descrmodello").Text)
+            Assert.Equal({"2|40", "2|60"}, frm.dsMrfp.Tables(frm.oCleMrfp.strTabContropartite).Rows.Cast(Of DataRow)().Select(Function(r) r("mc_codmodello") & "|" & CInt(r("mc_percentuale"))).ToArray())
+        End Using
+    End Sub
+
 End Class
