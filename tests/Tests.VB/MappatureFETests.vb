@@ -107,6 +107,20 @@ Public Class MappatureFETests
     End Sub
 
     <Fact>
+    Public Sub IlCodiceDiPagamentoScrittoNellaRigaNeMostraTipoEDescrizione()
+        Using frm As New FRMQQMAPT()
+            Assert.True(frm.Init(database.Menu(), New CLE__CLDP(), DatabaseSytaVan.Ditta))
+            frm.Show()
+            Attendi()
+            frm.tbMap.SelectedTabPage = frm.tbpModalitaPagamento
+            frm.tlbNuovo_ItemClick(Nothing, Nothing)
+            Dim r As DataRowView = CType(frm.dcMapt_TipPag.Current, DataRowView)
+            r("ID_CodicePagamento") = 7
+            Assert.Equal({"5", "Bonifico 30 gg fm"}, {CStr(r("ID_TipoPagamento")), CStr(r("xx_descrpagamento"))})
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SenzaLeTabelleDiMappaturaLaFinestraSiChiude()
         database.Esegui("DROP TABLE HHNTSPJ_FE_Map_ModalitaPagamento")
         Try
