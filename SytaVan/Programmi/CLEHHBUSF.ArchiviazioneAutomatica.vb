@@ -624,8 +624,8 @@ Partial Public Class CLEHHBUSF
         Dim numArchiviazioniAutomatiche As Short = 0
         Dim lstIdArchivi As List(Of Integer) = Nothing
         Dim bFirmato As Boolean = False
-        Dim bTrasmissoLotto As Boolean = False
-        Dim bAssociatoLottoAperto As Boolean = False
+        Dim bAssociatoALottiAperti As Boolean = False
+        Dim bAssociatoALottiNonAperti As Boolean = False
         Dim dicIdArchivoNomeFile As Dictionary(Of Integer, String) = Nothing
 
         Try
@@ -654,7 +654,7 @@ Partial Public Class CLEHHBUSF
             ' their signature and lot flags. Every branch below depends on these outputs.
             If Not objSdk.SDKCheckVecchiFilesArchiviatiAutomaticamente(informazioniSalvataggio, codCategoria, _
                                                                        lstIdArchivi, _
-                                                                       bFirmato, bTrasmissoLotto, bAssociatoLottoAperto, _
+                                                                       bFirmato, bAssociatoALottiAperti, bAssociatoALottiNonAperti, _
                                                                        strErrore) Then
                 ' In massive mode the message is suppressed, but strErrore is still returned ByRef
                 ' so the caller can report it.
@@ -739,7 +739,7 @@ Partial Public Class CLEHHBUSF
                     ' Nel caso di associazione ad un lotto chiuso, non è possibile effettuare la procedura di sostituzione poichè non 
                     ' è possibile cancellare un file da un lotto chiuso
                     '   
-                ElseIf numArchiviazioniAutomatiche = 1 And bAssociatoLottoAperto Then
+                ElseIf numArchiviazioniAutomatiche = 1 And bAssociatoALottiNonAperti Then
                     strErrore = "Impossibile effettuare l'archiviazione automatica per l'oggetto in esame." & _
                                 vbCrLf & "Uno o più file già archiviati in modo automatico risultano essere associati a lotti chiusi o firmati"
                     If bVisMsgBusFileArchAutoAssociataALotti AndAlso Not bArchiviazioneMassiva Then
@@ -751,7 +751,7 @@ Partial Public Class CLEHHBUSF
                     ' Nel caso di associazione ad un lotto chiuso, non è possibile effettuare la procedura di sostituzione poichè non 
                     ' è possibile cancellare files da un lotto chiuso
                     '
-                ElseIf numArchiviazioniAutomatiche > 1 And (bTrasmissoLotto Or bAssociatoLottoAperto) Then
+                ElseIf numArchiviazioniAutomatiche > 1 And (bAssociatoALottiAperti Or bAssociatoALottiNonAperti) Then
                     strErrore = "Impossibile effettuare l'archiviazione automatica per l'oggetto in esame." & _
                                 vbCrLf & "Uno o più file già archiviati in modo automatico risultano essere associati a lotti aperti, chiusi o firmati"
                     If bVisMsgBusFileArchAutoAssociataALotti AndAlso Not bArchiviazioneMassiva Then
