@@ -337,8 +337,6 @@ namespace GestoreFramework
         public clsFiltro_Collection GetAllTables(string idDb, bool bToLower)
         {
             string xNomeFunz = Cls_Base.GetChiamante(NomeClasse, "GetAllCollection");
-            string msgErrore = "";
-            bool bSuccess = false;
             try
             {
                 DB.filtro_Collection openDBFiltro = DB.filtro.GetSysobjectsCollection(idDb);
@@ -403,8 +401,6 @@ namespace GestoreFramework
         public clsFiltro_Collection GetAllCololumns(string idDb, string nomeTabella, bool bToLower)
         {
             string xNomeFunz = Cls_Base.GetChiamante(NomeClasse, "GetAllCololumns");
-            string msgErrore = "";
-            bool bSuccess = false;
 
             try
             {
@@ -439,8 +435,6 @@ namespace GestoreFramework
         private static ClsFiltro GetFiltroGestitiByDB(DB.filtro tipoDB, bool bToLower)
         {
             string xNomeFunz = GetChiamante(NomeClasse, "GetFiltroGestitiByDB");
-            string msgErrore = "";
-            bool bSuccess = false;
             try
             {
                 ClsFiltro oFiltro = new ClsFiltro();
@@ -467,8 +461,6 @@ namespace GestoreFramework
         private DB.filtro ValorizzaRecordGestitiByDB()
         {
             string xNomeFunz = GetChiamante(NomeClasse, "ValorizzaRecordMetadatoByDB");
-            string msgErrore = "";
-            bool bSuccess = false;
             try
             {
                 DB.filtro tipoDB = new DB.filtro

@@ -1191,7 +1191,6 @@ namespace PelvoVia
                                 return false;
                             }
 
-                            string stringIdDoc = "";
                             foreach (Documento documentoItem in documenti)
                             {
                                 ClsDocumento doc = ClsDocumento.GetDocumentoById(documentoItem.idCategoria, documentoItem.idDocumento);

@@ -329,7 +329,6 @@ Partial Public Class CLEHHBUSF
 
         Dim e As CLEORGSOR = Nothing
 
-        Dim strArray() As String
         Dim strBarcodeFileChiave As String = ""
         Dim strBarcodeStringa As String = ""
 
