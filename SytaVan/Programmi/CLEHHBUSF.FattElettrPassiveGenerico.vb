@@ -78,10 +78,7 @@ Partial Public Class CLEHHBUSF
                 ' The file is read fully into memory here because the Finally below removes its
                 ' folder before the caller can use it. It is decoded with the encoding that its
                 ' byte order mark or XML declaration names, then passed on as UTF-8.
-                Using lettoreXml As New XmlTextReader(strFileTrovato) With {.XmlResolver = Nothing}
-                    lettoreXml.Read()
-                    streamXml = GetUTF8ByteArray(File.ReadAllText(strFileTrovato, lettoreXml.Encoding))
-                End Using
+                streamXml = GetUTF8ByteArrayFileXml(strFileTrovato)
                 If Not FattElettr_GetObjFattElettrStreamXml(versione, streamXml, objFattElettr, strErrore) Then Return False
 
             Else

@@ -151,6 +151,17 @@ Partial Public Class CLEHHBUSF
         Return System.Text.Encoding.UTF8.GetBytes(s)
     End Function
 
+    ''' <summary>
+    ''' Reads an XML file with the encoding that its byte order mark or XML declaration names and
+    ''' gives its text back as UTF-8 bytes.
+    ''' </summary>
+    Overridable Function GetUTF8ByteArrayFileXml(ByVal strPathFileXml As String) As Byte()
+        Using lettoreXml As New XmlTextReader(strPathFileXml) With {.XmlResolver = Nothing}
+            lettoreXml.Read()
+            Return GetUTF8ByteArray(File.ReadAllText(strPathFileXml, lettoreXml.Encoding))
+        End Using
+    End Function
+
     Overridable Function BrowseForFolder(ByVal strIntestazione As String) As String
         Dim BrowsDir As New FolderBrowserDialog
 

@@ -123,13 +123,8 @@ Partial Public Class CLEHHBUSF
                 ' The whole file is loaded into memory as text, decoded with the encoding that its
                 ' byte order mark or XML declaration names, and then converted to a UTF-8 byte
                 ' array for deserialization.
-                Dim strTestoXml As String
-                Using lettoreXml As New XmlTextReader(strPathFileXml) With {.XmlResolver = Nothing}
-                    lettoreXml.Read()
-                    strTestoXml = File.ReadAllText(strPathFileXml, lettoreXml.Encoding)
-                End Using
                 If Not FattElettr_GetObjFattElettrStreamXml(versioneTrovataFatt _
-                                                       , GetUTF8ByteArray(strTestoXml) _
+                                                       , GetUTF8ByteArrayFileXml(strPathFileXml) _
                                                        , objFattElettr _
                                                        , strErrore) Then
                     Return False
