@@ -243,7 +243,7 @@ namespace IntegrazioneSdk
                                     ListaIdDocumenti.Add(IdDocumento);
                                     //Controllo se il documento è associato a un lotto chiuso o firmato
                                     int codLotto;
-                                    if (GestoreFramework.ClsArchiviazSostitutiva.IsRecordAssociatoALotto(dInfo.Key, IdDocumento, out codLotto) &&
+                                    if (bEsistonoFileAssociatiALottiAperti && GestoreFramework.ClsArchiviazSostitutiva.IsRecordAssociatoALotto(dInfo.Key, IdDocumento, out codLotto) &&
                                         GestoreFramework.ClsArchiviazSostitutiva.GetStatoLotto(codLotto) != ClsStrutture.enumStatoLotto.Aperto)
                                     {
                                         bEsistonoFileAssociatiALottiNonAperti = true;
