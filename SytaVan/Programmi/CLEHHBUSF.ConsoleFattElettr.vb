@@ -41,10 +41,10 @@ Partial Public Class CLEHHBUSF
                 Case enumFattElettFormatoVisualizzazione.FEFV_Ministeriale
                     ' The second argument selects the alternative XSLT layout; False renders the
                     ' ministerial style sheet.
-                    FattElettr_RenderizzaFatturaElettronica(bytesMinisteriale, False, oWebBrowser)
+                    If Not FattElettr_RenderizzaFatturaElettronica(bytesMinisteriale, False, oWebBrowser) Then Return False
 
                 Case enumFattElettFormatoVisualizzazione.FEFV_XSLTFormato2
-                    FattElettr_RenderizzaFatturaElettronica(bytesMinisteriale, True, oWebBrowser)
+                    If Not FattElettr_RenderizzaFatturaElettronica(bytesMinisteriale, True, oWebBrowser) Then Return False
             End Select
 
             Return True
