@@ -603,7 +603,7 @@ Partial Public Class CLEHHBUSF
 
     Private Function IsEstensioneEseguibile(ByVal strFileName As String) As Boolean
         Dim strEstensione As String = Path.GetExtension(strFileName.TrimEnd("."c, " "c)).ToLowerInvariant()
-        Dim arrEseguibili() As String = {".exe", ".com", ".bat", ".cmd", ".scr", ".pif", ".vbs", ".vbe", ".js", ".jse", ".wsf", ".wsh", ".ps1", ".msi", ".msp", ".hta", ".lnk", ".cpl", ".reg", ".jar", ".msc", ".scf", ".url", ".inf", ".dll", ".application", ".appref-ms"}
+        Dim arrEseguibili() As String = {".exe", ".com", ".bat", ".cmd", ".scr", ".pif", ".vbs", ".vbe", ".js", ".jse", ".wsf", ".wsh", ".ps1", ".msi", ".msp", ".hta", ".chm", ".lnk", ".cpl", ".reg", ".jar", ".msc", ".scf", ".url", ".inf", ".dll", ".application", ".appref-ms"}
         Return Array.IndexOf(arrEseguibili, strEstensione) >= 0
     End Function
 
