@@ -30,7 +30,7 @@ namespace LorneLin
 
                 if (args != null && args.Length != 0)
                 {
-                    if (args[0].ToString().ToLower() != "/s" || args[0].ToString().ToLower() != "/d")
+                    if (args[0].ToString().ToLower() == "/s" || args[0].ToString().ToLower() == "/d")
                     {
                         bool AggiornaSoloScriptInutile = false;
 

@@ -120,6 +120,29 @@ namespace Tests.GestoreFramework
         }
 
         /// <summary>
+        /// LorneLin /script, aperto a mano senza /s o /d: chiede il login (FrmLogin) e non entra da solo come Admin.
+        /// </summary>
+        [Fact]
+        public void SenzaSlashSODLorneLinChiedeIlLogin()
+        {
+            var aperte = new List<Form>();
+            var timer = new Timer { Interval = 100 };
+            timer.Tick += (s, e) =>
+            {
+                foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f.Visible && !aperte.Contains(f)).ToArray())
+                {
+                    aperte.Add(f);
+                    f.BeginInvoke(new Action(f.Close)); // fuori dal Tick, che non rientra
+                }
+            };
+            timer.Start();
+            typeof(LorneLin.frmImpostazioniConnessioni).Assembly.GetType("LorneLin.Program").GetMethod("Main").Invoke(null, new object[] { new[] { "/script" } });
+            timer.Dispose();
+
+            Assert.Contains(aperte, f => f is Login.FrmLogin);
+        }
+
+        /// <summary>
         /// Il log delle attivita' (LOG_ATTIVITA_BUSINESSFILE.LogAttivita) scritto da tre richieste insieme: ogni riga e' salvata,
         /// nessuna si perde perche' un'altra ha preso lo stesso Id (massimo + 1).
         /// </summary>
