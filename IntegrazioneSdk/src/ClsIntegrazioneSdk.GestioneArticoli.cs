@@ -460,7 +460,14 @@ namespace IntegrazioneSdk
                 {
                     return false;
                 }
-                Stream fileStreamed = ClsDocumento.GetDocumentoById(idCategoria, idDocumento, false).StreamFile;
+                ClsDocumento cDoc = ClsDocumento.GetDocumentoById(idCategoria, idDocumento, false);
+                bool bDaSalvare = false;
+                if (ClsDocumento.GetPermessoDocumento(idCategoria, cDoc, ref bDaSalvare) == ClsStrutture.enumPermessi.eNoPermessi)
+                {
+                    Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.MessaggioPermessiInsufficienti, new string[0]);
+                    return false;
+                }
+                Stream fileStreamed = cDoc.StreamFile;
 
                 using (BinaryReader br = new BinaryReader(fileStreamed))
                 {

@@ -809,6 +809,12 @@ namespace IntegrazioneSdk
                     Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.IdDocumentoNonTrovato, new string[] { idCategoria.ToString(), idDocumento.ToString() });
                     return false;
                 }
+                bool bDaSalvare = false;
+                if (ClsDocumento.GetPermessoDocumento(idCategoria, objDocumento, ref bDaSalvare) == ClsStrutture.enumPermessi.eNoPermessi)
+                {
+                    Errore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.MessaggioPermessiInsufficienti, new string[0]);
+                    return false;
+                }
 
                 Stream stream = objDocumento.StreamFile;
                 using (var br = new BinaryReader(stream))
