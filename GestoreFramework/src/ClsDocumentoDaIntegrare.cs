@@ -22,6 +22,9 @@ namespace GestoreFramework
 
 		private Utility.ClsStrutture.enumPermessi permessoDoc;
 
+		// valori dei campi del gestionale, passati come parametri al comando di associazione
+		private List<System.Data.SqlClient.SqlParameter> parametriValori = new List<System.Data.SqlClient.SqlParameter>();
+
 		#endregion
 
 
@@ -264,6 +267,7 @@ namespace GestoreFramework
                                             bDaArchiviazioneTramiteBarcode, out stringACmd))
                 {
                     cmd = new System.Data.SqlClient.SqlCommand(stringACmd);
+                    cmd.Parameters.AddRange(parametriValori.ToArray());
 
                     return cmd;
                 }
@@ -288,6 +292,7 @@ namespace GestoreFramework
             try
             {
                 string stringaaCmd = string.Empty;
+                parametriValori.Clear();
                 string stringaDaValoriPrincipali, stringaNomiCampiPrincipali;
                 string stringaDettaglioNomiCampi, stringaDettaglioDaValori;
                 string stringaDettaglioNomiCampiFinale, stringaDettaglioDaValoriFinale;
@@ -411,7 +416,7 @@ namespace GestoreFramework
 
         /// <summary>
         /// La funzione compone le stringhe dei campi in cui sarà inserito il nostro riferimento e le
-        /// stringhe dei valori dei campi associati al riferimento a cui sarà collegato (fuori BF)
+        /// stringhe dei parametri dei valori dei campi associati al riferimento a cui sarà collegato (fuori BF)
         /// la routine restituisce la plausibilità del composizione delle string, nel caso negativo
         /// le stringhe saranno vuote
         /// </summary>
@@ -532,7 +537,8 @@ namespace GestoreFramework
                             }
                             else
                             {
-                                sValore =item.Value;
+                                sValore = "@v" + parametriValori.Count;
+                                parametriValori.Add(new System.Data.SqlClient.SqlParameter(sValore, item.Value));
                                 stringaDaValori = stringaDaValori + sValore;
                             }
                         }

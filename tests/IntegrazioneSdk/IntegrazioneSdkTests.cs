@@ -300,6 +300,22 @@ namespace Tests.Sdk
                 Assert.Equal(File.ReadAllText(file), File.ReadAllText(estratto));
             }
         }
+
+        [Fact]
+        public void LeChiaviDelDocumentoDiBusinessSiAssocianoComeValori()
+        {
+            database.EntraDopoIlLogin();
+            // una riga gia' salvata, su cui l'associazione controlla che i campi ci siano
+            TnetSql.ExecuteNonQuery("INSERT INTO BUS_SalvataggioDoc (Id, CodiceCategoria, ChiaveRecordCategoria) VALUES (900, 900, 1)");
+            ClsInfoSalvataggio principale = DocumentoDiBusiness().ListaInfoSalvataggio[0];
+            principale.ListCampiValore.Add("AziendaBusiness", DatabaseSdk.AziendaBus);
+
+            var documento = new ClsDocumentoDaIntegrare(null) { IdCategoria = 900, IdDocumento = 2 };
+            Assert.True(documento.SalvaDocumento(new List<ClsInfoSalvataggio> { principale }, false, false, false), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+
+            DataRow riga = Assert.Single(TnetSql.ExecuteReader("SELECT AziendaBusiness, codditt, tm_tipork, tm_anno, tm_numdoc FROM BUS_SalvataggioDoc WHERE CodiceCategoria = 900 AND ChiaveRecordCategoria = 2").Rows.Cast<DataRow>());
+            Assert.Equal(new[] { DatabaseSdk.AziendaBus, DatabaseSdk.DittaBus, "A", "2024", "17" }, riga.ItemArray.Select(v => Convert.ToString(v)));
+        }
     }
 
     /// <summary>
