@@ -423,7 +423,7 @@ namespace DB
             }
             string sql = string.Empty;
             string select = "SELECT IdCampo";
-            string from = "  FROM [" + Utility.ClsStrutture.Prefisso.CategorieProspettive + testata.Descrizione + "]";
+            string from = "  FROM [" + Utility.ClsStrutture.Prefisso.CategorieProspettive + QuotaNome(testata.Descrizione) + "]";
             string[] ids = lstIdDocNotSort.Select(i => i.ToString()).ToArray();
             string listIds = string.Join(",", ids);
             string where = " WHERE IdCampo in (" + listIds + " )";
@@ -528,7 +528,7 @@ namespace DB
         private static string GetSql_SelectWhereTabellaInnerLotti(string strPrefisso, string strNomeTabella, int icodLotto, int CodCategoria)
         {
             string str =
-                "SELECT * FROM    [" + strPrefisso + strNomeTabella + "]";
+                "SELECT * FROM    [" + strPrefisso + QuotaNome(strNomeTabella) + "]";
 
             str = str + " WHERE IdCampo IN " +
                 " ( SELECT CodCampo  FROM AS_Lotti_Corpo " +
@@ -662,7 +662,7 @@ namespace DB
                     else
                     {
                         rec = recordTestataProspettiva;
-                        string strQueryCreazioneTabella = " CREATE TABLE [" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + recordTestataProspettiva.Descrizione + " ](";
+                        string strQueryCreazioneTabella = " CREATE TABLE [" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) + " ](";
                         string strftieldCorpo = string.Empty;
 
 
@@ -692,14 +692,14 @@ namespace DB
                                     if (riga.ValDefault != null)
                                     {
                                         Tipo tipoLogico = Tipo.GetTipoGenericByLettera(riga.Tipo);
-                                        strUlterioreDefault = " ALTER TABLE [" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + recordTestataProspettiva.Descrizione + "] ADD DEFAULT ( " + tipoLogico.GetFormatoParametroByOperatore(riga.ValDefault) + ") FOR [" + riga.Nome + "]";
+                                        strUlterioreDefault = " ALTER TABLE [" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipoLogico.GetFormatoParametroByOperatore(riga.ValDefault) + ") FOR [" + riga.Nome + "]";
                                     }
                                 }
                                 if (Chiave != string.Empty)
                                 {
                                     Chiave = Chiave.TrimEnd(',');
-                                    strChiusuraCreate = "CONSTRAINT [dbo].[" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + recordTestataProspettiva.Descrizione + "]" +
-                                        "ASC, CONSTRAINT [PK_" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + recordTestataProspettiva.Descrizione +
+                                    strChiusuraCreate = "CONSTRAINT [dbo].[" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) + "]" +
+                                        "ASC, CONSTRAINT [PK_" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) +
                                         "] PRIMARY KEY CLUSTERED (" + Environment.NewLine + Chiave +
                                         ") ON [PRIMARY]) ON [PRIMARY]";
                                 }

@@ -77,5 +77,15 @@ namespace Tests.DB
             Assert.NotNull(documenti);
             Assert.Equal(2, documenti.Rows.Count);
         }
+
+        [Fact]
+        public void OrdinaIDocumentiDiUnaCategoriaConLeParentesiQuadreNelNome()
+        {
+            db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (8, 'Fatture [2024]')");
+            db.Esegui("INSERT INTO StrutturaProspettive (CodScheda, NumCampo, Nome, Tipo) VALUES (8, 1, 'Numero', 'N')");
+            db.Esegui("CREATE TABLE [P_Fatture [2024]]] ([IdCampo] INT NOT NULL PRIMARY KEY, [Numero] INT)");
+            db.Esegui("INSERT INTO [P_Fatture [2024]]] VALUES (1, 30), (2, 10), (3, 20)");
+            Assert.Equal(new List<int> { 2, 3, 1 }, EntityDinamica.GetListSort(new List<int> { 1, 2, 3 }, 8, 1));
+        }
     }
 }
