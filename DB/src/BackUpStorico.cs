@@ -2513,6 +2513,8 @@ namespace DB {
 
 					string firmaDigitale = idoc["FirmaDigitale"].ToString();
 					string tmpPathNomeDocFirmato = "";
+					string pathFileMarcato = "";
+					string tmpPathNomeDocMarcato = "";
 					if (firmaDigitale == "S")
 					{
 						tmpPathNomeDocFirmato = tmpFile.Replace("Cartella Indicizzati", "Cartella Firmati");
@@ -2526,11 +2528,11 @@ namespace DB {
 						}
 						if (File.Exists(PathFirmati + "\\" + PathFile + ".tsd"))
 						{
-							pathFileFirmato = PathFirmati + "\\" + PathFile + ".tsd";
-							tmpPathNomeDocFirmato += ".tsd";
+							pathFileMarcato = PathFirmati + "\\" + PathFile + ".tsd";
+							tmpPathNomeDocMarcato = tmpFile.Replace("Cartella Indicizzati", "Cartella Firmati") + ".tsd";
 						}
 						
-						if (string.IsNullOrEmpty(pathFileFirmato))
+						if (string.IsNullOrEmpty(pathFileFirmato) && string.IsNullOrEmpty(pathFileMarcato))
 						{
 							BeginCopy = true;
 							LogStorico = LogStorico + "Dalla categoria : '" + nomeTabella + "' il file firmato " + PathFirmati + "\\" + PathFile + " non è stato trovato." + Environment.NewLine;
@@ -2569,6 +2571,13 @@ namespace DB {
 						if (File.Exists(pathFileFirmato))
 						{
 							File.Copy(pathFileFirmato, tmpPathNomeDocFirmato, true);
+						}
+					}
+					if (pathFileMarcato != string.Empty)
+					{
+						if (File.Exists(pathFileMarcato))
+						{
+							File.Copy(pathFileMarcato, tmpPathNomeDocMarcato, true);
 						}
 					}
 

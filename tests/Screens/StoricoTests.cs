@@ -1,4 +1,8 @@
 using System;
+using System.Data;
+using System.IO;
+using System.Reflection;
+using DB;
 using GestoreMessaggi;
 using Utility;
 using Telerik.WinControls.UI;
@@ -42,6 +46,35 @@ namespace Tests.Screens
 
                 Schermate.Evento(frm, "btnConnessione_Click"); // la prova della connessione dello storico riesce
                 Assert.Contains(clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.Err_302), Schermate.Messaggi());
+            }
+        }
+
+        // lo storico dei file di un documento firmato e marcato: il .p7m e il .tsd vanno nella cartella dello storico, ciascuno col suo nome
+        [Fact]
+        public void StoricizzaIlFileFirmatoEQuelloMarcato()
+        {
+            string cartella = Path.Combine(Path.GetTempPath(), "bf_storico_" + Guid.NewGuid().ToString("N"));
+            string archivio = Path.Combine(cartella, "archivio"), firmati = Path.Combine(cartella, "firmati"), storico = Path.Combine(cartella, "storico");
+            Directory.CreateDirectory(archivio);
+            Directory.CreateDirectory(firmati);
+            try
+            {
+                File.WriteAllText(Path.Combine(archivio, "1.pdf"), "pdf");
+                File.WriteAllText(Path.Combine(firmati, "1.pdf.p7m"), "p7m");
+                File.WriteAllText(Path.Combine(firmati, "1.pdf.tsd"), "tsd");
+                DataTable documenti = new DataTable();
+                documenti.Columns.Add("PathFile");
+                documenti.Columns.Add("FirmaDigitale");
+                documenti.Rows.Add("1.pdf", "S");
+
+                object[] argomenti = { "Contratti", storico, "", documenti, archivio, firmati };
+                Assert.True((bool)typeof(BackUpStorico).GetMethod("SpostaFile", BindingFlags.NonPublic | BindingFlags.Static).Invoke(null, argomenti), (string)argomenti[2]);
+                Assert.Equal("p7m", File.ReadAllText(Path.Combine(storico, "1.pdf.p7m")));
+                Assert.Equal("tsd", File.ReadAllText(Path.Combine(storico, "1.pdf.tsd")));
+            }
+            finally
+            {
+                Directory.Delete(cartella, true);
             }
         }
     }
