@@ -3147,7 +3147,9 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
                     }
                     else
                     {
-                        TnetSql.ExecuteNonQuery("update AS_Lotti_Testata set  InizioProgressivoData='" + dr2["progressivo"] + "',FineProgressivoData='01/01/1900' where [Codice]=" + newLotto.ToString());
+                        SqlCommand cmdInizio = new SqlCommand("update AS_Lotti_Testata set  InizioProgressivoData=@progressivo,FineProgressivoData='19000101' where [Codice]=" + newLotto.ToString());
+                        cmdInizio.Parameters.Add(new SqlParameter("@progressivo", dr2["progressivo"]));
+                        TnetSql.ExecuteNonQuery(cmdInizio);
                     }
                 }
                 TnetSql.ExecuteNonQuery(@"INSERT INTO [AS_Lotti_Corpo] ([CodLotto]
@@ -3165,7 +3167,9 @@ WHERE        (AS_Lotti_Testata.Codice = " + codLottoOriginale.ToString() + ") AN
                 }
                 else
                 {
-                    TnetSql.ExecuteNonQuery("update AS_Lotti_Testata set FineProgressivoData='" + dr2["progressivo"] + "' where [Codice]=" + newLotto.ToString());
+                    SqlCommand cmdFine = new SqlCommand("update AS_Lotti_Testata set FineProgressivoData=@progressivo where [Codice]=" + newLotto.ToString());
+                    cmdFine.Parameters.Add(new SqlParameter("@progressivo", dr2["progressivo"]));
+                    TnetSql.ExecuteNonQuery(cmdFine);
                 }
                 Contatore++;
                 if (Contatore == NumeroDocInLotto)

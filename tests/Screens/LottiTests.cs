@@ -1,6 +1,7 @@
 using System;
 using System.Linq;
 using System.Windows.Forms;
+using GestoreFramework;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
@@ -101,6 +102,25 @@ namespace Tests.Screens
                 Assert.True(messaggi.Contains(clsErrori.enumTipoErrore.ControlliTipoRegistrazioneENumClasse_DescrizioneGiaInUso.ToString()), messaggi);
                 Assert.Equal("Ricevute", grd.CurrentRow.Cells["Descrizione"].Value);
             }
+        }
+
+        // frm_SpezzaLotto: un lotto di due ricevute con la data come progressivo diventa due lotti, ciascuno dalla data della sua ricevuta
+        [Fact]
+        public void DivideUnLottoConLaDataComeProgressivo()
+        {
+            db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, flgDocEasy, LUL, TipoProceduraSolrilin) VALUES (5, 'Ricevute fiscali', 'N', 'N', 'N', 'N', '')");
+            db.Esegui("INSERT INTO AS_TipiDocumento_Corpo (CodTipoDocumento, CodCampo, Descrizione, Tipo, ProgressivoNumerico, ProgressivoDataDa) VALUES (5, 1, 'Data ricevuta', 'D', 'N', 'S')");
+            db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (5, 'Ricevute')");
+            db.Esegui("INSERT INTO StrutturaProspettive (CodScheda, NumCampo, Nome, Tipo) VALUES (5, 1, 'Data ricevuta', 'D')");
+            db.Esegui("INSERT INTO AS_CampiCategorie (CodCategoria, CodCampoCategoria, CodCampoTipoDocumento) VALUES (5, 1, 1)");
+            db.Esegui("CREATE TABLE [P_Ricevute] ([IdCampo] INT NOT NULL PRIMARY KEY, [Data ricevuta] DATETIME NULL)");
+            db.Esegui("INSERT INTO [P_Ricevute] VALUES (1, @p0), (2, @p1)", new DateTime(2024, 3, 15), new DateTime(2024, 3, 28));
+            db.Esegui("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, CodDescrittivo, TipoDocumento, Stato, AnnoImpostaImprontaInf) VALUES (10, @p0, 'RICEVUTE 2024', 5, 'A', 2024)", DatabaseSchermate.Ditta);
+            db.Esegui("INSERT INTO AS_Lotti_Corpo (CodLotto, CodCategoria, CodCampo, RespintoDaSolrilin) VALUES (10, 5, 1, 'N'), (10, 5, 2, 'N')");
+
+            Assert.True(ClsASLottiTestata.SpezzaLotto(10, "RICEVUTE 2024", 1), Schermate.Messaggi());
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM AS_Lotti_Testata WHERE CodDescrittivo = 'RICEVUTE 2024_01' AND InizioProgressivoData = @p0 AND FineProgressivoData = @p0", new DateTime(2024, 3, 15)));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM AS_Lotti_Testata WHERE CodDescrittivo = 'RICEVUTE 2024_02' AND InizioProgressivoData = @p0 AND FineProgressivoData = @p0", new DateTime(2024, 3, 28)));
         }
     }
 }
