@@ -359,6 +359,7 @@ namespace DB
             if (IsNew)
             {
                 Insert();
+                IsNew = false;
                 return;
             }
             Update();

@@ -87,5 +87,15 @@ namespace Tests.DB
             db.Esegui("INSERT INTO [P_Fatture [2024]]] VALUES (1, 30), (2, 10), (3, 20)");
             Assert.Equal(new List<int> { 2, 3, 1 }, EntityDinamica.GetListSort(new List<int> { 1, 2, 3 }, 8, 1));
         }
+
+        [Fact]
+        public void IlSecondoSaveDiUnaCodificaNuovaLaAggiorna()
+        {
+            var codifica = new BUS_CodificaInternaOggetti { CodOggetto = "DOC_VEN", TipologiaOggetto = "V", CodificaInterna = "FT", DescrizioneEstesa = "Fattura" };
+            codifica.Save();
+            codifica.DescrizioneEstesa = "Fattura di vendita";
+            codifica.Save();
+            Assert.Equal("Fattura di vendita", BUS_CodificaInternaOggetti.GetByPk("DOC_VEN", "V").DescrizioneEstesa);
+        }
     }
 }
