@@ -282,7 +282,7 @@ namespace GestoreFramework
 
                 itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
 
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", "*", out itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, "*", out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item2 in itemsLinkOggetti)
@@ -296,7 +296,7 @@ namespace GestoreFramework
                     }
                 }
                 itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, par_serie, "*", out itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", par_registro, out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item3 in itemsLinkOggetti)
@@ -310,7 +310,7 @@ namespace GestoreFramework
                     }
                 }
                 itemsLinkOggetti = new DB.BUS_LinkOggettiCategorie_Collection();
-                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", par_registro, out itemsLinkOggetti))
+                if (DB.BUS_LinkOggettiCategorie.GetFascicoloAutomatico(par_aziendaBusiness, par_CodOggetto, par_tipologiaOggetto, "*", "*", out itemsLinkOggetti))
                 {
 
                     foreach (DB.BUS_LinkOggettiCategorie item4 in itemsLinkOggetti)

@@ -316,6 +316,25 @@ namespace Tests.Sdk
             DataRow riga = Assert.Single(TnetSql.ExecuteReader("SELECT AziendaBusiness, codditt, tm_tipork, tm_anno, tm_numdoc FROM BUS_SalvataggioDoc WHERE CodiceCategoria = 900 AND ChiaveRecordCategoria = 2").Rows.Cast<DataRow>());
             Assert.Equal(new[] { DatabaseSdk.AziendaBus, DatabaseSdk.DittaBus, "A", "2024", "17" }, riga.ItemArray.Select(v => Convert.ToString(v)));
         }
+
+        /// <summary>Un documento con un collegamento per la sua serie e uno per tutte le serie e i registri si fascicola con quello della serie.</summary>
+        [Fact]
+        public void LaFascicolazioneAutomaticaPreferisceIlCollegamentoDellaSerie()
+        {
+            foreach (string serie in new[] { "*", Serie })
+                new BUS_LinkOggettiCategorie
+                {
+                    AziendaBusiness = DatabaseSdk.AziendaBus, CodOggetto = "DOC_MAG", ProgressivoTipo = 1, CodCategoria = 1, TipologiaOggetto = Tipo,
+                    Serie = serie, Registro = "*", FiltroWhere = "", TabellaGestionale = serie == "*" ? "generica" : "della_serie", FascicoloAutomatico = "S"
+                }.Insert();
+
+            int codWorkflow;
+            string tabella, filtro;
+            bool contabilizzazione;
+            Assert.True(ClsBUSLinkOggettiCategorie.FascicolazioneAutomaticaPossibile(DatabaseSdk.AziendaBus, "DOC_MAG", Tipo, Serie, Registro, null,
+                out codWorkflow, out tabella, out filtro, out contabilizzazione));
+            Assert.Equal("della_serie", tabella);
+        }
     }
 
     /// <summary>
