@@ -293,7 +293,7 @@ Partial Public Class FRMQQFIDN
             End If
 
             ' Any operator other than "da" hides every second-value control, so a value left there
-            ' is not read: GetFiltriImpostati only takes txtA while it is visible.
+            ' is not read: GetFiltriImpostati only takes txtA and dtA while visible.
             If Not CType(sender, SytaVan.NTSComboBox).SelectedValue Is Nothing AndAlso CType(sender, DevExpress.XtraEditors.ComboBoxEdit).Text.ToLower <> "da" Then
                 If Me.pnTop.Controls(sNameObjA) IsNot Nothing Then
                     Me.pnTop.Controls(sNameObjA).Visible = False
@@ -664,7 +664,9 @@ Partial Public Class FRMQQFIDN
                                     txtStr2.Name = strNomeFiltro
                                     If Not Me.pnTop.Controls(txtStr2.Name) Is Nothing Then
                                         txtStr2 = Me.pnTop.Controls(txtStr2.Name)
-                                        filtro.Valore2 = txtStr2.Text
+                                        ' As for txtA, the upper bound counts only while dtA is
+                                        ' visible, which is only while the operator is "da".
+                                        If txtStr2.Visible Then filtro.Valore2 = txtStr2.Text
                                     End If
                                     If Not filtro.Valore Is Nothing Or Not filtro.Valore2 Is Nothing Then lstFiltriImpostati.Add(filtro)
                                 End If

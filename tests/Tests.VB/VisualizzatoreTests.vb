@@ -28,7 +28,7 @@ Public Class VisualizzatoreTests
         ClsGestioneMessaggi.TipoMessaggio = ClsStrutture.enumMessaggeType.ToGestore
         Thread.CurrentThread.CurrentCulture = New CultureInfo("it-IT") ' la cultura del programma
         database.EntraDopoIlLogin()
-        codCategoria = CategoriaConDocumenti("Fatture clienti", "Rossi_2023.txt", "Bianchi_2024.txt", "Verdi_2024.txt")
+        codCategoria = CategoriaConDocumenti("Fatture clienti", "Rossi_2023_15-03-2023.txt", "Bianchi_2024_10-02-2024.txt", "Verdi_2024_20-09-2024.txt")
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
@@ -38,7 +38,7 @@ Public Class VisualizzatoreTests
     End Sub
 
     ''' <summary>
-    ''' The category (fields Cliente and Anno), its documents archived from files named Cliente_Anno.txt by the bulk archiving, and the
+    ''' The category (fields Cliente, Anno and Data), its documents archived from files named Cliente_Anno_Data.txt by the bulk archiving, and the
     ''' category as the parameters' attachments category (shown by the viewer also without the licence's modules).
     ''' </summary>
     Private Function CategoriaConDocumenti(ByVal descrizione As String, ByVal ParamArray files As String()) As Integer
@@ -49,7 +49,8 @@ Public Class VisualizzatoreTests
         categoria.TestataCAT.Descrizione = descrizione
         categoria.CorpoCAT = New List(Of CorpoCategoria) From {
             New CorpoCategoria(Nothing) With {.Nome = "Cliente", .Descrizione = "Cliente", .Tipo = "A", .Lunghezza = 40, .Posizione = 1, .Visibile = True, .ValDefault = ""},
-            New CorpoCategoria(Nothing) With {.Nome = "Anno", .Descrizione = "Anno", .Tipo = "A", .Lunghezza = 4, .Posizione = 2, .Visibile = True, .ValDefault = ""}}
+            New CorpoCategoria(Nothing) With {.Nome = "Anno", .Descrizione = "Anno", .Tipo = "A", .Lunghezza = 4, .Posizione = 2, .Visibile = True, .ValDefault = ""},
+            New CorpoCategoria(Nothing) With {.Nome = "Data", .Descrizione = "Data", .Tipo = "D", .Lunghezza = 10, .Posizione = 3, .Visibile = True, .ValDefault = "*"}}
         categoria.RegolaNomeFile = New List(Of ClsRegolaNomeFile)
         categoria.UtenteVisibilita = New List(Of ClsUtenteVisibilita)
         categoria.BarcodeMappatura = New List(Of GestoreFramework.ClsBarcodeMappatura)
@@ -59,7 +60,8 @@ Public Class VisualizzatoreTests
         Assert.True(categoria.ValorizzaClasseCategoriaByCodice(cod))
         Dim mappatura As New CATEGORIA_ELAB With {.CODCAT = cod, .SEPARATORE = "_", .ITEMS = {
             New CATEGORIA_ELABITEM With {.INDICE = "0", .ATTRIBUTI = {New CATEGORIA_ELABITEMATTRIBUTO With {.CODCAMPO = categoria.CorpoCAT.Single(Function(c) c.Nome = "Cliente").NumCampo.Value, .INIZIO = 0, .INIZIOSpecified = True, .LUNGHEZZA = 40, .LUNGHEZZASpecified = True, .OBBLIGATORIO = "S"}}},
-            New CATEGORIA_ELABITEM With {.INDICE = "1", .ATTRIBUTI = {New CATEGORIA_ELABITEMATTRIBUTO With {.CODCAMPO = categoria.CorpoCAT.Single(Function(c) c.Nome = "Anno").NumCampo.Value, .INIZIO = 0, .INIZIOSpecified = True, .LUNGHEZZA = 4, .LUNGHEZZASpecified = True, .OBBLIGATORIO = "S"}}}}}
+            New CATEGORIA_ELABITEM With {.INDICE = "1", .ATTRIBUTI = {New CATEGORIA_ELABITEMATTRIBUTO With {.CODCAMPO = categoria.CorpoCAT.Single(Function(c) c.Nome = "Anno").NumCampo.Value, .INIZIO = 0, .INIZIOSpecified = True, .LUNGHEZZA = 4, .LUNGHEZZASpecified = True, .OBBLIGATORIO = "S"}}},
+            New CATEGORIA_ELABITEM With {.INDICE = "2", .ATTRIBUTI = {New CATEGORIA_ELABITEMATTRIBUTO With {.CODCAMPO = categoria.CorpoCAT.Single(Function(c) c.Nome = "Data").NumCampo.Value, .INIZIO = 0, .INIZIOSpecified = True, .LUNGHEZZA = 10, .LUNGHEZZASpecified = True, .OBBLIGATORIO = "S"}}}}}
         Dim fileMappatura As String = Path.Combine(Path.GetTempPath(), "Mappatura_" & Guid.NewGuid().ToString("N") & ".xml")
         Using scrittore As New StreamWriter(fileMappatura)
             Call New XmlSerializer(GetType(CATEGORIA_ELAB)).Serialize(scrittore, mappatura)
@@ -182,6 +184,40 @@ Public Class VisualizzatoreTests
             frm.ImpostaRicerca(scelto, CType(cldp.ctlPar5, List(Of ClsFiltroGenerico)), False)
             Assert.Equal("Bianchi", Cliente(frm))
             Assert.Equal("1 di 1", Posizione(frm))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub LaDataFinaleNascostaDaUnAltroOperatoreNonLimitaLaRicerca()
+        Dim menu As CLE__MENU = database.Menu()
+        Using frm As FRMQQVIBF = ApriVisualizzatore(menu)
+            Membro(Of ComboBox)(frm, "cbCategoria").SelectedValue = codCategoria
+            Dim filtri As New List(Of ClsFiltroGenerico)
+            Dim aggiuntivo As New ClsFiltroGenerico
+            frm.oCleVibf.ImpostaFiltroDocumenti(codCategoria, filtri)
+            frm.oCleVibf.ImpostaFiltroAggiuntivoDocumenti(codCategoria, aggiuntivo)
+            Dim cldp As New CLE__CLDP With {.dPar1 = codCategoria, .ctlPar1 = ClsStrutture.enumProvenienzaZoom.qQinternoDelleicone, .ctlPar2 = frm.lstFiltriDocCorrente, .ctlPar3 = filtri, .ctlPar4 = aggiuntivo}
+            Using ricerca As New FRMQQFIDN()
+                Assert.True(ricerca.Init(menu, cldp, DatabaseSytaVan.Ditta))
+                ricerca.Show()
+                Attendi()
+                Dim campo As CorpoCategoria = ricerca.lstValoriCorpoDocumento.Single(Function(v) v.CorpoCat.Nome = "Data").CorpoCat
+                Dim pnTop As Control = Membro(Of Control)(ricerca, "pnTop")
+
+                ' Data "da" 01/01/2024 a 30/06/2024 trova Bianchi
+                CType(pnTop.Controls(ricerca.oCleVibf.GetNomeFiltro("cmb", campo)), NTSComboBox).SelectedValue = "da"
+                pnTop.Controls(ricerca.oCleVibf.GetNomeFiltro("dt", campo)).Text = "01/01/2024"
+                pnTop.Controls(ricerca.oCleVibf.GetNomeFiltro("dtA", campo)).Text = "30/06/2024"
+                ricerca.tlbAggiornaFiltro_ItemClick(ricerca, Nothing)
+                Attendi()
+                Assert.Equal(" di 1", Membro(Of Control)(ricerca, "lbNumMassDoc").Text)
+
+                ' passato a ">=", la seconda data si nasconde e non conta più: Bianchi e Verdi
+                CType(pnTop.Controls(ricerca.oCleVibf.GetNomeFiltro("cmb", campo)), NTSComboBox).SelectedValue = ">="
+                ricerca.tlbAggiornaFiltro_ItemClick(ricerca, Nothing)
+                Attendi()
+                Assert.Equal(" di 2", Membro(Of Control)(ricerca, "lbNumMassDoc").Text)
+            End Using
         End Using
     End Sub
 
