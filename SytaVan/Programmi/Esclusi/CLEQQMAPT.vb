@@ -263,11 +263,11 @@ Public Class CLEQQMAPT
                 Exit Sub
             End If
 
-            e.Row("xx_descrpagamento") = strMsg
             ' The payment type follows from the chosen code. Setting it runs
             ' BeforeColUpdate_id_tipopagamento, so a change of type resets the fields that depend
             ' on it.
             e.Row("ID_TipoPagamento") = NTSCShort(dt.Rows(0)("tb_tippaga"))
+            e.Row("xx_descrpagamento") = strMsg
 
         Catch ex As Exception
             '---Questo giro serve a gestire l'errore generico o quello specifico prodotto dal NTSThrow()
