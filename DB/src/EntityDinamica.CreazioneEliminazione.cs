@@ -185,8 +185,9 @@ namespace DB {
                                         }
                                     }
                                     //fine diritti
-                                    TnetSql.ExecuteTransaction(scc);
-                                    ok = true;
+                                    if (ok) {
+                                        TnetSql.ExecuteTransaction(scc);
+                                    }
                                 }
                                 catch (Exception ex) {
                                     errore = ex.Message;

@@ -97,5 +97,19 @@ namespace Tests.DB
             codifica.Save();
             Assert.Equal("Fattura di vendita", BUS_CodificaInternaOggetti.GetByPk("DOC_VEN", "V").DescrizioneEstesa);
         }
+
+        [Fact]
+        public void UnaTabellaDiBaseConIDirittiDiUnGruppoInesistenteNonSiCrea()
+        {
+            var campi = new List<CampiTabella> { new CampiTabella { Nome = "Codice", Tipo = "A", Lunghezza = 10, ChiavePrimaria = "S", ValDefault = "", Univoco = "S", Obbligatorio = "S", Visibile = "S", Autoincrementante = "N" } };
+            var gruppi = new List<DirittiGruppi> { new DirittiGruppi { CodGruppo = "NESSUNO", Tipo = "T", Codice = 0, Lettura = "S", Scrittura = "S", CopiaFile = "S" } };
+
+            string errore;
+            Assert.False(EntityDinamica.CreaNuovaTabellaBase(new Tabelle { Codice = 3, Descrizione = "Agenti", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" },
+                campi, gruppi, new List<DirittiDitta>(), out errore));
+            Assert.Contains("Gruppo non trovato", errore);
+            Assert.Null(Tabelle.GetByPk(3));
+            Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = DATABASE() AND table_name = 'T_Agenti'"));
+        }
     }
 }
