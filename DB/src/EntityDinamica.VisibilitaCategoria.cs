@@ -815,8 +815,10 @@ namespace DB
                                         }
 
                                     }
-                                    TnetSql.ExecuteTransaction(noQueryCollections);
-                                    ret = true;
+                                    if (ret)
+                                    {
+                                        TnetSql.ExecuteTransaction(noQueryCollections);
+                                    }
                                 }
 
                             }
