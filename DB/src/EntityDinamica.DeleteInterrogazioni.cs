@@ -38,8 +38,8 @@ namespace DB
                 {
                     if (item.Valore != null)
                     {
-                        SqlParameter nuovoParametro = new SqlParameter(GetFormatParameterName(item.NomeFiltro), item.Valore);
-                        if (!cm.Parameters.Contains(nuovoParametro))
+                        SqlParameter nuovoParametro = new SqlParameter("@" + GetFormatParameterName(item.NomeFiltro), item.Valore);
+                        if (!cm.Parameters.Contains(nuovoParametro.ParameterName))
                         {
                             cm.Parameters.Add(nuovoParametro);
                         }

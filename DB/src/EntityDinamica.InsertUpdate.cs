@@ -739,8 +739,8 @@ namespace DB
                 {
                     if (filtro.Valore != null)
                     {
-                        SqlParameter paramx = new SqlParameter(GetFormatParameterName(filtro.NomeFiltro), filtro.Valore);
-                        if (!cmd.Parameters.Contains(paramx))
+                        SqlParameter paramx = new SqlParameter("@" + GetFormatParameterName(filtro.NomeFiltro), filtro.Valore);
+                        if (!cmd.Parameters.Contains(paramx.ParameterName))
                         {
                             cmd.Parameters.Add(paramx);
                         }

@@ -111,5 +111,40 @@ namespace Tests.DB
             Assert.Null(Tabelle.GetByPk(3));
             Assert.Equal(0, db.Conta("SELECT COUNT(*) FROM information_schema.tables WHERE table_schema = DATABASE() AND table_name = 'T_Agenti'"));
         }
+
+        [Fact]
+        public void AggiornaUnaRigaDellaTabellaDiBaseFiltrataSuUnCampoAggiornato()
+        {
+            db.Esegui("INSERT INTO [T_Clienti] VALUES ('C1', 'Rossi'), ('C2', 'Bianchi')");
+            var valori = new List<ClsValoriCorpoTabellaBase>
+            {
+                new ClsValoriCorpoTabellaBase { RecordCampiTabella = CampiTabella.GetByPk(2, 1), Valore = "C1" },
+                new ClsValoriCorpoTabellaBase { RecordCampiTabella = CampiTabella.GetByPk(2, 2), Valore = "Rossi srl" }
+            };
+            var filtri = new List<ClsFiltroGenerico> { new ClsFiltroGenerico { NomeFiltro = "Codice", Operatore = "=", Valore = "C1", Tipo = Tipo.GetTipoGenericByLettera("A") } };
+
+            Assert.Equal(1, EntityDinamica.UpdateTabDinamica(2, valori, filtri));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [T_Clienti] WHERE [Codice] = 'C1' AND [Ragione sociale] = 'Rossi srl'"));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [T_Clienti] WHERE [Codice] = 'C2' AND [Ragione sociale] = 'Bianchi'"));
+        }
+
+        [Fact]
+        public void AggiornaUnDocumentoDellaCategoriaFiltratoSuUnCampoAggiornato()
+        {
+            db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (9, 'Ordini')");
+            db.Esegui("INSERT INTO StrutturaProspettive (CodScheda, NumCampo, Nome, Tipo) VALUES (9, 1, 'IdCampo', 'N'), (9, 2, 'Note', 'A')");
+            db.Esegui("CREATE TABLE [P_Ordini] ([IdCampo] INT NOT NULL PRIMARY KEY, [Note] NVARCHAR(40))");
+            db.Esegui("INSERT INTO [P_Ordini] VALUES (1, 'prima'), (2, 'seconda')");
+            var valori = new List<ClsValoriCorpoCategoria>
+            {
+                new ClsValoriCorpoCategoria { RecordStutturaProspettive = StrutturaProspettive.GetByPk(9, 1), Valore = "1" },
+                new ClsValoriCorpoCategoria { RecordStutturaProspettive = StrutturaProspettive.GetByPk(9, 2), Valore = "evaso" }
+            };
+            var filtri = new List<ClsFiltroGenerico> { new ClsFiltroGenerico { NomeFiltro = "IdCampo", Operatore = "=", Valore = "1", Tipo = Tipo.GetTipoGenericByLettera("N") } };
+
+            Assert.Equal(1, EntityDinamica.UpdateTabDinamica(9, valori, filtri));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [P_Ordini] WHERE [IdCampo] = 1 AND [Note] = 'evaso'"));
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [P_Ordini] WHERE [IdCampo] = 2 AND [Note] = 'seconda'"));
+        }
     }
 }
