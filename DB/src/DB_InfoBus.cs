@@ -844,14 +844,18 @@ namespace DB
                                 sqlAllquery = sqlAllquery + " UNION ";
                             }
 
-                            sqlTipo = "Select   BUS_SalvataggioDoc.*     from ( " + sqlTipo + " )as a inner join ( " + queryAssociaIdUtente + " ) as b on a.ChiaveRecordCategoria=b.IdCampo ";
+                            sqlTipo = "Select   a.*     from ( " + sqlTipo + " )as a inner join ( " + queryAssociaIdUtente + " ) as b on a.ChiaveRecordCategoria=b.IdCampo ";
 
                             sqlAllquery = sqlAllquery + sqlTipo;
                         }
                     }
                 }
 
-                SQL1 = sqlTipo;
+                SQL1 = sqlAllquery;
+                if (string.IsNullOrEmpty(SQL1))
+                {
+                    SQL1 = " SELECT * FROM  BUS_SalvataggioDoc S where S.CodiceCategoria =-1";
+                }
             }
             else
             {

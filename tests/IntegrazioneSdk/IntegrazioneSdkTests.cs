@@ -335,6 +335,54 @@ namespace Tests.Sdk
                 out codWorkflow, out tabella, out filtro, out contabilizzazione));
             Assert.Equal("della_serie", tabella);
         }
+
+        /// <summary>La ricerca dei documenti di Business (SDKBusDocRicerca) rende i documenti di tutte le categorie che li hanno, non solo dell'ultima.</summary>
+        [Fact]
+        public void LaRicercaDelDocumentoDiBusinessRendeOgniCategoria()
+        {
+            database.EntraDopoIlLogin();
+            TnetSql.ExecuteNonQuery("INSERT INTO BUS_SalvataggioDoc (Id, CodiceCategoria, ChiaveRecordCategoria) VALUES (910, 910, 1)");
+            foreach (int categoria in new[] { 911, 912 })
+            {
+                ClsInfoSalvataggio principale = DocumentoDiBusiness().ListaInfoSalvataggio[0];
+                principale.ListCampiValore.Add("AziendaBusiness", DatabaseSdk.AziendaBus);
+                var documento = new ClsDocumentoDaIntegrare(null) { IdCategoria = categoria, IdDocumento = 3 };
+                Assert.True(documento.SalvaDocumento(new List<ClsInfoSalvataggio> { principale }, false, false, false), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+            }
+
+            DataTable trovati = ClsIntegrazioneSdk.SetBusSalvataggio(DocumentoDiBusiness()).GetBusDocRicerca(false, "S");
+            List<int> categorie = trovati.Rows.Cast<DataRow>().Select(r => Convert.ToInt32(r["CodiceCategoria"])).ToList();
+            Assert.Contains(911, categorie);
+            Assert.Contains(912, categorie);
+        }
+
+        /// <summary>Un utente senza diritti ne' visibilita' sulle categorie dei documenti di Business non ne trova nessuno.</summary>
+        [Fact]
+        public void UnUtenteSenzaDirittiSulleCategorieNonTrovaIDocumentiDiBusiness()
+        {
+            database.EntraDopoIlLogin();
+            TnetSql.ExecuteNonQuery("INSERT INTO BUS_SalvataggioDoc (Id, CodiceCategoria, ChiaveRecordCategoria) VALUES (920, 920, 1)");
+            ClsInfoSalvataggio principale = DocumentoDiBusiness().ListaInfoSalvataggio[0];
+            principale.ListCampiValore.Add("AziendaBusiness", DatabaseSdk.AziendaBus);
+            var documento = new ClsDocumentoDaIntegrare(null) { IdCategoria = 921, IdDocumento = 3 };
+            Assert.True(documento.SalvaDocumento(new List<ClsInfoSalvataggio> { principale }, false, false, false), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+
+            new Utenti { Login = "sdkospite", Disattivo = "N", ObbligoCambioPwd = "N" }.Insert();
+            new Gruppi_Anagrafe { CodGruppo = "SDKOSPITI", DescrizioneEstesa = "Gruppo senza diritti", flagAmministratore = "N" }.Insert();
+            new Gruppi_AssociazioneUtenti { CodGruppo = "SDKOSPITI", Utente = "sdkospite" }.Insert();
+            new DirittiGruppiDitta { CodiceDitta = DatabaseSdk.Ditta, CodGruppo = "SDKOSPITI", Lettura = "S", Scrittura = "N", ConservazioneSost = "N" }.Insert();
+            bool cambioPassword = false;
+            try
+            {
+                Assert.True(ClsSecurity.ImpostaDatiLogin("sdkospite", "", DatabaseSdk.Ditta, false, false, true, ClsStrutture.enumTipoProvenienzaLog.DaIntegrazioneSDK, ref cambioPassword, true),
+                    string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+                Assert.Empty(ClsIntegrazioneSdk.SetBusSalvataggio(DocumentoDiBusiness()).GetBusDocRicerca(false, "S").Rows);
+            }
+            finally
+            {
+                database.EntraDopoIlLogin();
+            }
+        }
     }
 
     /// <summary>
