@@ -845,15 +845,16 @@ namespace DB {
                 foreach(DataRow tabellaUnivoca in dtCampiUnivoci.Rows)
                 {
                     query = "SELECT COUNT([" + tabellaUnivoca["CampoTabellaGestionale"] + "]) FROM [" + tabellaUnivoca["TabellaGestionale"] + "]" + WhereGestionale +
-                            "GROUP BY [" + tabellaUnivoca["TabellaGestionale"] + "] HAVING COUNT(*) > 1";
-                    dtCampiUnivoci_senza_link = TnetSql.ExecuteReader(cmd);
+                            " GROUP BY [" + tabellaUnivoca["CampoTabellaGestionale"] + "] HAVING COUNT(*) > 1";
+                    cmdC.CommandText = query;
+                    dtCampiUnivoci_senza_link = TnetSql.ExecuteReaderBus(cmdC, AziendaBusiness);
 
                     if (dtCampiUnivoci_senza_link == null)
                     {
                         sErrore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ErroreCampoUnivocoNoUnivoco , tabellaUnivoca["CampoTabellaGestionale"].ToString(), tabellaUnivoca["TabellaGestionale"].ToString());
                         return false;
                     }
-                    if (dtCampiUnivoci_senza_link.Rows.Count == 0)
+                    if (dtCampiUnivoci_senza_link.Rows.Count > 0)
                     {
                         sErrore = clsErrori.GetErrorDescription(clsErrori.enumTipoErrore.ErroreCampoUnivocoNoUnivoco, tabellaUnivoca["CampoTabellaGestionale"].ToString(), tabellaUnivoca["TabellaGestionale"].ToString());
                         return false;

@@ -101,4 +101,56 @@ namespace Tests.GestoreFramework
             Assert.Equal("F1 Alfa DEFAULT S", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', Codice, Nome, CodiceDitta, Importato)) FROM T_Fornitori"));
         }
     }
+
+    public class DatabaseAlimentaTabelleBaseUnivoci : DatabaseSchermate
+    {
+        public DatabaseAlimentaTabelleBaseUnivoci() : base("bf_test_gestoreframework_alimentatbuni") { }
+    }
+
+    /// <summary>
+    /// PRIRITOR_AggiornamentoTabelleBase su una tabella di base con un campo univoco collegato al gestionale: prima di alimentarla
+    /// si controlla che il campo non si ripeta nelle righe del gestionale da prendere.
+    /// </summary>
+    [Collection("Accessodb.ini")]
+    public class AlimentaTabelleBaseUnivociTests : IClassFixture<DatabaseAlimentaTabelleBaseUnivoci>
+    {
+        private readonly DatabaseAlimentaTabelleBaseUnivoci db;
+        public AlimentaTabelleBaseUnivociTests(DatabaseAlimentaTabelleBaseUnivoci db) { this.db = db; }
+
+        /// <summary>Un campo univoco collegato al gestionale: la tabella si alimenta finche' i suoi valori non si ripetono nelle righe da prendere.</summary>
+        [Fact]
+        public void UnCampoUnivocoRipetutoNelGestionaleFermaLAlimentazione()
+        {
+            CorpoTabellaBase nome = TabellaBaseTests.Campo(2, "Nome", 60, "N");
+            nome.Univoco = "S";
+            ClsTabellaBase tabella = new ClsTabellaBase
+            {
+                TestataTB = new TestaTabellaBase { Descrizione = "Clienti", Generale = "N", Schedulazione = "N", CaricamentoAutomaticoDatiInCategorie = "N" },
+                CorpoTB = new List<CorpoTabellaBase> { TabellaBaseTests.Campo(1, "Codice", 10, "S"), nome },
+                DirittiGruppi = ClsDirittiGruppi.GetDirittiGruppiDaOggetto("T", 0),
+                DirittiDitta = ClsDirittiDitta.GetDirittiDittaDaOggetto(ClsFramework.CodiceDitta, "T", 0)
+            };
+            Assert.True(tabella.CreaTabellaBase(), ClsGestioneMessaggi.GettMessaggiArray(true));
+            string codice = db.Valore("SELECT Codice FROM Tabelle WHERE Descrizione = 'Clienti'");
+
+            db.Esegui("CREATE TABLE ERP_Clienti (Ditta VARCHAR(12), Codice VARCHAR(10), RagSoc VARCHAR(60), Attivo CHAR(1))");
+            db.Esegui("INSERT INTO ERP_Clienti VALUES ('D1', 'C1', 'Alfa', 'S'), ('D1', 'C2', 'Beta', 'S'), ('D2', 'C3', 'Alfa', 'S')");
+            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ERP", Descrizione = "Gestionale", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
+                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
+            db.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')");
+            db.Esegui("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'ERP', 'D1')");
+            db.Esegui("INSERT INTO BUS_LinkTabBaseTabGestionale (AziendaBusiness, CodTabBase, TabellaGestionale, FiltroWhere, CampoCodiceDittaGestionale, Attivo) " +
+                "VALUES ('ERP', " + codice + ", 'ERP_Clienti', 'Attivo = ''S''', 'Ditta', 'S')");
+            db.Esegui("INSERT INTO BUS_LinkCampiTabBaseCampiGestionale (AziendaBusiness, CodTabBase, CodCampoTabBase, CampoTabellaGestionale) " +
+                "SELECT 'ERP', CodTabella, CodCampo, CASE Nome WHEN 'Codice' THEN 'Codice' ELSE 'RagSoc' END FROM CampiTabella WHERE CodTabella = " + codice + " AND Nome IN ('Codice', 'Nome')");
+
+            string errore;
+            Assert.True(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(new List<int> { int.Parse(codice) }, out errore), errore);
+            Assert.Equal("C1 Alfa,C2 Beta", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', Codice, Nome) ORDER BY Codice) FROM T_Clienti"));
+
+            db.Esegui("INSERT INTO ERP_Clienti VALUES ('D1', 'C4', 'Alfa', 'S')");
+            Assert.False(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(new List<int> { int.Parse(codice) }, out errore));
+            Assert.Contains(global::Utility.clsErrori.GetErrorDescription(global::Utility.clsErrori.enumTipoErrore.ErroreCampoUnivocoNoUnivoco, "RagSoc", "ERP_Clienti"), errore);
+        }
+    }
 }
