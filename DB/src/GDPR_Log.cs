@@ -748,10 +748,7 @@ namespace DB
                         break;
                     case TipoFiltro.AddWhereDiverso:
                         {
-                            DateTime d_da = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 23, 59, 59);
-                            DateTime d_a = new DateTime(par_DataDa.Year, par_DataDa.Month, par_DataDa.Day, 0, 0, 0);
-                            qry.AddWhereMaggiore("Data", d_da);
-                            qry.AddWhereMinore("Data", d_a);
+                            qry.AddWhereDiversoData("Data", par_DataDa.Date);
                         }
                         break;
                     case TipoFiltro.AddWhereLike:

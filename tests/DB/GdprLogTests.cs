@@ -30,5 +30,16 @@ namespace Tests.DB
             Assert.Equal(Environment.MachineName, log.NomePC);
             Assert.Matches("^[0-9A-F]{8}$", log.IdMacchina);
         }
+
+        /// <summary>Il filtro "diverso da" una data trova i record degli altri giorni e non quelli del giorno dato.</summary>
+        [Fact]
+        public void IlFiltroDiversoDaUnaDataTrovaGliAltriGiorni()
+        {
+            ProgrammaElreVan.Avvia();
+            Assert.Equal(1, GDPR_Log.InsertLog(ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, "Admin", "DEFAULT", ClsStrutture.enumEventoLog.LOGIN, ""));
+
+            Assert.Empty(GDPR_Log.GetAllFiltro("*", "*", "", "*", "-1", "*", "*", "*", DateTime.Today, TipoFiltro.AddWhereDiverso, DateTime.MinValue));
+            Assert.NotEmpty(GDPR_Log.GetAllFiltro("*", "*", "", "*", "-1", "*", "*", "*", DateTime.Today.AddDays(-1), TipoFiltro.AddWhereDiverso, DateTime.MinValue));
+        }
     }
 }
