@@ -477,7 +477,8 @@ namespace DB
         {
             if (IsNew)
             {
-                Insert();
+                _Id = Insert();
+                _IsNew = false;
             }
             else
             {

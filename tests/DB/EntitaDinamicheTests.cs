@@ -146,5 +146,17 @@ namespace Tests.DB
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [P_Ordini] WHERE [IdCampo] = 1 AND [Note] = 'evaso'"));
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [P_Ordini] WHERE [IdCampo] = 2 AND [Note] = 'seconda'"));
         }
+
+        [Fact]
+        public void IlSecondoSaveDeiParametriNuoviLiAggiorna()
+        {
+            var parametri = new HH_Parametri_GetDoc { CartellaBaseLavoro = "GetDoc", CodiceCategoria = 1 };
+            parametri.Save();
+            parametri.CartellaBaseLavoro = "GetDoc2";
+            parametri.Save();
+            HH_Parametri_GetDoc_Collection righe = HH_Parametri_GetDoc.GetAllCollection();
+            Assert.Single(righe);
+            Assert.Equal("GetDoc2", righe[0].CartellaBaseLavoro);
+        }
     }
 }
