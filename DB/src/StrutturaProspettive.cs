@@ -156,7 +156,7 @@ namespace DB {
         }
 
         public static int GetPosizioneMassima(object par_CodScheda) {
-            return Convert.ToInt32(TnetSql.ExecuteReader("SELECT max(Posizione) AS massimo FROM  [StrutturaProspettive] where [CodScheda] = "+Convert.ToInt32(par_CodScheda)).Rows[0].Field<int>(0).ToString());
+            return Convert.ToInt32(TnetSql.ExecuteReader("SELECT isnull(max(Posizione),0) AS massimo FROM  [StrutturaProspettive] where [CodScheda] = "+Convert.ToInt32(par_CodScheda)).Rows[0].Field<int>(0).ToString());
         }
 
         public static int GetMaxNumCampo(object codiceCategoria) {

@@ -158,5 +158,12 @@ namespace Tests.DB
             Assert.Single(righe);
             Assert.Equal("GetDoc2", righe[0].CartellaBaseLavoro);
         }
+
+        [Fact]
+        public void LaPosizioneMassimaDiUnaCategoriaSenzaCampiEZero()
+        {
+            db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (11, 'Preventivi')");
+            Assert.Equal(0, StrutturaProspettive.GetPosizioneMassima(11));
+        }
     }
 }
