@@ -732,6 +732,7 @@ namespace DB {
         public void Save() {
             if (IsNew) {
                 Insert();
+                IsNew = false;
                 return;
             }
             Update();

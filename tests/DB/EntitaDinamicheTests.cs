@@ -165,5 +165,15 @@ namespace Tests.DB
             db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (11, 'Preventivi')");
             Assert.Equal(0, StrutturaProspettive.GetPosizioneMassima(11));
         }
+
+        [Fact]
+        public void IlSecondoSaveDiUnCampoNuovoDellaCategoriaLoAggiorna()
+        {
+            var campo = new StrutturaProspettive { CodScheda = 10, NumCampo = 1, Posizione = 1, Nome = "Numero", Tipo = "N" };
+            campo.Save();
+            campo.Nome = "Numero ordine";
+            campo.Save();
+            Assert.Equal("Numero ordine", StrutturaProspettive.GetByPk(10, 1).Nome);
+        }
     }
 }
