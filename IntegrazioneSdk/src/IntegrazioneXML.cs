@@ -234,6 +234,7 @@ namespace IntegrazioneSdk
                     if (!clsLottoCorrente.ChiudiLotto(out lstDocumenti, ref strErrore, out strMsgErrore))
                     {
                         ClsGestoreFiles.CustomLog(strMsgErrore + Environment.NewLine, false);
+                        return false;
                     }
                     return true;
                 }

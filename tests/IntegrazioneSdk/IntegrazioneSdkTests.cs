@@ -383,6 +383,17 @@ namespace Tests.Sdk
                 database.EntraDopoIlLogin();
             }
         }
+
+        /// <summary>Un lotto gia' chiuso, chiuso di nuovo senza riaprirlo, non si chiude: la chiamata lo dice e ne porta il motivo.</summary>
+        [Fact]
+        public void UnLottoCheNonSiChiudeNonRisultaChiuso()
+        {
+            database.EntraDopoIlLogin();
+            TnetSql.ExecuteNonQuery("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, CodDescrittivo, TipoDocumento, Stato) VALUES (841, 'SDKDITTA', 'LOTTO CHIUSO SDK', 1, 'C')");
+            string errore = "";
+            Assert.False(IntegrazioneXML.SDKXML_ChiusuraLotto(841, false, ref errore));
+            Assert.Equal("Il lotto risulta essere già chiuso.", errore);
+        }
     }
 
     /// <summary>
