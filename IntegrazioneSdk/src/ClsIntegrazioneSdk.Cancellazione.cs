@@ -478,7 +478,7 @@ namespace IntegrazioneSdk
                     }
                 }
 
-                return true;
+                return bRetVal;
             }
             else
             {
