@@ -154,6 +154,10 @@ namespace IntegrazioneSdk
                         }
                     }
                 }
+                else
+                {
+                    bRetVal = false;
+                }
 
                 return bRetVal;
             }
@@ -252,6 +256,10 @@ namespace IntegrazioneSdk
                             }
                         }
                     }
+                }
+                else
+                {
+                    bRetVal = false;
                 }
                 return bRetVal;
             }

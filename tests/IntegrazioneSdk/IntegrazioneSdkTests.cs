@@ -394,6 +394,20 @@ namespace Tests.Sdk
             Assert.False(IntegrazioneXML.SDKXML_ChiusuraLotto(841, false, ref errore));
             Assert.Equal("Il lotto risulta essere già chiuso.", errore);
         }
+
+        /// <summary>Senza licenza il login dell'SDK rifiuta: il controllo dei file gia' archiviati e l'archiviazione con barcode generico non riescono.</summary>
+        [Fact]
+        public void SenzaLicenzaIlControlloDeiVecchiFileEIlBarcodeGenericoSonoRifiutati()
+        {
+            using (var sdk = new ClsIntegrazioneSdk())
+            {
+                List<int> documenti;
+                bool firmati, inLottiAperti, inLottiNonAperti;
+                string errore;
+                Assert.False(sdk.SDKCheckVecchiFilesArchiviatiAutomaticamente(DocumentoDiBusiness(), 1, out documenti, out firmati, out inLottiAperti, out inLottiNonAperti, out errore));
+                Assert.False(sdk.SDKArchiviazioneTramiteBarcodeGenerici(DocumentoDiBusiness(), "BC0001", true, out errore));
+            }
+        }
     }
 
     /// <summary>
