@@ -418,7 +418,7 @@ namespace IntegrazioneSdk
                 if (clsLottoCorrente != null)
                 {
                     clsLottoCorrente.senderPerGestore = null;
-                    clsLottoCorrente.ApriLotto(out strMsgErrore);
+                    if (!clsLottoCorrente.ApriLotto(out strMsgErrore)) { return false; }
                     return true;
                 }
                 else

@@ -408,6 +408,17 @@ namespace Tests.Sdk
                 Assert.False(sdk.SDKArchiviazioneTramiteBarcodeGenerici(DocumentoDiBusiness(), "BC0001", true, out errore));
             }
         }
+
+        /// <summary>Un lotto aperto non si riapre: la chiamata lo dice e ne porta il motivo.</summary>
+        [Fact]
+        public void UnLottoApertoNonRisultaRiaperto()
+        {
+            database.EntraDopoIlLogin();
+            TnetSql.ExecuteNonQuery("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, CodDescrittivo, TipoDocumento, Stato) VALUES (842, 'SDKDITTA', 'LOTTO APERTO SDK', 1, 'A')");
+            string errore = "";
+            Assert.False(IntegrazioneXML.SDKXML_RiaperturaLotto(842, ref errore));
+            Assert.Equal("Un lotto deve essere chiuso o firmato per poter essere riaperto.", errore);
+        }
     }
 
     /// <summary>
