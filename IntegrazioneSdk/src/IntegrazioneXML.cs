@@ -393,6 +393,10 @@ namespace IntegrazioneSdk
                     {
                         clsLottoCorrente.Delete();
                     }
+                    else
+                    {
+                        return false;
+                    }
                 }
                 return true;
             }

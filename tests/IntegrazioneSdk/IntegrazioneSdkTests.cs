@@ -419,6 +419,16 @@ namespace Tests.Sdk
             Assert.False(IntegrazioneXML.SDKXML_RiaperturaLotto(842, ref errore));
             Assert.Equal("Un lotto deve essere chiuso o firmato per poter essere riaperto.", errore);
         }
+
+        /// <summary>Un lotto chiuso non si cancella: la chiamata non riesce e il lotto resta.</summary>
+        [Fact]
+        public void UnLottoChiusoNonRisultaCancellato()
+        {
+            database.EntraDopoIlLogin();
+            TnetSql.ExecuteNonQuery("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, CodDescrittivo, TipoDocumento, Stato) VALUES (843, 'SDKDITTA', 'LOTTO DA CANCELLARE SDK', 1, 'C')");
+            Assert.False(IntegrazioneXML.SDKXML_CancellazioneLotto(843));
+            Assert.NotNull(ClsASLottiTestata.GetByPk(843));
+        }
     }
 
     /// <summary>
