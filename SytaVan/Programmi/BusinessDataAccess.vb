@@ -160,13 +160,12 @@ Partial Public Class CLDHHBUSF
         End Try
     End Function
 
-    Public Overridable Function PrimaNota_AggiornaLegameConFatturaElettrPassiva(ByVal datReg As Date, ByVal numReg As Integer, ByVal datRegNew As Date, ByVal numRegNew As Integer, ByRef strErrore As String) As Boolean
+    Public Overridable Function PrimaNota_AggiornaLegameConFatturaElettrPassiva(ByVal codditt As String, ByVal datReg As Date, ByVal numReg As Integer, ByVal datRegNew As Date, ByVal numRegNew As Integer, ByRef strErrore As String) As Boolean
         Dim sSQL As String = ""
         Try
-            ' Matches on date and number alone, so rows of every codditt sharing that registration
-            ' are moved.
+            ' Matches on date and number within this codditt, as unlinking does.
             sSQL = "UPDATE HHNTSPJ_FEPA_Fatture SET ie_datreg = " & StandardConversions.CDataSQL(datRegNew) & ", ie_numreg = " & numRegNew _
-                & " WHERE ie_datreg = " & StandardConversions.CDataSQL(datReg) & " and ie_numreg = " & numReg
+                & " WHERE ie_datreg = " & StandardConversions.CDataSQL(datReg) & " and ie_numreg = " & numReg & " and codditt = " & StandardConversions.CStrSQL(codditt)
             Execute(sSQL, CLE__APP.DBTIPO.DBAZI, Nothing)
 
             Return (True)

@@ -76,7 +76,7 @@ Partial Public Class CLEHHBUSF
 
                 ' The results of this call and the next are discarded, so a failure in either does
                 ' not make the function return False. Only pn_causale of the first row is used.
-                Call ocldHhBusF.PrimaNota_AggiornaLegameConFatturaElettrPassiva(oldDataRegPN, oldNumRegPN, _
+                Call ocldHhBusF.PrimaNota_AggiornaLegameConFatturaElettrPassiva(codditt, oldDataRegPN, oldNumRegPN, _
                                                                                                        newDataRegPN, newNumRegPN, _
                                                                                                        "")
                 Call AggiornaRecordCategorieDaModificaRiferimentiPrimaNota("PRIMA_NOTA", informazioniSalvataggio, _

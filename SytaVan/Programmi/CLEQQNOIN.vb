@@ -191,9 +191,8 @@ Public Class CLEQQNOIN
 
             Dim strErr As String = ""
 
-            ' codditt is not passed on. Any text in strErr is dropped, and the caller sees only
-            ' False.
-            If Not ocldHhNoin.PrimaNota_AggiornaLegameConFatturaElettrPassiva(oldDataRegPN, oldNumRegPN, newDataRegPN, newNumRegPN, strErr) Then
+            ' Any text in strErr is dropped, and the caller sees only False.
+            If Not ocldHhNoin.PrimaNota_AggiornaLegameConFatturaElettrPassiva(codditt, oldDataRegPN, oldNumRegPN, newDataRegPN, newNumRegPN, strErr) Then
                 Return False
             End If
 

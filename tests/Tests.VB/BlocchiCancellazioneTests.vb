@@ -120,4 +120,14 @@ Public Class BlocchiCancellazioneTests
         Assert.Empty(messaggi)
     End Sub
 
+    <Fact>
+    Public Sub IlCambioDellaRegistrazioneNonSpostaLaFatturaDiUnAltraDitta()
+        Dim noin As CLEQQNOIN = Blocchi(database.Menu())
+        database.Esegui("INSERT INTO HHNTSPJ_FEPA_Fatture (codditt, ie_nome_fattura, ie_id_sdi, ie_datreg, ie_numreg) VALUES ('ALTRA', 'NOIN_IT03.xml', '1003', '2024-03-06', 9)")
+
+        Assert.True(noin.CambiamentoDataRegistrazionePrimaNota(DatabaseSytaVan.Ditta, New Date(2024, 3, 6), New Date(2024, 3, 8), 9, 12))
+        Assert.Equal("2024-03-08/12 0/0", Legame("NOIN_IT02.xml"))
+        Assert.Equal("2024-03-06/9 0/0", Legame("NOIN_IT03.xml"))
+    End Sub
+
 End Class
