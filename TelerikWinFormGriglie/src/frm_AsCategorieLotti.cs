@@ -532,6 +532,10 @@ namespace TelerikWinFormGriglie
             }            
             foreach(ClsAsCategorieDocumentiCorpo obj in collCategorieCampi)
             {
+                if (obj.CodTipoDocumento == i)
+                {
+                    continue;
+                }
                 obj.CodCampoTipoDocumento = null;
                 obj.Lunghezza = 0;
                 obj.Tipo = "";

@@ -388,5 +388,33 @@ namespace Tests.Screens
             }
             Assert.Empty(domande);
         }
+
+        /// <summary>Cat-TipoDoc: mostrare i campi di sistema di una categoria gia' collegata lascia i collegamenti dei suoi campi.</summary>
+        [Fact]
+        public void ICampiDiSistemaMostratiLascianoICollegamentiDellaCategoria()
+        {
+            NuovaCategoria("Offerte", "Numero offerta", "A", 20);
+            int codice = int.Parse(db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Offerte'"));
+            string numCampo = db.Valore("SELECT NumCampo FROM StrutturaProspettive WHERE CodScheda = @p0 AND Descrizione = 'Numero offerta'", codice);
+            db.Esegui("INSERT INTO AS_ClassiRaggruppamento (Codice, Descrizione) VALUES ('OFF', 'Offerte')");
+            db.Esegui("INSERT INTO AS_TipiDocumento_Testata (Codice, Descrizione, AmmetteControlloProgressivi, Obbligatorio, TipoDocImprontaInf, flgDocEasy, LUL) VALUES (19, 'Offerte', 'N', 'N', 19, 'N', 'N')");
+            db.Esegui("INSERT INTO AS_TipiDocumento_Corpo (CodTipoDocumento, CodCampo, Descrizione, Tipo, Lunghezza) VALUES (19, 1, 'Numero', 'A', 20)");
+            db.Esegui("INSERT INTO AS_Categorie (CodCategoria, CodClasseRaggruppamento, CodTipoDocumento) VALUES (@p0, 'OFF', 19)", codice);
+            db.Esegui("INSERT INTO AS_CampiCategorie (CodCategoria, CodCampoCategoria, CodCampoTipoDocumento) VALUES (@p0, @p1, 1)", codice, numCampo);
+            using (frm_AsCategorieLotti frm = Schermate.Apri<frm_AsCategorieLotti>())
+            {
+                Finestre.Trova<RadDropDownList>(frm, "ddlCategoria").SelectedValue = codice;
+                RadCheckBox chk = Finestre.Trova<RadCheckBox>(frm, "chkCampiSistema");
+                chk.Checked = !chk.Checked;
+                Schermate.NessunMessaggio();
+                RadGridView grd = Finestre.Trova<RadGridView>(frm, "grd");
+                Finestre.Seleziona(grd, "CategoriaDescrizione", "Numero offerta");
+                Assert.Equal(1, grd.CurrentRow.Cells["TipiDocumento_CodCampo"].Value);
+                Schermate.Evento(frm, "radMenuItem6_Click"); // Salva
+                Assert.Equal(clsErrori.enumTipoErrore.M01_SALVATAGGIO_EFFETTUATO.ToString(), Schermate.Messaggi().Trim());
+            }
+
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM AS_CampiCategorie WHERE CodCategoria = @p0 AND CodCampoCategoria = @p1 AND CodCampoTipoDocumento = 1", codice, numCampo));
+        }
     }
 }
