@@ -916,14 +916,17 @@ namespace TelerikWinFormGriglie
                         }
 
                         int idConsolle_old = item.ID_Record.Value;
+                        int idConsolle_new = 0;
+                        ImportManuale(ref idConsolle_new);
+                        if (idConsolle_new == 0)
+                            return;
+
                         if (item.Delete(true, true, ref msgOperazioneNonCompleteEseguite) == false)
                         {
                             ClsGestioneMessaggi.GeneraErrore(this, null, msgOperazioneNonCompleteEseguite.ToString());
                             return;
                         }
-
-                        int idConsolle_new = 0;
-                        ImportManuale(ref idConsolle_new);
+                        LoadGriglia();
 
                         if(ClsFE_Consolle_Notifiche.SetNotificheObsoleteToNewIdRecord(idConsolle_old, idConsolle_new, ref msgOperazioneNonCompleteEseguite) == false)
                         {
@@ -988,8 +991,12 @@ namespace TelerikWinFormGriglie
                         ClsGestioneMessaggi.GeneraErrore(this, null, msgOperazioneNonCompleteEseguite.ToString());
                         return;
                     }
+                }
 
-                    //elimino la fattura e ricreo un nuovo record.
+                ImportManuale(ref idConsolle_new);
+                if(idConsolle_old > 0 && idConsolle_new > 0)
+                {
+                    //creato il nuovo record, elimino la fattura precedente.
                     //N.B. le notifiche SDI vengono gestite diversamente se la stessa fattura viene riimportata manualmente
                     ClsFE_Consolle itemFENew = new ClsFE_Consolle();
                     itemFENew = itemFENew.GetByPk(idConsolle_old);
@@ -1001,12 +1008,9 @@ namespace TelerikWinFormGriglie
                             ClsGestioneMessaggi.GeneraErrore(this, null, msgOperazioneNonCompleteEseguite.ToString());
                             return;
                         }
+                        LoadGriglia();
                     }
-                }
 
-                ImportManuale(ref idConsolle_new);
-                if(idConsolle_old > 0)
-                {
                     if (ClsFE_Consolle_Notifiche.SetNotificheObsoleteToNewIdRecord(idConsolle_old, idConsolle_new, ref msgOperazioneNonCompleteEseguite) == false)
                     {
                         ClsGestioneMessaggi.GeneraErrore(this, null, msgOperazioneNonCompleteEseguite.ToString());

@@ -129,5 +129,25 @@ namespace Tests.Screens
 
             Assert.Equal("TS 99999999999", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', SoggettoEmittente, PartitaIva)) FROM FE_SoggettiEmittenti"));
         }
+
+        // Reimporta la fattura scelta: annullata la scelta del file, la fattura resta con le sue notifiche
+        [Fact]
+        public void AnnullataLaSceltaDelFileDaReimportareLaFatturaResta()
+        {
+            db.Esegui("INSERT INTO FE_Stati (codice, descr, FeRigenerabile) VALUES ('ARC', 'Archiviata', 'S')");
+            using (frm_FE_Consolle frm = Schermate.Apri<frm_FE_Consolle>())
+            {
+                Finestre.Seleziona(Finestre.Trova<RadGridView>(frm, "grdConsolle"), "DocNum", "1/2024");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "commandBarButton1_Click"), f =>
+                {
+                    if (f.GetType().DeclaringType != typeof(CommonDialog)) return false; // la scelta del file
+                    f.Close();
+                    return true;
+                });
+            }
+
+            Assert.Equal("1/2024", db.Valore("SELECT DocNum FROM FE_Consolle WHERE ID_Record = 1"));
+            Assert.Equal("3", db.Valore("SELECT COUNT(*) FROM FE_Consolle_Notifiche WHERE ID_Record = 1"));
+        }
     }
 }
