@@ -264,7 +264,7 @@ namespace TelerikWinFormGriglie
                 excel = null;
                 return true;
             }
-            catch (IOException excx)
+            catch (Exception excx)
             {
                 errore = excx.ToString();
                 wb.Close(true, System.Reflection.Missing.Value, System.Reflection.Missing.Value);
