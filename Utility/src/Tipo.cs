@@ -419,7 +419,7 @@ namespace Utility
                     break;
 
                 case "OperatoreUltimaModifica":
-                    sTipoDB = GetData();
+                    sTipoDB = GetAlfanumerico();
                     break;
 
                 case "DataUltimaModifica":

@@ -57,5 +57,11 @@ namespace Tests.Utility
             Assert.Equal("D", Tipo.GetTipoCampoSistema("DataCreazione"));
             Assert.Equal("A", Tipo.GetTipoCampoSistema("NomeFileOriginale"));
         }
+
+        [Fact]
+        public void LOperatoreDellUltimaModificaETesto()
+        {
+            Assert.Equal("A", Tipo.GetTipoCampoSistema("OperatoreUltimaModifica"));
+        }
     }
 }
