@@ -515,6 +515,7 @@ namespace TorroTia
 
             foreach (Telerik.WinControls.UI.RadListDataItem variabile in Listing)
             {
+                source.Items.Remove(variabile);
                 target.Items.Add(variabile);
                 m_objDiffSched.isChange = true;
             }

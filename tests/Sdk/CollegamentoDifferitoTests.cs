@@ -467,5 +467,22 @@ namespace Tests.Sdk
                 Assert.Equal("2", Finestre.Trova<RadTextBox>(frm, "txtid").Text);
             }
         }
+
+        [Fact]
+        public void UnTipoToltoDaiSceltiTornaAiTipiENonSiSalva()
+        {
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'ERPDDT', 'V,A', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            using (Frm_Schedula frm = SchermateCollegamentoDifferitoTests.Apri<Frm_Schedula>())
+            {
+                // A tolto dai scelti con <, poi NUOVO: si' salva la 7, no alla nuova
+                RadListControl scelti = Finestre.Trova<RadListControl>(frm, "lstCodOggettiInternaadd");
+                scelti.SetSelected(1, true);
+                Finestre.Trova<RadButton>(frm, "btnRemove").PerformClick();
+                Assert.Equal(new[] { "V - DDT di vendita" }, scelti.Items.Select(i => i.Text));
+                Assert.Equal(new[] { "A - DDT di acquisto" }, Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").Items.Select(i => i.Text));
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnNuovo"), Finestre.Tasto("btnYes"), Finestre.Tasto("btnNo"));
+                Assert.Equal("V", TnetSql.ExecuteReader("SELECT ElencoTipiDoc FROM DIFF_Schedulazione WHERE Id = 7").Rows[0][0]);
+            }
+        }
     }
 }
