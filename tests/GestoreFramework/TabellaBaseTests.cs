@@ -87,18 +87,25 @@ namespace Tests.GestoreFramework
             // il gestionale: una tabella sullo stesso server, con la connessione salvata come la salva LorneLin
             db.Esegui("CREATE TABLE ERP_Fornitori (Ditta VARCHAR(12), Codice VARCHAR(10), RagSoc VARCHAR(60), Attivo CHAR(1))");
             db.Esegui("INSERT INTO ERP_Fornitori VALUES ('D1', 'F1', 'Alfa', 'S'), ('D1', 'F2', 'Beta', 'N'), ('D2', 'F3', 'Gamma', 'S')");
+            CollegaAlGestionale(db, "1", "ERP_Fornitori");
+
+            string errore;
+            Assert.True(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(new List<int> { 1 }, out errore), errore);
+            Assert.Equal("F1 Alfa DEFAULT S", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', Codice, Nome, CodiceDitta, Importato)) FROM T_Fornitori"));
+        }
+
+        /// <summary>Salva la connessione al gestionale (database db) come la salva LorneLin, lega la ditta DEFAULT alla D1 del gestionale e la
+        /// tabella di base codice alla tabella del gestionale, Codice su Codice e Nome su RagSoc.</summary>
+        internal static void CollegaAlGestionale(DatabaseSchermate db, string codice, string tabellaGestionale)
+        {
             Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ERP", Descrizione = "Gestionale", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
                 Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
             db.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')"); // il codice cliente che la lettura delle connessioni legge
             db.Esegui("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'ERP', 'D1')");
             db.Esegui("INSERT INTO BUS_LinkTabBaseTabGestionale (AziendaBusiness, CodTabBase, TabellaGestionale, FiltroWhere, CampoCodiceDittaGestionale, Attivo) " +
-                "VALUES ('ERP', 1, 'ERP_Fornitori', 'Attivo = ''S''', 'Ditta', 'S')");
+                "VALUES ('ERP', " + codice + ", '" + tabellaGestionale + "', 'Attivo = ''S''', 'Ditta', 'S')");
             db.Esegui("INSERT INTO BUS_LinkCampiTabBaseCampiGestionale (AziendaBusiness, CodTabBase, CodCampoTabBase, CampoTabellaGestionale) " +
-                "SELECT 'ERP', CodTabella, CodCampo, CASE Nome WHEN 'Codice' THEN 'Codice' ELSE 'RagSoc' END FROM CampiTabella WHERE CodTabella = 1 AND Nome IN ('Codice', 'Nome')");
-
-            string errore;
-            Assert.True(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(new List<int> { 1 }, out errore), errore);
-            Assert.Equal("F1 Alfa DEFAULT S", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', Codice, Nome, CodiceDitta, Importato)) FROM T_Fornitori"));
+                "SELECT 'ERP', CodTabella, CodCampo, CASE Nome WHEN 'Codice' THEN 'Codice' ELSE 'RagSoc' END FROM CampiTabella WHERE CodTabella = " + codice + " AND Nome IN ('Codice', 'Nome')");
         }
     }
 
@@ -135,14 +142,7 @@ namespace Tests.GestoreFramework
 
             db.Esegui("CREATE TABLE ERP_Clienti (Ditta VARCHAR(12), Codice VARCHAR(10), RagSoc VARCHAR(60), Attivo CHAR(1))");
             db.Esegui("INSERT INTO ERP_Clienti VALUES ('D1', 'C1', 'Alfa', 'S'), ('D1', 'C2', 'Beta', 'S'), ('D2', 'C3', 'Alfa', 'S')");
-            Assert.Equal(1, new ClsBusConnessioni { AziendaBusiness = "ERP", Descrizione = "Gestionale", Server = DatabaseSchermate.Server, Login = DatabaseSchermate.Utente,
-                Password = DatabaseSchermate.Password, DataBase = db.Nome, IsBusiness = true, TipoDatabase = "SQLSERVER" }.Insert());
-            db.Esegui("INSERT INTO KEY_DatiLicenza (Id, Codice) VALUES (1, 'CLIENTE')");
-            db.Esegui("INSERT INTO BUS_Ditte (DittaBed, AziendaBusiness, DittaBusiness) VALUES ('DEFAULT', 'ERP', 'D1')");
-            db.Esegui("INSERT INTO BUS_LinkTabBaseTabGestionale (AziendaBusiness, CodTabBase, TabellaGestionale, FiltroWhere, CampoCodiceDittaGestionale, Attivo) " +
-                "VALUES ('ERP', " + codice + ", 'ERP_Clienti', 'Attivo = ''S''', 'Ditta', 'S')");
-            db.Esegui("INSERT INTO BUS_LinkCampiTabBaseCampiGestionale (AziendaBusiness, CodTabBase, CodCampoTabBase, CampoTabellaGestionale) " +
-                "SELECT 'ERP', CodTabella, CodCampo, CASE Nome WHEN 'Codice' THEN 'Codice' ELSE 'RagSoc' END FROM CampiTabella WHERE CodTabella = " + codice + " AND Nome IN ('Codice', 'Nome')");
+            AlimentaTabelleBaseTests.CollegaAlGestionale(db, codice, "ERP_Clienti");
 
             string errore;
             Assert.True(ClsAlimentaTabelleBaseMassiva.AlimentaMassiva(new List<int> { int.Parse(codice) }, out errore), errore);
