@@ -657,7 +657,7 @@ Partial Public Class FRMQQFIDN
                                     txtStr.Name = strNomeFiltro
                                     If Not Me.pnTop.Controls(txtStr.Name) Is Nothing Then
                                         txtStr = Me.pnTop.Controls(txtStr.Name)
-                                        filtro.Valore = txtStr.Text
+                                        If Not txtStr.Text.Trim = String.Empty Then filtro.Valore = txtStr.Text
                                     End If
                                     strNomeFiltro = oCleVibf.GetNomeFiltro("dtA", v.CorpoCat)
                                     Dim txtStr2 As New SytaVan.NTSTextBoxData
@@ -666,7 +666,7 @@ Partial Public Class FRMQQFIDN
                                         txtStr2 = Me.pnTop.Controls(txtStr2.Name)
                                         ' As for txtA, the upper bound counts only while dtA is
                                         ' visible, which is only while the operator is "da".
-                                        If txtStr2.Visible Then filtro.Valore2 = txtStr2.Text
+                                        If txtStr2.Visible And Not txtStr2.Text.Trim = String.Empty Then filtro.Valore2 = txtStr2.Text
                                     End If
                                     If Not filtro.Valore Is Nothing Or Not filtro.Valore2 Is Nothing Then lstFiltriImpostati.Add(filtro)
                                 End If

@@ -221,4 +221,32 @@ Public Class VisualizzatoreTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub UnOperatoreSullaDataSenzaDataNonFiltraLaRicerca()
+        Dim menu As CLE__MENU = database.Menu()
+        Using frm As FRMQQVIBF = ApriVisualizzatore(menu)
+            Membro(Of ComboBox)(frm, "cbCategoria").SelectedValue = codCategoria
+            Dim filtri As New List(Of ClsFiltroGenerico)
+            Dim aggiuntivo As New ClsFiltroGenerico
+            frm.oCleVibf.ImpostaFiltroDocumenti(codCategoria, filtri)
+            frm.oCleVibf.ImpostaFiltroAggiuntivoDocumenti(codCategoria, aggiuntivo)
+            Dim cldp As New CLE__CLDP With {.dPar1 = codCategoria, .ctlPar1 = ClsStrutture.enumProvenienzaZoom.qQinternoDelleicone, .ctlPar2 = frm.lstFiltriDocCorrente, .ctlPar3 = filtri, .ctlPar4 = aggiuntivo}
+            Using ricerca As New FRMQQFIDN()
+                Assert.True(ricerca.Init(menu, cldp, DatabaseSytaVan.Ditta))
+                ricerca.Show()
+                Attendi()
+                Dim pnTop As Control = Membro(Of Control)(ricerca, "pnTop")
+                Dim data As CorpoCategoria = ricerca.lstValoriCorpoDocumento.Single(Function(v) v.CorpoCat.Nome = "Data").CorpoCat
+                Dim cliente As CorpoCategoria = ricerca.lstValoriCorpoDocumento.Single(Function(v) v.CorpoCat.Nome = "Cliente").CorpoCat
+
+                ' Data ">=" con la data vuota non filtra: Cliente "contiene" "ian" trova Bianchi
+                CType(pnTop.Controls(ricerca.oCleVibf.GetNomeFiltro("cmb", data)), NTSComboBox).SelectedValue = ">="
+                pnTop.Controls(ricerca.oCleVibf.GetNomeFiltro("txt", cliente)).Text = "ian"
+                ricerca.tlbAggiornaFiltro_ItemClick(ricerca, Nothing)
+                Attendi()
+                Assert.Equal(" di 1", Membro(Of Control)(ricerca, "lbNumMassDoc").Text)
+            End Using
+        End Using
+    End Sub
+
 End Class
