@@ -1516,7 +1516,7 @@ namespace GestoreFramework
 
         #region " Prelevamento dati "
 
-        public static bool GetTabellaGestionalePerRecuperoDatiTipo(string azienda, string oggetto, int progressivoTipo, int codCategoria, string serie, string registro, string FiltroWhere, bool bVisMsgTabNonTrovata, out bool bTabellaTrovata, string tabellaGestionale)
+        public static bool GetTabellaGestionalePerRecuperoDatiTipo(string azienda, string oggetto, int progressivoTipo, int codCategoria, string serie, string registro, string FiltroWhere, bool bVisMsgTabNonTrovata, out bool bTabellaTrovata, out string tabellaGestionale)
         {
             const string NomeMetodo = "GetTabellaGestionalePerRecuperoDati";
             string Chiamante = GetChiamante(NomeClasse, NomeMetodo);
