@@ -626,7 +626,7 @@ namespace IntegrazioneSdk
             //Controllo Login
             if (Login(sUtenteValido, busSalvataggioSDK.AziendaBus, sDittaPerLogin))
             {
-                return Cancellazione(busSalvataggioSDK, ref MsgError, ref bRetVal, true);
+                return Cancellazione(busSalvataggioSDK, null, ref MsgError, ref bRetVal, true, bCancellaFascicolo);
 
             }
             else
@@ -649,7 +649,7 @@ namespace IntegrazioneSdk
         {
             return Cancellazione(busSalvataggioSDK, null, ref MsgError, ref bret, principale);
         }
-        public static bool Cancellazione(ClsBusSalvataggio busSalvataggioSDK, List<string> ElencoNomiFileOriginale, ref string MsgError, ref bool bret, bool principale)
+        public static bool Cancellazione(ClsBusSalvataggio busSalvataggioSDK, List<string> ElencoNomiFileOriginale, ref string MsgError, ref bool bret, bool principale, bool bCancellaFascicolo = true)
         {
             GestoreFramework.ClsDocumento cDocumento = new GestoreFramework.ClsDocumento(null);
             //istanzio la classe di tipo info salvataggio
@@ -777,7 +777,7 @@ namespace IntegrazioneSdk
                     List<int> listaFascicoli = new List<int>();
                     bool bConservazionePrimaNota = false;
                     if (cDocumento.BusSalvataggio.CodiceOggetto == "PRIMA_NOTA") { bConservazionePrimaNota = true; }
-                    if (cDocumento.BusSalvataggio.GetFascicoli(out listaFascicoli, bConservazionePrimaNota))
+                    if (bCancellaFascicolo && cDocumento.BusSalvataggio.GetFascicoli(out listaFascicoli, bConservazionePrimaNota))
                     {
                         foreach (int id in listaFascicoli)
                         {
