@@ -923,7 +923,21 @@ namespace DB
                 nuovoLog.IdMacchina = clsUtilitySecurity.getIDMacchina();
                 nuovoLog.NomeProgramma = Assembly.GetEntryAssembly().ManifestModule.Name;
 
-                return nuovoLog.Insert();
+                while (true)
+                {
+                    try
+                    {
+                        return nuovoLog.Insert();
+                    }
+                    catch (Exception)
+                    {
+                        //Id preso nel frattempo da un'altra richiesta: si riprova con il nuovo massimo
+                        int max = GetMax();
+                        if (max < nuovoLog.id)
+                            throw;
+                        nuovoLog.id = max + 1;
+                    }
+                }
             }
             catch (Exception)
             {

@@ -1,4 +1,5 @@
 using System;
+using System.Threading;
 using DB;
 using Tests.Programmi;
 using Tests.Sdk;
@@ -40,6 +41,31 @@ namespace Tests.DB
 
             Assert.Empty(GDPR_Log.GetAllFiltro("*", "*", "", "*", "-1", "*", "*", "*", DateTime.Today, TipoFiltro.AddWhereDiverso, DateTime.MinValue));
             Assert.NotEmpty(GDPR_Log.GetAllFiltro("*", "*", "", "*", "-1", "*", "*", "*", DateTime.Today.AddDays(-1), TipoFiltro.AddWhereDiverso, DateTime.MinValue));
+        }
+
+        /// <summary>Due client che scrivono il log nello stesso momento: nessuna voce va persa per un id preso dall'altro.</summary>
+        [Fact]
+        public void DueClientInsiemeNonPerdonoVoci()
+        {
+            ProgrammaElreVan.Avvia();
+            int prima = GDPR_Log.GetMax();
+            int[] esiti = new int[40];
+            Thread[] client = new Thread[2];
+            for (int c = 0; c < client.Length; c++)
+            {
+                int primo = c;
+                client[c] = new Thread(() =>
+                {
+                    for (int i = primo; i < esiti.Length; i += 2)
+                        esiti[i] = GDPR_Log.InsertLog(ClsStrutture.enumTipoProvenienzaLog.INTERFACCIA, "Admin", "DEFAULT", ClsStrutture.enumEventoLog.LOGIN, "");
+                });
+                client[c].Start();
+            }
+            foreach (Thread t in client)
+                t.Join();
+
+            Assert.All(esiti, e => Assert.Equal(1, e));
+            Assert.Equal(prima + esiti.Length, GDPR_Log.GetMax());
         }
     }
 }
