@@ -687,7 +687,7 @@ namespace DB
                                     strftieldCorpo += "[" + riga.Nome + "]" + CostruisciTipo(riga.Tipo, riga.Lunghezza) + CostruisciObbligatorio(riga.Obbligatorio) + ",";
                                     if (riga.ChiavePrimaria.Equals("S"))
                                     {
-                                        Chiave += "[" + riga.Descrizione + "] ASC,";
+                                        Chiave += "[" + riga.Nome + "] ASC,";
                                     }
                                     if (riga.ValDefault != null)
                                     {
@@ -698,10 +698,9 @@ namespace DB
                                 if (Chiave != string.Empty)
                                 {
                                     Chiave = Chiave.TrimEnd(',');
-                                    strChiusuraCreate = "CONSTRAINT [dbo].[" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) + "]" +
-                                        "ASC, CONSTRAINT [PK_" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) +
+                                    strChiusuraCreate = "CONSTRAINT [PK_" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) +
                                         "] PRIMARY KEY CLUSTERED (" + Environment.NewLine + Chiave +
-                                        ") ON [PRIMARY]) ON [PRIMARY]";
+                                        ") ON [PRIMARY]";
                                 }
                                 else
                                 {

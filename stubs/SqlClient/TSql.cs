@@ -81,8 +81,8 @@ namespace System.Data.SqlClient
             Rule(@"\b(?:NON)?CLUSTERED\b|\bON\s+PRIMARY\b", ""),
             // CREATE TABLE ... ALTER TABLE ... in one batch: a ';' between the statements
             Rule(@"(?<=[^\s;])\s+(?=ALTER\s+TABLE\b)", "; "),
-            // ALTER TABLE t ADD CONSTRAINT name DEFAULT (x) FOR col: the column's default
-            Rule(@"\bADD\s+CONSTRAINT\s+(?:\u0002\d+\u0002|\w+)\s*DEFAULT\s*(\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))\s*FOR\s+(\u0002\d+\u0002|\w+)", "ALTER COLUMN $2 SET DEFAULT $1"),
+            // ALTER TABLE t ADD [CONSTRAINT name] DEFAULT (x) FOR col: the column's default
+            Rule(@"\bADD\s+(?:CONSTRAINT\s+(?:\u0002\d+\u0002|\w+)\s*)?DEFAULT\s*(\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\))\s*FOR\s+(\u0002\d+\u0002|\w+)", "ALTER COLUMN $2 SET DEFAULT $1"),
         };
 
         // SELECT [DISTINCT] TOP n / TOP (n): becomes LIMIT n at the end of that SELECT.

@@ -175,5 +175,20 @@ namespace Tests.DB
             campo.Save();
             Assert.Equal("Numero ordine", StrutturaProspettive.GetByPk(10, 1).Nome);
         }
+
+        [Fact]
+        public void UnaCategoriaConUnCampoChiaveSiCreaConLaSuaChiavePrimaria()
+        {
+            var campi = new List<StrutturaProspettive>
+            {
+                new StrutturaProspettive { Nome = "Numero", Tipo = "N", ChiavePrimaria = "S", Obbligatorio = "S" },
+                new StrutturaProspettive { Nome = "Note", Tipo = "A", Lunghezza = 40, ChiavePrimaria = "N", Obbligatorio = "N" }
+            };
+
+            string errore;
+            Assert.True(EntityDinamica.CreaNuovaCategoriaOld(new TestataProspettiva { Codice = 12, Descrizione = "Bolle" }, campi,
+                new List<DirittiGruppi>(), new List<DirittiDitta>(), new List<RegolaNomeFile>(), new List<UtenteVisibilita>(), out errore), errore);
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.key_column_usage WHERE table_schema = DATABASE() AND table_name = 'P_Bolle' AND constraint_name = 'PRIMARY' AND column_name = 'Numero'"));
+        }
     }
 }
