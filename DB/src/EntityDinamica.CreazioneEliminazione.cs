@@ -46,6 +46,9 @@ namespace DB {
                 sCampiChiave = sCampiChiave.TrimEnd(',');
                 sCampiChiave = sCampiChiave + ") ON [PRIMARY] )";
             }
+            else {
+                sCampi = sCampi.TrimEnd(',') + ")";
+            }
             sCreateTable = sCreateTable + sCampi + sCampiChiave + sDefaultConstraints;
             return new SqlCommand(sCreateTable);
         }

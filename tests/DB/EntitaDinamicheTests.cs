@@ -190,5 +190,16 @@ namespace Tests.DB
                 new List<DirittiGruppi>(), new List<DirittiDitta>(), new List<RegolaNomeFile>(), new List<UtenteVisibilita>(), out errore), errore);
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.key_column_usage WHERE table_schema = DATABASE() AND table_name = 'P_Bolle' AND constraint_name = 'PRIMARY' AND column_name = 'Numero'"));
         }
+
+        [Fact]
+        public void UnaTabellaDiBaseSenzaCampiChiaveSiCrea()
+        {
+            var campi = new List<CampiTabella> { new CampiTabella { Nome = "Nome", Tipo = "A", Lunghezza = 30, ChiavePrimaria = "N", ValDefault = "", Univoco = "N", Obbligatorio = "N", Visibile = "S", Autoincrementante = "N" } };
+
+            string errore;
+            Assert.True(EntityDinamica.CreaNuovaTabellaBase(new Tabelle { Codice = 4, Descrizione = "Zone", CaricamentoAutomaticoDatiInCategorie = "N", Generale = "S", Schedulazione = "N" },
+                campi, new List<DirittiGruppi>(), new List<DirittiDitta>(), out errore), errore);
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Zone' AND column_name = 'Nome'"));
+        }
     }
 }
