@@ -167,8 +167,8 @@ namespace DB
               {
                 bControllo = true;
               }
-              stringaCampiNuovi = stringaCampiNuovi + "[" + QuotaNome(campiTabella.Nome) + "] ,";
-              stringaCampiOriginali = stringaCampiOriginali + "[" + QuotaNome(item.Nome) + "] ,";
+              stringaCampiNuovi = stringaCampiNuovi + "[" + QuotaNome(item.Nome) + "] ,";
+              stringaCampiOriginali = stringaCampiOriginali + "[" + QuotaNome(campiTabella.Nome) + "] ,";
               lstCampiAggiornati.Add(campiTabella);
               lstLunghezzaCampiAggiornati.Add(item);
 
@@ -291,7 +291,7 @@ namespace DB
         recordTabella.Descrizione = nomeTabella;
        
         var sqlCommand2 = new SqlCommand("INSERT INTO [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + recordTabella.Descrizione + "_Tempkkk") + "] ("
-          + stringaCampiOriginali + ") SELECT " + stringaCampiOriginali + " FROM [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + tabella.Descrizione) + "]");
+          + stringaCampiNuovi + ") SELECT " + stringaCampiOriginali + " FROM [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + tabella.Descrizione) + "]");
         tnetSqlCommandCollection.AddCommand(sqlCommand2);
 
         var sqlCommand3 = new SqlCommand("DROP TABLE [" + QuotaNome(ClsStrutture.Prefisso.Prefisso_Base + tabella.Descrizione) + "] ");

@@ -201,5 +201,21 @@ namespace Tests.DB
                 campi, new List<DirittiGruppi>(), new List<DirittiDitta>(), out errore), errore);
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'T_Zone' AND column_name = 'Nome'"));
         }
+
+        [Fact]
+        public void RinominaUnCampoDellaTabellaDiBaseETieneISuoiValori()
+        {
+            db.Esegui("INSERT INTO Tabelle (Codice, Descrizione, CaricamentoAutomaticoDatiInCategorie, Generale, Schedulazione) VALUES (5, 'Reparti', 'N', 'S', 'N')");
+            db.Esegui("INSERT INTO CampiTabella (CodTabella, CodCampo, Posizione, Nome, Tipo, Lunghezza, ChiavePrimaria, ValDefault, Univoco, Obbligatorio, Visibile, Autoincrementante) VALUES " +
+                "(5, 1, 1, 'Codice', 'A', 10, 'S', '', 'S', 'S', 'S', 'N'), (5, 2, 2, 'Nome', 'A', 40, 'N', '', 'N', 'N', 'S', 'N')");
+            db.Esegui("CREATE TABLE [T_Reparti] ([Codice] NVARCHAR(10) NOT NULL PRIMARY KEY, [Nome] NVARCHAR(40) NULL)");
+            db.Esegui("INSERT INTO [T_Reparti] VALUES ('R1', 'Vendite')");
+            List<CampiTabella> campi = CampiTabella.GetByCodice(5);
+            campi[1].Nome = "Descrizione";
+
+            string errore;
+            Assert.True(EntityDinamica.ModificaTabellaBase(Tabelle.GetByPk(5), campi, new List<DirittiGruppi>(), new List<DirittiDitta>(), out errore), errore);
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [T_Reparti] WHERE [Codice] = 'R1' AND [Descrizione] = 'Vendite'"));
+        }
     }
 }
