@@ -105,6 +105,11 @@ namespace DB
                         tcmNew.AddCommand(cmdProgressivo);
 
                     }
+                    else
+                    {
+                        errore = "Errore Categoria: campi della categoria non presenti o non validi, valorizzare il corpo. ";
+                        return false;
+                    }
                 }
 
                 if (operazione == ClsStrutture.enumOperazione.Modifica)

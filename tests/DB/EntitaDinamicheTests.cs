@@ -217,5 +217,14 @@ namespace Tests.DB
             Assert.True(EntityDinamica.ModificaTabellaBase(Tabelle.GetByPk(5), campi, new List<DirittiGruppi>(), new List<DirittiDitta>(), out errore), errore);
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [T_Reparti] WHERE [Codice] = 'R1' AND [Descrizione] = 'Vendite'"));
         }
+
+        [Fact]
+        public void UnaCategoriaNuovaSenzaCampiNonSiSalva()
+        {
+            string errore;
+            Assert.False(EntityDinamica.EseguiSalvataggioCategoria(ClsStrutture.enumOperazione.Inserimento, new TestataProspettiva { Codice = 13, Descrizione = "Ricevute" },
+                new List<StrutturaProspettive>(), new List<DirittiGruppi>(), new List<DirittiDitta>(), new List<RegolaNomeFile>(), new List<UtenteVisibilita>(), null, null, null, out errore));
+            Assert.NotEmpty(errore);
+        }
     }
 }
