@@ -692,7 +692,7 @@ namespace DB
                                     if (riga.ValDefault != null)
                                     {
                                         Tipo tipoLogico = Tipo.GetTipoGenericByLettera(riga.Tipo);
-                                        strUlterioreDefault = " ALTER TABLE [" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipoLogico.GetFormatoParametroByOperatore(riga.ValDefault) + ") FOR [" + riga.Nome + "]";
+                                        strUlterioreDefault = strUlterioreDefault + " ALTER TABLE [" + ClsStrutture.Prefisso.CategorieProspettive.ToString() + QuotaNome(recordTestataProspettiva.Descrizione) + "] ADD DEFAULT ( " + tipoLogico.GetFormatoParametroByOperatore(riga.ValDefault) + ") FOR [" + riga.Nome + "]";
                                     }
                                 }
                                 if (Chiave != string.Empty)

@@ -189,6 +189,7 @@ namespace Tests.DB
             Assert.True(EntityDinamica.CreaNuovaCategoriaOld(new TestataProspettiva { Codice = 12, Descrizione = "Bolle" }, campi,
                 new List<DirittiGruppi>(), new List<DirittiDitta>(), new List<RegolaNomeFile>(), new List<UtenteVisibilita>(), out errore), errore);
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.key_column_usage WHERE table_schema = DATABASE() AND table_name = 'P_Bolle' AND constraint_name = 'PRIMARY' AND column_name = 'Numero'"));
+            Assert.Equal(2, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'P_Bolle' AND column_default IS NOT NULL"));
         }
 
         [Fact]
