@@ -121,6 +121,8 @@ namespace VelnoZo
                             oCodOgg = (ClsBus_CodificaInternaOggetti)Item;
                             dtWork = CD_Esegui(oCfgDtt.DittaBusiness, oOggetti, oCodOgg, Value1, Value2);
                         }
+                        if (dtWork == null)
+                            continue;
                         if (dtWork.Rows.Count == 0)
                         {
                             oclsGestDiffLog.appendW("W20", oCfgDtt.DittaBusiness, ClsFramework.UtenteBusiness, 0, tipoElaborazione);
