@@ -363,34 +363,34 @@ namespace TelerikWinFormGriglie
                                     }
                             }
                         }
+                    }
 
-                        if (PreparaFirmaOk)
+                    if (PreparaFirmaOk)
+                    {
+                        // prepara lotto
+                        if (!lotto.PreparaFirmaLotto(out pathCompletoLotto, out nomeFile, out sMsgErrore))
                         {
-                            // prepara lotto
-                            if (!lotto.PreparaFirmaLotto(out pathCompletoLotto, out nomeFile, out sMsgErrore))
-                            {
-                                ClsGestioneMessaggi.GeneraErrore(this, "", sMsgErrore, ClsStrutture.enumTipoErrore.Bloccante);
-                            }
-                            else
-                            {
-                                bFirmaEffettuata = false;
-                                this.lotto = lotto;
-                                pathFileDaFirmare = pathCompletoLotto;
-                                pathFile = pathCompletoLotto + ".p7m";
-                                bFileFirmatoPrecedentemente = false;
+                            ClsGestioneMessaggi.GeneraErrore(this, "", sMsgErrore, ClsStrutture.enumTipoErrore.Bloccante);
+                        }
+                        else
+                        {
+                            bFirmaEffettuata = false;
+                            this.lotto = lotto;
+                            pathFileDaFirmare = pathCompletoLotto;
+                            pathFile = pathCompletoLotto + ".p7m";
+                            bFileFirmatoPrecedentemente = false;
 
-                                FirmaFile();
+                            FirmaFile();
 
-                                if (bFirmaEffettuata)
+                            if (bFirmaEffettuata)
+                            {
+                                if (lotto.SettaLottoFirmato())
                                 {
-                                    if (lotto.SettaLottoFirmato())
-                                    {
-                                        Application.UseWaitCursor = false;// togliere la rotellina se no non disegna il messaggio
-                                        ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.Errore_0682_SEZ_FIRMA_LOTTO_FIRMATO_OK, ClsStrutture.enumTipoErrore.Informazione);
-                                    }
+                                    Application.UseWaitCursor = false;// togliere la rotellina se no non disegna il messaggio
+                                    ClsGestioneMessaggi.GeneraErrore(this, "", clsErrori.enumTipoErrore.Errore_0682_SEZ_FIRMA_LOTTO_FIRMATO_OK, ClsStrutture.enumTipoErrore.Informazione);
                                 }
-
                             }
+
                         }
                     }
                 }

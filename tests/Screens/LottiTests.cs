@@ -1,4 +1,6 @@
 using System;
+using System.Collections.Generic;
+using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using GestoreFramework;
@@ -121,6 +123,25 @@ namespace Tests.Screens
             Assert.True(ClsASLottiTestata.SpezzaLotto(10, "RICEVUTE 2024", 1), Schermate.Messaggi());
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM AS_Lotti_Testata WHERE CodDescrittivo = 'RICEVUTE 2024_01' AND InizioProgressivoData = @p0 AND FineProgressivoData = @p0", new DateTime(2024, 3, 15)));
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM AS_Lotti_Testata WHERE CodDescrittivo = 'RICEVUTE 2024_02' AND InizioProgressivoData = @p0 AND FineProgressivoData = @p0", new DateTime(2024, 3, 28)));
+        }
+
+        // frm_DigitaSignLogin con la lista dei lotti, non dall'SDK: il lotto chiuso della lista e' preparato per la firma, con il file delle
+        // impronte nella cartella dei lotti firmati (qui nessun dispositivo lo firma)
+        [Fact]
+        public void PreparaPerLaFirmaIlLottoChiusoDellaLista()
+        {
+            string cartella = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), "bf_lotti_firmati_" + Guid.NewGuid().ToString("N"))).FullName;
+            db.Esegui("UPDATE RALVENIA_Parametri SET PathBaseLottiFirmati = @p0 WHERE id = 1", cartella);
+            db.Esegui("UPDATE Parametri SET PathBaseFileIndicizzati = @p0", cartella);
+            db.Esegui("INSERT INTO AS_ImprontaInf_AnagrafiDitte (Codice, Descrizione, TitContab_CodFiscale, TitContab_PartitaIva, TitContab_TipoSoggetto, TitContab_Denominazione) VALUES ('TS', 'Ditta di prova', '01234567890', '01234567890', 'G', 'Ditta di prova srl')");
+            db.Esegui("UPDATE AS_Lotti_Testata SET CodiceAnagraficaDittaImprontaInf = 'TS' WHERE Codice = 2");
+            try
+            {
+                using (frm_DigitaSignLogin frm = new frm_DigitaSignLogin(new List<structListaLottiGestore> { new structListaLottiGestore { codLotto = 2, descrLotto = "FATTURE 2023" } }))
+                    frm.FirmaListaLotti();
+                Assert.True(File.Exists(Path.Combine(cartella, "Lotto_FATTURE 2023", "FileImpronte.xml")), Schermate.Messaggi());
+            }
+            finally { Directory.Delete(cartella, true); }
         }
     }
 }
