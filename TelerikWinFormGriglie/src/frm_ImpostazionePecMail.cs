@@ -195,7 +195,8 @@ namespace TelerikWinFormGriglie
 					string errori = "";
 					foreach (ClsMail_Parametri testata in mittentiColl)
 					{
-						testata.Delete(out errori);
+						if (!testata.Delete(out errori))
+							ClsGestioneMessaggi.GeneraErrore(this, errMessage, errori, ClsStrutture.enumTipoErrore.generico);
 					}
 				}
 				else

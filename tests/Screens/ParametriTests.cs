@@ -18,6 +18,7 @@ namespace Tests.Screens
     /// Frm_ParametriBarcode: i parametri dell'archiviazione con barcode di un database nuovo, salvati con Salva.
     /// Frm_Metadato: i metadati (nome, descrizione, tipo, lunghezza) scritti in una riga nuova della griglia e salvati.
     /// frm_FormatoFoglio: si apre sulla tabella vuota dei formati.
+    /// frm_ImpostazionePecMail: una casella PEC spuntata che non si elimina con Elimina resta, con il suo errore.
     /// </summary>
     [Collection("Accessodb.ini")]
     public class ParametriTests : IClassFixture<DatabaseParametri>
@@ -140,6 +141,25 @@ namespace Tests.Screens
             }
 
             Assert.Equal("Note|A|50,Protocollo|D|10", db.Valore("SELECT GROUP_CONCAT(CONCAT(Descrizione, '|', Tipo, '|', Lunghezza) ORDER BY Nome) FROM Metadato WHERE Nome IN ('NOTE', 'PROTO')"));
+        }
+
+        /// <summary>Una casella PEC che il database non lascia eliminare resta, e la schermata ne da' l'errore.</summary>
+        [Fact]
+        public void UnaCasellaPecNonEliminataSiSegnala()
+        {
+            db.Esegui("INSERT INTO Mail_Parametri (IdMailParametri, userName, password, indirizzoMittente, NumeroGiorniRecuperoEmail, CodCategoria, CodiceDitta, Converita) VALUES (1, 'protocollo', '', 'protocollo@pec.it', 7, 0, 'DEFAULT', 0)");
+            db.Esegui("CREATE TRIGGER CasellaInUso BEFORE DELETE ON [Mail_Parametri] FOR EACH ROW SIGNAL SQLSTATE '45000' SET MESSAGE_TEXT = 'Casella in uso'");
+            using (frm_ImpostazionePecMail frm = new frm_ImpostazionePecMail(true))
+            {
+                frm.Show();
+                Application.DoEvents();
+                Schermate.NessunMessaggio();
+                Finestre.Trova<RadGridView>(frm, "grdMittenti").Rows[0].Cells["Selezionata"].Value = true;
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnElimina_Click"), Finestre.Tasto("btnYes"));
+                Assert.Contains("Casella in uso", Schermate.Messaggi());
+            }
+
+            Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM Mail_Parametri"));
         }
 
         [Fact]
