@@ -535,16 +535,9 @@ namespace TelerikWinFormGriglie
                     {
                         if (grd.CurrentRow.Index == -1)
                         {
-                            if (grd.CurrentRow is GridViewNewRowInfo && grd.Rows.Count > 0)
+                            if (grd.CurrentRow is GridViewNewRowInfo)
                             {
-                                if (grd.MasterTemplate.AddNewRowPosition == SystemRowPosition.Bottom)
-                                {
-                                    grd.Rows[grd.Rows.Count - 1].Delete();
-                                }
-                                else
-                                {
-                                    grd.Rows[0].Delete();
-                                }
+                                grd.MasterView.TableAddNewRow.CancelAddNewRow();
                             }
                         }
                         else

@@ -118,6 +118,32 @@ namespace Tests.Screens
             Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM information_schema.columns WHERE table_schema = DATABASE() AND table_name = 'P_Ordini' AND column_name = 'E!Data consegna'"));
         }
 
+        /// <summary>Ripristina sulla riga nuova dei campi personalizzati scarta cio' che vi si scriveva e lascia i campi gia' scritti.</summary>
+        [Fact]
+        public void RipristinaSullaRigaNuovaLasciaICampiScritti()
+        {
+            string[] campi;
+            using (Frm_Categorie frm = Schermate.Apri<Frm_Categorie>())
+            {
+                Schermate.Evento(frm, "btnNuovaCategoria_Click");
+                Schermate.ConRisposte(() => Schermate.Evento(frm, "btnGestioneCampiPersonalizzati_Click"), f =>
+                {
+                    if (!(f is Frm_InserCampiExtraCategoria)) return false;
+                    NuovoCampo(f, "Protocollo", "A", 20);
+                    Schermate.Evento(f, "btnNuovoCampo_Click");
+                    Finestre.Trova<RadGridView>(f, "grd").EditingControl.Text = "Scartato";
+                    Schermate.Evento(f, "btnRipristinaCampo_Click");
+                    Schermate.Evento(f, "btnSalvaEsci_Click");
+                    return true;
+                });
+                Schermate.NessunMessaggio();
+                campi = Finestre.Valori(Finestre.Trova<RadGridView>(frm, "grdCategoria"), "Descrizione");
+            }
+
+            Assert.Contains("Protocollo", campi);
+            Assert.DoesNotContain("Scartato", campi);
+        }
+
         [Fact]
         public void DaAUnGruppoIDirittiSullaCategoria()
         {
@@ -262,6 +288,26 @@ namespace Tests.Screens
             }, "BarcodeMappaturaSalva: Etichetta", "SALVATAGGIO_AVVENUTO_CON_SUCCESSO"); // nessun errore
 
             Assert.Equal("C 0 ETI,A 1 3", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', TipoDato, CodCampo, Valore, Inizio) ORDER BY Progressivo) FROM Barcode_MappaturaCorpo WHERE CodCategoria = @p0", codice));
+        }
+
+        /// <summary>Ripristina sulla riga nuova della mappatura scarta cio' che vi si scriveva e lascia le righe gia' scritte.</summary>
+        [Fact]
+        public void RipristinaSullaRigaNuovaDellaMappaturaLasciaLeRighe()
+        {
+            NuovaCategoria("Pallet", "Lotto", "A", 20);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Pallet'");
+            NuovaMappaturaBarcode(codice, "Pallet", (f, grd) =>
+            {
+                Schermate.Scrivi(grd, "cmbTipo", "C");
+                Schermate.Scrivi(grd, "Valore", "PAL");
+                Schermate.Tasto(grd.EditingControl, Keys.Down);
+                Schermate.Scrivi(grd, "cmbTipo", "C");
+                Schermate.Evento(f, "btnRipristina_Click");
+                Schermate.Evento(f, "btnSalva_Click");
+                Schermate.Evento(f, "btnEsci_Click");
+            }, "BarcodeMappaturaSalva: Pallet", "SALVATAGGIO_AVVENUTO_CON_SUCCESSO");
+
+            Assert.Equal("C PAL", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', TipoDato, Valore)) FROM Barcode_MappaturaCorpo WHERE CodCategoria = @p0", codice));
         }
 
         /// <summary>Frm_Categorie in modifica sulla categoria: in Mappatura barcode una mappatura nuova con la descrizione, un clic sulla
