@@ -737,9 +737,9 @@ namespace TelerikWinFormGriglie
             string Chiamante = GetChiamante(NomeClasse, NomeMetodo);
             try
             {
-                bIsNuovaMappatura = false;
                 if (res == ClsGestioneMessaggi.DialogResultBF.Yes) //tasto YES
                 {
+                    bIsNuovaMappatura = false;
                     //svuoto la mappatura corrente
                     this.txtDescrizioneMappaturaBarcode.Text = string.Empty;
                     this.txtDescrizioneMappaturaBarcode.Visible = false;

@@ -310,6 +310,28 @@ namespace Tests.Screens
             Assert.Equal("C PAL", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', TipoDato, Valore)) FROM Barcode_MappaturaCorpo WHERE CodCategoria = @p0", codice));
         }
 
+        /// <summary>In una mappatura nuova, Mappature esistenti con No alla domanda resta sulla mappatura nuova, che Salva salva.</summary>
+        [Fact]
+        public void UnaMappaturaNuovaTenutaConNoSiSalva()
+        {
+            NuovaCategoria("Colli", "Lotto", "A", 20);
+            string codice = db.Valore("SELECT Codice FROM TestataProspettiva WHERE Descrizione = 'Colli'");
+            NuovaMappaturaBarcode(codice, "Collo", (f, grd) =>
+            {
+                Schermate.Scrivi(grd, "cmbTipo", "A");
+                Schermate.Scrivi(grd, "cmbCodCampo", 1);
+                Schermate.Scrivi(grd, "Inizio", 1);
+                Schermate.Scrivi(grd, "Lunghezza", 3);
+                Schermate.Tasto(grd.EditingControl, Keys.Down);
+                Schermate.ConRisposte(() => Schermate.Evento(f, "btnModificaMappaturaEsistente_Click"),
+                    _ => Finestre.Tasto("btnNo")(Application.OpenForms.Cast<Form>().Last())); // la domanda, sopra la mappatura
+                Schermate.Evento(f, "btnSalva_Click");
+                Schermate.Evento(f, "btnEsci_Click");
+            }, "BarcodeMappaturaSalva: Collo", "SALVATAGGIO_AVVENUTO_CON_SUCCESSO");
+
+            Assert.Equal("Collo 1", db.Valore("SELECT GROUP_CONCAT(CONCAT_WS(' ', t.Descrizione, (SELECT COUNT(*) FROM Barcode_MappaturaCorpo c WHERE c.CodiceTestaMappatura = t.Codice))) FROM Barcode_MappaturaTesta t WHERE t.CodCategoria = @p0", codice));
+        }
+
         /// <summary>Frm_Categorie in modifica sulla categoria: in Mappatura barcode una mappatura nuova con la descrizione, un clic sulla
         /// sua riga nuova, poi le righe e i comandi della prova; infine Salva modifica (Si', password) senza altri messaggi che gli ammessi.</summary>
         private void NuovaMappaturaBarcode(string codice, string descrizione, Action<Form, RadGridView> righe, params string[] ammessi)
