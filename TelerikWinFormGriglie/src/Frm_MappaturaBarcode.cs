@@ -133,7 +133,7 @@ namespace TelerikWinFormGriglie
                     //Se non esistono righe  selezionate ma riempite ripristino  a zero le caselle di testo
                     if (grd.SelectedRows.Count > 0 || grd.CurrentRow.Index == -1)
                     {
-                        //elimino l'ultima riga vuota
+                        //scarto la riga nuova in scrittura
                         if (grd.CurrentRow.Index == -1)
                         {
                             if (grd.CurrentRow is GridViewNewRowInfo)
