@@ -59,6 +59,8 @@ namespace System.Data.SqlClient
             Rule(@"\bUPDATE\s+(\w+)\s+SET\s+((?:(?!\bFROM\b)[^;])+?)\s+FROM\s+((?:\w+|\u0002\d+\u0002)\s+(?:AS\s+)?\1\b(?:(?!\bWHERE\b)[^;])*?)(?=\s+WHERE\b|\s*;|\s*$)", "UPDATE $3 SET $2"),
             // UPDATE [table] SET [col] = ... FROM [table] JOIN ...: the same, the column set named with its table (MariaDB would find it in both)
             Rule(@"\bUPDATE\s+(\u0002\d+\u0002)\s+SET\s+(\u0002\d+\u0002\s*=(?:(?!\bFROM\b)[^;])+?)\s+FROM\s+(\u0002\d+\u0002\s+(?:INNER\s+)?JOIN\b(?:(?!\bWHERE\b)[^;])*?)(?=\s+WHERE\b|\s*;|\s*$)", "UPDATE $3 SET $1.$2"),
+            // SET IDENTITY_INSERT t ON/OFF: MariaDB takes the given values of an AUTO_INCREMENT column as they are
+            Rule(@"\bSET\s+IDENTITY_INSERT\s+(?:\u0002\d+\u0002|\w+)\s+(?:ON|OFF)\b", ""),
             Rule(@"^\s*;+", ""),                         // ;WITH ...: no empty statement before
             Rule(@"\bROW_NUMBER\b(?!\s*\()", "[row_number]"), // row_number as a name
             Rule(@"(?<=\bFROM\s+)RELEASE\b", "[Release]"),    // the table Release (a keyword of MariaDB)
@@ -92,6 +94,12 @@ namespace System.Data.SqlClient
         // A table looked for in sys.objects by OBJECT_ID(N'[dbo].[name]') and type U: MariaDB lists its tables in INFORMATION_SCHEMA.TABLES.
         static readonly Regex SysObjectsTable = new Regex(@"\bsys\s*\.\s*objects\s+WHERE\s+object_id\s*=\s*OBJECT_ID\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\[\]]+)\]?'\s*\)\s*AND\s+type\s+IN\s*\(\s*N?'U'\s*\)", Options);
 
+        // sysobjects' id = OBJECT_ID(N'[dbo].[name]'): the id is the table's name (see sysobjects below).
+        static readonly Regex SysObjectsId = new Regex(@"\bid\s*=\s*OBJECT_ID\s*\(\s*N?'(?:\[?dbo\]?\.)?\[?([^'\[\]]+)\]?'\s*\)", Options);
+
+        // UPDATE t SET a = x.a, ... FROM (SELECT ...) x WHERE ...: MariaDB names the derived table after UPDATE; the columns set are t's.
+        static readonly Regex UpdateFromDerived = new Regex(@"\bUPDATE\s+(\u0002\d+\u0002|\w+)\s+SET\s+((?:(?!\bFROM\b)[^;])+?)\s*FROM\s*(\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\)\s*(?:AS\s+)?\w+)(?=\s+WHERE\b|\s*;|\s*$)", Options);
+
         // DROP CONSTRAINT [PK_...]: MariaDB names every primary key PRIMARY.
         static readonly Regex DropPrimaryKey = new Regex(@"\bDROP\s+CONSTRAINT\s+\[PK_(?:[^\]]|\]\])*\]", Options);
 
@@ -107,6 +115,7 @@ namespace System.Data.SqlClient
         {
             if (string.IsNullOrEmpty(sql)) return sql;
             sql = SysObjectsTable.Replace(sql, "INFORMATION_SCHEMA.TABLES WHERE TABLE_NAME = '$1'");
+            sql = SysObjectsId.Replace(sql, "id = '$1'");
             sql = DropPrimaryKey.Replace(sql, "DROP PRIMARY KEY");
             sql = RenameTable.Replace(sql, "EXECUTE IMMEDIATE CONCAT('RENAME TABLE ', IF($1 LIKE 'dbo.%', SUBSTRING($1, 5), $1), ' TO [', $2, ']')");
             var pieces = new List<string>();
@@ -120,6 +129,8 @@ namespace System.Data.SqlClient
             });
             text = Batch(text);
             text = RewriteTop(text);
+            text = UpdateFromDerived.Replace(text, m => "UPDATE " + m.Groups[1].Value + ", " + m.Groups[3].Value + " SET "
+                + Regex.Replace(m.Groups[2].Value, @"(^|,)\s*(\u0002\d+\u0002|\w+)\s*=", "$1" + m.Groups[1].Value + ".$2 ="));
             foreach (var rule in Rules)
                 text = rule.Key.Replace(text, rule.Value);
             return Restore.Replace(text, m => pieces[int.Parse(m.Groups[2].Value)]);
@@ -129,7 +140,7 @@ namespace System.Data.SqlClient
         // ... END, IF ... THEN ... [ELSE ...] END IF, a ';' after each statement; @v are session variables, so need no DECLARE.
         static readonly Regex BatchStart = new Regex(@"^\s*(?:DECLARE\s+@|SET\s+@|IF\b)", Options);
         static readonly Regex Paren = new Regex(@"\((?>[^()]+|\((?<d>)|\)(?<-d>))*(?(d)(?!))\)");
-        static readonly Regex Keyword = new Regex(@"(?<![@\w])(?:SELECT|INSERT|UPDATE|DELETE|SET|IF|ELSE|BEGIN|END|EXECUTE)\b", Options);
+        static readonly Regex Keyword = new Regex(@"(?<![@\w])(?:SELECT|INSERT|UPDATE|DELETE|SET|IF|ELSE|BEGIN|END|EXECUTE|DROP)\b", Options);
         static readonly KeyValuePair<Regex, string>[] BatchRules =
         {
             Rule(@"\bDECLARE\s+@\w+\s+(?:AS\s+)?\w+(?:\s*\u0003\d+\u0003)?", ""),
