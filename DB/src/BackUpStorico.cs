@@ -1899,6 +1899,11 @@ namespace DB {
 						catch (Exception)
 						{
 							err += "Errore in fase di copia cartella di lotto. Back Lotti sopeso. ";
+							if (ctUTente != null)
+							{
+								ctUTente.Undo();
+							}
+							TnetSql.RollbackTransactionBackUp(TnetSql.TrConnBackUp);
 							return false;
 						}
 					}

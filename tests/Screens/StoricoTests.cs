@@ -1,5 +1,7 @@
 using System;
+using System.Collections.Generic;
 using System.Data;
+using System.Data.SqlClient;
 using System.IO;
 using System.Reflection;
 using DB;
@@ -7,6 +9,7 @@ using GestoreMessaggi;
 using Utility;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
+using GestoreFramework;
 using Tests.Programmi;
 using Xunit;
 
@@ -75,6 +78,64 @@ namespace Tests.Screens
             finally
             {
                 Directory.Delete(cartella, true);
+            }
+        }
+            // il lotto chiuso la cui cartella non si copia nello storico (vi e' gia' un suo file): lo storico si ferma e la transazione del lotto si chiude
+        [Fact]
+        public void LaCopiaFallitaDellaCartellaDelLottoChiudeLaTransazione()
+        {
+            string cartella = Path.Combine(Path.GetTempPath(), "bf_storico_" + Guid.NewGuid().ToString("N"));
+            string firmati = Path.Combine(cartella, "lotti"), storico = Path.Combine(cartella, "storico");
+            Directory.CreateDirectory(Path.Combine(firmati, "Lotto_L1"));
+            Directory.CreateDirectory(Path.Combine(storico, "LOTTI", "Lotto_L1"));
+            string dbStorico = CreaDbStorico();
+            try
+            {
+                File.WriteAllText(Path.Combine(firmati, "Lotto_L1", "indice.xml"), "lotto");
+                File.WriteAllText(Path.Combine(storico, "LOTTI", "Lotto_L1", "indice.xml"), "prima");
+                db.Esegui("UPDATE RALVENIA_Parametri SET PathBaseLottiFirmati = @p0", firmati);
+                db.Esegui("INSERT INTO AS_Lotti_Testata (Codice, CodiceDitta, CodDescrittivo, Stato, DataChiusura) VALUES (1, 'DEFAULT', 'L1', 'F', @p0)", new DateTime(2020, 6, 1));
+                List<Documento> notifiche = new List<Documento>(), daCancellare = new List<Documento>();
+                string errore, log = "";
+                Assert.False(BackUpStorico.BackUpLotti("DEFAULT", storico, new DateTime(2020, 1, 1), new DateTime(2020, 12, 31), false, false, "STORICO 2020", ref notifiche, ref daCancellare, out errore, ref log));
+                Assert.Contains("copia cartella di lotto", errore);
+                Assert.Null(TnetSql.TrConnBackUp);
+                Assert.Null(TnetSql._cnConnBackUp);
+            }
+            finally
+            {
+                if (TnetSql._cnConnBackUp != null) TnetSql._cnConnBackUp.Dispose(); // la transazione rimasta aperta terrebbe il database
+                EliminaDbStorico(dbStorico);
+                db.Esegui("DELETE FROM AS_Lotti_Testata");
+                Directory.Delete(cartella, true);
+            }
+        }
+
+        /// <summary>Il database dello storico, fatto come quello del programma, sullo stesso server; diventa il database di back up.</summary>
+        private string CreaDbStorico()
+        {
+            string nome = db.Nome + "_bk", errore;
+            EliminaDbStorico(nome);
+            Assert.True(ClsSecurityDB.CreaNuovoDatabase(DatabaseStorico.Server, nome, DatabaseStorico.Utente, DatabaseStorico.Password, "SQLSERVER", false, out errore), errore);
+            Assert.True(ClsSecurityDB.EseguiScriptSuDatabase(DatabaseStorico.Server, nome, DatabaseStorico.Utente, DatabaseStorico.Password, "SQLSERVER",
+                ClsSecurityDB.PATH_APPLICAZIONE + "Crea database BusinessFile8_4_0.SQL", false, out errore), errore);
+            Assert.True(ClsFramework.CreaConnessioneAlDb(false));
+            ClsSecurityDB.SetDbBackUp(DatabaseStorico.Server, nome, DatabaseStorico.Utente, DatabaseStorico.Password, "SQLSERVER");
+            return nome;
+        }
+
+        private void EliminaDbStorico(string nome)
+        {
+            ClsSecurityDB.ResetDbBackUp();
+            db.Esegui("DROP DATABASE IF EXISTS [" + nome + "]");
+        }
+
+        private static void EseguiNelloStorico(string sql)
+        {
+            using (SqlConnection cn = new SqlConnection(TnetSql._strConnBackUp))
+            {
+                cn.Open();
+                new SqlCommand(sql, cn).ExecuteNonQuery();
             }
         }
     }
