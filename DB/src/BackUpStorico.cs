@@ -2955,6 +2955,8 @@ namespace DB {
 				{
 					tmpBackUpRestorePropieta = tmpBackUpRestorePropieta.Substring(0, tmpBackUpRestorePropieta.LastIndexOf(","));
 				}
+				//colonne della categoria: lstProprieta porta per i campi non coerenti l'espressione del valore di default
+				var lstCampiCategoria = tmpBackUpRestorePropieta.Replace(tmpBackUpRestore + ".", "");
 
 
 
@@ -2984,7 +2986,7 @@ namespace DB {
 
 
 					#region Insert Nome categoria
-					var sqlCampi = " insert into " + Categoria + " (" + lstProprieta + ")  SELECT   " + tmpBackUpRestorePropieta + " FROM            tmpBackUpRestore LEFT OUTER JOIN " + Categoria + "  ON tmpBackUpRestore.CodiceDitta = " + Categoria + ".[CodiceDitta] AND tmpBackUpRestore.IdCampo = " + Categoria + ".IdCampo where  " + Categoria +
+					var sqlCampi = " insert into " + Categoria + " (" + lstCampiCategoria + ")  SELECT   " + tmpBackUpRestorePropieta + " FROM            tmpBackUpRestore LEFT OUTER JOIN " + Categoria + "  ON tmpBackUpRestore.CodiceDitta = " + Categoria + ".[CodiceDitta] AND tmpBackUpRestore.IdCampo = " + Categoria + ".IdCampo where  " + Categoria +
 										   ".IdCampo is null";
 
 
@@ -2992,7 +2994,7 @@ namespace DB {
 
 
 
-					var lstCampiSqlSet = lstProprieta.Split(',').ToList().ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
+					var lstCampiSqlSet = lstCampiCategoria.Split(',').ToList().ConvertAll<string>(x => x.ToString() + "=tmpBackUpRestore." + x.ToString() as string);
 
 					//Update
 					TnetSql.ExecuteNonQuery(" UPDATE  " + Categoria + " SET " +string.Join(",", lstCampiSqlSet.ToArray()) + "FROM ( select * FROM tmpBackUpRestore )  tmpBackUpRestore  where tmpBackUpRestore.CodiceDitta=" + Categoria + ".[CodiceDitta] AND tmpBackUpRestore.IdCampo = " + Categoria + ".IdCampo");

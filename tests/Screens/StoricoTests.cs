@@ -111,6 +111,35 @@ namespace Tests.Screens
             }
         }
 
+        // un campo della categoria cambiato di tipo dopo lo storico, con un valore di default: il restore lo riporta col default
+        [Fact]
+        public void IlRestoreRiportaIlCampoCambiatoColSuoDefault()
+        {
+            string dbStorico = CreaDbStorico();
+            try
+            {
+                db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (20, 'Polizze')");
+                db.Esegui("INSERT INTO StrutturaProspettive (CodScheda, NumCampo, Nome, Tipo, Lunghezza, ValDefault) VALUES (20, 1, 'CodiceDitta', 'A', 15, NULL), (20, 2, 'IdCampo', 'N', 0, NULL), (20, 3, 'Premio', 'N', 0, '0')");
+                db.Esegui("CREATE TABLE [P_Polizze] ([CodiceDitta] NVARCHAR(15) NULL, [IdCampo] INT NOT NULL PRIMARY KEY, [Premio] INT NULL)");
+                EseguiNelloStorico("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (20, 'Polizze')");
+                EseguiNelloStorico("INSERT INTO StrutturaProspettive (CodScheda, NumCampo, Nome, Tipo, Lunghezza, ValDefault) VALUES (20, 1, 'CodiceDitta', 'A', 15, NULL), (20, 2, 'IdCampo', 'N', 0, NULL), (20, 3, 'Premio', 'A', 10, NULL)");
+                EseguiNelloStorico("CREATE TABLE [P_Polizze] ([CodiceDitta] NVARCHAR(15) NULL, [IdCampo] INT NOT NULL PRIMARY KEY, [Premio] NVARCHAR(10) NULL)");
+                EseguiNelloStorico("INSERT INTO [P_Polizze] VALUES ('DEFAULT', 1, 'cento')");
+
+                string errore, log = "";
+                Assert.True(BackUpStorico.RestoreCategorie(20, "DEFAULT", out errore, ref log), errore);
+                Assert.Equal(1, db.Conta("SELECT COUNT(*) FROM [P_Polizze] WHERE [IdCampo] = 1 AND [CodiceDitta] = 'DEFAULT' AND [Premio] = 0"));
+            }
+            finally
+            {
+                EliminaDbStorico(dbStorico);
+                db.Esegui("DROP TABLE IF EXISTS [P_Polizze]");
+                db.Esegui("DROP TABLE IF EXISTS [tmpBackUpRestore]");
+                db.Esegui("DELETE FROM StrutturaProspettive WHERE CodScheda = 20");
+                db.Esegui("DELETE FROM TestataProspettiva WHERE Codice = 20");
+            }
+        }
+
         /// <summary>Il database dello storico, fatto come quello del programma, sullo stesso server; diventa il database di back up.</summary>
         private string CreaDbStorico()
         {
