@@ -1879,6 +1879,7 @@ namespace DB {
 							{
 								ctUTente.Undo();
 							}
+							TnetSql.RollbackTransactionBackUp(TnetSql.TrConnBackUp);
 							return false;
 						}
 
@@ -2026,6 +2027,10 @@ namespace DB {
 			catch (Exception e)
 			{
 				err += "Errore in fase di insert delle tabelle. Err:" + e.Message;
+				if (TnetSql.TrConnBackUp != null)
+				{
+					TnetSql.RollbackTransactionBackUp(TnetSql.TrConnBackUp);
+				}
 				return false;
 			}
 
