@@ -966,7 +966,7 @@ namespace DB
             serieCorretta = Serie;
             registroCorretto = Registro;
 
-            string SQL = "SELECT C.Codice as codice,C.Descrizione " +
+            string SQL = "SELECT CB.CodCategoria as codice " +
                          "FROM BUS_LinkOggettiCategorie CB ";
 
             if (!bPrimaNota)

@@ -227,5 +227,15 @@ namespace Tests.DB
                 new List<StrutturaProspettive>(), new List<DirittiGruppi>(), new List<DirittiDitta>(), new List<RegolaNomeFile>(), new List<UtenteVisibilita>(), null, null, null, out errore));
             Assert.NotEmpty(errore);
         }
+
+        [Fact]
+        public void LeCategorieDiArchiviazioneDellaPrimaNotaSiTrovano()
+        {
+            db.Esegui("INSERT INTO BUS_LinkOggettiCategorie (AziendaBusiness, CodOggetto, ProgressivoTipo, CodCategoria, TipologiaOggetto, Serie, Registro, FiltroWhere) VALUES ('AZ', 'PRIMANOTA', 1, 14, 'PN', 'A', 'R1', '')");
+            var infoBus = new DB_InfoBus { AziendaBusiness = "AZ", CodiceOggetto = "PRIMANOTA", TipoOggetto = "PN", Serie = "A", Registro = "R1" };
+
+            string serie, registro;
+            Assert.Equal(new List<int> { 14 }, infoBus.GetCategorieArchiviazione(out serie, out registro, false, false, true, null, false, false));
+        }
     }
 }
