@@ -491,6 +491,7 @@ namespace DB
             else
             {
                 select += NomeTabellaBase + ".* ";
+                selectUnion += NomeTabellaBase + ".* ";
                 //tutti i campi
             }
 
