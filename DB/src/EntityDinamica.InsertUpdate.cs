@@ -669,7 +669,7 @@ namespace DB
         {
             if (prefisso == Utility.ClsStrutture.Prefisso.scat)
             {
-                return Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(IdCampo) AS massimo FROM  [" + prefisso.ToString() + strNomeTabella + "]").Rows[0].Field<Int32>(0).ToString()) + 1;
+                return Convert.ToInt32(TnetSql.ExecuteReader("SELECT MAX(IdCampo) AS massimo FROM  [" + prefisso.ToString() + strNomeTabella + "]").Rows[0].Field<Int32?>(0).GetValueOrDefault().ToString()) + 1;
             }
             return -1;
         }
