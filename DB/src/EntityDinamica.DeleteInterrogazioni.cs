@@ -155,10 +155,10 @@ namespace DB
         }
         static private int GetPermessoIndirettoTabBase(string sql)
         {
-            DataTable Tabella = TnetSql.ExecuteReader(sql);
             int a;
             try
             {
+                DataTable Tabella = TnetSql.ExecuteReader(sql);
                 a = Tabella.Rows[0].Field<int>(0);
                 a = Convert.ToInt32(a.ToString());
             }

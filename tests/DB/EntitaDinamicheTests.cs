@@ -237,5 +237,11 @@ namespace Tests.DB
             string serie, registro;
             Assert.Equal(new List<int> { 14 }, infoBus.GetCategorieArchiviazione(out serie, out registro, false, false, true, null, false, false));
         }
+
+        [Fact]
+        public void UnUtenteSenzaGruppiNonHaIlPermessoIndirettoSullaTabellaDiBase()
+        {
+            Assert.Equal(0, EntityDinamica.GetPermessoIndirettoTabBase(false, "D1", "senzagruppo", 1));
+        }
     }
 }
