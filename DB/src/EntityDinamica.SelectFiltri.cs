@@ -495,12 +495,12 @@ namespace DB
                 //tutti i campi
             }
 
-            if (!string.IsNullOrEmpty(VisualizzaCampiAggiuntivi))
+            if (!string.IsNullOrEmpty(VisualizzaCampiAggiuntivi) && !string.IsNullOrEmpty(select))
                 VisualizzaCampiAggiuntivi += ",";
 
             VisualizzaCampiAggiuntivi += select;
 
-            if (!string.IsNullOrEmpty(selectCampiUnion))
+            if (!string.IsNullOrEmpty(selectCampiUnion) && !string.IsNullOrEmpty(selectUnion))
                 selectCampiUnion += ",";
 
             selectCampiUnion += selectUnion;

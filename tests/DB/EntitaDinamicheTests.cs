@@ -1,5 +1,6 @@
 using System.Collections.Generic;
 using System.Data;
+using System.Linq;
 using DB;
 using Tests.Programmi;
 using Utility;
@@ -236,6 +237,26 @@ namespace Tests.DB
 
             string serie, registro;
             Assert.Equal(new List<int> { 14 }, infoBus.GetCategorieArchiviazione(out serie, out registro, false, false, true, null, false, false));
+        }
+
+        [Fact]
+        public void IDocumentiConDueTabelleDiBaseVisualizzateDiCuiUnaSenzaCampiScelti()
+        {
+            // nel filtro del visualizzatore sono spuntate Province, con il campo Sigla scelto, e Clienti, senza campi scelti
+            db.Esegui("INSERT INTO TestataProspettiva (Codice, Descrizione) VALUES (15, 'Spedizioni')");
+            db.Esegui("CREATE TABLE [P_Spedizioni] ([IdCampo] INT NOT NULL PRIMARY KEY, [CodiceDitta] NVARCHAR(10))");
+            db.Esegui("INSERT INTO [P_Spedizioni] VALUES (1, 'D1'), (2, 'D1')");
+            db.Esegui("INSERT INTO MultiFile_ViewCampiTabBase (CodiceCategoria, CodiceTabBase, CodCampo) VALUES (15, 1, 1)");
+            var filtri = new List<ClsFiltroGenerico>
+            {
+                new ClsFiltroGenerico { NomeFiltro = "MultiFile_Associazione.Visualizzazione", CodCategoria = 15, CodTabBase = 1 },
+                new ClsFiltroGenerico { NomeFiltro = "MultiFile_Associazione.Visualizzazione", CodCategoria = 15, CodTabBase = 2 }
+            };
+
+            string errore;
+            DataTable documenti = EntityDinamica.GetCategoria(false, 15, filtri, "", "", " AND ", true, "admin", 15, out errore);
+            Assert.NotNull(documenti);
+            Assert.Contains("Province_Sigla", documenti.Columns.Cast<DataColumn>().Select(c => c.ColumnName));
         }
 
         [Fact]
