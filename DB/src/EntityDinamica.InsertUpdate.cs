@@ -170,7 +170,7 @@ namespace DB
             }
             if (prefisso == Utility.ClsStrutture.Prefisso.sTB)//TabellaBase
             {
-                TestataProspettiva testata = TestataProspettiva.GetByPk(iCodice);
+                Tabelle testata = Tabelle.GetByPk(iCodice);
                 if (testata != null)
                 {
                     return testata.Descrizione;
