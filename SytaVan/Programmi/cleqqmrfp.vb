@@ -280,13 +280,14 @@ Public Class CLEQQMRFP
                 End If
             End If
 
-            ' bHasChanges is cleared only when the data layer reports success. The True returned
-            ' below means only that the pre-save checks passed.
+            ' bHasChanges is cleared only when the data layer reports success, and its result is
+            ' returned, so a failed save is not taken for a stored model.
             If oCldMrfp.SalvaModello(dsShared.Tables(strTabModelli), strTabModelli) Then
                 bHasChanges = False
+                Return True
             End If
 
-            Return True
+            Return False
 
         Catch ex As Exception
             If CLN__STD.GestErrorCallThrow() Then
