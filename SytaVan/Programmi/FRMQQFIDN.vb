@@ -592,6 +592,13 @@ Partial Public Class FRMQQFIDN
                                         If filtro.Valore2 IsNot Nothing Then txtStrA.Text = filtro.Valore2.Replace("%", "")
                                     End If
                                 End If
+                                ' A date field is read back from its date boxes, so its values go there too.
+                                strNomeFiltro = oCleVibf.GetNomeFiltro("dt", v.CorpoCat)
+                                If Not Me.pnTop.Controls(strNomeFiltro) Is Nothing Then
+                                    Me.pnTop.Controls(strNomeFiltro).Text = filtro.Valore
+                                    strNomeFiltro = oCleVibf.GetNomeFiltro("dtA", v.CorpoCat)
+                                    If filtro.Valore2 IsNot Nothing AndAlso Not Me.pnTop.Controls(strNomeFiltro) Is Nothing Then Me.pnTop.Controls(strNomeFiltro).Text = filtro.Valore2
+                                End If
                                 ' Stops at the first matching field, so each filter fills at most
                                 ' one row of controls.
                                 Exit For

@@ -249,4 +249,29 @@ Public Class VisualizzatoreTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub IlFiltroInizialeSullaDataLimitaLaRicerca()
+        Dim menu As CLE__MENU = database.Menu()
+        Using frm As FRMQQVIBF = ApriVisualizzatore(menu)
+            Membro(Of ComboBox)(frm, "cbCategoria").SelectedValue = codCategoria
+            Dim filtri As New List(Of ClsFiltroGenerico)
+            Dim aggiuntivo As New ClsFiltroGenerico
+            frm.oCleVibf.ImpostaFiltroDocumenti(codCategoria, filtri)
+            frm.oCleVibf.ImpostaFiltroAggiuntivoDocumenti(codCategoria, aggiuntivo)
+            ' i filtri della ricerca di prima, come li passa il visualizzatore: Data ">=" 01/01/2024
+            Dim iniziali As New List(Of ClsFiltroGenerico) From {
+                New ClsFiltroGenerico With {.NomeFiltro = "Data", .Operatore = ">=", .Valore = "01/01/2024", .Tipo = Tipo.GetTipoGenericByLettera("D")}}
+            Dim cldp As New CLE__CLDP With {.dPar1 = codCategoria, .ctlPar1 = ClsStrutture.enumProvenienzaZoom.qQinternoDelleicone, .ctlPar2 = iniziali, .ctlPar3 = filtri, .ctlPar4 = aggiuntivo}
+            Using ricerca As New FRMQQFIDN()
+                Assert.True(ricerca.Init(menu, cldp, DatabaseSytaVan.Ditta))
+                ricerca.Show()
+                Attendi()
+                ' all'apertura la data iniziale è nella sua casella e la ricerca trova Bianchi e Verdi
+                Dim data As CorpoCategoria = ricerca.lstValoriCorpoDocumento.Single(Function(v) v.CorpoCat.Nome = "Data").CorpoCat
+                Assert.Equal("01/01/2024", Membro(Of Control)(ricerca, "pnTop").Controls(ricerca.oCleVibf.GetNomeFiltro("dt", data)).Text)
+                Assert.Equal(" di 2", Membro(Of Control)(ricerca, "lbNumMassDoc").Text)
+            End Using
+        End Using
+    End Sub
+
 End Class
