@@ -19,7 +19,7 @@ Public Class PARAMETRI_ELABORAZIONE
     
     Private tIPOField As String
     
-    Private dA_NUMDOCField As Byte
+    Private dA_NUMDOCField As UInteger
     
     Private a_NUMDOCField As UInteger
     
@@ -52,10 +52,10 @@ Public Class PARAMETRI_ELABORAZIONE
     End Property
     
     ''' <summary>
-    ''' DA_NUMDOC is a Byte, so it only holds 0 to 255, and an XML value outside that range makes
-    ''' deserialization fail. A_NUMDOC is a UInteger and accepts up to 4294967295.
+    ''' DA_NUMDOC and A_NUMDOC are UInteger, so they accept up to 4294967295, and an XML value
+    ''' outside that range makes deserialization fail.
     ''' </summary>
-    Public Property DA_NUMDOC() As Byte
+    Public Property DA_NUMDOC() As UInteger
         Get
             Return Me.dA_NUMDOCField
         End Get

@@ -118,4 +118,27 @@ Public Class ArchiviazioneMassivaTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub InBatchINumeriDeiDocumentiOltre255SiLeggonoDalFileDeiParametri()
+        Dim menu As CLE__MENU = database.Menu()
+        Dim file As String = Path.Combine(Path.GetTempPath(), "Amas_" & Guid.NewGuid().ToString("N") & ".xml")
+        IO.File.WriteAllText(file, "<?xml version=""1.0"" encoding=""utf-8""?><PARAMETRI_ELABORAZIONE><CODOGGETTO>DOC_MAG</CODOGGETTO><TIPO>L</TIPO>" &
+                             "<DA_NUMDOC>300</DA_NUMDOC><A_NUMDOC>400</A_NUMDOC><DA_SERIE>A</DA_SERIE><A_SERIE>A</A_SERIE>" &
+                             "<DA_DATA>01/03/2024</DA_DATA><A_DATA>31/03/2024</A_DATA><DA_DATA_AGGIORNAMENTO /></PARAMETRI_ELABORAZIONE>")
+        menu.App.AvvioProgrammaParametri = file
+        Dim cultura As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("it-IT")
+        Try
+            Using frm As FRMHHAMAS = Apri(menu)
+                Dim scelta As New CLDHHAMAS.structFiltri With {.codditt = DatabaseSytaVan.Ditta}
+                Dim oggetto As String = "", tipo As String = ""
+                Assert.True(frm.oClehhAmas.GetFiltroByFileBatch(scelta, oggetto, tipo))
+                Assert.Equal("300-400", scelta.daNumero & "-" & scelta.aNumero)
+            End Using
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultura
+            IO.File.Delete(file)
+        End Try
+    End Sub
+
 End Class
