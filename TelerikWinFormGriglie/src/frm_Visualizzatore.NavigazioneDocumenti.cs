@@ -819,13 +819,13 @@ namespace TelerikWinFormGriglie
 
        
 
-        private void ImpostaFiltribase(int codiceCategoria, out List<ClsFiltroGenerico> lstFiltri)
+        private bool ImpostaFiltribase(int codiceCategoria, out List<ClsFiltroGenerico> lstFiltri)
         {
 
             lstFiltri = lstFiltriDocCorrente;
 
 
-            GetFiltroBase(codiceCategoria, lstFiltri);
+            return GetFiltroBase(codiceCategoria, lstFiltri);
         }
 
 
@@ -842,13 +842,21 @@ namespace TelerikWinFormGriglie
             {
                 if (!bRicercaMultipla && !CallByFascicoli && !CallByLotti)
                 {
+                    bool bCerca = true;
                     if (brestFiltro)
                     {
                         lstFiltriDocCorrente = new List<ClsFiltroGenerico>();
-                        ImpostaFiltribase((int)cmbCambiaCategoria.SelectedValue, out lstFiltriDocCorrente);
+                        bCerca = ImpostaFiltribase((int)cmbCambiaCategoria.SelectedValue, out lstFiltriDocCorrente);
                     }
 
-                    CaricaDocumenti(lstFiltriDocCorrente, 0);
+                    if (bCerca)
+                        CaricaDocumenti(lstFiltriDocCorrente, 0);
+                    else
+                    {
+                        //non ci sono documenti: la categoria resta vuota
+                        listaDocumenti = new List<Documento>();
+                        ScaricaDocumento(true, 0);
+                    }
 
                     AbilitazionePulsanti();
                 }

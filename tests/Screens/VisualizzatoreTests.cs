@@ -159,6 +159,29 @@ namespace Tests.Screens
             }
         }
 
+        /// <summary>Aperto dall'SDK con i documenti di un'altra categoria, scelta questa categoria il visualizzatore non ne mostra i documenti.</summary>
+        [Fact]
+        public void SdkSenzaDocumentiDellaCategoria()
+        {
+            frm_Visualizzatore frm = Mostra(db.Categoria);
+            try
+            {
+                // i documenti che l'SDK passa al costruttore (frm_Visualizzatore(listaDocSDK, true)): nessuno di questa categoria
+                typeof(frm_Visualizzatore).GetField("SDK", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(frm, true);
+                typeof(frm_Visualizzatore).GetField("listaDocumentiSDK", BindingFlags.Instance | BindingFlags.NonPublic).SetValue(frm, new Dictionary<int, List<int>> { { db.Categoria + 1000, new List<int> { 1 } } });
+                RadDropDownList categorie = Finestre.Trova<RadDropDownList>(frm, "cmbCambiaCategoria");
+                categorie.SelectedIndex = -1;
+                categorie.SelectedValue = db.Categoria;
+                Application.DoEvents();
+                Assert.Equal("", Finestre.Trova<RadLabel>(frm, "lblTotDocumenti").Text);
+                Assert.Empty((List<Documento>)typeof(frm_Visualizzatore).GetField("listaDocumenti", BindingFlags.Instance | BindingFlags.NonPublic).GetValue(frm));
+            }
+            finally
+            {
+                frm.Close();
+            }
+        }
+
         /// <summary>L'associazione multipla del documento (frmAssociazioneMultiplaEspansa): "Seleziona tutti" premuto due volte associa ogni riga una volta.</summary>
         [Fact]
         public void SelezionaTuttiDueVolteAssociaUnaVolta()
