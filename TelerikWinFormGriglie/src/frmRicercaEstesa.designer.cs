@@ -1215,6 +1215,9 @@ namespace TelerikWinFormGriglie
             }
             clearControlli();
             ddlRicerche.Items.Clear();
+            bAttivaCaricamento = false;
+            LoadDll();
+            bAttivaCaricamento = true;
             ddlRicerche.SelectedText = "Seleziona Ricerca";
         }
         private void btnEliminaRicerca_Click(object sender, EventArgs e)

@@ -55,5 +55,24 @@ namespace Tests.Screens
             Assert.Contains("Protocolli 2024", ricerche);
             Assert.Equal("M|Protocollo|=|2024/", db.Valore("SELECT CONCAT(d.Tipo, '|', d.NomeMetadato, '|', d.Operatore, '|', d.ValoreRicerca1) FROM RicercaDettaglio d JOIN RicercaTestata t ON t.IdTestataRicerca = d.IdTestataRicerca WHERE t.Descrizione = 'Protocolli 2024'"));
         }
+
+        /// <summary>"Annulla" toglie la ricerca nuova non salvata e lascia scegliere le ricerche salvate.</summary>
+        [Fact]
+        public void AnnullaLasciaLeRicercheSalvate()
+        {
+            db.Esegui("INSERT INTO RicercaTestata (IdTestataRicerca, Descrizione, TipoQuery, CodificaQuery, VisualizzaRevisioni, VisualizzaScaduti) VALUES (900, 'Fatture clienti', 'AND', '', 'N', 'N')");
+            using (frmRicercaEstesa frm = Schermate.Apri<frmRicercaEstesa>())
+            {
+                RadDropDownList elenco = Finestre.Trova<RadDropDownList>(frm, "ddlRicerche");
+                Assert.Contains("Fatture clienti", elenco.Items.Select(i => i.Text));
+                foreach (string tasto in new[] { "btnNuovaRicerca", "btnAnnulla" })
+                {
+                    ((RadMenuItem)typeof(frmRicercaEstesa).GetField(tasto, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(frm)).PerformClick();
+                    Application.DoEvents();
+                }
+                Assert.True(elenco.Visible);
+                Assert.Contains("Fatture clienti", elenco.Items.Select(i => i.Text));
+            }
+        }
     }
 }
