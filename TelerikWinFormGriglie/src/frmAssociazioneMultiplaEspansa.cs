@@ -321,7 +321,11 @@ namespace TelerikWinFormGriglie
                     if (docCorrente.IdDocumento != null && docCorrente.IdCategoria != null
                         && docCorrente.IdDocumento > 0 && docCorrente.IdCategoria > 0)
                     {
-                        docCorrente.BusSalvataggio.salva(docCorrente.IdDocumento.Value, docCorrente.IdCategoria.Value, out Errore);
+                        if (!docCorrente.BusSalvataggio.salva(docCorrente.IdDocumento.Value, docCorrente.IdCategoria.Value, out Errore))
+                        {
+                            Ok = false;
+                            Error += Errore + Environment.NewLine;
+                        }
                     }
                     #endregion
                 }
