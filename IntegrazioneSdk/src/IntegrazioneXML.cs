@@ -398,6 +398,10 @@ namespace IntegrazioneSdk
                         return false;
                     }
                 }
+                else
+                {
+                    return false;
+                }
                 return true;
             }
             catch (Exception ex)

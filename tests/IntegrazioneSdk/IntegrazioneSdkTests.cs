@@ -429,6 +429,15 @@ namespace Tests.Sdk
             Assert.False(IntegrazioneXML.SDKXML_CancellazioneLotto(843));
             Assert.NotNull(ClsASLottiTestata.GetByPk(843));
         }
+
+        /// <summary>Un lotto che non c'è non risulta cancellato: la chiamata non riesce.</summary>
+        [Fact]
+        public void UnLottoInesistenteNonRisultaCancellato()
+        {
+            database.EntraDopoIlLogin();
+            Assert.Null(ClsASLottiTestata.GetByPk(844));
+            Assert.False(IntegrazioneXML.SDKXML_CancellazioneLotto(844));
+        }
     }
 
     /// <summary>
