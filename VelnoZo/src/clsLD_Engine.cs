@@ -493,7 +493,7 @@ namespace VelnoZo
                                             #endregion
                                             default:
                                                 #region GENERIC
-                                                strTipoOgg = ((ClsBus_CodificaInternaOggetti)Item).TipologiaOggetto;
+                                                strTipoOgg = Item is ClsTabcauc ? ((ClsTabcauc)Item).tb_Codcauc : ((ClsBus_CodificaInternaOggetti)Item).TipologiaOggetto;
                                                 clsGeneric oclsGenerico = new clsGeneric();
                                                 List<String> lstCampoChiave = null;
 

@@ -139,6 +139,11 @@ namespace Tests.Sdk
             Assert.Equal(codCategoria, Convert.ToInt32(log[2]["CodCategoria"]));
             Assert.Equal("Documento non presente in BF tm_numdoc=  :='40'", log[5]["Note"].ToString().Trim());
             Assert.EndsWith(":='12'", log[6]["Note"].ToString()); // della seconda ditta, trovato sotto di lei
+
+            // Il tipo di documento dato come causale del gestionale (ClsTabcauc) per lo stesso oggetto: il motore elabora gli stessi tre DDT.
+            var motoreCausale = new clsLD_Engine { tipoElaborazione = "Manuale", assMultipla = false };
+            Assert.True(motoreCausale.CD_Engine(ditte, ClsBusOggetti.GetByPK(Oggetto), new List<object> { new ClsTabcauc { tb_Codcauc = Tipo } }, 1, 100, true), string.Join(Environment.NewLine, DatabaseSdk.Errori()));
+            Assert.Equal(3, motoreCausale.getDocElaborati);
         }
     }
 
