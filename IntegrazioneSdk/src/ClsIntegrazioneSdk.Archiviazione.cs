@@ -60,7 +60,11 @@ namespace IntegrazioneSdk
                                 docToModify.BusSalvataggio.Serie = busSalvataggioSDK.Serie;
                                 docToModify.BusSalvataggio.Registro = busSalvataggioSDK.Registro;
 
-                                docToModify.AggiornaAtributiDaMappatura(out MsgError);
+                                if (!docToModify.AggiornaAtributiDaMappatura(out MsgError))
+                                {
+                                    ResetMessaggio(TipoMessaggioOld);
+                                    return false;
+                                }
 
                                 if (!docToModify.SalvaDocumento())
                                 {
