@@ -939,7 +939,7 @@ namespace GestoreFramework
         /// </summary>
         /// <param name="estensioniGestite"></param>
         /// <returns></returns>
-        public static bool TipiFileGestiti(string estensioniGestite)
+        public static bool TipiFileGestiti(out string estensioniGestite)
         {
             string NomeRoutine = "TipiFileGestiti";
             string nomeFunzione = GetChiamante(NomeClasse, NomeRoutine);

@@ -1,6 +1,8 @@
 using System;
 using System.Linq;
 using System.Windows.Forms;
+using GestoreFramework;
+using GestoreMessaggi;
 using Telerik.WinControls.UI;
 using TelerikWinFormGriglie;
 using Tests.Programmi;
@@ -124,6 +126,17 @@ namespace Tests.Screens
             }
 
             Assert.Equal("pdf", db.Valore("SELECT GROUP_CONCAT(Estensione) FROM TipiFileGestiti WHERE CodGruppo = 'ARCHIVIO'"));
+        }
+
+        /// <summary>ClsFramework.TipiFileGestiti restituisce le estensioni gestite dai gruppi dell'utente collegato, separate da virgola.</summary>
+        [Fact]
+        public void RestituisceLeEstensioniGestiteDaiGruppiDellUtente()
+        {
+            db.Esegui("INSERT INTO TipiFileGestiti (CodGruppo, Estensione, Descrizione) VALUES ('ADMIN', '.tif', 'TIFF'), ('ADMIN', '.p7m', 'Firmato')");
+            string estensioni;
+            Assert.True(ClsFramework.TipiFileGestiti(out estensioni), ClsGestioneMessaggi.GettMessaggiArray(true));
+            Assert.Contains(".tif", estensioni.Split(','));
+            Assert.Contains(".p7m", estensioni.Split(','));
         }
 
         [Fact]
