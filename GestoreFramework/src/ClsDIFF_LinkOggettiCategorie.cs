@@ -380,9 +380,8 @@ namespace GestoreFramework
             {
                 if (ValidaDuplicazione(dbBusinessOrigine, dbBusinessDestinazione))
                 {
-                    DB.DIFF_Link_CampiOggetto_CampiCategoria.DuplicaAssociazioniOggettoAziende(
+                    return DB.DIFF_Link_CampiOggetto_CampiCategoria.DuplicaAssociazioniOggettoAziende(
                             dbBusinessOrigine, dbBusinessDestinazione, codOggetto);
-                    return true;
                 }
                 else
                     return false;
