@@ -254,7 +254,8 @@ namespace Utility
                     break;
 
                 case "V":
-                    strParam = FormattaNumero(strParam);
+                    decimal numero;
+                    strParam = decimal.TryParse(strParam, NumberStyles.Float, CultureInfo.CurrentCulture, out numero) ? numero.ToString(CultureInfo.InvariantCulture) : FormattaNumero(strParam);
                     break;
 
                 default:

@@ -1,5 +1,7 @@
 using System;
 using System.Data;
+using System.Globalization;
+using System.Threading;
 using Utility;
 using Xunit;
 
@@ -44,6 +46,21 @@ namespace Tests.Utility
             Assert.Equal("42", new Tipo("N", "").GetFormatoParametroByOperatore("42"));
             Assert.Equal("'1; DROP TABLE x'", new Tipo("N", "").GetFormatoParametroByOperatore("1; DROP TABLE x"));
             Assert.Equal("'[_]'", new Tipo("A", "").GetFormatoParametroByOperatore("_"));
+        }
+
+        [Fact]
+        public void DecimaleConLaVirgolaEntraNelTestoSqlColPunto()
+        {
+            CultureInfo precedente = Thread.CurrentThread.CurrentCulture;
+            Thread.CurrentThread.CurrentCulture = new CultureInfo("it-IT");
+            try
+            {
+                Assert.Equal("1.5", new Tipo("V", "").GetFormatoParametroByOperatore("1,5"));
+            }
+            finally
+            {
+                Thread.CurrentThread.CurrentCulture = precedente;
+            }
         }
 
         [Fact]
