@@ -212,7 +212,6 @@ namespace TorroTia
             if (m_objDiffSched.isChange)
             {
                 btnSalvaEsci_Click(null, null);
-                return;
             }
 
             Close();

@@ -447,6 +447,21 @@ namespace Tests.Sdk
         }
 
         [Fact]
+        public void EsciColNoAlSalvataggioChiudeLaSchedulazione()
+        {
+            CollegamentoDifferitoTests.Esegui("INSERT INTO DIFF_Schedulazione (Id, Login, DittaBF, OggettoBusiness, ElencoTipiDoc, assMultipla) VALUES (7, @p0, @p1, 'ERPDDT', 'A', 'N')", DatabaseSdk.OperatoreBus, DatabaseSdk.Ditta);
+            using (Frm_Schedula frm = SchermateCollegamentoDifferitoTests.Apri<Frm_Schedula>())
+            {
+                // un tipo in piu' alla 7, poi ESCI: no al salvataggio; la schermata si chiude e la 7 resta com'era
+                Finestre.Trova<RadListControl>(frm, "lstCodOggettiInterna").SetSelected(0, true);
+                Finestre.Trova<RadButton>(frm, "btnAdd").PerformClick();
+                Finestre.ConRisposte(() => Finestre.Premi(frm, "radMenuMetadato", "btnEsci"), Finestre.Tasto("btnNo"));
+                Assert.False(frm.Visible);
+                Assert.Equal("A", TnetSql.ExecuteReader("SELECT ElencoTipiDoc FROM DIFF_Schedulazione WHERE Id = 7").Rows[0][0]);
+            }
+        }
+
+        [Fact]
         public void LaNuovaSchedulazioneSalvataDiNuovoSiAggiorna()
         {
             // SALVA e la domanda della ricarica che segue salvano la stessa schedulazione nuova: la seconda volta la aggiorna
