@@ -1116,8 +1116,7 @@ namespace GestoreFramework
             {
                 if (ValidaDuplicazione(dbBusinessOrigine, dbBusinessDestinazione))
                 {
-                    DB.BUS_LinkOggettiCategorie.DuplicaAssociazioniOggettoAziende(dbBusinessOrigine, dbBusinessDestinazione, codOggetto);
-                    return true;
+                    return DB.BUS_LinkOggettiCategorie.DuplicaAssociazioniOggettoAziende(dbBusinessOrigine, dbBusinessDestinazione, codOggetto);
                 }
                 else
                     return false;
